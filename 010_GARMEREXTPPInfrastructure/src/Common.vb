@@ -1,0 +1,37 @@
+Imports System.ComponentModel
+Public Enum TPPConstants
+    NoIndex = 999
+    NoScore = 9999
+End Enum
+Public Enum TPPCardMatchMethod
+    <Description("USGA Handicap Manual")> USGA
+    <Description("USGA Handicap Allocation Method")> USGAHandicapAllocation
+    <Description("Use Strokes Where They Fall")> HandicapAllocation
+End Enum
+Public Enum TPPHandicapMethod
+    <Description("USGA")> USGA
+    <Description("Scheid")> Scheid
+    <Description("Use Scheid if No USGA")> ScheidIfNH
+End Enum
+''' <summary>
+''' Values equal the hole counts; HolesOther is 0, which is also the value of an unset field.
+''' </summary>
+Public Enum TPPRoundLengths
+    <Description("18")> Holes18 = 18
+    <Description("9")> Holes9 = 9
+    <Description("36")> Holes36 = 36
+    <Description("Other")> HolesOther = 0
+End Enum
+''' <summary>
+''' Values follow declaration order, so inserting a member shifts every later value.
+''' </summary>
+Public Enum TPPRoundTypes
+    Stroke
+    Match
+    <Description("Round Robin")> RoundRobin
+    Stableford
+    Chicago
+    College
+    <Description("League Play")> League
+    <Description("Cup Matches")> CupMatch
+End Enum

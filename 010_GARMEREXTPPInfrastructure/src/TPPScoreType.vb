@@ -1,0 +1,9 @@
+Imports System.ComponentModel
+''' <summary>
+''' Values follow declaration order from 0: GrossNet 0, Stableford 1, Chicago 2.
+''' </summary>
+Public Enum TPPScoreType
+    <Description("Gross/Net")> GrossNet
+    <Description("Stableford")> Stableford
+    <Description("Chicago")> Chicago
+End Enum

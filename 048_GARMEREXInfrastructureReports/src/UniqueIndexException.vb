@@ -1,0 +1,28 @@
+Public Class UniqueIndexException
+    Inherits System.ApplicationException
+
+    Private m_szTable As String
+    Private m_szMessage As String = "Saving this record would violate unique constraints on the database."
+
+    Public Sub New(ByVal Message As String, ByVal Table As String)
+        m_szTable = Table
+        m_szMessage = Message
+    End Sub
+
+    ''' <summary>
+    ''' Keeps the default unique-constraint message.
+    ''' </summary>
+    Public Sub New(ByVal Table As String)
+        m_szTable = Table
+    End Sub
+
+    ''' <summary>
+    ''' This shadows the base property, so code reading Message through an Exception reference gets
+    ''' the base text instead.
+    ''' </summary>
+    Public Overloads ReadOnly Property Message() As String
+        Get
+            Return m_szMessage
+        End Get
+    End Property
+End Class

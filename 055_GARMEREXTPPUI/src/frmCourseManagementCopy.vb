@@ -1,0 +1,58 @@
+Option Strict On
+Option Explicit On 
+
+Imports GARMEREX.Infrastructure.Utilities
+Imports GARMEREX.TPP.Infrastructure
+Imports GARMEREX.TPP.BusinessLayer
+Imports GARMEREX.TPP.UI.Forms
+Imports GARMEREX.TPP.ReportEngine
+
+Partial Public Class frmCourseManagementCopy
+    Inherits frmTemplateButtonsOnBottom
+
+    Public Sub New()
+        MyBase.New()
+
+        'This call is required by the Windows Form Designer.
+        InitializeComponent()
+
+    End Sub
+
+#Region " Properties "
+
+    Public ReadOnly Property CourseTee() As CCourseTee
+        Get
+            Return ctvCourse.CourseTee
+        End Get
+    End Property
+
+#End Region
+
+    Private Sub frmCourseManagementCopy_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+
+        ctvCourse.SetupControl(CType(g_objTPP.CourseClubs, CCourseClubs), TPPGender.Unknown, True, False)
+        ctvCourse.ExpandAll()
+
+        ' The designer starts OK disabled; recheck here in case the tree already has a tee
+        ' selected after setup.
+        cmdOK.Enabled = Not (ctvCourse.CourseTee Is Nothing)
+
+    End Sub
+
+    Private Sub ctvCourse_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ctvCourse.SelectionChanged
+
+        cmdOK.Enabled = Not (ctvCourse.CourseTee Is Nothing)
+
+    End Sub
+
+    Private Sub cmdOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdOK.Click
+
+        ' Setting DialogResult closes the modal dialog, so it only closes with OK while a tee is
+        ' selected; otherwise the click does nothing.
+        If Not (ctvCourse.CourseTee Is Nothing) Then
+            Me.DialogResult = DialogResult.OK
+        End If
+
+    End Sub
+
+End Class

@@ -1,0 +1,142 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmReportSelectionPairingMultiple
+    Inherits GARMEREX.TPP.UI.frmReportSelectionDynamic
+
+    'Form overrides dispose to clean up the component list.
+    Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    Friend WithEvents pnlFlightGroup As System.Windows.Forms.Panel
+    Friend WithEvents cboFlightGroup As GARMEREX.Infrastructure.Controls.GARMEREXComboBox
+    Friend WithEvents lblFlightGroup As System.Windows.Forms.Label
+    Friend WithEvents pnlTeamGroup As System.Windows.Forms.Panel
+    Friend WithEvents cboTeamGroup As GARMEREX.Infrastructure.Controls.GARMEREXComboBox
+    Friend WithEvents lblTeamGroup As System.Windows.Forms.Label
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.pnlFlightGroup = New System.Windows.Forms.Panel
+        Me.cboFlightGroup = New GARMEREX.Infrastructure.Controls.GARMEREXComboBox
+        Me.lblFlightGroup = New System.Windows.Forms.Label
+        Me.pnlTeamGroup = New System.Windows.Forms.Panel
+        Me.cboTeamGroup = New GARMEREX.Infrastructure.Controls.GARMEREXComboBox
+        Me.lblTeamGroup = New System.Windows.Forms.Label
+        Me.pnlButtons.SuspendLayout()
+        Me.pnlFlightGroup.SuspendLayout()
+        Me.pnlTeamGroup.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'cmdAdvancedPrinting
+        '
+        Me.cmdAdvancedPrinting.Location = New System.Drawing.Point(237, 4)
+        Me.cmdAdvancedPrinting.Name = "cmdAdvancedPrinting"
+        '
+        'cmdOK
+        '
+        Me.cmdOK.Location = New System.Drawing.Point(91, 4)
+        Me.cmdOK.Name = "cmdOK"
+        '
+        'pnlButtons
+        '
+        Me.pnlButtons.DockPadding.Top = 4
+        Me.pnlButtons.Location = New System.Drawing.Point(0, 60)
+        Me.pnlButtons.Name = "pnlButtons"
+        Me.pnlButtons.Size = New System.Drawing.Size(430, 36)
+        '
+        'cmdCancel
+        '
+        Me.cmdCancel.Location = New System.Drawing.Point(164, 4)
+        Me.cmdCancel.Name = "cmdCancel"
+        '
+        'pnlFlightGroup
+        '
+        Me.pnlFlightGroup.Controls.Add(Me.cboFlightGroup)
+        Me.pnlFlightGroup.Controls.Add(Me.lblFlightGroup)
+        Me.pnlFlightGroup.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.pnlFlightGroup.Location = New System.Drawing.Point(0, 32)
+        Me.pnlFlightGroup.Name = "pnlFlightGroup"
+        Me.pnlFlightGroup.Size = New System.Drawing.Size(430, 28)
+        Me.pnlFlightGroup.TabIndex = 1
+        '
+        'cboFlightGroup
+        '
+        Me.cboFlightGroup.AutoComplete = False
+        Me.cboFlightGroup.DisplayMember = "Text"
+        Me.cboFlightGroup.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboFlightGroup.DropdownWidthAuto = True
+        Me.cboFlightGroup.Location = New System.Drawing.Point(76, 0)
+        Me.cboFlightGroup.Name = "cboFlightGroup"
+        Me.cboFlightGroup.Size = New System.Drawing.Size(344, 21)
+        Me.cboFlightGroup.Sorted = True
+        Me.cboFlightGroup.TabIndex = 1
+        Me.cboFlightGroup.Value = Nothing
+        Me.cboFlightGroup.ValueMember = "Key"
+        '
+        'lblFlightGroup
+        '
+        Me.lblFlightGroup.Location = New System.Drawing.Point(0, 0)
+        Me.lblFlightGroup.Name = "lblFlightGroup"
+        Me.lblFlightGroup.Size = New System.Drawing.Size(76, 20)
+        Me.lblFlightGroup.TabIndex = 0
+        Me.lblFlightGroup.Text = "Flight Group:"
+        Me.lblFlightGroup.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        'pnlTeamGroup
+        '
+        Me.pnlTeamGroup.Controls.Add(Me.cboTeamGroup)
+        Me.pnlTeamGroup.Controls.Add(Me.lblTeamGroup)
+        Me.pnlTeamGroup.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.pnlTeamGroup.Location = New System.Drawing.Point(0, 4)
+        Me.pnlTeamGroup.Name = "pnlTeamGroup"
+        Me.pnlTeamGroup.Size = New System.Drawing.Size(430, 28)
+        Me.pnlTeamGroup.TabIndex = 0
+        '
+        'cboTeamGroup
+        '
+        Me.cboTeamGroup.AutoComplete = False
+        Me.cboTeamGroup.DisplayMember = "Text"
+        Me.cboTeamGroup.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboTeamGroup.DropdownWidthAuto = True
+        Me.cboTeamGroup.Location = New System.Drawing.Point(76, 0)
+        Me.cboTeamGroup.Name = "cboTeamGroup"
+        Me.cboTeamGroup.Size = New System.Drawing.Size(344, 21)
+        Me.cboTeamGroup.Sorted = True
+        Me.cboTeamGroup.TabIndex = 1
+        Me.cboTeamGroup.Value = Nothing
+        Me.cboTeamGroup.ValueMember = "Key"
+        '
+        'lblTeamGroup
+        '
+        Me.lblTeamGroup.Location = New System.Drawing.Point(0, 0)
+        Me.lblTeamGroup.Name = "lblTeamGroup"
+        Me.lblTeamGroup.Size = New System.Drawing.Size(76, 20)
+        Me.lblTeamGroup.TabIndex = 0
+        Me.lblTeamGroup.Text = "Team Group:"
+        Me.lblTeamGroup.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        'frmReportSelectionPairingMultiple
+        '
+        Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
+        Me.ClientSize = New System.Drawing.Size(430, 96)
+        Me.Controls.Add(Me.pnlTeamGroup)
+        Me.Controls.Add(Me.pnlFlightGroup)
+        Me.Name = "frmReportSelectionPairingMultiple"
+        Me.Controls.SetChildIndex(Me.pnlButtons, 0)
+        Me.Controls.SetChildIndex(Me.pnlFlightGroup, 0)
+        Me.Controls.SetChildIndex(Me.pnlTeamGroup, 0)
+        Me.pnlButtons.ResumeLayout(False)
+        Me.pnlFlightGroup.ResumeLayout(False)
+        Me.pnlTeamGroup.ResumeLayout(False)
+        Me.ResumeLayout(False)
+
+    End Sub
+
+End Class
