@@ -54,7 +54,7 @@ Public Class CAppStartConfig
     ''' <summary>
     ''' Appended only to an update folder read from the registry.
     ''' </summary>
-    Const mc_szUpdatesFolder As String = "updates"
+    Const mc_szUpdatesFolder As String = "Updates"
 
     ''' <summary>
     ''' Only row 0 is read. A missing table or column gives Nothing, and a DBNull cell gives an
@@ -342,7 +342,7 @@ Public Class CAppStartConfig
 
     ''' <summary>
     ''' Precedence: a non-empty UpdatesPath setting is used as is. Next comes the registry value
-    ''' with "updates" appended, and last the config folder.
+    ''' with "Updates" appended, and last the config folder.
     ''' </summary>
     Public Function AppUpdatePath() As String
         Dim szPath As String = Me.AppPath

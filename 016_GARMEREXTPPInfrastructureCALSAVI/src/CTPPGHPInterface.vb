@@ -196,17 +196,18 @@ Public Class CTPPGHPInterface
                 Dim objPlayerInformation As GARMEREX.CALSAVIA.Interfaces.PlayerInformation
                 Dim objDataRow As DataRow
                 Dim szPlayerInformation As String
-                ' Male, Female and Unknown map to M, F and U for the filter.
+                ' Male, Female and Unknown map to the same names for the filter.
                 Select Case nGender
-                    Case EOGender.Male : enumCALSAVIAGender = GARMEREX.CALSAVIA.Interfaces.CALSAVIAGender.M
-                    Case EOGender.Female : enumCALSAVIAGender = GARMEREX.CALSAVIA.Interfaces.CALSAVIAGender.F
-                    Case EOGender.Unknown : enumCALSAVIAGender = GARMEREX.CALSAVIA.Interfaces.CALSAVIAGender.U
+                    Case EOGender.Male : enumCALSAVIAGender = GARMEREX.CALSAVIA.Interfaces.CALSAVIAGender.Male
+                    Case EOGender.Female : enumCALSAVIAGender = GARMEREX.CALSAVIA.Interfaces.CALSAVIAGender.Female
+                    Case EOGender.Unknown : enumCALSAVIAGender = GARMEREX.CALSAVIA.Interfaces.CALSAVIAGender.Unknown
                 End Select
                 dtPlayers = GARMEREX.CALSAVIA.Interfaces.PlayerInformation.PlayerList(m_objCALSAVIA2005, nClubID, nServiceID, enumCALSAVIAGender, 0)
                 ' The first dimension is the field, indexed by PlayerListFields, and the
                 ' second is the player row. With zero rows, the second upper bound is -1,
                 ' which gives an empty array.
-                PlayerArray = New Object(mc_nColsPlayerList - 1, dtPlayers.Rows.Count - 1) {}
+                Dim objArray As Object(,) = New Object(mc_nColsPlayerList - 1, dtPlayers.Rows.Count - 1) {}
+                PlayerArray = objArray
                 i = 0
                 For Each objDataRow In dtPlayers.Rows
                     ' One loader object is created for the first row and reloaded for each
@@ -218,39 +219,39 @@ Public Class CTPPGHPInterface
                         objPlayerInformation.LoadFromDataRow(objDataRow)
                     End If
 
-                    PlayerArray(PlayerListFields.IndexCurrent, i) = objPlayerInformation.IndexCurrentRaw
-                    PlayerArray(PlayerListFields.SuffixCurrent, i) = objPlayerInformation.IndexCurrentSuffix
-                    PlayerArray(PlayerListFields.TDCurrent, i) = objPlayerInformation.TotalDiffCurrent
-                    PlayerArray(PlayerListFields.IndexNext, i) = objPlayerInformation.IndexNextRaw
-                    PlayerArray(PlayerListFields.SuffixNext, i) = objPlayerInformation.IndexNextSuffix
-                    PlayerArray(PlayerListFields.TDNext, i) = objPlayerInformation.TotalDiffNext
-                    PlayerArray(PlayerListFields.IndexTrend, i) = objPlayerInformation.IndexTrendRaw
-                    PlayerArray(PlayerListFields.SuffixTrend, i) = objPlayerInformation.IndexTrendSuffix
-                    PlayerArray(PlayerListFields.TDTrend, i) = objPlayerInformation.TotalDiffTrend
+                    objArray(PlayerListFields.IndexCurrent, i) = objPlayerInformation.IndexCurrentRaw
+                    objArray(PlayerListFields.SuffixCurrent, i) = objPlayerInformation.IndexCurrentSuffix
+                    objArray(PlayerListFields.TDCurrent, i) = objPlayerInformation.TotalDiffCurrent
+                    objArray(PlayerListFields.IndexNext, i) = objPlayerInformation.IndexNextRaw
+                    objArray(PlayerListFields.SuffixNext, i) = objPlayerInformation.IndexNextSuffix
+                    objArray(PlayerListFields.TDNext, i) = objPlayerInformation.TotalDiffNext
+                    objArray(PlayerListFields.IndexTrend, i) = objPlayerInformation.IndexTrendRaw
+                    objArray(PlayerListFields.SuffixTrend, i) = objPlayerInformation.IndexTrendSuffix
+                    objArray(PlayerListFields.TDTrend, i) = objPlayerInformation.TotalDiffTrend
 
                     szPlayerInformation = objDataRow("Address1").ToString
-                    PlayerArray(PlayerListFields.Address, i) = szPlayerInformation
+                    objArray(PlayerListFields.Address, i) = szPlayerInformation
                     ' Date.MinValue means no birth date. Every player read in this class
                     ' reports that case as 31 Dec 1899, so callers test for that one value.
                     If objPlayerInformation.BirthDate = Date.MinValue Then
-                        PlayerArray(PlayerListFields.Birthdate, i) = New Date(1899, 12, 31)
+                        objArray(PlayerListFields.Birthdate, i) = New Date(1899, 12, 31)
                     Else
-                        PlayerArray(PlayerListFields.Birthdate, i) = objPlayerInformation.BirthDate
+                        objArray(PlayerListFields.Birthdate, i) = objPlayerInformation.BirthDate
                     End If
-                    PlayerArray(PlayerListFields.City, i) = objPlayerInformation.City
+                    objArray(PlayerListFields.City, i) = objPlayerInformation.City
                     ' Any gender other than M, including U, is stored as "F".
-                    If objPlayerInformation.Gender = GARMEREX.CALSAVIA.Interfaces.CALSAVIAGender.M Then
-                        PlayerArray(PlayerListFields.Gender, i) = "M"
+                    If objPlayerInformation.Gender = GARMEREX.CALSAVIA.Interfaces.CALSAVIAGender.Male Then
+                        objArray(PlayerListFields.Gender, i) = "M"
                     Else
-                        PlayerArray(PlayerListFields.Gender, i) = "F"
+                        objArray(PlayerListFields.Gender, i) = "F"
                     End If
-                    PlayerArray(PlayerListFields.GARMEREX, i) = objPlayerInformation.GARMEREXNumber
-                    PlayerArray(PlayerListFields.Holes, i) = objPlayerInformation.Holes
-                    PlayerArray(PlayerListFields.ID, i) = objPlayerInformation.ID
-                    PlayerArray(PlayerListFields.Local, i) = objPlayerInformation.LocalNumber
-                    PlayerArray(PlayerListFields.Name, i) = GARMEREX.CALSAVIA.Interfaces.PlayerInformation.BuildNameFull(objPlayerInformation.Prefix, objPlayerInformation.FirstName, objPlayerInformation.MiddleName, objPlayerInformation.LastName, objPlayerInformation.Suffix)
-                    PlayerArray(PlayerListFields.State, i) = objPlayerInformation.State
-                    PlayerArray(PlayerListFields.Zip, i) = objPlayerInformation.Zip
+                    objArray(PlayerListFields.GARMEREX, i) = objPlayerInformation.GARMEREXNumber
+                    objArray(PlayerListFields.Holes, i) = objPlayerInformation.Holes
+                    objArray(PlayerListFields.ID, i) = objPlayerInformation.ID
+                    objArray(PlayerListFields.Local, i) = objPlayerInformation.LocalNumber
+                    objArray(PlayerListFields.Name, i) = GARMEREX.CALSAVIA.Interfaces.PlayerInformation.BuildNameFull(objPlayerInformation.Prefix, objPlayerInformation.FirstName, objPlayerInformation.MiddleName, objPlayerInformation.LastName, objPlayerInformation.Suffix)
+                    objArray(PlayerListFields.State, i) = objPlayerInformation.State
+                    objArray(PlayerListFields.Zip, i) = objPlayerInformation.Zip
                     i += 1
                 Next
             Else
@@ -367,7 +368,7 @@ Public Class CTPPGHPInterface
                 Dim i As Integer
                 Dim si() As ServiceInformation
                 Dim objDataRow As DataRow
-                dt = ClubServiceInformation.ServiceList(m_objCALSAVIA2005, nClubID, GARMEREX.CALSAVIA.Interfaces.CALSAVIAGender.U)
+                dt = ClubServiceInformation.ServiceList(m_objCALSAVIA2005, nClubID, GARMEREX.CALSAVIA.Interfaces.CALSAVIAGender.Unknown)
                 ' With zero rows, the upper bound is -1, which gives an empty array, not
                 ' Nothing.
                 ReDim si(dt.Rows.Count - 1)
@@ -414,19 +415,19 @@ Public Class CTPPGHPInterface
                 PostScore = m_objEO.PostScore(nGARMEREXNumber, nScore, decRating, nSlope, enumScoreType, dtPlayed, nHoles, szName, enumGender)
             ElseIf nGARMEREXNumber > 0 Then
                 Select Case nScoreType
-                    Case EOScoreType.Away : enumCALSAVIAScoreType = GARMEREX.CALSAVIA.Interfaces.CALSAVIAScoreType.AW
-                    Case EOScoreType.Home : enumCALSAVIAScoreType = GARMEREX.CALSAVIA.Interfaces.CALSAVIAScoreType.HM
-                    Case EOScoreType.Tournament : enumCALSAVIAScoreType = GARMEREX.CALSAVIA.Interfaces.CALSAVIAScoreType.TM
+                    Case EOScoreType.Away : enumCALSAVIAScoreType = GARMEREX.CALSAVIA.Interfaces.CALSAVIAScoreType.Away
+                    Case EOScoreType.Home : enumCALSAVIAScoreType = GARMEREX.CALSAVIA.Interfaces.CALSAVIAScoreType.Home
+                    Case EOScoreType.Tournament : enumCALSAVIAScoreType = GARMEREX.CALSAVIA.Interfaces.CALSAVIAScoreType.Tournament
                 End Select
                 ' Any value other than Male, including Unknown, is posted as female.
                 If nGender = EOGender.Male Then
-                    enumCALSAVIAGender = GARMEREX.CALSAVIA.Interfaces.CALSAVIAGender.M
+                    enumCALSAVIAGender = GARMEREX.CALSAVIA.Interfaces.CALSAVIAGender.Male
                 Else
-                    enumCALSAVIAGender = GARMEREX.CALSAVIA.Interfaces.CALSAVIAGender.F
+                    enumCALSAVIAGender = GARMEREX.CALSAVIA.Interfaces.CALSAVIAGender.Female
                 End If
-                ' Only the Success result counts as posted. Every other result returns False.
+                ' Only the OK result counts as posted. Every other result returns False.
                 ' The course name is used only on this path.
-                PostScore = (ScoreInformation.PostScoreESC(m_objCALSAVIA2005, nGARMEREXNumber, nScore, decRating, nSlope, enumCALSAVIAScoreType, dtPlayed, nHoles, szName, enumCALSAVIAGender, 0, CALSAVIASide.NS, Nothing, szCourseName) = ScoreInformation.CALSAVIAPostAnyScoreResult.Success)
+                PostScore = (ScoreInformation.PostScoreESC(m_objCALSAVIA2005, nGARMEREXNumber, nScore, decRating, nSlope, enumCALSAVIAScoreType, dtPlayed, nHoles, szName, enumCALSAVIAGender, 0, CALSAVIASide.Side18, Nothing, szCourseName) = ScoreInformation.CALSAVIAPostAnyScoreResult.OK)
             End If
         End If
     End Function
@@ -599,7 +600,7 @@ Public Class CTPPGHPInterface
                 GetPlayerInformation2005.Birthdate = New Date(1899, 12, 31)
             End If
             ' Any gender other than M becomes Female.
-            If objPlayer.Gender = GARMEREX.CALSAVIA.Interfaces.CALSAVIAGender.M Then
+            If objPlayer.Gender = GARMEREX.CALSAVIA.Interfaces.CALSAVIAGender.Male Then
                 GetPlayerInformation2005.Gender = TPPGender.Male
             Else
                 GetPlayerInformation2005.Gender = TPPGender.Female
@@ -662,9 +663,9 @@ Public Class CTPPGHPInterface
                 Dim dt As DataTable
                 Dim cm As CourseMode
                 If bArea Then
-                    cm = CourseMode.AREA
+                    cm = CourseMode.SelectedArea
                 Else
-                    cm = CourseMode.CLUB
+                    cm = CourseMode.Selected
                 End If
                 dt = TeeInformation.TeeList(m_objCALSAVIA2005, CourseClubID, nCourseID, cm)
                 ' An empty tee list returns Nothing, not an empty array.
@@ -696,10 +697,10 @@ Public Class CTPPGHPInterface
                         With gti(nTeeCount)
                             .CourseID = objTeeInformation.CourseID
                             ' Any tee gender other than M is mapped to F.
-                            If objTeeInformation.Gender = GARMEREX.CALSAVIA.Interfaces.CALSAVIAGender.M Then
-                                .Gender = GARMEREX.Infrastructure.COM.CALSAVIAInterface.CALSAVIAGender.M
+                            If objTeeInformation.Gender = GARMEREX.CALSAVIA.Interfaces.CALSAVIAGender.Male Then
+                                .Gender = GARMEREX.Infrastructure.COM.CALSAVIAInterface.CALSAVIAGender.Male
                             Else
-                                .Gender = GARMEREX.Infrastructure.COM.CALSAVIAInterface.CALSAVIAGender.F
+                                .Gender = GARMEREX.Infrastructure.COM.CALSAVIAInterface.CALSAVIAGender.Female
                             End If
                             .Rating18 = objTeeInformation.Rating18
                             .Slope18 = objTeeInformation.Slope18
@@ -766,9 +767,9 @@ Public Class CTPPGHPInterface
                 Dim dt As DataTable
                 Dim cm As CourseMode
                 If bArea Then
-                    cm = CourseMode.AREA
+                    cm = CourseMode.SelectedArea
                 Else
-                    cm = CourseMode.CLUB
+                    cm = CourseMode.Selected
                 End If
                 ' Zero club and course IDs here request tees across all courses. The loop
                 ' below reduces them to one entry per course.

@@ -58,7 +58,7 @@ Public Class frmDial
         'Populate Combo Options
         Me.PopulateModemList()
         Me.cboFormat.LoadFromEnum(GetType(GARMEREXAttNumberFormat), True)
-        Me.cboFormat.RemoveItem(GARMEREXAttNumberFormat.Ten_Digit)
+        Me.cboFormat.RemoveItem(GARMEREXAttNumberFormat.Format10)
 
         'Setup the settings for the form itself
         With Me.m_objATT
@@ -192,7 +192,7 @@ Public Class frmDial
                 Call sb.Append(vbCrLf)
                 Call sb.Append(vbCrLf)
                 Call sb.Append("Would you like to use the toll free number selected?")
-                If MessageBox.Show(sb.ToString, "AT&T Dialer", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
+                If MessageBox.Show(sb.ToString, "AT&T Dialer", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.No Then
                     Exit Function
                 End If
             End If
@@ -222,12 +222,12 @@ Public Class frmDial
         Me.m_bConnecting = False
 
         If bConnected Then
-            Me.DialogResult = Windows.Forms.DialogResult.OK
+            Me.DialogResult = System.Windows.Forms.DialogResult.OK
             Application.DoEvents()
 
         ElseIf Me.m_bDialAutomatically Then
             'Dial was unsuccessfull, but specified to dial automatically so close the form
-            Me.DialogResult = Windows.Forms.DialogResult.Cancel
+            Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
             Application.DoEvents()
         End If
     End Sub
@@ -326,7 +326,7 @@ Public Class frmDial
         If Not Me.m_bSettingsOnly Then
             Me.m_objATT.HangUp()
         End If
-        Me.DialogResult = Windows.Forms.DialogResult.Cancel
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
     End Sub
 
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
@@ -337,7 +337,7 @@ Public Class frmDial
         Else
             If Me.Save Then
                 If Me.m_bSettingsOnly Then
-                    Me.DialogResult = Windows.Forms.DialogResult.OK
+                    Me.DialogResult = System.Windows.Forms.DialogResult.OK
                 Else
                     Me.DialConnection()
                 End If
@@ -348,7 +348,7 @@ Public Class frmDial
     Private Sub cmdSetNumber_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSetNumber.Click
 
         Dim dialog As New frmSelectNumber(Me.m_objATT, Me.lblPhone.Text, Me.m_bUseTollFree)
-        Dim bChanged As Boolean = (SetupModalDialog(dialog, False, Me) = Windows.Forms.DialogResult.OK)
+        Dim bChanged As Boolean = (SetupModalDialog(dialog, False, Me) = System.Windows.Forms.DialogResult.OK)
 
         If bChanged Then
             'Phone number and toll free option has changed

@@ -95,7 +95,7 @@ Partial Public Class frmTemplateButtonsOnBottom
     ' Keeps the buttons centered.
     Protected Overridable Sub FormSizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.SizeChanged, MyBase.Resize
         Dim ctrls As New SortedList()
-        Dim ctrl As Windows.Forms.Control
+        Dim ctrl As System.Windows.Forms.Control
 
         ' Rearrange the buttons when the form is resized, using the controls with visible window styles
         For Each ctrl In pnlButtons.Controls
@@ -112,7 +112,7 @@ Partial Public Class frmTemplateButtonsOnBottom
             End If
         Next
         ' With no buttons this is an empty array, and CenterButtons does nothing.
-        Dim lst(ctrls.Count - 1) As Windows.Forms.Control
+        Dim lst(ctrls.Count - 1) As System.Windows.Forms.Control
         ctrls.Values.CopyTo(lst, 0)
         CenterButtons(Me.Width, lst)
 
@@ -127,7 +127,7 @@ Partial Public Class frmTemplateButtonsOnBottom
     ''' For a width of 676 and two 65-pixel buttons, 676-65-8-65 = 538, and 538\2 = 269, so the
     ''' first button sits at 269 and the second at 342.
     ''' </summary>
-    Private Sub CenterButtons(ByVal nContainerWidth As Integer, ByVal ParamArray objButton() As Windows.Forms.Control)
+    Private Sub CenterButtons(ByVal nContainerWidth As Integer, ByVal ParamArray objButton() As System.Windows.Forms.Control)
 
         Const mc_nButtonSep As Integer = 8
 

@@ -482,7 +482,7 @@ Public Class OLEDB
                                            ByVal szConnectString As String) As Integer
     Dim con As System.Data.OleDb.OleDbConnection
 
-    con = New OleDb.OleDbConnection(szConnectString)
+    con = New System.Data.OleDb.OleDbConnection(szConnectString)
     con.Open()
     ExecuteStoredProc = ExecuteStoredProc(com, con)
     With con
@@ -506,7 +506,7 @@ Public Class OLEDB
 
     ' The identity query must carry the same transaction as the procedure, or it will fail while
     ' that transaction is pending.
-    comIdentity = New OleDb.OleDbCommand("SELECT @@IDENTITY", con, com.Transaction)
+    comIdentity = New System.Data.OleDb.OleDbCommand("SELECT @@IDENTITY", con, com.Transaction)
     ' CInt throws if the scalar is DBNull.
     ExecuteStoredProcWithIdentity = CInt(comIdentity.ExecuteScalar())
 
@@ -526,7 +526,7 @@ Public Class OLEDB
                                                        ByVal szConnectString As String) As System.Int32
     Dim con As System.Data.OleDb.OleDbConnection
 
-    con = New OleDb.OleDbConnection(szConnectString)
+    con = New System.Data.OleDb.OleDbConnection(szConnectString)
     con.Open()
     ExecuteStoredProcWithIdentity = ExecuteStoredProcWithIdentity(com, con)
     With con
@@ -562,7 +562,7 @@ Public Class OLEDB
                                                     ByVal szConnectString As String) As DataSet
     Dim con As System.Data.OleDb.OleDbConnection
 
-    con = New OleDb.OleDbConnection(szConnectString)
+    con = New System.Data.OleDb.OleDbConnection(szConnectString)
     con.Open()
     ExecuteStoredProcWithQuery = ExecuteStoredProcWithQuery(com, con)
     With con
@@ -574,7 +574,7 @@ Public Class OLEDB
   Public Shared Function ExecuteSQL(ByVal szSQL As String, ByVal con As System.Data.OleDb.OleDbConnection) As Integer
     Dim com As System.Data.OleDb.OleDbCommand
 
-    com = New OleDb.OleDbCommand(szSQL, con)
+    com = New System.Data.OleDb.OleDbCommand(szSQL, con)
 
     With com
       ExecuteSQL = .ExecuteNonQuery()
@@ -587,7 +587,7 @@ Public Class OLEDB
   Public Shared Function ExecuteSQL(ByVal szSQL As String, ByVal objTrans As System.Data.OleDb.OleDbTransaction) As Integer
     Dim com As System.Data.OleDb.OleDbCommand
 
-    com = New OleDb.OleDbCommand(szSQL, objTrans.Connection, objTrans)
+    com = New System.Data.OleDb.OleDbCommand(szSQL, objTrans.Connection, objTrans)
 
     With com
       ExecuteSQL = .ExecuteNonQuery()
@@ -600,7 +600,7 @@ Public Class OLEDB
   Public Shared Function ExecuteSQL(ByVal szSQL As String, ByVal szConnect As String) As Integer
     Dim con As System.Data.OleDb.OleDbConnection
 
-    con = New OleDb.OleDbConnection(szConnect)
+    con = New System.Data.OleDb.OleDbConnection(szConnect)
     con.Open()
     ExecuteSQL = ExecuteSQL(szSQL, con)
     With con
@@ -609,11 +609,11 @@ Public Class OLEDB
     End With
   End Function
 
-  Public Shared Function ExecuteScalar(ByVal szSQL As String, ByVal con As OleDb.OleDbConnection, Optional ByVal NullValue As Object = Nothing) As Object
+  Public Shared Function ExecuteScalar(ByVal szSQL As String, ByVal con As System.Data.OleDb.OleDbConnection, Optional ByVal NullValue As Object = Nothing) As Object
     Dim com As System.Data.OleDb.OleDbCommand
     Dim objValue As Object
 
-    com = New OleDb.OleDbCommand(szSQL, con)
+    com = New System.Data.OleDb.OleDbCommand(szSQL, con)
 
     objValue = com.ExecuteScalar()
     With com
@@ -635,7 +635,7 @@ Public Class OLEDB
     Dim com As System.Data.OleDb.OleDbCommand
     Dim objValue As Object
 
-    com = New OleDb.OleDbCommand(szSQL, objTrans.Connection, objTrans)
+    com = New System.Data.OleDb.OleDbCommand(szSQL, objTrans.Connection, objTrans)
 
     objValue = com.ExecuteScalar()
     With com
@@ -654,7 +654,7 @@ Public Class OLEDB
   Public Shared Function ExecuteScalar(ByVal szSQL As String, ByVal szConnectString As String, Optional ByVal NullValue As Object = Nothing) As Object
     Dim con As System.Data.OleDb.OleDbConnection
 
-    con = New OleDb.OleDbConnection(szConnectString)
+    con = New System.Data.OleDb.OleDbConnection(szConnectString)
 
     con.Open()
     ExecuteScalar = ExecuteScalar(szSQL, con, NullValue)
@@ -665,7 +665,7 @@ Public Class OLEDB
   End Function
 
   Public Shared Function PopulateDataTable(ByVal szSQL As String, _
-                                           ByVal con As OleDb.OleDbConnection) As DataTable
+                                           ByVal con As System.Data.OleDb.OleDbConnection) As DataTable
     Return PopulateDataTable(szSQL, con, 0)
   End Function
 
@@ -676,12 +676,12 @@ Public Class OLEDB
 
 
   Public Shared Function PopulateDataTable(ByVal szSQL As String, _
-                                           ByVal con As OleDb.OleDbConnection, _
+                                           ByVal con As System.Data.OleDb.OleDbConnection, _
                                            ByVal Timeout As Integer) As DataTable
-    Dim odbAdapter As OleDb.OleDbDataAdapter
+    Dim odbAdapter As System.Data.OleDb.OleDbDataAdapter
     Dim dtTable As DataTable
 
-    odbAdapter = New OleDb.OleDbDataAdapter(szSQL, con)
+    odbAdapter = New System.Data.OleDb.OleDbDataAdapter(szSQL, con)
     dtTable = New DataTable()
 
     ' Timeout is passed through unchanged, so 0 means no limit here, unlike the 600 seconds used
@@ -699,10 +699,10 @@ Public Class OLEDB
   Public Shared Function PopulateDataTable(ByVal szSQL As String, _
                                            ByVal szConnectionString As String, _
                                            ByVal Timeout As Integer) As DataTable
-    Dim odbAdapter As OleDb.OleDbDataAdapter
+    Dim odbAdapter As System.Data.OleDb.OleDbDataAdapter
     Dim dtTable As DataTable
 
-    odbAdapter = New OleDb.OleDbDataAdapter(szSQL, szConnectionString)
+    odbAdapter = New System.Data.OleDb.OleDbDataAdapter(szSQL, szConnectionString)
     dtTable = New DataTable()
 
     odbAdapter.SelectCommand.CommandTimeout = Timeout
@@ -777,16 +777,16 @@ Public Class OLEDB
     End If
   End Function
 
-  Public Shared Function CreateParameter(ByRef objParamList As OleDb.OleDbParameterCollection, _
+  Public Shared Function CreateParameter(ByRef objParamList As System.Data.OleDb.OleDbParameterCollection, _
                                          ByVal szName As String, _
-                                         ByVal nType As OleDb.OleDbType, _
+                                         ByVal nType As System.Data.OleDb.OleDbType, _
                                          ByVal objValue As Object, _
                                          Optional ByVal nDirection As ParameterDirection = ParameterDirection.Input, _
                                          Optional ByVal nLength As Integer = 0, _
                                          Optional ByVal nPrecision As Byte = 0, _
                                          Optional ByVal nScale As Byte = 0) _
-                                         As OleDb.OleDbParameter
-    Dim param As OleDb.OleDbParameter
+                                         As System.Data.OleDb.OleDbParameter
+    Dim param As System.Data.OleDb.OleDbParameter
 
     param = objParamList.Add(szName, nType, nLength)
 

@@ -199,7 +199,7 @@ Friend Class HelperFunctions
 	''' Calls the static Listing method on szClass, then reads the listing's DataTable property
 	''' with a False index argument.
 	''' </summary>
-	Public Shared Function GetDataTableThruListing(ByVal objInterface As CyteVex, ByVal szClass As String, ByVal objParam() As Object) As Data.DataTable
+	Public Shared Function GetDataTableThruListing(ByVal objInterface As CyteVex, ByVal szClass As String, ByVal ParamArray objParam() As Object) As Data.DataTable
 
 		Return GetDataTableFromListing(GetListingObject(objInterface, szClass, objParam))
 

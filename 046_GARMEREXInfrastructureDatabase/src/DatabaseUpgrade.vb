@@ -1,9 +1,14 @@
 Imports System.Environment
 Imports System.IO
 
+''' <summary>
+''' Other runs the scripts through OleDb; SQLServer and TPP (the program's own SQL Server
+''' database) run them through SqlClient.
+''' </summary>
 Public Enum DatabaseUpgradeType
   SQLServer
   Other
+  TPP
 End Enum
 
 ''' <summary>

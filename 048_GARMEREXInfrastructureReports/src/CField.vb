@@ -210,12 +210,12 @@ Imports DataDynamics.ActiveReports
 #Region " Database - Related "
   ' Called when the primary table (SectionField) has already been updated
   ' ie: For set fields.
-  Protected Friend Overridable Sub UpdateChildren(ByVal objTrans As OleDb.OleDbTransaction)
+  Protected Friend Overridable Sub UpdateChildren(ByVal objTrans As System.Data.OleDb.OleDbTransaction)
   End Sub
 
   ' Worker method that calls abstract methods implemented by child classes 
   ' that contains database-specific information.
-  Friend Sub Update(ByVal objTrans As OleDb.OleDbTransaction)
+  Friend Sub Update(ByVal objTrans As System.Data.OleDb.OleDbTransaction)
     Dim objCmd As OleDbCommand
 
     Try
@@ -243,7 +243,7 @@ Imports DataDynamics.ActiveReports
   End Sub
 
   ' Define anything specific to the type in the inheriting class.
-  Protected Overridable Function GetUpdateCommand() As OleDb.OleDbCommand
+  Protected Overridable Function GetUpdateCommand() As System.Data.OleDb.OleDbCommand
     Dim objCmd As OleDbCommand
 
     If m_nID = 0 Then

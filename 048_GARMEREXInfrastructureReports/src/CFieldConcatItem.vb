@@ -444,9 +444,9 @@ Public Class CFieldConcatItem
   End Property
 
   '====================================================================
-  Friend Sub Update(ByVal objTrans As OleDb.OleDbTransaction)
+  Friend Sub Update(ByVal objTrans As System.Data.OleDb.OleDbTransaction)
 
-    Dim objCmd As OleDb.OleDbCommand
+    Dim objCmd As System.Data.OleDb.OleDbCommand
 
     Try
       objCmd = GetUpdateCommand()
@@ -465,15 +465,15 @@ Public Class CFieldConcatItem
   End Sub
 
   '====================================================================
-  Protected Overridable Function GetUpdateCommand() As OleDb.OleDbCommand
+  Protected Overridable Function GetUpdateCommand() As System.Data.OleDb.OleDbCommand
 
-    Dim gCmd As OleDb.OleDbCommand
-    Dim gParms As OleDb.OleDbParameterCollection
+    Dim gCmd As System.Data.OleDb.OleDbCommand
+    Dim gParms As System.Data.OleDb.OleDbParameterCollection
 
     If m_nID = 0 Then
-      gCmd = New OleDb.OleDbCommand("ReportSectionFieldConcatInsert")
+      gCmd = New System.Data.OleDb.OleDbCommand("ReportSectionFieldConcatInsert")
     Else
-      gCmd = New OleDb.OleDbCommand("ReportSectionFieldConcatUpdate")
+      gCmd = New System.Data.OleDb.OleDbCommand("ReportSectionFieldConcatUpdate")
       ' OleDb binds parameters by position, not by name, so this ID comes first for the update
       ' procedure, and the order of every Add call below must match the procedure's parameter
       ' list.
@@ -487,30 +487,30 @@ Public Class CFieldConcatItem
       ' Set Parameter Data Types
       '--------------------------
       gParms = .Parameters
-      gParms.Add("nConcatFieldType", OleDb.OleDbType.Integer)
-      gParms.Add("nConcatText", OleDb.OleDbType.Integer)
-      gParms.Add("nSectionFieldID", OleDb.OleDbType.Integer)
-      gParms.Add("nFieldID", OleDb.OleDbType.Integer)
-      gParms.Add("szPivotColumnValue", OleDb.OleDbType.VarChar, 255)
-      gParms.Add("szFreeText", OleDb.OleDbType.VarChar, 255)
-      gParms.Add("nFieldSubType", OleDb.OleDbType.Integer)
-      gParms.Add("nPosition", OleDb.OleDbType.Integer)
+      gParms.Add("nConcatFieldType", System.Data.OleDb.OleDbType.Integer)
+      gParms.Add("nConcatText", System.Data.OleDb.OleDbType.Integer)
+      gParms.Add("nSectionFieldID", System.Data.OleDb.OleDbType.Integer)
+      gParms.Add("nFieldID", System.Data.OleDb.OleDbType.Integer)
+      gParms.Add("szPivotColumnValue", System.Data.OleDb.OleDbType.VarChar, 255)
+      gParms.Add("szFreeText", System.Data.OleDb.OleDbType.VarChar, 255)
+      gParms.Add("nFieldSubType", System.Data.OleDb.OleDbType.Integer)
+      gParms.Add("nPosition", System.Data.OleDb.OleDbType.Integer)
       ' The format and font parameter groups are added only when the parent reports that those
       ' columns exist, so older schemas still accept the call.
       If m_objParent.Parent.Parent.Parent.Parent.DataTypeFieldExists Then
-        gParms.Add("nFormat", OleDb.OleDbType.Integer)
-        gParms.Add("nDecimalPlaces", OleDb.OleDbType.Integer)
-        gParms.Add("szCustomFormat", OleDb.OleDbType.VarChar, 255)
+        gParms.Add("nFormat", System.Data.OleDb.OleDbType.Integer)
+        gParms.Add("nDecimalPlaces", System.Data.OleDb.OleDbType.Integer)
+        gParms.Add("szCustomFormat", System.Data.OleDb.OleDbType.VarChar, 255)
       End If
       If m_objParent.Parent.Parent.Parent.Parent.RTFFieldsExist Then
-        gParms.Add("szFontName", OleDb.OleDbType.VarChar, 255)
-        gParms.Add("nFontSize", OleDb.OleDbType.Double)
-        gParms.Add("bFontUnderline", OleDb.OleDbType.Boolean)
-        gParms.Add("bFontBold", OleDb.OleDbType.Boolean)
-        gParms.Add("bFontItalic", OleDb.OleDbType.Boolean)
-        gParms.Add("bFontStrikeout", OleDb.OleDbType.Boolean)
-        gParms.Add("nForeColor", OleDb.OleDbType.Integer)
-        gParms.Add("nCharOffset", OleDb.OleDbType.Double)
+        gParms.Add("szFontName", System.Data.OleDb.OleDbType.VarChar, 255)
+        gParms.Add("nFontSize", System.Data.OleDb.OleDbType.Double)
+        gParms.Add("bFontUnderline", System.Data.OleDb.OleDbType.Boolean)
+        gParms.Add("bFontBold", System.Data.OleDb.OleDbType.Boolean)
+        gParms.Add("bFontItalic", System.Data.OleDb.OleDbType.Boolean)
+        gParms.Add("bFontStrikeout", System.Data.OleDb.OleDbType.Boolean)
+        gParms.Add("nForeColor", System.Data.OleDb.OleDbType.Integer)
+        gParms.Add("nCharOffset", System.Data.OleDb.OleDbType.Double)
       End If
 
       '----------------------

@@ -111,7 +111,7 @@ Imports GARMEREX.Infrastructure.ADO.OLEDB
     ''' <remarks>
     ''' Overridable.
     ''' </remarks>
-    Friend Overrides Sub LoadData(ByVal dr As DataRow)
+    Protected Friend Overrides Sub LoadData(ByVal dr As DataRow)
         Dim SF As SizeF
         Try
             MyBase.LoadData(dr)
@@ -253,7 +253,7 @@ End Class
     ''' <remarks>
     ''' Overridable.
     ''' </remarks>
-    Friend Overrides Sub LoadData(ByVal dr As DataRow)
+    Protected Friend Overrides Sub LoadData(ByVal dr As DataRow)
         Try
             MyBase.LoadData(dr)
             With dr.Table.Columns

@@ -176,7 +176,7 @@ Imports GARMEREX.Infrastructure.ADO.OLEDB
     ''' <remarks>
     ''' Overridable.
     ''' </remarks>
-    Friend Overrides Sub LoadData(ByVal dr As DataRow)
+    Protected Friend Overrides Sub LoadData(ByVal dr As DataRow)
         Try
             MyBase.LoadData(dr)
             With dr.Table.Columns

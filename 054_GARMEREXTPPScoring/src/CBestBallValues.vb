@@ -32,7 +32,7 @@ Public Class CBestBallValues
 
     End Function
 
-    Default Public WriteOnly Property Balls(ByVal Index As Integer) As Integer
+    Public WriteOnly Property Balls(ByVal Index As Integer) As Integer
         Set(ByVal Value As Integer)
             ' Holes outside 1 to 18 are ignored without an error.
             If Index >= 1 And Index <= 18 Then

@@ -40,7 +40,7 @@ Public Class CStablefordValues
 
     End Function
 
-    Default Public WriteOnly Property StablefordValues(ByVal Index As Integer) As Integer
+    Public WriteOnly Property StablefordValues(ByVal Index As Integer) As Integer
         Set(ByVal Value As Integer)
             ' Indexes outside -4 to 4 are ignored without an error.
             If Index >= -4 And Index <= 4 Then

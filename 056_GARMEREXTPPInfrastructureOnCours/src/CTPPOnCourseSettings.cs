@@ -1,7 +1,7 @@
 using GARMEREX.TPP.BusinessLayer;
 using GARMEREX.TPP.Infrastructure;
 using GARMEREX.TPP.Infrastructure.RealTimeSettings;
-using GARMEREX.Infrastructure.ADO.SQLServer;
+using GARMEREX.Infrastructure.ADO;
 using System;
 using System.Data;
 using System.Text;
