@@ -7,7 +7,8 @@
 --
 -- PostgreSQL's dialect, run through the SQL Server stand-in by CTPPEngine.UpgradeDB
 -- (046 DatabaseUpgrade): batches end at a line reading GO (CR LF line ends, plain ASCII), each
--- file runs in one transaction, and the batch marked '-- GARMEREX Version Check' answers
+-- file runs in one transaction, and the version check batch (marked by the comment that
+-- DatabaseUpgrade looks for, which must appear nowhere else) answers
 -- 0 (already applied), 1 (apply) or 2 (out of sync). This file takes the database to 8.000.
 -- Conventions (/tmp/brief/sql-dialect.md): names unquoted in the case the code reads them; a
 -- procedure is a function whose parameters are the @parameters without '@', each with a
@@ -217,7 +218,7 @@ BEGIN
     ON CONFLICT (TableName) DO NOTHING;
 END $$;
 
-SELECT DateLastModifiedTrack(t, n) FROM (VALUES
+SELECT count(DateLastModifiedTrack(t, n)) FROM (VALUES
   ('associationclub', 'AssociationClub'), ('courseclub', 'CourseClub'), ('coursename', 'CourseName'),
   ('coursetee', 'CourseTee'), ('coursehole', 'CourseHole'), ('courseteemap', 'CourseTeeMap'),
   ('courseteemaptee', 'CourseTeeMapTee'), ('courseholelocation', 'CourseHoleLocation'),
@@ -1158,7 +1159,7 @@ GO
 -- Waiting list (CTournamentWaitingList, CTournamentWaitingListPlayer)
 -- ---------------------------------------------------------------------------------------------
 CREATE FUNCTION TournamentWaitingList(nTournamentID integer) RETURNS TABLE (TournamentID integer, PlayerID integer,
-  Position integer) LANGUAGE sql STABLE AS $$
+  "position" integer) LANGUAGE sql STABLE AS $$
 SELECT w.TournamentID, w.PlayerID, w.Position FROM TournamentPlayerWaiting w WHERE w.TournamentID = nTournamentID
 $$;
 
@@ -1416,3 +1417,95 @@ BEGIN
       bVerified => TPRValue(x, 'Verified') IN ('1', 'true'));
   END LOOP;
 END $$;
+
+-- szTPRList: "TournamentPlayerRoundID|TournamentTeeID|Side" entries joined by commas.
+CREATE FUNCTION TournamentPlayerRoundUpdateTee(szTPRList text DEFAULT NULL) RETURNS void LANGUAGE plpgsql AS $$
+DECLARE
+  szEntry text;
+  nID integer;
+BEGIN
+  FOREACH szEntry IN ARRAY string_to_array(coalesce(szTPRList, ''), ',') LOOP
+    CONTINUE WHEN trim(szEntry) = '';
+    nID := split_part(szEntry, '|', 1)::integer;
+    UPDATE TournamentPlayerRound SET TournamentTeeID = split_part(szEntry, '|', 2)::integer,
+           Side = split_part(szEntry, '|', 3)::smallint
+     WHERE TournamentPlayerRoundID = nID;
+    PERFORM TournamentPlayerRoundCalc(nID);
+  END LOOP;
+END $$;
+
+CREATE FUNCTION TournamentPlayerRoundHoleList(nTournamentPlayerRoundID integer) RETURNS TABLE (
+  TournamentPlayerRoundID integer, Hole integer, Score integer, ScoreX boolean) LANGUAGE sql STABLE AS $$
+SELECT h.TournamentPlayerRoundID, h.Hole, h.Score, h.ScoreX FROM TournamentPlayerRoundHole h
+ WHERE h.TournamentPlayerRoundID = nTournamentPlayerRoundID ORDER BY h.Hole
+$$;
+
+-- szHoleScore is CHoleScores.ScoreString: one entry per hole from 1, -9999 for a hole with no
+-- entry, 9999 for a scratched hole without a score, a scratched score plus 9999, else the
+-- score. The round's gross and net scores follow. NULL leaves the round without holes.
+CREATE FUNCTION TournamentPlayerRoundHolesUpdate(nTournamentPlayerRoundID integer DEFAULT NULL,
+  szHoleScore text DEFAULT NULL) RETURNS void LANGUAGE plpgsql AS $$
+BEGIN
+  DELETE FROM TournamentPlayerRoundHole WHERE TournamentPlayerRoundID = nTournamentPlayerRoundID;
+  INSERT INTO TournamentPlayerRoundHole (TournamentPlayerRoundID, Hole, Score, ScoreX)
+  SELECT nTournamentPlayerRoundID, h.Hole,
+         CASE WHEN h.Value = 9999 THEN NULL WHEN h.Value > 9999 THEN h.Value - 9999 ELSE h.Value END,
+         h.Value >= 9999
+    FROM (SELECT ordinality::integer AS Hole, NULLIF(trim(v), '')::integer AS Value
+            FROM unnest(string_to_array(szHoleScore, ',')) WITH ORDINALITY AS a(v)) h
+   WHERE h.Value IS NOT NULL AND h.Value <> -9999;
+  PERFORM TournamentPlayerRoundCalc(nTournamentPlayerRoundID);
+END $$;
+
+-- The next place in the order in which the round's cards came back.
+CREATE FUNCTION TournamentPlayerRoundSetReturnSequence(nPlayerRoundID integer DEFAULT NULL,
+  INOUT nReturnSequence integer DEFAULT NULL) LANGUAGE plpgsql AS $$
+BEGIN
+  SELECT coalesce(MAX(o.ReturnSequence), 0) + 1 INTO nReturnSequence
+    FROM TournamentPlayerRound t JOIN TournamentPlayerRound o ON o.TournamentRoundID = t.TournamentRoundID
+   WHERE t.TournamentPlayerRoundID = nPlayerRoundID AND o.TournamentPlayerRoundID <> nPlayerRoundID;
+  UPDATE TournamentPlayerRound SET ReturnSequence = nReturnSequence WHERE TournamentPlayerRoundID = nPlayerRoundID;
+END $$
+GO
+-- ---------------------------------------------------------------------------------------------
+-- Preferences (010 TPPPreferences): tournament and round 0 are kept as NULL, and the list
+-- matches them exactly; form, group and control names narrow the list only when given.
+-- ---------------------------------------------------------------------------------------------
+CREATE FUNCTION PreferenceList(nTournamentID integer, nTournamentRoundID integer, szFormName varchar,
+  szGroupName varchar, szControlName varchar) RETURNS TABLE (PreferenceID integer, TournamentID integer,
+  TournamentRoundID integer, FormName varchar, ControlName varchar, GroupName varchar, PropertyName varchar,
+  ValueString varchar, ValueInteger integer, ValueDecimal numeric) LANGUAGE sql STABLE AS $$
+SELECT p.PreferenceID, p.TournamentID, p.TournamentRoundID, p.FormName, p.ControlName, p.GroupName, p.PropertyName,
+       p.ValueString, p.ValueInteger, p.ValueDecimal
+  FROM Preferences p
+ WHERE p.TournamentID IS NOT DISTINCT FROM NULLIF(nTournamentID, 0)
+   AND p.TournamentRoundID IS NOT DISTINCT FROM NULLIF(nTournamentRoundID, 0)
+   AND (szFormName IS NULL OR p.FormName = szFormName)
+   AND (szGroupName IS NULL OR p.GroupName = szGroupName)
+   AND (szControlName IS NULL OR p.ControlName = szControlName)
+$$;
+
+CREATE FUNCTION PreferenceUpdate(INOUT nPreferenceID integer DEFAULT NULL, nTournamentID integer DEFAULT NULL,
+  nTournamentRoundID integer DEFAULT NULL, szFormName varchar DEFAULT NULL, szControlName varchar DEFAULT NULL,
+  szGroupName varchar DEFAULT NULL, szPropertyName varchar DEFAULT NULL, szValueString varchar DEFAULT NULL,
+  nValueInteger integer DEFAULT NULL, nValueDecimal numeric DEFAULT NULL) LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE Preferences SET TournamentID = NULLIF(nTournamentID, 0), TournamentRoundID = NULLIF(nTournamentRoundID, 0),
+         FormName = szFormName, ControlName = szControlName, GroupName = szGroupName, PropertyName = szPropertyName,
+         ValueString = szValueString, ValueInteger = nValueInteger, ValueDecimal = nValueDecimal
+   WHERE PreferenceID = nPreferenceID;
+  IF NOT FOUND THEN
+    INSERT INTO Preferences (TournamentID, TournamentRoundID, FormName, ControlName, GroupName, PropertyName,
+           ValueString, ValueInteger, ValueDecimal)
+    VALUES (NULLIF(nTournamentID, 0), NULLIF(nTournamentRoundID, 0), szFormName, szControlName, szGroupName,
+           szPropertyName, szValueString, nValueInteger, nValueDecimal)
+    RETURNING PreferenceID INTO nPreferenceID;
+  END IF;
+END $$;
+
+CREATE FUNCTION PreferenceDelete(nPreferenceID integer DEFAULT NULL) RETURNS void LANGUAGE sql AS $$
+DELETE FROM Preferences WHERE PreferenceID = nPreferenceID
+$$
+GO
+UPDATE Version SET Version = 8
+GO

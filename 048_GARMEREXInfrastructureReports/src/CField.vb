@@ -23,6 +23,22 @@ Imports DataDynamics.ActiveReports
   Private m_nZOrder As Integer
 #End Region
 
+#Region " Constructors "
+  ' A new field belongs to the section it is made for and starts visible.
+  Protected Sub New(ByVal objSection As CSection)
+    m_objParent = objSection
+    m_bVisible = True
+  End Sub
+
+  ' Reads back what GetObjectData wrote. The section that takes the field sets its parent.
+  Protected Sub New(ByVal info As System.Runtime.Serialization.SerializationInfo, ByVal context As System.Runtime.Serialization.StreamingContext)
+    m_objLocation = CType(info.GetValue("Location", GetType(PointF)), PointF)
+    m_bVisible = info.GetBoolean("Visible")
+    m_nFieldType = CType(info.GetValue("FieldType", GetType(MelviLorFieldTypes)), MelviLorFieldTypes)
+    m_nZOrder = info.GetInt32("ZOrder")
+  End Sub
+#End Region
+
 #Region " Properties "
 #Region " Non-Serialized Properties "
   Friend Property ARName() As String

@@ -1029,7 +1029,7 @@ Public Class CFieldConcatItem
       m_objFont = CType(.GetValue("Font", GetType(Font)), Font)
       nAvailableFieldID = CInt(.GetInt32("AvailableFieldID"))
       m_objField = m_objParent.Parent.Parent.Parent.AvailableFields.Find(nAvailableFieldID)
-      m_objForeColor = CType(.GetValue("ForeColor", GetType(Drawing.Color)), Drawing.Color)
+      m_objForeColor = CType(.GetValue("ForeColor", GetType(System.Drawing.Color)), System.Drawing.Color)
       m_szPivotValue = .GetString("PivotValue")
       m_szFreeText = .GetString("FreeText")
       m_nSpecialty = CType(.GetInt32("Specialty"), MelviLorConcatSpecialty)

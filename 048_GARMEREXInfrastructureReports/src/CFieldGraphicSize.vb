@@ -19,7 +19,20 @@ Imports GARMEREX.Infrastructure.ADO.OLEDB
     ''' Size.Width.
     ''' </summary>
     Private m_objSize As SizeF
-    Private m_objBackColor As Color
+    Private m_objBackColor As Color = Color.Transparent
+
+    Friend Sub New(ByVal Parent As CSection)
+        MyBase.New(Parent)
+    End Sub
+
+    ''' <summary>
+    ''' Reads back the Size and BackColor that GetObjectData wrote.
+    ''' </summary>
+    Protected Sub New(ByVal Info As SerializationInfo, ByVal Context As StreamingContext)
+        MyBase.New(Info, Context)
+        m_objSize = CType(Info.GetValue("Size", GetType(SizeF)), SizeF)
+        m_objBackColor = CType(Info.GetValue("BackColor", GetType(Color)), Color)
+    End Sub
 
     Public Overloads Sub Dispose()
         MyBase.Dispose()

@@ -20,6 +20,13 @@ Imports GARMEREX.Infrastructure.ADO.OLEDB
     Private m_objLocationOther As PointF
 
     ''' <summary>
+    ''' Default Constructor
+    ''' </summary>
+    Public Sub New(ByVal Parent As CSection)
+        MyBase.New(Parent)
+    End Sub
+
+    ''' <summary>
     ''' Overloaded Constructor
     ''' </summary>
     Public Sub New(ByVal Parent As CSection, ByVal X As Integer, ByVal Y As Integer, ByVal X2 As Integer, ByVal Y2 As Integer)
@@ -230,6 +237,11 @@ Imports GARMEREX.Infrastructure.ADO.OLEDB
             .AddValue("LocationOther", m_objLocationOther, GetType(PointF))
         End With
         MyBase.GetObjectData(info, context)
+    End Sub
+
+    Protected Sub New(ByVal Info As System.Runtime.Serialization.SerializationInfo, ByVal Context As System.Runtime.Serialization.StreamingContext)
+        MyBase.New(Info, Context)
+        m_objLocationOther = CType(Info.GetValue("LocationOther", GetType(PointF)), PointF)
     End Sub
 
 End Class

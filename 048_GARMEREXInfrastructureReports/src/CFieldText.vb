@@ -38,6 +38,62 @@ Partial Public MustInherit Class CFieldText
 
 #End Region
 
+#Region " Constructors "
+
+    ''' <summary>
+    ''' A new text field takes the defaults that its properties declare, with the font from
+    ''' CreateFont until the inheriting class sets its own.
+    ''' </summary>
+    Protected Sub New(ByVal Section As CSection)
+        MyBase.New(Section)
+        Me.m_objFont = CreateFont()
+        Me.m_objForeColor = Color.Black
+        Me.m_objBackColor = Color.Transparent
+        Me.m_bMultiLine = True
+        Me.m_bCanGrow = True
+        Me.m_bCanShrink = True
+        Me.m_bWordWrap = True
+        Me.m_nTextAlign = MelviLorTextAlignment.Left
+        Me.m_nVerticalAlign = MelviLorVerticalAlignment.Top
+        Me.m_objLeftColor = Color.Black
+        Me.m_objTopColor = Color.Black
+        Me.m_objRightColor = Color.Black
+        Me.m_objBottomColor = Color.Black
+        Me.m_nLeftStyle = MelviLorBorderStyle.None
+        Me.m_nTopStyle = MelviLorBorderStyle.None
+        Me.m_nRightStyle = MelviLorBorderStyle.None
+        Me.m_nBottomStyle = MelviLorBorderStyle.None
+    End Sub
+
+    ''' <summary>
+    ''' Reads back the values that GetObjectData wrote, under the same keys.
+    ''' </summary>
+    Protected Sub New(ByVal Info As System.Runtime.Serialization.SerializationInfo, ByVal Context As System.Runtime.Serialization.StreamingContext)
+        MyBase.New(Info, Context)
+        With Info
+            Me.m_nTextAlign = CType(.GetValue("Alignment", GetType(MelviLorTextAlignment)), MelviLorTextAlignment)
+            Me.m_nVerticalAlign = CType(.GetValue("VerticalAlignment", GetType(MelviLorVerticalAlignment)), MelviLorVerticalAlignment)
+            Me.m_objFont = CType(.GetValue("Font", GetType(System.Drawing.Font)), Font)
+            Me.m_bWordWrap = .GetBoolean("WordWrap")
+            Me.m_bCanGrow = .GetBoolean("CanGrow")
+            Me.m_bCanShrink = .GetBoolean("CanShrink")
+            Me.m_objSize = CType(.GetValue("Size", GetType(System.Drawing.SizeF)), SizeF)
+            Me.m_objBackColor = CType(.GetValue("BackColor", GetType(System.Drawing.Color)), Color)
+            Me.m_bMultiLine = .GetBoolean("MultiLine")
+            Me.m_objForeColor = CType(.GetValue("ForeColor", GetType(System.Drawing.Color)), Color)
+            Me.m_objLeftColor = CType(.GetValue("LeftColor", GetType(System.Drawing.Color)), Color)
+            Me.m_objTopColor = CType(.GetValue("TopColor", GetType(System.Drawing.Color)), Color)
+            Me.m_objRightColor = CType(.GetValue("RightColor", GetType(System.Drawing.Color)), Color)
+            Me.m_objBottomColor = CType(.GetValue("BottomColor", GetType(System.Drawing.Color)), Color)
+            Me.m_nLeftStyle = CType(.GetValue("LeftStyle", GetType(MelviLorBorderStyle)), MelviLorBorderStyle)
+            Me.m_nTopStyle = CType(.GetValue("TopStyle", GetType(MelviLorBorderStyle)), MelviLorBorderStyle)
+            Me.m_nRightStyle = CType(.GetValue("RightStyle", GetType(MelviLorBorderStyle)), MelviLorBorderStyle)
+            Me.m_nBottomStyle = CType(.GetValue("BottomStyle", GetType(MelviLorBorderStyle)), MelviLorBorderStyle)
+        End With
+    End Sub
+
+#End Region
+
 #Region " Destructor "
 
     ''' <summary>

@@ -43,7 +43,7 @@ Friend Class CPaperSizeTypeConverter
             ' ignores case.
             For Each objPaperSize In .PaperSizes
                 'add the PaperSize to the collection if the kind is custom
-                If objPaperSize.Kind = Drawing.Printing.PaperKind.Custom AndAlso _
+                If objPaperSize.Kind = System.Drawing.Printing.PaperKind.Custom AndAlso _
                    (0 <> [String].Compare(objPaperSize.PaperName, "MelviLorCustomPaper", True)) Then
                     objPaperSizeArray.Add(objPaperSize)
                 End If

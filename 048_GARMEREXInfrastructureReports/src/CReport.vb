@@ -1341,12 +1341,12 @@ Public Class CReport
                  nPosition += 1
                  If Not objField Is Nothing Then
                     If objField.FieldClause <> objField.SortClause Then
-                       CType(objSection, CSectionGroup).DataTableField = objField.SortFullName
+                       CType(objSection, CSectionGroupHeader).DataTableField = objField.SortFullName
                     Else
-                       CType(objSection, CSectionGroup).DataTableField = objField.FullName
+                       CType(objSection, CSectionGroupHeader).DataTableField = objField.FullName
                     End If
                  Else
-                    CType(objSection, CSectionGroup).DataTableField = Nothing
+                    CType(objSection, CSectionGroupHeader).DataTableField = Nothing
                  End If
               End With
         End Select

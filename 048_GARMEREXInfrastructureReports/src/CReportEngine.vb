@@ -540,7 +540,7 @@ Public Class CReportEngine
 		bRet = frm.LoadedOK
 		SetWaitCursor(False)
 		If bRet Then
-			bRet = GARMEREX.Infrastructure.Utilities.Forms.SetupModalDialog(frm, True, Nothing) = Windows.Forms.DialogResult.OK
+			bRet = GARMEREX.Infrastructure.Utilities.Forms.SetupModalDialog(frm, True, Nothing) = System.Windows.Forms.DialogResult.OK
 		End If
 		Return bRet
 	End Function
@@ -553,7 +553,7 @@ Public Class CReportEngine
 		bRet = frm.LoadedOK
 		SetWaitCursor(False)
 		If bRet Then
-			bRet = GARMEREX.Infrastructure.Utilities.Forms.SetupModalDialog(frm, True, Nothing) = Windows.Forms.DialogResult.OK
+			bRet = GARMEREX.Infrastructure.Utilities.Forms.SetupModalDialog(frm, True, Nothing) = System.Windows.Forms.DialogResult.OK
 		End If
 		Return bRet
 	End Function
@@ -566,7 +566,7 @@ Public Class CReportEngine
 		bRet = frm.LoadedOK
 		SetWaitCursor(False)
 		If bRet Then
-			bRet = GARMEREX.Infrastructure.Utilities.Forms.SetupModalDialog(frm, True, Nothing) = Windows.Forms.DialogResult.OK
+			bRet = GARMEREX.Infrastructure.Utilities.Forms.SetupModalDialog(frm, True, Nothing) = System.Windows.Forms.DialogResult.OK
 		End If
 		Return bRet
 	End Function

@@ -44,6 +44,7 @@ Public Enum MelviLorFieldTypes
     <ComponentModel.Description("Shape")> Shape
     <ComponentModel.Description("Pivot Table Field")> Pivot
     <ComponentModel.Description("Combination of Fields")> Concatenation
+    <ComponentModel.Description("Calculated Field")> Calculated
 End Enum
 
 Public Enum MelviLorFieldSubTypes

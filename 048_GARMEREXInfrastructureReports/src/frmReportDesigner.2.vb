@@ -194,7 +194,7 @@ Partial Public Class frmReportDesigner : Inherits GARMEREX.Infrastructure.Utilit
 
         ' True lets the form close and False keeps it open. A form already closed with OK
         ' needs no prompt.
-        If Me.DialogResult <> Windows.Forms.DialogResult.OK Then
+        If Me.DialogResult <> System.Windows.Forms.DialogResult.OK Then
 
             ' Prompt user if they want to exit without saving the report
             ExitWithoutSaving = Not dsgnAR.IsDirty

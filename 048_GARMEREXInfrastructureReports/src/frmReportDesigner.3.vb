@@ -443,7 +443,7 @@ Partial Public Class frmReportDesigner
                                 ' The size goes through RoundUpValue(..., 0) before the font is
                                 ' built. That font is then written back to the field so both keep
                                 ' the same font, and the toolbar is refreshed to show it.
-                                objARTextBox.Font = CreateFont(objFont.Name, RoundUpValue(objFont.Size, 0), objFont.Bold, objFont.Underline, objFont.Italic, objFont.Strikeout)
+                                objARTextBox.Font = Drawing.CreateFont(objFont.Name, RoundUpValue(objFont.Size, 0), objFont.Bold, objFont.Underline, objFont.Italic, objFont.Strikeout)
                                 .Font = objARTextBox.Font
                                 selChangeReportToolbar()
                             End With

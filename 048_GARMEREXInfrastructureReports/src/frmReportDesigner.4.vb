@@ -451,8 +451,8 @@ Partial Public Class frmReportDesigner
                                 garmerexField = GetGARMEREXField(selTextBox)
                                 garmerexFT = CType(garmerexField, CFieldText)
                                 garmerexFT.Font = selTextBox.Font
-                                garmerexFT.Alignment = selTextBox.Alignment()
-                                garmerexFT.VerticalAlignment = selTextBox.VerticalAlignment
+                                garmerexFT.Alignment = CType(selTextBox.Alignment(), MelviLorTextAlignment)
+                                garmerexFT.VerticalAlignment = CType(selTextBox.VerticalAlignment, MelviLorVerticalAlignment)
                             End If
 
                         End If

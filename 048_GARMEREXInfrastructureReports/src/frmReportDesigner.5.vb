@@ -214,8 +214,8 @@ Partial Public Class frmReportDesigner
                             With objTextField
                                 ctlTextBox.Text = BuildFieldDisplayName(objTextField)
                                 .Size = ctlAR.Size
-                                .VerticalAlignment = ctlTextBox.VerticalAlignment
-                                .Alignment = ctlTextBox.Alignment
+                                .VerticalAlignment = CType(ctlTextBox.VerticalAlignment, MelviLorVerticalAlignment)
+                                .Alignment = CType(ctlTextBox.Alignment, MelviLorTextAlignment)
                                 .BackColor = ctlTextBox.BackColor
                                 .Font = fntField
                                 .ForeColor = ctlTextBox.ForeColor
@@ -254,7 +254,7 @@ Partial Public Class frmReportDesigner
                             .Y1 = ctlLine.Y1
                             .Y2 = ctlLine.Y2
                             .LineColor = ctlLine.LineColor
-                            .LineStyle = ctlLine.LineStyle
+                            .LineStyle = CType(ctlLine.LineStyle, MelviLorLineStyle)
                             ' Convert.ToInt32 on a Single rounds to the nearest whole number, with
                             ' halves going to the even one. For example, 1.5 becomes 2, 2.5
                             ' becomes 2 and 0.4 becomes 0, so the stored weight can differ from
@@ -274,9 +274,9 @@ Partial Public Class frmReportDesigner
                         With objLogo
                             .Size = ctlPicture.Size
                             .LineColor = ctlPicture.LineColor
-                            .LineStyle = ctlPicture.LineStyle
+                            .LineStyle = CType(ctlPicture.LineStyle, MelviLorLineStyle)
                             .LineWeight = Convert.ToInt32(ctlPicture.LineWeight)
-                            ctlPicture.SizeMode = .SizeMode
+                            ctlPicture.SizeMode = CType(.SizeMode, SizeModes)
                         End With
 
                     Case MelviLorFieldTypes.Shape
@@ -289,7 +289,7 @@ Partial Public Class frmReportDesigner
                         With objShape
                             .Size = ctlShape.Size
                             .LineColor = ctlShape.LineColor
-                            .LineStyle = ctlShape.LineStyle
+                            .LineStyle = CType(ctlShape.LineStyle, MelviLorLineStyle)
                             .LineWeight = Convert.ToInt32(ctlShape.LineWeight)
                         End With
                 End Select

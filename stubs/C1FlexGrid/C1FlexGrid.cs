@@ -4,6 +4,7 @@
 // Members written here:
 //   Rows, Cols, Styles, ColumnInfo, DataSource, AutoResize, Item(row, col), Item(row, name),
 //   GetData, SetData, GetDataDisplay, GetCellStyle, SetCellStyle, GetCellStyleDisplay,
+//   GetCellImage, SetCellImage,
 //   GetCellRange, Row, Col, RowSel, ColSel, Selection, Select(r, c), Select(r1, c1, r2, c2),
 //   AddItem, RemoveItem, FindRow, Sort(flags, col), Sort(flags, col1, col2), Sort(comparer),
 //   ShowSortAt, ShowSort, AllowSorting, AllowEditing, AllowAddNew, AllowDelete, AllowMerging,
@@ -265,6 +266,17 @@ namespace C1.Win.C1FlexGrid
             TextAlignEnum? eAlign = row < Rows.Fixed ? Cols[col].m_eTextAlignFixed : Cols[col].m_eTextAlign;
             if (!bAlignSet && eAlign.HasValue) s.TextAlign = eAlign.Value;
             return s;
+        }
+
+        public Image GetCellImage(int row, int col) =>
+            Rows[row].Images.TryGetValue(Cols[col], out Image img) ? img : null;
+
+        /// <summary>A picture drawn at the left of the cell, before its text.</summary>
+        public void SetCellImage(int row, int col, Image image)
+        {
+            if (image == null) Rows[row].Images.Remove(Cols[col]);
+            else Rows[row].Images[Cols[col]] = image;
+            Invalidate();
         }
 
         public CellRange GetCellRange(int row, int col) => new CellRange(this, row, col, row, col);

@@ -3,8 +3,9 @@
 //   CellStyle: Name, BackColor, ForeColor, Font, TextAlign, WordWrap, Format, Border, Margins,
 //     ParseString(text), BuildString()
 //   CellBorder: Style, Width, Color, Direction
-//   CellStyleCollection: New(definition), Item(name), Add(name), Normal, Alternate, Fixed,
-//     Highlight, Focus, Search, Frozen, EmptyArea
+//   CellStyleCollection: New(definition), Item(name), Item(CellStyleEnum), Add(name),
+//     Add(name, basedOn), Normal, Alternate, Fixed, Highlight, Focus, Search, Frozen, EmptyArea
+//   CellStyleEnum
 // A style keeps only what was set on it and takes the rest from its parent (Normal for the
 // built-in and added styles), and Normal takes the rest from the grid. Definitions are written
 // "Name{Key:Value;...}" with a tab between styles; keys other than those above are skipped.
@@ -249,6 +250,9 @@ namespace C1.Win.C1FlexGrid
         }
     }
 
+    /// <summary>The built-in styles by number.</summary>
+    public enum CellStyleEnum { Normal, Fixed }
+
     public class CellStyleCollection
     {
         private readonly Dictionary<string, CellStyle> m_objStyles = new Dictionary<string, CellStyle>(StringComparer.OrdinalIgnoreCase);
@@ -299,8 +303,13 @@ namespace C1.Win.C1FlexGrid
         /// <summary>The style of that name, or Nothing.</summary>
         public CellStyle this[string name] => m_objStyles.TryGetValue(name, out CellStyle s) ? s : null;
 
+        public CellStyle this[CellStyleEnum style] => this[style.ToString()];
+
         /// <summary>A new style based on Normal (or the existing one of that name).</summary>
         public CellStyle Add(string name) => this[name] ?? Make(name, Normal);
+
+        /// <summary>A new style that takes what it does not set from basedOn.</summary>
+        public CellStyle Add(string name, CellStyle basedOn) => this[name] ?? Make(name, basedOn);
 
         /// <summary>A style not in the collection, for one row, column or cell.</summary>
         internal CellStyle NewOwnStyle() => new CellStyle("", this, null);

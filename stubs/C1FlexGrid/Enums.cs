@@ -45,7 +45,7 @@ namespace C1.Win.C1FlexGrid
     /// <summary>MoveDownAbsolute moves down like MoveDown.</summary>
     public enum KeyActionEnum { None, MoveDown, MoveAcross, MoveAcrossOut, MoveDownAbsolute }
 
-    public enum SelectionModeEnum { Default, Cell, Row, ListBox }
+    public enum SelectionModeEnum { Default, Cell, Row, Column, ListBox }
 
     public enum ShowButtonsEnum { WhenEditing, Always }
 

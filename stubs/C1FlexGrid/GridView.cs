@@ -1,7 +1,7 @@
 // Stand-in for ComponentOne's grid control C1FlexGrid (C1.Win.C1FlexGrid): layout, scrolling,
 // painting, mouse, keyboard and editing (the data side is in C1FlexGrid.cs).
 // Members written here:
-//   Redraw, TopRow, LeftCol, MouseRow, MouseCol, ScrollBars, ExtendLastCol, DrawMode, FocusRect,
+//   Redraw, TopRow, LeftCol, BottomRow, MouseRow, MouseCol, ScrollBars, ExtendLastCol, DrawMode, FocusRect,
 //   HighLight, KeyActionEnter, KeyActionTab, AutoSearch, AutoSearchDelay, ShowButtons, Editor,
 //   HitTest(x, y), GetCellRect, ShowCell, AutoSizeCols, AutoSizeCol, AutoSizeRows,
 //   StartEditing(), StartEditing(row, col), FinishEditing(), FinishEditing(cancel)
@@ -205,6 +205,16 @@ namespace C1.Win.C1FlexGrid
         {
             get => Math.Max(m_nLeftCol, Cols.Fixed);
             set => ScrollTo(m_nTopRow, value);
+        }
+
+        /// <summary>The last row shown (perhaps in part).</summary>
+        public int BottomRow
+        {
+            get
+            {
+                List<int[]> rows = ShownRows(DataArea.Height);
+                return rows.Count > 0 ? rows[rows.Count - 1][0] : -1;
+            }
         }
 
         private void ScrollTo(int row, int col)
@@ -431,6 +441,7 @@ namespace C1.Win.C1FlexGrid
             {
                 case SelectionModeEnum.ListBox: return Rows[row].m_bSelected;
                 case SelectionModeEnum.Row: return bInRows;
+                case SelectionModeEnum.Column: return col >= Math.Min(m_nCol, m_nColSel) && col <= Math.Max(m_nCol, m_nColSel);
                 default:
                     return (m_nRow != m_nRowSel || m_nCol != m_nColSel) && bInRows
                         && col >= Math.Min(m_nCol, m_nColSel) && col <= Math.Max(m_nCol, m_nColSel);
@@ -488,6 +499,15 @@ namespace C1.Win.C1FlexGrid
                         : new[] { new Point(x - 4, y + 2), new Point(x + 4, y + 2), new Point(x, y - 3) };
                     using (SolidBrush b = new SolidBrush(s.ForeColor)) g.FillPolygon(b, pts);
                     rcText.Width -= 12;
+                }
+                Image img = GetCellImage(row, col);
+                if (img != null)
+                {
+                    int h = Math.Min(img.Height, rcText.Height);
+                    int w = img.Height > 0 ? img.Width * h / img.Height : 0;
+                    g.DrawImage(img, rcText.X, rcText.Y + (rcText.Height - h) / 2, w, h);
+                    rcText.X += w + 2;
+                    rcText.Width -= w + 2;
                 }
                 if (row == m_nRow && col == m_nCol && HasCellButton(row, col))
                 {

@@ -2,14 +2,15 @@
 // cell ranges and hit-test results.
 // Members written:
 //   RowCol: Index, Visible, Selected, UserData, AllowMerging, AllowEditing, AllowResizing,
-//     AllowDragging, Style, StyleNew, StyleDisplay
+//     AllowDragging, Style, StyleNew, StyleDisplay, Move(index)
 //   Row: Height, HeightDisplay, Item(col), DataSource
 //   Column: Name, Caption, DataType, Width, WidthDisplay, Format, EditMask, ComboList, DataMap,
 //     Editor, TextAlign, TextAlignFixed, AllowSorting
 //   RowCollection: Count, Fixed, Item(i), Add(), Insert(i), Remove(i), Move(from, to), Selected,
 //     DefaultSize, MinSize, MaxSize; ColumnCollection: Count, Fixed, Item(i), Item(name), Add(),
 //     Insert(i), Remove(i), DefaultSize
-//   CellRange: r1, c1, r2, c2, TopRow, BottomRow, LeftCol, RightCol, Data, Style, Clear(flags)
+//   CellRange: r1, c1, r2, c2, TopRow, BottomRow, LeftCol, RightCol, Data, Image, Style,
+//     StyleNew, StyleDisplay, Clear(flags)
 //   HitTestInfo: Type, Row, Column, X, Y
 using System;
 using System.Collections;
@@ -57,12 +58,16 @@ namespace C1.Win.C1FlexGrid
         public CellStyle StyleDisplay => CellStyle.Compose(IsFixed ? Grid.Styles.Fixed : Grid.Styles.Normal, m_objStyle);
 
         internal abstract bool IsFixed { get; }
+
+        /// <summary>Moves the row or column to index.</summary>
+        public abstract void Move(int index);
     }
 
     public class Row : RowCol
     {
         internal readonly Dictionary<Column, object> Data = new Dictionary<Column, object>();
         internal readonly Dictionary<Column, CellStyle> CellStyles = new Dictionary<Column, CellStyle>();
+        internal readonly Dictionary<Column, Image> Images = new Dictionary<Column, Image>();
         private int m_nHeight = -1;
         internal bool m_bSelected;
 
@@ -70,6 +75,7 @@ namespace C1.Win.C1FlexGrid
 
         public override int Index => Grid.Rows.IndexOf(this);
         internal override bool IsFixed => Index < Grid.Rows.Fixed;
+        public override void Move(int index) => Grid.Rows.Move(Index, index);
 
         /// <summary>The bound DataRowView, or Nothing when the grid is not bound.</summary>
         public object DataSource { get; internal set; }
@@ -125,6 +131,7 @@ namespace C1.Win.C1FlexGrid
 
         public override int Index => Grid.Cols.IndexOf(this);
         internal override bool IsFixed => Index < Grid.Cols.Fixed;
+        public override void Move(int index) => Grid.Cols.Move(Index, index);
 
         public string Name { get; set; }
         public Type DataType { get; set; }
@@ -358,6 +365,32 @@ namespace C1.Win.C1FlexGrid
             {
                 for (int r = TopRow; r <= BottomRow; r++)
                     for (int c = LeftCol; c <= RightCol; c++) m_objGrid.SetCellStyle(r, c, value);
+            }
+        }
+
+        /// <summary>A style of the range's own, given to every cell of it (the first cell's own
+        /// style when it has one).</summary>
+        public CellStyle StyleNew
+        {
+            get
+            {
+                CellStyle s = m_objGrid.GetCellStyle(TopRow, LeftCol) ?? m_objGrid.Styles.NewOwnStyle();
+                Style = s;
+                return s;
+            }
+        }
+
+        /// <summary>The style the first cell is drawn with (a copy).</summary>
+        public CellStyle StyleDisplay => m_objGrid.GetCellStyleDisplay(TopRow, LeftCol);
+
+        /// <summary>The first cell's picture; setting gives it to every cell of the range.</summary>
+        public Image Image
+        {
+            get => m_objGrid.GetCellImage(TopRow, LeftCol);
+            set
+            {
+                for (int r = TopRow; r <= BottomRow; r++)
+                    for (int c = LeftCol; c <= RightCol; c++) m_objGrid.SetCellImage(r, c, value);
             }
         }
 

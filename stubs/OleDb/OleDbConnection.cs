@@ -1,7 +1,7 @@
 // Stand-in for System.Data.OleDb on Jet, not the real provider (Mono's throws, and there is no
 // Jet here): OleDbConnection, OleDbTransaction and OleDbSchemaGuid. The Data Source of a Jet
 // connection string (Provider=Microsoft.Jet.OLEDB.4.0;Data Source=x.mdb;...) names a SQLite file,
-// opened through Mono.Data.Sqlite. Jet's workgroup settings (User ID, Password, System Database)
+// opened through Mono.Data.Sqlite with its foreign keys enforced. Jet's workgroup settings (User ID, Password, System Database)
 // have nothing to check on SQLite and are not read.
 using System.Data.Common;
 using System.IO;
@@ -89,6 +89,8 @@ namespace System.Data.OleDb
             SqliteConnectionStringBuilder objSqlite = new SqliteConnectionStringBuilder { DataSource = szFile, FailIfMissing = true };
             SqliteConnection cn = new SqliteConnection(objSqlite.ToString());
             cn.Open();
+            // Jet always enforces a database's relationships (cascades included); SQLite only when asked.
+            using (SqliteCommand cmd = new SqliteCommand("PRAGMA foreign_keys = ON", cn)) cmd.ExecuteNonQuery();
             m_cnSqlite = cn;
             OnStateChange(new StateChangeEventArgs(ConnectionState.Closed, ConnectionState.Open));
         }
