@@ -409,10 +409,15 @@ END $$;
 -- A tournament tee that goes (by itself, with its tournament course or with the course tee)
 -- leaves the rounds, the player rounds and the Section 3-5 setting that used it without a tee.
 CREATE FUNCTION TournamentTeeRelease() RETURNS trigger LANGUAGE plpgsql AS $$
+DECLARE
+  nID integer;
 BEGIN
   UPDATE TournamentRound SET MenTournamentTeeID = 0 WHERE MenTournamentTeeID = OLD.TournamentTeeID;
   UPDATE TournamentRound SET WomenTournamentTeeID = 0 WHERE WomenTournamentTeeID = OLD.TournamentTeeID;
-  UPDATE TournamentPlayerRound SET TournamentTeeID = 0 WHERE TournamentTeeID = OLD.TournamentTeeID;
+  FOR nID IN UPDATE TournamentPlayerRound SET TournamentTeeID = 0 WHERE TournamentTeeID = OLD.TournamentTeeID
+             RETURNING TournamentPlayerRoundID LOOP
+    PERFORM TournamentPlayerRoundCalc(nID);
+  END LOOP;
   UPDATE TournamentPlayerRound SET TournamentTeeID36 = NULL WHERE TournamentTeeID36 = OLD.TournamentTeeID;
   UPDATE Tournament SET Section35TournamentTeeID = 0 WHERE Section35TournamentTeeID = OLD.TournamentTeeID;
   RETURN OLD;
@@ -1379,7 +1384,7 @@ END $$;
 
 -- One value of a row of the DataSet XML below; an absent element gives NULL.
 CREATE FUNCTION TPRValue(x xml, szName varchar) RETURNS varchar LANGUAGE sql IMMUTABLE AS $$
-SELECT NULLIF((xpath(szName || '/text()', x))[1]::text, '')
+SELECT NULLIF((xpath('/*/' || szName || '/text()', x))[1]::text, '')
 $$;
 
 -- data is the DataSet XML <Update><TPR>column elements</TPR>...</Update> that

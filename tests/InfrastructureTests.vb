@@ -3,6 +3,10 @@ Imports System.Threading
 Imports NUnit.Framework
 Imports GARMEREX.Infrastructure.Utilities
 Imports GARMEREX.CALSAVIA.Interfaces
+Imports System.IO
+Imports Microsoft.Win32
+Imports GARMEREX.TPP.Infrastructure
+Imports GARMEREX.Infrastructure.Database
 
 ''' <summary>
 ''' Rules of 022 Utilities (handicap display, ages) under a fixed en-US culture.
@@ -109,6 +113,132 @@ Public Class CALSAVIAInterfacesTests
     Assert.AreEqual(7, objHole.Hole)
     Assert.AreEqual(0, objHole.Par)
     Assert.AreEqual(0, objHole.Yards)
+  End Sub
+
+End Class
+
+''' <summary>
+''' Rules of 010 TPP Infrastructure that need no database.
+''' </summary>
+<TestFixture>
+Public Class TPPInfrastructureTests
+
+  Private Const mc_szTestKey As String = "Software\GARMEREX.Tests\TPPSettings"
+
+  <Test>
+  Public Sub RoundsKeepOneEntryPerRoundAndTheFirstSettings()
+    Dim objRounds As New CRounds()
+    Assert.AreEqual(0, objRounds.Add(12, TPPScoringMethod.BestScore, 2))
+    Assert.AreEqual(1, objRounds.Add(15))
+    Assert.AreEqual(0, objRounds.Add(12, TPPScoringMethod.BestScore, 4))
+    Assert.AreEqual(2, objRounds.Count)
+    Assert.AreEqual(2, CType(objRounds(0), CRound).Balls)
+    Assert.AreEqual("12,15", objRounds.InClause())
+  End Sub
+
+  <Test>
+  Public Sub SettingsKeyGivenHasDefaultsButNoDataPathFallback()
+    Registry.CurrentUser.DeleteSubKeyTree(mc_szTestKey, False)
+    Dim objKey As RegistryKey = Registry.CurrentUser.CreateSubKey(mc_szTestKey)
+    Try
+      Assert.AreEqual("GHINTPP", TPPGenericFunctions.DatabaseInstance(objKey))
+      Assert.IsNull(TPPGenericFunctions.DatabasePath(objKey))
+      TPPGenericFunctions.DatabasePath(objKey) = "/srv/tpp"
+      Assert.AreEqual("/srv/tpp", TPPGenericFunctions.DatabasePath(objKey))
+    Finally
+      objKey.Close()
+      Registry.CurrentUser.DeleteSubKeyTree(mc_szTestKey, False)
+    End Try
+  End Sub
+
+End Class
+
+''' <summary>
+''' 046 DatabaseUpgrade with DatabaseUpgradeType.TPP (the way CTPPEngine.UpgradeDB calls it) through the
+''' SQL Server stand-in: GO batches, the version check and the move to SQLProcessed.
+''' </summary>
+<TestFixture>
+Public Class DatabaseUpgradeStandInTests
+
+  Private m_szConnect As String
+  Private m_szDir As String
+
+  <OneTimeSetUp>
+  Public Sub StartStandIn()
+    Dim szRoot As String = TestContext.CurrentContext.TestDirectory
+    Dim szIni As String
+    Dim szListen As String
+    Dim szPort As String
+
+    While Not File.Exists(Path.Combine(szRoot, "stubs/SqlServer/sqlserver.ini"))
+      szRoot = Path.GetDirectoryName(szRoot)
+    End While
+    szIni = Path.Combine(szRoot, "stubs/SqlServer/sqlserver.ini")
+    For Each szLine As String In File.ReadAllLines(szIni)
+      If szLine.StartsWith("Listen=") Then szListen = szLine.Substring(7).Trim()
+      If szLine.StartsWith("Port=") Then szPort = szLine.Substring(5).Trim()
+    Next
+    ' start.sh starts PostgreSQL and the stand-in only where they are not running yet.
+    Using objStart As Process = Process.Start("bash", Path.Combine(szRoot, "stubs/SqlServer/start.sh"))
+      objStart.WaitForExit()
+    End Using
+    m_szConnect = GARMEREX.Infrastructure.ADO.SQLServer.BuildConnectionString("sa", "sa", szListen & "," & szPort, "GarmerexUpgradeTests", False)
+  End Sub
+
+  <SetUp>
+  Public Sub MakeTable()
+    GARMEREX.Infrastructure.ADO.SQLServer.ExecuteSQL("DROP TABLE IF EXISTS UpgradeTest; CREATE TABLE UpgradeTest (N integer)", m_szConnect)
+    m_szDir = Path.Combine(Path.GetTempPath(), "GARMEREXUpgrade" & Guid.NewGuid().ToString("N"))
+    Directory.CreateDirectory(m_szDir)
+  End Sub
+
+  <TearDown>
+  Public Sub RemoveScriptDirectory()
+    Directory.Delete(m_szDir, True)
+  End Sub
+
+  Private Function WriteScript(ByVal ParamArray aszBatch() As String) As String
+    Dim szFile As String = Path.Combine(m_szDir, "TPP_0001.sql")
+    File.WriteAllText(szFile, String.Join(vbCrLf & "GO" & vbCrLf, aszBatch) & vbCrLf & "GO" & vbCrLf)
+    Return szFile
+  End Function
+
+  Private Function RowCount() As Integer
+    Return Convert.ToInt32(GARMEREX.Infrastructure.ADO.SQLServer.ExecuteScalar("SELECT COUNT(*) FROM UpgradeTest", m_szConnect))
+  End Function
+
+  <Test>
+  Public Sub NoScriptsIsAnUpgradeThatLeavesNoLock()
+    Assert.IsTrue(DatabaseUpgrade.UpgradeFromDirectory(DatabaseUpgradeType.TPP, m_szConnect, m_szDir, False))
+    Assert.AreEqual(0, Directory.GetFiles(m_szDir).Length)
+  End Sub
+
+  <Test>
+  Public Sub BatchesRunAndTheScriptMovesToProcessed()
+    Dim szFile As String = WriteScript("INSERT INTO UpgradeTest VALUES (1)", "-- GARMEREX Version Check" & vbCrLf & "SELECT 1", "INSERT INTO UpgradeTest VALUES (2)")
+
+    Assert.IsTrue(DatabaseUpgrade.UpgradeFromDirectory(DatabaseUpgradeType.TPP, m_szConnect, m_szDir, False))
+    Assert.AreEqual(2, RowCount())
+    Assert.IsFalse(File.Exists(szFile))
+    Assert.IsTrue(File.Exists(Path.Combine(m_szDir, DatabaseUpgrade.ProcessedDirectory, "TPP_0001.sql")))
+  End Sub
+
+  <Test>
+  Public Sub AppliedVersionSkipsTheRestButTheScriptStillMoves()
+    WriteScript("-- GARMEREX Version Check" & vbCrLf & "SELECT 0", "INSERT INTO UpgradeTest VALUES (1)")
+
+    Assert.IsTrue(DatabaseUpgrade.UpgradeFromDirectory(DatabaseUpgradeType.TPP, m_szConnect, m_szDir, False))
+    Assert.AreEqual(0, RowCount())
+    Assert.IsTrue(File.Exists(Path.Combine(m_szDir, DatabaseUpgrade.ProcessedDirectory, "TPP_0001.sql")))
+  End Sub
+
+  <Test>
+  Public Sub OutOfSyncRollsBackAndKeepsTheScript()
+    Dim szFile As String = WriteScript("INSERT INTO UpgradeTest VALUES (1)", "-- GARMEREX Version Check" & vbCrLf & "SELECT 2")
+
+    Assert.Throws(Of DatabaseScriptOutOfSyncError)(Sub() DatabaseUpgrade.UpgradeFromDirectory(DatabaseUpgradeType.TPP, m_szConnect, m_szDir, False))
+    Assert.AreEqual(0, RowCount())
+    Assert.IsTrue(File.Exists(szFile))
   End Sub
 
 End Class

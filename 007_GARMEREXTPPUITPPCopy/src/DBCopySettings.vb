@@ -9,9 +9,9 @@ Imports System.Text
 <Serializable()> _
 Public Class DBCopySettings
 
-    Public FTPMode As GARMEREX.Infrastructure.Internet.CGHINFTPWindows.GHINFTPPassiveType = GARMEREX.Infrastructure.Internet.CGHINFTPWindows.GHINFTPPassiveType.GARMEREXFileZillaServer_PassiveMode
+    Public FTPMode As GARMEREX.Infrastructure.Internet.CGHINFTPWindows.GHINFTPPassiveType = GARMEREX.Infrastructure.Internet.CGHINFTPWindows.GHINFTPPassiveType.Passive
     Public CopyMode As CopyOptions = CopyOptions.Copy
-    Public ConnectionMethod As GARMEREX.Infrastructure.Internet.GARMEREXConnectionMethod = GARMEREX.Infrastructure.Internet.GARMEREXConnectionMethod.DirectConnection
+    Public ConnectionMethod As GARMEREX.Infrastructure.Internet.GARMEREXConnectionMethod = GARMEREX.Infrastructure.Internet.GARMEREXConnectionMethod.LAN
     Public DUNConnection As String
     Public FileNameCopy As String
     Public FileNameRestore As String

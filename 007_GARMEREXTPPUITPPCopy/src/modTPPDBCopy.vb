@@ -17,22 +17,22 @@ Module modTPPDBCopy
         Get
             Dim strConnectMethod As String
             Dim conConnectMethod As GARMEREXConnectionMethod
-            strConnectMethod = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.ConnectMethod)
+            strConnectMethod = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetConnectionMethod)
 
             ' Enum.Parse throws on a missing, empty or unrecognised name, so any such stored
-            ' value reads back as Modem. A numeric string parses without error, even one
+            ' value reads back as DUN. A numeric string parses without error, even one
             ' matching no defined member.
             Try
                 conConnectMethod = CType([Enum].Parse(GetType(GARMEREXConnectionMethod), strConnectMethod), GARMEREXConnectionMethod)
             Catch ex As Exception
-                conConnectMethod = GARMEREXConnectionMethod.Modem
+                conConnectMethod = GARMEREXConnectionMethod.DUN
             End Try
 
             Return conConnectMethod
         End Get
         Set(ByVal Value As GARMEREXConnectionMethod)
             ' Stored as the member name, which the getter parses back.
-            TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.ConnectMethod) = CStr(Value.ToString)
+            TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetConnectionMethod) = CStr(Value.ToString)
         End Set
     End Property
 

@@ -536,7 +536,7 @@ Public Class CReportEngine
 		Dim bRet As Boolean
 		SetWaitCursor(True)
 		Dim frm As frmImportExport
-		frm = New frmImportExport(Me, ImportExportModes.Export, GARMEREXConnectionMethod.Internet, Nothing)
+		frm = New frmImportExport(Me, ImportExportModes.Export, GARMEREXConnectionMethod.LAN, Nothing)
 		bRet = frm.LoadedOK
 		SetWaitCursor(False)
 		If bRet Then
@@ -549,7 +549,7 @@ Public Class CReportEngine
 		Dim bRet As Boolean
 		SetWaitCursor(True)
 		Dim frm As frmImportExport
-		frm = New frmImportExport(Me, ImportExportModes.Import, GARMEREXConnectionMethod.Internet, Nothing)
+		frm = New frmImportExport(Me, ImportExportModes.Import, GARMEREXConnectionMethod.LAN, Nothing)
 		bRet = frm.LoadedOK
 		SetWaitCursor(False)
 		If bRet Then

@@ -77,12 +77,12 @@ Partial Class frmImportExport
         '
         'gsReport
         '
-        Me.gsReport.AllowSorting = Infrastructure.Controls.Grid.GARMEREXSelectionAllowSort.CanSortAvailable
+        Me.gsReport.AllowSorting = Infrastructure.Controls.Grid.GARMEREXSelectionAllowSort.MultiColumn
         Me.gsReport.AutoResize = True
         Me.gsReport.ButtonStyle = System.Windows.Forms.FlatStyle.Popup
         Me.gsReport.CaptionFont = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Underline, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.gsReport.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.gsReport.KeyActionEnter = Infrastructure.Controls.Grid.GARMEREXSelectionKeyActionEnter.MoveSelection
+        Me.gsReport.KeyActionEnter = Infrastructure.Controls.Grid.GARMEREXSelectionKeyActionEnter.MoveToSelected
         Me.gsReport.Location = New System.Drawing.Point(4, 4)
         Me.gsReport.Name = "gsReport"
         Me.gsReport.Redraw = True

@@ -3,7 +3,7 @@
 ''' </summary>
 Public Class frmImportExport
 
-    Public Sub New(ByVal objEngine As CReportEngine, ByVal nAssoc As Integer, ByVal nClub As Integer, ByVal szPassword As String, ByVal nMode As ImportExportModes, Optional ByVal nConnectMethod As Infrastructure.Internet.GARMEREXConnectionMethod = Internet.GARMEREXConnectionMethod.Network, Optional ByVal szDUN As String = Nothing)
+    Public Sub New(ByVal objEngine As CReportEngine, ByVal nAssoc As Integer, ByVal nClub As Integer, ByVal szPassword As String, ByVal nMode As ImportExportModes, Optional ByVal nConnectMethod As Infrastructure.Internet.GARMEREXConnectionMethod = Internet.GARMEREXConnectionMethod.LAN, Optional ByVal szDUN As String = Nothing)
         MyBase.New()
 
         'This call is required by the Windows Form Designer.
@@ -19,7 +19,7 @@ Public Class frmImportExport
     ''' Association, club and password default to 0, 0 and Nothing. This suits export and file
     ''' import, which never use them.
     ''' </summary>
-    Public Sub New(ByVal objEngine As CReportEngine, ByVal nMode As ImportExportModes, Optional ByVal nConnectMethod As Infrastructure.Internet.GARMEREXConnectionMethod = Internet.GARMEREXConnectionMethod.Network, Optional ByVal szDUN As String = Nothing)
+    Public Sub New(ByVal objEngine As CReportEngine, ByVal nMode As ImportExportModes, Optional ByVal nConnectMethod As Infrastructure.Internet.GARMEREXConnectionMethod = Internet.GARMEREXConnectionMethod.LAN, Optional ByVal szDUN As String = Nothing)
         MyBase.New()
 
         'This call is required by the Windows Form Designer.
@@ -64,7 +64,7 @@ Public Class frmImportExport
 
 #Region " Private Methods "
     ' Purpose : Set up the form based on the mode (export or import)
-    Private Sub SetupForm(ByVal objEngine As CReportEngine, ByVal nAssoc As Integer, ByVal nClub As Integer, ByVal szPassword As String, ByVal nMode As ImportExportModes, Optional ByVal nConnectMethod As Infrastructure.Internet.GARMEREXConnectionMethod = Internet.GARMEREXConnectionMethod.Network, Optional ByVal szDUN As String = Nothing)
+    Private Sub SetupForm(ByVal objEngine As CReportEngine, ByVal nAssoc As Integer, ByVal nClub As Integer, ByVal szPassword As String, ByVal nMode As ImportExportModes, Optional ByVal nConnectMethod As Infrastructure.Internet.GARMEREXConnectionMethod = Internet.GARMEREXConnectionMethod.LAN, Optional ByVal szDUN As String = Nothing)
         Try
             m_objEngine = objEngine
             m_nMode = nMode

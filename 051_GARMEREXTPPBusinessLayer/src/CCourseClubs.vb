@@ -180,7 +180,7 @@ Public Class CCourseClubs
 
                 With cm
                     .Parameters.Add("@nCourseClubID", nID)
-                    ExecuteStoredProc(cm)
+                    GARMEREX.TPP.Infrastructure.TPPDatabase.ExecuteStoredProc(cm)
                 End With
                 cm = Nothing
 
@@ -422,7 +422,7 @@ Public Class CCourseClub
                     ' The ID is calculated by the database
                     .Parameters("@nCourseClubID").Direction() = ParameterDirection.InputOutput
                     Try
-                        ExecuteStoredProc(cmInsert)
+                        GARMEREX.TPP.Infrastructure.TPPDatabase.ExecuteStoredProc(cmInsert)
 
                         m_nID = CInt(.Parameters("@nCourseClubID").Value)
 
@@ -466,7 +466,7 @@ Public Class CCourseClub
 
 
                 .Parameters("@bUnique").Direction() = ParameterDirection.Output
-                ExecuteStoredProc(cmSelect)
+                GARMEREX.TPP.Infrastructure.TPPDatabase.ExecuteStoredProc(cmSelect)
 
                 ' A null @bUnique makes CBool throw, and the error is wrapped.
                 Dim b As Boolean = CBool(.Parameters("@bUnique").Value)
@@ -494,7 +494,7 @@ Public Class CCourseClub
                 ' Size 100 caps the returned name at 100 characters.
                 parameters.Add("@szNewName", SqlDbType.VarChar, 100)
                 .Parameters("@szNewName").Direction() = ParameterDirection.Output
-                ExecuteStoredProc(cmSelect)
+                GARMEREX.TPP.Infrastructure.TPPDatabase.ExecuteStoredProc(cmSelect)
 
                 ' The stored name is overwritten even if the club is never saved afterwards.
                 m_szName = CStr(.Parameters("@szNewName").Value)
@@ -547,7 +547,7 @@ Public Class CCourseClub
                 ' Returns True if in a tournament, false if not.
                 ' Registration might depend on this fact.
                 .Parameters("@bUsed").Direction() = ParameterDirection.Output
-                ExecuteStoredProc(cmSelect)
+                GARMEREX.TPP.Infrastructure.TPPDatabase.ExecuteStoredProc(cmSelect)
 
                 Dim b As Boolean = CBool(.Parameters("@bUsed").Value)
                 Return b

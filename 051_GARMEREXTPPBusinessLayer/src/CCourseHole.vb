@@ -153,7 +153,7 @@ Public Class CCourseHole
 
                     ' The ID is calculated by the database
                     .Parameters("@nCourseHoleID").Direction() = ParameterDirection.InputOutput
-                    ExecuteStoredProc(cmInsert)
+                    GARMEREX.TPP.Infrastructure.TPPDatabase.ExecuteStoredProc(cmInsert)
                     ' The procedure writes the ID back into the same parameter. Storing it here
                     ' means later calls to Update and IsUnique send that ID.
                     m_nID = CInt(.Parameters("@nCourseHoleID").Value)
@@ -189,7 +189,7 @@ Public Class CCourseHole
                 ' The hole's own ID is sent together with the hole number and tee ID.
                 .Parameters("@nCourseHoleID").Value = m_nID
                 .Parameters("@bUnique").Direction() = ParameterDirection.Output
-                ExecuteStoredProc(cmSelect)
+                GARMEREX.TPP.Infrastructure.TPPDatabase.ExecuteStoredProc(cmSelect)
 
                 ' A null @bUnique makes CBool throw, and that error is wrapped like any other.
                 Dim b As Boolean = CBool(.Parameters("@bUnique").Value)

@@ -192,7 +192,7 @@ Public Class CCourseHoleLocations
         cmClear.Parameters.Add(IDParameterName, IDValue)
         ' Every stored row for the course is deleted first, then the list is written back in full.
         ' Holes removed from the list therefore disappear from the database.
-        ExecuteStoredProc(cmClear)
+        GARMEREX.TPP.Infrastructure.TPPDatabase.ExecuteStoredProc(cmClear)
 
         With cmInsert
 
@@ -212,7 +212,7 @@ Public Class CCourseHoleLocations
                 .Parameters("@nDepth").Value = objLocation.Depth
                 .Parameters("@nWidth").Value = objLocation.Width
 
-                ExecuteStoredProc(cmInsert)
+                GARMEREX.TPP.Infrastructure.TPPDatabase.ExecuteStoredProc(cmInsert)
 
             Next
 

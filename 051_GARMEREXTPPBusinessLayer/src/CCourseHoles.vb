@@ -66,7 +66,7 @@ Public Class CCourseHoles
     ''' <summary>
     ''' Returns the par for the course tee for the side specified
     ''' </summary>
-    ''' <param name="side">TPPSide.Front9, TPPSide.Back9, TPPSide.Combined</param>
+    ''' <param name="side">TPPSide.Front, TPPSide.Back, TPPSide.Side18</param>
     ''' <remarks></remarks>
     Public Function Par(ByVal side As TPPSide) As Short
         'Return the par for the holes on this course tee for the 

@@ -164,7 +164,7 @@ Public Class CCourseTee
         szRetVal &= " - " & m_szName
         If bIncludeGender Then
             szRetVal &= " ("
-            If m_Gender = TPPGender.Men Then
+            If m_Gender = TPPGender.Male Then
                 szRetVal &= "Mens"
             Else
                 szRetVal &= "Womens"
@@ -191,7 +191,7 @@ Public Class CCourseTee
         szRetVal &= " - " & m_szName
         If bIncludeGender Then
             szRetVal &= " ("
-            If m_Gender = TPPGender.Men Then
+            If m_Gender = TPPGender.Male Then
                 szRetVal &= "M"
             Else
                 szRetVal &= "F"
@@ -252,18 +252,18 @@ Public Class CCourseTee
 
         ' Only the combined 18-hole values are compared, and higher sorts first. Slope 130
         ' against 125 returns -1. With equal slopes, rating 71.2 against 72.0 returns 1.
-        Dim nBack As Integer = objOther.Slope(TPPSide.Combined)
-        Dim sBack As Decimal = objOther.Rating(TPPSide.Combined)
+        Dim nBack As Integer = objOther.Slope(TPPSide.Side18)
+        Dim sBack As Decimal = objOther.Rating(TPPSide.Side18)
 
-        If m_nSlope(TPPSide.Combined) > nBack Then
+        If m_nSlope(TPPSide.Side18) > nBack Then
             Return -1
-        ElseIf m_nSlope(TPPSide.Combined) < nBack Then
+        ElseIf m_nSlope(TPPSide.Side18) < nBack Then
             Return 1
         Else
 
-            If m_sRating(TPPSide.Combined) > sBack Then
+            If m_sRating(TPPSide.Side18) > sBack Then
                 Return -1
-            ElseIf m_sRating(TPPSide.Combined) < sBack Then
+            ElseIf m_sRating(TPPSide.Side18) < sBack Then
                 Return 1
             Else
                 Return 0
@@ -294,12 +294,12 @@ Public Class CCourseTee
                     With .Parameters
                         .Add("@nCourseTeeID", m_nID)
                         .Add("@szName", m_szName)
-                        .Add("@sRating18", m_sRating(TPPSide.Combined))
-                        .Add("@nSlope18", m_nSlope(TPPSide.Combined))
-                        .Add("@sRatingFront9", m_sRating(TPPSide.Front9))
-                        .Add("@nSlopeFront9", m_nSlope(TPPSide.Front9))
-                        .Add("@sRatingBack9", m_sRating(TPPSide.Back9))
-                        .Add("@nSlopeBack9", m_nSlope(TPPSide.Back9))
+                        .Add("@sRating18", m_sRating(TPPSide.Side18))
+                        .Add("@nSlope18", m_nSlope(TPPSide.Side18))
+                        .Add("@sRatingFront9", m_sRating(TPPSide.Front))
+                        .Add("@nSlopeFront9", m_nSlope(TPPSide.Front))
+                        .Add("@sRatingBack9", m_sRating(TPPSide.Back))
+                        .Add("@nSlopeBack9", m_nSlope(TPPSide.Back))
                         ' Colours are stored as ARGB integers.
                         .Add("@nBackColor", m_Backcolor.ToArgb)
                         .Add("@nCourseID", m_nCourseID)
@@ -422,12 +422,12 @@ Public Class CCourseTee
         m_nID = nID
         m_szName = szName
         m_nCourseID = nCourseID
-        m_sRating(TPPSide.Combined) = decRating18
-        m_nSlope(TPPSide.Combined) = nSlope18
-        m_sRating(TPPSide.Front9) = decRatingFront9
-        m_nSlope(TPPSide.Front9) = nSlopeFront9
-        m_sRating(TPPSide.Back9) = decRatingBack9
-        m_nSlope(TPPSide.Back9) = nSlopeBack9
+        m_sRating(TPPSide.Side18) = decRating18
+        m_nSlope(TPPSide.Side18) = nSlope18
+        m_sRating(TPPSide.Front) = decRatingFront9
+        m_nSlope(TPPSide.Front) = nSlopeFront9
+        m_sRating(TPPSide.Back) = decRatingBack9
+        m_nSlope(TPPSide.Back) = nSlopeBack9
         m_Backcolor = objBackColor
         m_Gender = nGender
         m_nACRDBID = nACRDBID

@@ -807,8 +807,8 @@ Public Class CPlayer : Implements IDisposable
             If Not General.StringEmpty(szLockerNumber) Then m_szLockerNumber = szLockerNumber
             If nIGNAssociation > 0 Then m_nIGNAssociation = nIGNAssociation
             If Not General.StringEmpty(szIGNNumber) Then m_szIGNNumber = szIGNNumber
-            ' Unknown is treated as "not supplied" and does not replace a known gender.
-            If nGender <> TPPGender.Unknown Then m_nGender = nGender
+            ' Mixed (the unset value) is treated as "not supplied" and does not replace a known gender.
+            If nGender <> TPPGender.Mixed Then m_nGender = nGender
             If Not General.StringEmpty(szOptional1) Then m_szOptionalField(0) = szOptional1
             If Not General.StringEmpty(szOptional2) Then m_szOptionalField(1) = szOptional2
             If Not General.StringEmpty(szOptional3) Then m_szOptionalField(2) = szOptional3

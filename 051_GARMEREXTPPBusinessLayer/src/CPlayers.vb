@@ -164,7 +164,7 @@ Public Class CPlayers : Inherits GARMEREX.Infrastructure.Utilities.GARMEREXDataC
     End Function
 
     ' 20061129 add overload
-    Public Function Find(ByVal nID As Integer, ByVal nMethod As TPPPlayerFindMethod) As Global.GARMEREX.TPP.BusinessLayer.CPlayer
+    Public Overloads Function Find(ByVal nID As Integer, ByVal nMethod As TPPPlayerFindMethod) As Global.GARMEREX.TPP.BusinessLayer.CPlayer
         Dim bFound As Boolean
         Dim szProperty As String
         Select Case nMethod

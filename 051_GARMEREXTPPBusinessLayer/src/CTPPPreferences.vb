@@ -4,11 +4,11 @@ Imports GARMEREX.Infrastructure.Utilities.General
 Public Class CTPPPreferences
 
     ''' <summary>
-    ''' An empty preference yields Cart, but text that Enum.Parse rejects yields Default, so the
+    ''' An empty preference yields Cart, but text that Enum.Parse rejects yields Walk, so the
     ''' two fallbacks differ. Parse is case-sensitive and also accepts numeric strings.
     ''' </summary>
     Public Shared Function CaddieRequestDefault() As TPPCaddieRequest
-        Dim str As String = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.CaddieRequest)
+        Dim str As String = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.CartAssignment)
         If StringEmpty(str) Then
             Return TPPCaddieRequest.Cart
         Else
@@ -17,7 +17,7 @@ Public Class CTPPPreferences
             Try
                 objCaddieRequest = CType([Enum].Parse(GetType(TPPCaddieRequest), str), TPPCaddieRequest)
             Catch
-                objCaddieRequest = TPPCaddieRequest.Default
+                objCaddieRequest = TPPCaddieRequest.Walk
             End Try
 
             Return (objCaddieRequest)

@@ -396,7 +396,7 @@ Public Class CTeamRound
                                     Optional ByVal bNetSkins As Boolean = False,
                                     Optional ByVal decScheid As Decimal = 999,
                                     Optional ByVal bCut As Boolean = False,
-                                    Optional ByVal nStatusID As TPPStatus = TPPStatus.ActiveStatus
+                                    Optional ByVal nStatusID As TPPStatus = TPPStatus.Active
                                     )
 
         ' This function takes in values from the stored procedure that returns all information concerning

@@ -231,7 +231,7 @@ Public Class CTournamentImportExport
       ' Open the zip file
       fTournamentZipFile = New C1ZipFile()
       fTournamentZipFile.Open(szFile)
-      Dim entry As C1ZipFileEntry = fTournamentZipFile.Entries(0)
+      Dim entry As C1ZipEntry = fTournamentZipFile.Entries(0)
 
       ' Expand the zip file
       msTournament = entry.OpenReader()
@@ -677,7 +677,7 @@ Public Class CTournamentImportExport
 
       If objSection35 = TPPSection35.Tee Then
         nSection35TournamentTeeID = Convert.ToInt32(GARMEREX.Infrastructure.ADO.SQLServer.NullToValue(drTournament("Section35TournamentTeeID"), 0))
-        objSection35Side = CType(GARMEREX.Infrastructure.ADO.SQLServer.NullToValue(drTournament("Section35Side"), TPPSide.None), TPPSide)
+        objSection35Side = CType(GARMEREX.Infrastructure.ADO.SQLServer.NullToValue(drTournament("Section35Side"), TPPSide.Side18), TPPSide)
         drTournament("Section35Side") = DBNull.Value
         drTournament("Section35TournamentTeeID") = DBNull.Value
         drTournament("Section35") = TPPSection35.None

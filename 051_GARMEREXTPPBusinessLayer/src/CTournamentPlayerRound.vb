@@ -674,7 +674,7 @@ Public Class CTournamentPlayerRound
                                     Optional ByVal nCaddieRequest As TPPCaddieRequest = TPPCaddieRequest.Walk, _
                                     Optional ByVal decScheid As Decimal = 999D, _
                                     Optional ByVal bCut As Boolean = False, _
-                                    Optional ByVal nStatusID As TPPStatus = TPPStatus.Normal, _
+                                    Optional ByVal nStatusID As TPPStatus = TPPStatus.Active, _
                                     Optional ByVal bPostedToCALSAVIA As Boolean = False, _
                                     Optional ByVal bVerified As Boolean = False)
         ' Values are copied as given, with no change to the Changes flag, so loading a row

@@ -314,7 +314,7 @@ Public Class CTournamentRound
         Set(ByVal Value As CTournamentTee)
             ' A women-only tournament always clears the men's tee. Otherwise a Nothing value is
             ' ignored, so this setter cannot clear a tee that is already set.
-            If m_objTournament.Gender <> TPPGender.Women Then
+            If m_objTournament.Gender <> TPPGender.Female Then
                 If Not Value Is Nothing Then
                     m_objMenTee = Value
                 End If
@@ -336,7 +336,7 @@ Public Class CTournamentRound
         Set(ByVal Value As CTournamentTee)
             ' A men-only tournament always clears the women's tee. Otherwise a Nothing value is
             ' ignored, as in TeeMen.
-            If m_objTournament.Gender <> TPPGender.Men Then
+            If m_objTournament.Gender <> TPPGender.Male Then
                 If Not Value Is Nothing Then
                     m_objWomenTee = Value
                 End If

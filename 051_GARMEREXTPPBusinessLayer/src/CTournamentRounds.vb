@@ -231,11 +231,11 @@ Public Class CTournamentRounds : Inherits GARMEREXDataCollection
 
 			' If no men or women tee given, cancel
 			Select Case m_objTournament.Gender
-				Case TPPGender.tppWomen
+				Case TPPGender.Female
 					bValid = nWomenTournamentTeeID <> 0
-				Case TPPGender.tppMen
+				Case TPPGender.Male
 					bValid = nMenTournamentTeeID <> 0
-				Case TPPGender.tppMenWomen
+				Case TPPGender.Mixed
 					bValid = nWomenTournamentTeeID <> 0 And nMenTournamentTeeID <> 0
 			End Select
 
@@ -259,11 +259,11 @@ Public Class CTournamentRounds : Inherits GARMEREXDataCollection
 				Dim exA As ArgumentNullException
 
 				Select Case m_objTournament.Gender
-					Case TPPGender.tppWomen
+					Case TPPGender.Female
 						exA = New ArgumentNullException("Tee", "Please provide a women's tee and try again.")
-					Case TPPGender.tppMen
+					Case TPPGender.Male
 						exA = New ArgumentNullException("Tee", "Please provide a men's tee and try again.")
-					Case TPPGender.tppMenWomen
+					Case TPPGender.Mixed
 						exA = New ArgumentNullException("Tee", "Please provide a men's and women's tee and try again.")
 				End Select
 
@@ -304,11 +304,11 @@ Public Class CTournamentRounds : Inherits GARMEREXDataCollection
 
 			' If no men or women tee given, cancel
 			Select Case m_objTournament.Gender
-				Case TPPGender.tppWomen
+				Case TPPGender.Female
 					bValid = Not WomenTeeObject Is Nothing
-				Case TPPGender.tppMen
+				Case TPPGender.Male
 					bValid = Not MenTeeObject Is Nothing
-				Case TPPGender.tppMenWomen
+				Case TPPGender.Mixed
 					bValid = Not MenTeeObject Is Nothing And Not WomenTeeObject Is Nothing
 			End Select
 

@@ -192,17 +192,6 @@ Public Enum TPPPro
     Pro = 1
 End Enum
 
-Public Enum TPPRoundLengths
-    ''' <summary>
-    ''' The value equals the hole count, so CInt(Holes36) is 36. HolesOther is 0, however, so its
-    ''' value is not a length, and an unset TPPRoundLengths is HolesOther.
-    ''' </summary>
-    <System.ComponentModel.Description("18")> Holes18 = 18
-    <System.ComponentModel.Description("9")> Holes9 = 9
-    <System.ComponentModel.Description("36")> Holes36 = 36
-    <System.ComponentModel.Description("Other")> HolesOther = 0
-End Enum
-
 Public Enum TPPRoundListFind
     TournamentRoundID = 0
     Round = 1

@@ -821,10 +821,10 @@ Public Class CTournaments
         End Get
     End Property
 
-    Public Overloads Function Add(ByVal Name As String, Optional ByVal Gender As TPPGender = TPPGender.All, _
+    Public Overloads Function Add(ByVal Name As String, Optional ByVal Gender As TPPGender = TPPGender.Mixed, _
         Optional ByVal Section35 As TPPSection35 = TPPSection35.None, _
         Optional ByVal Section35CourseTee As CCourseTee = Nothing, _
-        Optional ByVal Section35Side As TPPSide = TPPSide.None, _
+        Optional ByVal Section35Side As TPPSide = TPPSide.Side18, _
         Optional ByVal Description As String = Nothing, _
         Optional ByVal Host As String = Nothing, Optional ByVal EntryFeePro As Decimal = 0, _
         Optional ByVal EntryFeeAmateur As Decimal = 0, Optional ByVal ChicagoQuota As Integer = 36, _

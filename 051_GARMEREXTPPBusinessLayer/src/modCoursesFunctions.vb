@@ -128,17 +128,17 @@ Module modCoursesFunctions
         Dim sPar As Short
 
         Select Case side
-            Case TPPSide.All
+            Case TPPSide.Side18
                 For Each objCourseHole In objCourseHoles
                     sPar += objCourseHole.Par
                 Next
-            Case TPPSide.Front9
+            Case TPPSide.Front
                 For Each objCourseHole In objCourseHoles
                     If objCourseHole.Hole < 10 Then
                         sPar += objCourseHole.Par
                     End If
                 Next
-            Case TPPSide.Back9
+            Case TPPSide.Back
                 For Each objCourseHole In objCourseHoles
                     If objCourseHole.Hole > 9 Then
                         sPar += objCourseHole.Par
@@ -156,17 +156,17 @@ Module modCoursesFunctions
         Dim nLength As Integer
 
         Select Case side
-            Case TPPSide.All
+            Case TPPSide.Side18
                 For Each objCourseHole In objCourseHoles
                     nLength += objCourseHole.Length
                 Next
-            Case TPPSide.Front9
+            Case TPPSide.Front
                 For Each objCourseHole In objCourseHoles
                     If objCourseHole.Hole < 10 Then
                         nLength += objCourseHole.Length
                     End If
                 Next
-            Case TPPSide.Back9
+            Case TPPSide.Back
                 For Each objCourseHole In objCourseHoles
                     If objCourseHole.Hole > 9 Then
                         nLength += objCourseHole.Length
@@ -184,17 +184,17 @@ Module modCoursesFunctions
         Dim nPace As Integer
 
         Select Case side
-            Case TPPSide.All
+            Case TPPSide.Side18
                 For Each objCourseHole In objCourseHoles
                     nPace += objCourseHole.Pace
                 Next
-            Case TPPSide.Front9
+            Case TPPSide.Front
                 For Each objCourseHole In objCourseHoles
                     If objCourseHole.Hole < 10 Then
                         nPace += objCourseHole.Pace
                     End If
                 Next
-            Case TPPSide.Back9
+            Case TPPSide.Back
                 For Each objCourseHole In objCourseHoles
                     If objCourseHole.Hole > 9 Then
                         nPace += objCourseHole.Pace

@@ -425,14 +425,14 @@ Friend Module modGroupMembers
                 Case Else
                     If b9Holes And Not (objTournamentRound Is Nothing) And Not (objTournamentCourse Is Nothing) Then
                         Select Case nSide
-                            Case TPPSide.East : nSides.Add(TPPSide.East)
-                            Case TPPSide.West : nSides.Add(TPPSide.West)
-                            Case TPPSide.None
-                                nSides.Add(TPPSide.West)
-                                nSides.Add(TPPSide.East)
+                            Case TPPSide.Back : nSides.Add(TPPSide.Back)
+                            Case TPPSide.Front : nSides.Add(TPPSide.Front)
+                            Case TPPSide.Side18
+                                nSides.Add(TPPSide.Front)
+                                nSides.Add(TPPSide.Back)
                         End Select
                     Else
-                        nSides.Add(TPPSide.None)
+                        nSides.Add(TPPSide.Side18)
                     End If
 
                     Select Case nFlightGroupMethod
@@ -1605,7 +1605,7 @@ Friend Module modGroupMembers
                 dtResult = GARMEREX.Infrastructure.ADO.DataTableFunctions.JoinDataTablesNTo1(dtResult, dtResultExtra, _
                                                                                          dtResult.Columns("TournamentPlayerID"), _
                                                                                          dtResultExtra.Columns("TournamentPlayerID"), _
-                                                                                         GARMEREX.Infrastructure.ADO.DataTableFunctions.JoinDataTablesType.Inner, False, False)
+                                                                                         GARMEREX.Infrastructure.ADO.DataTableFunctions.JoinDataTablesType.InnerJoin, False, False)
 
                 ' Rank restarts at 1 whenever TeamID changes, ascending by SubTotalRankNumeric.
                 dv = New DataView(dtResult)
@@ -1710,18 +1710,18 @@ Friend Module modGroupMembers
                         ' West starts on tee 1 and East on tee 10; with no side the wave's start
                         ' tee decides.
                         Select Case nSide
-                            Case TPPSide.West : nOffset = 1
-                            Case TPPSide.East : nOffset = 10
-                            Case TPPSide.None
+                            Case TPPSide.Front : nOffset = 1
+                            Case TPPSide.Back : nOffset = 10
+                            Case TPPSide.Side18
                                 If .StartTee = TPPPairingWaveTee.Tee1 Then nOffset = 1 Else nOffset = 10
                         End Select
                         CreatePairingGroups(arrdrSubGroup, cPairingGroups, drGroup.GetLowerBound(0), drGroup.GetUpperBound(0), 1, ndtInterval, nOffset, szSubTee, .Interval1, .Interval2, .StartersTime, nSize, nFlightGroupMethod, bEmpty, nPctStart, nPctRange, nGroup)
                     Case TPPPairingWaveTee.Tee10_1, TPPPairingWaveTee.Tee1_10
                         Select Case nSide
-                            Case TPPSide.West, TPPSide.East
+                            Case TPPSide.Front, TPPSide.Back
                                 If .StartTee = TPPPairingWaveTee.Tee1_10 Then nOffset = 1 Else nOffset = 10
                                 CreatePairingGroups(arrdrSubGroup, cPairingGroups, drGroup.GetLowerBound(0), drGroup.GetUpperBound(0), 1, ndtInterval, nOffset, szSubTee, .Interval1, .Interval2, .StartersTime, nSize, nFlightGroupMethod, bEmpty, nPctStart, nPctRange, nGroup)
-                            Case TPPSide.None
+                            Case TPPSide.Side18
                                 ' With no side, groups are split between tees 1 and 10, both from
                                 ' the wave start time, the second tee numbered after the first.
                                 ' For bounds 0-9 nMiddle is 4: Alternate puts 0, 2, 4... first and
@@ -1769,15 +1769,15 @@ Friend Module modGroupMembers
                     ' how many groups share that hole.
                     Case TPPPairingWaveTee.Shotgun
                         Select Case nSide
-                            Case TPPSide.West
+                            Case TPPSide.Front
                                 nOffset = 1
                                 nHigh = 9
                                 nLast = 9
-                            Case TPPSide.East
+                            Case TPPSide.Back
                                 nOffset = 10
                                 nHigh = 9
                                 nLast = 18
-                            Case TPPSide.None
+                            Case TPPSide.Side18
                                 nHigh = 18
                                 If .StartTee = TPPPairingWaveTee.Shotgun Then nOffset = 1 Else nOffset = 10
                         End Select
@@ -1796,7 +1796,7 @@ Friend Module modGroupMembers
                             .Append(",")
                             ' 0 asks for holes across the whole course, 1 for the single side
                             ' starting at nOffset.
-                            If nSide = TPPSide.None Then
+                            If nSide = TPPSide.Side18 Then
                                 .Append("0")
                             Else
                                 .Append("1")
@@ -1965,7 +1965,7 @@ Friend Module modGroupMembers
             If nType = TPPPairingTypes.Match Then
                 dtGroups = CreateMatchPlayDataTable(objMatchGroupRounds, TPPPairingSort.Ascending, True, nSize, True, TPPPairingMatchTBD.AssignedOrder)
                 Select Case nSide
-                    Case TPPSide.None : nResult = dtGroups.Rows.Count
+                    Case TPPSide.Side18 : nResult = dtGroups.Rows.Count
                     Case Else
                         adrGroups = dtGroups.Select(String.Format("Side = {0}", System.Convert.ToInt32(nSide)))
                         nResult = adrGroups.Length
@@ -2080,7 +2080,7 @@ Friend Module modGroupMembers
                                           ToGroupingType(nMethod), ToGroupingType(nSubMethod), bSmallOnTop, _
                                           True, False, False, False, nABCDRandomization, objPairing.TieBreakRanges, nSort, _
                                           objTeamGroup, objTournamentRound, objTournamentCourse, objRoundList, nFlightGroupMethod, _
-                                          objFlightGroup, objFlightList, nScoreType, nTieBreakMethod, bOnlyOn6, TPPSide.None, Nothing, False, 0, 45)
+                                          objFlightGroup, objFlightList, nScoreType, nTieBreakMethod, bOnlyOn6, TPPSide.Side18, Nothing, False, 0, 45)
             End If
 
             m_objProgress.Changed(Nothing, 45)
@@ -2102,11 +2102,11 @@ Friend Module modGroupMembers
             If bOnlyOn6 Then
                 ' Concatenating the enum gives its numeric value, matching the integer Side
                 ' column. East group numbers continue after West's.
-                adrGroup = dtCombined.Select(" Side = " & TPPSide.West)
-                nWaveGroup = BuildPairingGroups(adrGroup, objWave, nSize, nFlightGroupMethod, objTournamentRound, objTournamentCourse, nGroup, TPPSide.West, bEmpty, 50, 22)
+                adrGroup = dtCombined.Select(" Side = " & TPPSide.Front)
+                nWaveGroup = BuildPairingGroups(adrGroup, objWave, nSize, nFlightGroupMethod, objTournamentRound, objTournamentCourse, nGroup, TPPSide.Front, bEmpty, 50, 22)
                 m_objProgress.Changed(Nothing, 72)
-                adrGroup = dtCombined.Select(" Side = " & TPPSide.East)
-                BuildPairingGroups(adrGroup, objWave, nSize, nFlightGroupMethod, objTournamentRound, objTournamentCourse, nWaveGroup, TPPSide.East, bEmpty, 72, 23)
+                adrGroup = dtCombined.Select(" Side = " & TPPSide.Back)
+                BuildPairingGroups(adrGroup, objWave, nSize, nFlightGroupMethod, objTournamentRound, objTournamentCourse, nWaveGroup, TPPSide.Back, bEmpty, 72, 23)
                 m_objProgress.Changed(Nothing, 95)
             Else
                 ' Waves take consecutive GroupNumber ranges of their GroupCount, and the last wave

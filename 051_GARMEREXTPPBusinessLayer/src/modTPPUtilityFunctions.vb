@@ -69,7 +69,7 @@ Module modTPPUtilityFunctions
                     Case TPPMatchPlayConsolationMethod.ThirdPlaceMatch
                         ' A single round, so 2 to the power 1 gives 2.
                         nRounds = 1
-                    Case TPPMatchPlayConsolationMethod.Playoffs
+                    Case TPPMatchPlayConsolationMethod.None
                         ' standard masters probably wouldn't get this deep into automation
                 End Select
                 nGroupSizeDefault = CInt(Math.Pow(2, nRounds))
@@ -419,7 +419,7 @@ Module modTPPUtilityFunctions
         Dim szTableName As String
 
         Select Case nScoreType
-            Case TPPScoreType.Normal
+            Case TPPScoreType.GrossNet
                 ' convert these booleans to table name
                 Select Case True
                     Case bGross And bTeams
@@ -450,8 +450,8 @@ Module modTPPUtilityFunctions
                         ' player net table
                         szTableName = gc_szScoringTablePlayerNetStableford
                 End Select
-            ' NDB reads the same Stableford tables as the Stableford case.
-            Case TPPScoreType.NDB
+            ' Chicago reads the same Stableford tables as the Stableford case.
+            Case TPPScoreType.Chicago
                 Select Case True
                     Case bGross And bTeams
                         ' team gross table

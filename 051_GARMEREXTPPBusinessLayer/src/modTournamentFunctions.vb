@@ -76,7 +76,7 @@ Module modTournamentFunctions
                             CDec(SQLServer.NullToValue(dr("EntryFeeAmateur"), 0)), _
                             CInt(SQLServer.NullToValue(dr("ChicagoQuota"), 0)), _
                             CInt(SQLServer.NullToValue(dr("Section35TournamentTeeID"), 0)), _
-                            CType(SQLServer.NullToValue(dr("Section35Side"), TPPSide.None), TPPSide), _
+                            CType(SQLServer.NullToValue(dr("Section35Side"), TPPSide.Side18), TPPSide), _
                             CDate(dr("DateCreated")), _
                             CDate(dr("DateOpened")), _
                             CBool(SQLServer.NullToValue(dr("ShotgunUseA"), True)), _

@@ -134,7 +134,7 @@ Public Class CPrizeDistributionDetail
         Try
             GARMEREX.TPP.Infrastructure.TPPDatabase.ExecuteStoredProc(objCmd)
         Catch exp As System.Exception
-            Throw New Errors.TPPBusinessLayerException(exp)
+            Throw New TPPBusinessLayerException(exp)
         End Try
         objCmd.Dispose()
         objCmd = Nothing

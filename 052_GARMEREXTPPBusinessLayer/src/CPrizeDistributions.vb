@@ -237,7 +237,7 @@ Public Class CPrizeDistributions
         Catch exp As System.Exception
             ' Every failure is rethrown wrapped in TPPBusinessLayerException, including the
             ' duplicate-name exception above.
-            Throw New Errors.TPPBusinessLayerException(exp)
+            Throw New TPPBusinessLayerException(exp)
         End Try
         Return Nothing
     End Function

@@ -12,7 +12,7 @@ Public Class CSeasonPointsSetupTournament
     Private m_nScoreType As TPPScoreType
     Private m_bGross As Boolean
     Private m_bManual As Boolean
-    Private m_nTieBreakMethod As TPPTieBreakMethod
+    Private m_nTieBreakMethod As GARMEREX.TPP.Scoring.PostProcess.TPPTieBreakMethod
     Private m_objDist As CPrizeDistribution
 
     Private m_objParent As CSeasonPointsSetup
@@ -64,11 +64,11 @@ Public Class CSeasonPointsSetupTournament
             m_bGross = Value
         End Set
     End Property
-    Public Property TieBreakMethod() As TPPTieBreakMethod
+    Public Property TieBreakMethod() As GARMEREX.TPP.Scoring.PostProcess.TPPTieBreakMethod
         Get
             Return m_nTieBreakMethod
         End Get
-        Set(ByVal Value As TPPTieBreakMethod)
+        Set(ByVal Value As GARMEREX.TPP.Scoring.PostProcess.TPPTieBreakMethod)
             m_nTieBreakMethod = Value
         End Set
     End Property
@@ -209,7 +209,7 @@ Public Class CSeasonPointsSetupTournament
         aRounds = szRounds.Split(New Char() {","c})
         For Each szRoundID In aRounds
             nTournRoundID = Convert.ToInt32(szRoundID)
-            objTournRound = objTournRounds.Find(nTournRoundID, TPPTournamentRoundFind.TournamentRoundID)
+            objTournRound = objTournRounds.Find(nTournRoundID, TPPTournamentRoundFind.ID)
             ' IDs that are not rounds of this tournament are dropped. "12,15" where only 12
             ' belongs gives a CRounds holding 12.
             If objTournRound Is Nothing = False Then
@@ -218,7 +218,7 @@ Public Class CSeasonPointsSetupTournament
         Next
 
         LoadValues(objTournament, CType([Enum].Parse(GetType(TPPScoreType), szScoreType), TPPScoreType), _
-            bGross, CType([Enum].Parse(GetType(TPPTieBreakMethod), szTieBreak), TPPTieBreakMethod), bManual, _
+            bGross, CType([Enum].Parse(GetType(GARMEREX.TPP.Scoring.PostProcess.TPPTieBreakMethod), szTieBreak), GARMEREX.TPP.Scoring.PostProcess.TPPTieBreakMethod), bManual, _
             m_objParent.TPPPrizeEngine.Distributions.Find(nDistributionID), _
              objRounds, nFlightID)
     End Sub
@@ -226,7 +226,7 @@ Public Class CSeasonPointsSetupTournament
     Protected Friend Sub LoadValues(ByVal objTournament As CTournament, _
         ByVal nScoreType As TPPScoreType, _
         ByVal bGross As Boolean, _
-        ByVal nTieBreak As TPPTieBreakMethod, ByVal bManual As Boolean, ByVal objDistribution As CPrizeDistribution, ByVal objRounds As GARMEREX.TPP.Infrastructure.CRounds, ByVal nFlightID As Integer)
+        ByVal nTieBreak As GARMEREX.TPP.Scoring.PostProcess.TPPTieBreakMethod, ByVal bManual As Boolean, ByVal objDistribution As CPrizeDistribution, ByVal objRounds As GARMEREX.TPP.Infrastructure.CRounds, ByVal nFlightID As Integer)
 
         m_objTournament = objTournament
         m_nScoreType = nScoreType

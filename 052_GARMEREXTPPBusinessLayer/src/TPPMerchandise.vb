@@ -359,7 +359,7 @@ Public Class CTPPPrizeEngine
                 szTournamentName = objTn.Name
                 For Each drPrize As DataRow In dtPrizes.Rows
                     nPlayerID = CInt(drPrize(TableResultsColumnID))
-                    objPlayer = objPlayers.Find(nPlayerID, TPPTournamentPlayerFind.Player)
+                    objPlayer = objPlayers.Find(nPlayerID, TPPTournamentPlayerFind.ID)
                     ' The result row ID identifies a tournament player. It is replaced by the
                     ' underlying PlayerID so that one person's points from different
                     ' tournaments add into a single summary row.
@@ -579,7 +579,7 @@ Public Class CSeasonPointsSetupTournaments
         End Get
     End Property
     Public Overloads Function Add(ByVal Tournament As CTournament, _
-        ByVal ScoreType As TPPScoreType, ByVal Gross As Boolean, ByVal TieBreakMethod As TPPTieBreakMethod, _
+        ByVal ScoreType As TPPScoreType, ByVal Gross As Boolean, ByVal TieBreakMethod As GARMEREX.TPP.Scoring.PostProcess.TPPTieBreakMethod, _
         ByVal Manual As Boolean, ByVal Distribution As CPrizeDistribution, ByVal objRounds As CRounds, ByVal objFlight As CFlight) As CSeasonPointsSetupTournament
         Try
             ' A tournament may appear only once per season setup. A duplicate raises

@@ -222,21 +222,21 @@ Public Class CPlayoffHoles
             Select Case Side
 
                 ' Holes 1 to 18, repeating from hole 1.
-                Case TPPSide.Both
+                Case TPPSide.Side18
                     Add(1, 1, True)
                     For nHole = 2 To 18
                         Add(nHole, nHole, False)
                     Next nHole
 
                 ' Holes 1 to 9, repeating from hole 1.
-                Case TPPSide.FrontOnly
+                Case TPPSide.Front
                     Add(1, 1, True)
                     For nHole = 2 To 9
                         Add(nHole, nHole, False)
                     Next nHole
 
                 ' Holes 10 to 18, repeating from hole 10.
-                Case TPPSide.BackOnly
+                Case TPPSide.Back
                     Add(10, 10, True)
                     For nHole = 11 To 18
                         Add(nHole, nHole, False)

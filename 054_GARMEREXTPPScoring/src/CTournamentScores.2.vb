@@ -301,7 +301,7 @@ Partial Public Class CTournamentScores
             .Add("ESCBackX", GetType(System.Boolean))
             ' The column count must match the loop bound in SetPlayerESCDataSet. 36-hole rounds
             ' also use 18 because each 18 is written as its own row.
-            Dim nHolesPerRound As Integer = IIf(Me.m_nRoundLength = TPPRoundLengths.Nine, 9, 18)
+            Dim nHolesPerRound As Integer = IIf(Me.m_nRoundLength = TPPRoundLengths.Holes9, 9, 18)
             For i As Integer = 1 To nHolesPerRound
                 .Add("Hole" & i.ToString(), GetType(System.Int32))
                 .Add("HoleX" & i.ToString(), GetType(System.Boolean))
@@ -335,7 +335,7 @@ Partial Public Class CTournamentScores
 
             ' Nine-hole rounds pass every tee row through SetNineHoleAllocations before any score
             ' is read, so the tee lookups below work on those rows.
-            If m_nRoundLength = TPPRoundLengths.Nine Then
+            If m_nRoundLength = TPPRoundLengths.Holes9 Then
                 For Each dtCourseInfoRow As DataRow In dtCourseInfo.Rows()
                     SetNineHoleAllocations(dtCourseInfoRow)
                 Next
@@ -397,20 +397,20 @@ Partial Public Class CTournamentScores
                 ' The loop runs from 1, so row i - 1 is used.
                 Dim drScores As DataRow = dtScores.Rows(i - 1)
                 With sc
-                    .set_TournamentPlayerID(1, CType(drScores("TournamentPlayerID"), System.Int32))
-                    .set_PlayerID(1, CType(drScores("PlayerID"), System.Int32))
-                    .set_PlayerTeeID(1, CType(drScores("TournamentTeeID"), System.Int32))
-                    .set_PlayerSide(1, CType(drScores("Side"), System.Int32))
-                    .set_PlayerStatusID(1, CType(drScores("StatusID"), System.Int32))
-                    .set_PlayerCut(1, CType(drScores("Cut"), System.Boolean))
-                    .set_PlayerRound(1, CType(drScores("Round"), System.Int32))
+                    .TournamentPlayerID(1) = CType(drScores("TournamentPlayerID"), System.Int32)
+                    .PlayerID(1) = CType(drScores("PlayerID"), System.Int32)
+                    .PlayerTeeID(1) = CType(drScores("TournamentTeeID"), System.Int32)
+                    .PlayerSide(1) = CType(drScores("Side"), System.Int32)
+                    .PlayerStatusID(1) = CType(drScores("StatusID"), System.Int32)
+                    .PlayerCut(1) = CType(drScores("Cut"), System.Boolean)
+                    .PlayerRound(1) = CType(drScores("Round"), System.Int32)
 
-                    .set_PlayerCourseHandicap(1, CType(drScores("CourseHandicapRaw"), System.Int32))
+                    .PlayerCourseHandicap(1) = CType(drScores("CourseHandicapRaw"), System.Int32)
 
                     ' set the player's gross total for the round
                     hsScore.Score = CType(drScores("ESCScore"), System.Int32)
                     hsScore.Used = False
-                    .set_PlayerGrossTotal(1, hsScore)
+                    .PlayerGrossTotal(1) = hsScore
 
                     ' Get the required tee information for the round
                     Dim drTeeInfo() As DataRow = dtCourseInfo.Select("TournamentTeeID = " & CStr(drScores("TournamentTeeID")))
@@ -419,7 +419,7 @@ Partial Public Class CTournamentScores
                     ' for the 36 hole event may have to change the sort order for the tournament when the scores were
                     ' entered in the database
                     ' Modify to load the handicaps for back nine in the same round
-                    If (Me.m_nRoundLength = TPPRoundLengths.ThirtySix) Then
+                    If (Me.m_nRoundLength = TPPRoundLengths.Holes36) Then
                         ' In a 36-hole round each player gets two rows in PlayerESC, one for each
                         ' 18, because SetPlayerESCDataSet is called once per pass.
                         For nNoOfLoops As Integer = 0 To 1 ' 0 to 1 as we have to aggregate two rounds from scoring view to get the scoring values
@@ -430,9 +430,9 @@ Partial Public Class CTournamentScores
                                 For j = 1 To 18
                                     If drTeeInfo.GetUpperBound(0) >= 0 Then
                                         ' the handicap index taken from the tee -ove first tee on the course - there will be 18 values
-                                        .set_HandicapAllocation(1, j, CType(drTeeInfo(0)("Handicap" & j.ToString), System.Int32))
+                                        .HandicapAllocation(1, j) = CType(drTeeInfo(0)("Handicap" & j.ToString), System.Int32)
                                         ' set the par alos for the first 9/18 hole course
-                                        .set_Par(1, j, CType(drTeeInfo(0)("Par" & j.ToString), System.Int32))
+                                        .Par(1, j) = CType(drTeeInfo(0)("Par" & j.ToString), System.Int32)
                                     End If
                                 Next j
 
@@ -445,7 +445,7 @@ Partial Public Class CTournamentScores
                                 If dtHoleScores.Rows.Count < 13 Then
                                     hsScore.Score = 9999
                                     hsScore.X = True
-                                    .set_PlayerESCTotal(1, hsScore)
+                                    .PlayerESCTotal(1) = hsScore
                                 End If
                                 Dim hsHoleScore As HoleScore
                                 For j = 0 To dtHoleScores.Rows.Count - 1
@@ -453,7 +453,7 @@ Partial Public Class CTournamentScores
                                     If CInt(drHoleScore("Hole")) > 0 And CInt(drHoleScore("Hole")) < 19 Then
                                         hsHoleScore.X = CBool(drHoleScore("ScoreX"))
                                         hsHoleScore.Score = CInt(drHoleScore("Score"))
-                                        .set_PlayerGross(1, CInt(drHoleScore("Hole")), hsHoleScore)
+                                        .PlayerGross(1, CInt(drHoleScore("Hole"))) = hsHoleScore
                                     End If
                                 Next j
 
@@ -465,19 +465,19 @@ Partial Public Class CTournamentScores
 
                                 ' get the course handicap and the teeid for the second tee
                                 If (CType(drScores("TournamentTeeID36"), System.Int32) > 0) Then
-                                    .set_PlayerTeeID(1, CType(drScores("TournamentTeeID36"), System.Int32))
+                                    .PlayerTeeID(1) = CType(drScores("TournamentTeeID36"), System.Int32)
                                 End If
                                 ' reset the tee information and the course handicaps
-                                Dim drTeeInfo36() As DataRow = dtCourseInfo.Select("TournamentTeeID = " & .get_PlayerTeeID(1).ToString)
+                                Dim drTeeInfo36() As DataRow = dtCourseInfo.Select("TournamentTeeID = " & .PlayerTeeID(1).ToString)
                                 'change the way in which we get the course handicap
-                                .set_PlayerCourseHandicap(1, GetCourseHandicap(drScores("HandicapIndex"), drTeeInfo36(0)("Slope18")))
+                                .PlayerCourseHandicap(1) = GetCourseHandicap(drScores("HandicapIndex"), drTeeInfo36(0)("Slope18"))
 
                                 For j = 1 To 18
                                     If drTeeInfo36.GetUpperBound(0) >= 0 Then
                                         ' the handicap index taken from the tee -ove first tee on the course - there will be 18 values
-                                        .set_HandicapAllocation(1, j, CType(drTeeInfo36(0)("Handicap" & j.ToString), System.Int32))
+                                        .HandicapAllocation(1, j) = CType(drTeeInfo36(0)("Handicap" & j.ToString), System.Int32)
                                         ' set the par alos for the second 18 hole course
-                                        .set_Par(1, j, CType(drTeeInfo36(0)("Par" & j.ToString), System.Int32))
+                                        .Par(1, j) = CType(drTeeInfo36(0)("Par" & j.ToString), System.Int32)
                                     End If
                                 Next j
 
@@ -487,7 +487,7 @@ Partial Public Class CTournamentScores
                                 If dtHoleScores.Rows.Count < 13 Then
                                     hsScore.Score = 9999
                                     hsScore.X = True
-                                    .set_PlayerESCTotal(1, hsScore)
+                                    .PlayerESCTotal(1) = hsScore
                                 End If
                                 Dim hsHoleScore As HoleScore
                                 For j = 0 To dtHoleScores.Rows.Count - 1
@@ -502,7 +502,7 @@ Partial Public Class CTournamentScores
                                         ' so hole 19 lands in slot 1 and hole 36 in slot 18,
                                         ' matching the 18 allocations and pars loaded from the
                                         ' second tee.
-                                        .set_PlayerGross(1, CInt(drHoleScore("Hole")) - 18, hsHoleScore)
+                                        .PlayerGross(1, CInt(drHoleScore("Hole")) - 18) = hsHoleScore
                                     End If
                                 Next j
 
@@ -517,12 +517,12 @@ Partial Public Class CTournamentScores
                     Else
 
                         ' get the required information based on the side information 
-                        Select Case .get_PlayerSide(1)
+                        Select Case .PlayerSide(1)
                             Case 0
                                 For j As Integer = 1 To 18
                                     If drTeeInfo.GetUpperBound(0) >= 0 Then
-                                        .set_HandicapAllocation(1, j, CType(drTeeInfo(0)("Handicap" & j.ToString), System.Int32))
-                                        .set_Par(1, j, CType(drTeeInfo(0)("Par" & j.ToString), System.Int32))
+                                        .HandicapAllocation(1, j) = CType(drTeeInfo(0)("Handicap" & j.ToString), System.Int32)
+                                        .Par(1, j) = CType(drTeeInfo(0)("Par" & j.ToString), System.Int32)
                                     End If
                                 Next j
 
@@ -532,7 +532,7 @@ Partial Public Class CTournamentScores
                                 If dtHoleScores.Rows.Count < 13 Then
                                     hsScore.Score = 9999
                                     hsScore.X = True
-                                    .set_PlayerESCTotal(1, hsScore)
+                                    .PlayerESCTotal(1) = hsScore
                                 End If
                                 Dim hsHoleScore As HoleScore
                                 For j As Integer = 0 To dtHoleScores.Rows.Count - 1
@@ -540,15 +540,15 @@ Partial Public Class CTournamentScores
                                     If CInt(drHoleScore("Hole")) > 0 And CInt(drHoleScore("Hole")) < 19 Then
                                         hsHoleScore.X = CBool(drHoleScore("ScoreX"))
                                         hsHoleScore.Score = CInt(drHoleScore("Score"))
-                                        .set_PlayerGross(1, CInt(drHoleScore("Hole")), hsHoleScore)
+                                        .PlayerGross(1, CInt(drHoleScore("Hole"))) = hsHoleScore
                                     End If
                                 Next j
                             Case 1
                                 ' front nine
                                 For j As Integer = 1 To 9
                                     If drTeeInfo.GetUpperBound(0) >= 0 Then
-                                        .set_HandicapAllocation(1, j, CType(drTeeInfo(0)("Handicap" & j.ToString), System.Int32))
-                                        .set_Par(1, j, CType(drTeeInfo(0)("Par" & j.ToString), System.Int32))
+                                        .HandicapAllocation(1, j) = CType(drTeeInfo(0)("Handicap" & j.ToString), System.Int32)
+                                        .Par(1, j) = CType(drTeeInfo(0)("Par" & j.ToString), System.Int32)
                                     End If
                                 Next j
 
@@ -565,7 +565,7 @@ Partial Public Class CTournamentScores
                                         If CInt(drHoleScore("Hole")) > 0 And CInt(drHoleScore("Hole")) < 10 Then
                                             hsHoleScore.X = CBool(drHoleScore("ScoreX"))
                                             hsHoleScore.Score = CInt(drHoleScore("Score"))
-                                            .set_PlayerGross(1, CInt(drHoleScore("Hole")), hsHoleScore)
+                                            .PlayerGross(1, CInt(drHoleScore("Hole"))) = hsHoleScore
                                         End If
                                     Next j
                                 End If
@@ -576,8 +576,8 @@ Partial Public Class CTournamentScores
                                         ' Reads the tee's Handicap10 to Handicap18 and Par10 to
                                         ' Par18 and stores them in slots 1 to 9, so a back-nine
                                         ' side uses the same slot numbers as a front-nine side.
-                                        .set_HandicapAllocation(1, j - 9, CType(drTeeInfo(0)("Handicap" & j.ToString), System.Int32))
-                                        .set_Par(1, j - 9, CType(drTeeInfo(0)("Par" & j.ToString), System.Int32))
+                                        .HandicapAllocation(1, j - 9) = CType(drTeeInfo(0)("Handicap" & j.ToString), System.Int32)
+                                        .Par(1, j - 9) = CType(drTeeInfo(0)("Par" & j.ToString), System.Int32)
                                     End If
                                 Next j
 
@@ -594,7 +594,7 @@ Partial Public Class CTournamentScores
                                             ' Back-nine holes 10 to 18 go into slots 1 to 9, in
                                             ' step with the allocations and pars shifted by 9
                                             ' above.
-                                            .set_PlayerGross(1, CInt(drHoleScore("Hole")) - 9, hsHoleScore)
+                                            .PlayerGross(1, CInt(drHoleScore("Hole")) - 9) = hsHoleScore
                                         End If
                                     Next j
                                 End If
@@ -660,33 +660,33 @@ Partial Public Class CTournamentScores
 
 
         With sc
-            Dim nESCGross() As HoleScore = .get_PlayerESC(1)
+            Dim nESCGross() As HoleScore = .PlayerESC(1)
             ' populate the table from the result
             drPlayerESC = dlPlayerESC.NewRow()
             drPlayerESC("TournamentRoundID") = Me.m_objRound.TournamentRoundID
-            drPlayerESC("TournamentPlayerID") = .get_TournamentPlayerID(1)
-            drPlayerESC("PlayerID") = .get_PlayerID(1)
+            drPlayerESC("TournamentPlayerID") = .TournamentPlayerID(1)
+            drPlayerESC("PlayerID") = .PlayerID(1)
 
-            drPlayerESC("TournamentTeeID") = .get_PlayerTeeID(1)
-            drPlayerESC("CourseHandicap") = .get_PlayerCourseHandicap(1)
-            drPlayerESC("Side") = .get_PlayerSide(1)
+            drPlayerESC("TournamentTeeID") = .PlayerTeeID(1)
+            drPlayerESC("CourseHandicap") = .PlayerCourseHandicap(1)
+            drPlayerESC("Side") = .PlayerSide(1)
 
-            drPlayerESC("StatusID") = .get_PlayerStatusID(1)
-            drPlayerESC("Cut") = .get_PlayerCut(1)
-            drPlayerESC("Round") = .get_PlayerRound(1)
-            drPlayerESC("ESCTotal") = .get_PlayerESCTotal(1).Score
+            drPlayerESC("StatusID") = .PlayerStatusID(1)
+            drPlayerESC("Cut") = .PlayerCut(1)
+            drPlayerESC("Round") = .PlayerRound(1)
+            drPlayerESC("ESCTotal") = .PlayerESCTotal(1).Score
             ' X columns here come only from the 9999 value and not from the X flag of the
             ' HoleScore.
-            drPlayerESC("ESCTotalX") = (.get_PlayerESCTotal(1).Score = 9999)
+            drPlayerESC("ESCTotalX") = (.PlayerESCTotal(1).Score = 9999)
 
-            drPlayerESC("ESCBack") = .get_PlayerESCBack(1).Score
-            drPlayerESC("ESCBackX") = (.get_PlayerESCBack(1).Score = 9999)
+            drPlayerESC("ESCBack") = .PlayerESCBack(1).Score
+            drPlayerESC("ESCBackX") = (.PlayerESCBack(1).Score = 9999)
 
-            drPlayerESC("ESCFront") = .get_PlayerESCFront(1).Score
-            drPlayerESC("ESCFrontX") = (.get_PlayerESCFront(1).Score = 9999)
+            drPlayerESC("ESCFront") = .PlayerESCFront(1).Score
+            drPlayerESC("ESCFrontX") = (.PlayerESCFront(1).Score = 9999)
 
             'nhole number set for the for loop incase of the 9 hole reporting.
-            nhighHoleNumber = CType(IIf(Me.m_nRoundLength = TPPRoundLengths.Nine, 9, 18), Integer)
+            nhighHoleNumber = CType(IIf(Me.m_nRoundLength = TPPRoundLengths.Holes9, 9, 18), Integer)
             ' set the gross scores
             For i = 1 To nhighHoleNumber
                 ' Slots holding 99999 are left unset, so those hole cells stay DBNull in

@@ -117,7 +117,7 @@ Partial Public Class CTournamentScores
             End If
             .Append(")")
         End With
-        dt = PopulateDataTable(sb.ToString)
+        dt = TPPDatabase.PopulateDataTable(sb.ToString)
         With dt
             ' Setting this key throws if the query returns more than one row for the same ID and
             ' round.
@@ -137,7 +137,7 @@ Partial Public Class CTournamentScores
             rnd = DirectCast(m_objRounds(i), CRound)
             ' Rounds that opt out of tie breaking are ranked on score alone, and their ties stand.
             If Not rnd.ApplyTieBreaking Then
-                nTieBreak = TPPTieBreakMethod.NoTieBreaking
+                nTieBreak = TPPTieBreakMethod.None
             End If
             nTournamentRoundID = rnd.TournamentRoundID
             SetRanksByRound(nTournamentRoundID, ds, bSubTotal, nTieBreak, nCardMatchMethod)
@@ -485,14 +485,14 @@ Partial Public Class CTournamentScores
         End If
         Select Case nTieBreak
             ' These methods never split a tie here.
-            Case TPPTieBreakMethod.NoTieBreaking, TPPTieBreakMethod.TeeTime
+            Case TPPTieBreakMethod.None, TPPTieBreakMethod.Ranges
                 Return False
 
             Case TPPTieBreakMethod.CardMatch
                 ' Any card match method not listed falls through, so the function returns False,
                 ' the Boolean default, and the tie stands.
                 Select Case nCardMatchMethod
-                    Case TPPCardMatchMethod.Standard, TPPCardMatchMethod.NegativeReturn
+                    Case TPPCardMatchMethod.USGA, TPPCardMatchMethod.HandicapAllocation
                         bAllow9 = (CInt(drv("CardMatch9")) = CInt(drvLast("CardMatch9")))
                         bAllow6 = (CInt(drv("CardMatch6")) = CInt(drvLast("CardMatch6")))
                         bAllow3 = (CInt(drv("CardMatch3")) = CInt(drvLast("CardMatch3")))
@@ -503,7 +503,7 @@ Partial Public Class CTournamentScores
                             Return False
                         End If
                         Return True
-                    Case TPPCardMatchMethod.Custom
+                    Case TPPCardMatchMethod.USGAHandicapAllocation
                         For nHole = 1 To m_nHoles
                             szHoleField = String.Format("CardMatchAlloc{0}", nHole)
                             If CInt(drv(szHoleField)) <> CInt(drvLast(szHoleField)) Then
@@ -524,10 +524,10 @@ Partial Public Class CTournamentScores
                 End If
                 Return (CInt(drv("ReturnSequence")) <> CInt(drvLast("ReturnSequence")))
 
-            Case TPPTieBreakMethod.Standard
+            Case TPPTieBreakMethod.Playoff
                 Return CInt(drv("Playoff")) <> CInt(drvLast("Playoff"))
 
-            Case TPPTieBreakMethod.PairingTeeTime
+            Case TPPTieBreakMethod.Pairing
 
                 Dim bAllowPairingTieBreak As Boolean = True
                 'Remember that if comparison routine returns true, then it's OK to tie break.  If it returns false, then 
@@ -652,22 +652,22 @@ Partial Public Class CTournamentScores
         End If
         szSortString &= szTotalField
         Select Case nTieBreakMethod
-            Case TPPTieBreakMethod.NoTieBreaking
+            Case TPPTieBreakMethod.None
                 szSortString &= szIDField
-            Case TPPTieBreakMethod.TeeTime
+            Case TPPTieBreakMethod.Ranges
                 szSortString &= szIDField
             Case TPPTieBreakMethod.ReturnSequence
                 szSortString &= " ReturnSequence ASC, " & szIDField
             Case TPPTieBreakMethod.CardMatch
                 Dim bStableford As Boolean = szTableName.EndsWith("Stableford")
                 Select Case nCardMatchMethod
-                    Case TPPCardMatchMethod.Standard, TPPCardMatchMethod.NegativeReturn
+                    Case TPPCardMatchMethod.USGA, TPPCardMatchMethod.HandicapAllocation
                         If bStableford Then
                             szSortString &= "CardMatch9 DESC, CardMatch6 DESC, CardMatch3 DESC, CardMatch1 DESC, " & szIDField
                         Else
                             szSortString &= "CardMatch9 ASC, CardMatch6 ASC, CardMatch3 ASC, CardMatch1 ASC, " & szIDField
                         End If
-                    Case TPPCardMatchMethod.Custom
+                    Case TPPCardMatchMethod.USGAHandicapAllocation
                         Dim sb As StringBuilder
                         Dim szSortArrangement As String
                         Dim nHole As Integer
@@ -690,13 +690,13 @@ Partial Public Class CTournamentScores
                         szSortString &= sb.ToString
                 End Select
 
-            Case TPPTieBreakMethod.Standard
+            Case TPPTieBreakMethod.Playoff
                 If szTableName.EndsWith("Stableford") Then
                     szSortString &= " PlayOff DESC, " & szIDField
                 Else
                     szSortString &= " PlayOff ASC, " & szIDField
                 End If
-            Case TPPTieBreakMethod.PairingTeeTime
+            Case TPPTieBreakMethod.Pairing
                 ' Earliest time first, then tee, sub tee and position. DESC on PrimaryCourse puts
                 ' True first.
                 szSortString &= "PairingTie_Hour, PairingTie_Minute, PairingTie_Tee, PairingTie_SubTee, " & _

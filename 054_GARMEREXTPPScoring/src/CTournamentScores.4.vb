@@ -53,14 +53,14 @@ Partial Public Class CTournamentScores
                 ' main method becomes highest total, so a repeat call for the same object no
                 ' longer takes this branch and finds max holes through the range scan below
                 ' instead.
-                If m_nTieBreakMethod = TPPTieBreakMethod.TPPTieBreakMethodMaxHoles Then
+                If m_nTieBreakMethod = TPPTieBreakMethod.Playoff Then
                     If Not m_objTieBreakRanges Is Nothing Then
                         m_objTieBreakRanges.Clear()
                         m_objTieBreakRanges = Nothing
                     End If
                     m_objTieBreakRanges = New CTieBreakRanges
-                    m_objTieBreakRanges.Add(1, 1, TPPTieBreakMethod.TPPTieBreakMethodMaxHoles)
-                    m_nTieBreakMethod = TPPTieBreakMethod.TPPTieBreakMethodHighestTotal
+                    m_objTieBreakRanges.Add(1, 1, TPPTieBreakMethod.Playoff)
+                    m_nTieBreakMethod = TPPTieBreakMethod.Ranges
 
                     bMax = True
                 End If
@@ -71,7 +71,7 @@ Partial Public Class CTournamentScores
                     If Not (m_objTieBreakRanges Is Nothing) Then
                         For nTemp = 0 To m_objTieBreakRanges.Count - 1
                             objTieBreakRange = CType(m_objTieBreakRanges(nTemp), CTieBreakRange)
-                            If objTieBreakRange.TieBreakMethod = TPPTieBreakMethod.TPPTieBreakMethodMaxHoles Then
+                            If objTieBreakRange.TieBreakMethod = TPPTieBreakMethod.Playoff Then
                                 bMax = True
                                 Exit For
                             End If
@@ -121,9 +121,9 @@ Partial Public Class CTournamentScores
                     Select Case m_nTournamentGender
                         ' Both-gender tournaments use the men's side. Any other gender value
                         ' leaves nSide at 0.
-                        Case TPPGender.Men, TPPGender.Both
+                        Case TPPGender.Male, TPPGender.Mixed
                             nSide = CType(tblRound.Rows(0)("MenSide"), Integer)
-                        Case TPPGender.Women
+                        Case TPPGender.Female
                             nSide = CType(tblRound.Rows(0)("WomenSide"), Integer)
                     End Select
 
@@ -311,10 +311,10 @@ Partial Public Class CTournamentScores
             Dim objectRound As Infrastructure.CRound
 
             'Get the Ranking stuff by Players:
-            szUsePro = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.PlayerCardMatch)
+            szUsePro = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.CardMatchPlayer)
             If szUsePro Is Nothing OrElse szUsePro.Length = 0 Then
                 ' An empty player preference leaves the enum's zero value, while the team
-                ' preference below defaults to HoleByHole. A name that is not a TPPCardMatchMethod
+                ' preference below defaults to HandicapAllocation. A name that is not a TPPCardMatchMethod
                 ' member makes Enum.Parse throw.
                 m_nCardMatchPlayer = Nothing
             Else
@@ -322,9 +322,9 @@ Partial Public Class CTournamentScores
             End If
 
             'Get the Ranking stuff by Team:
-            szUsePro = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.TeamCardMatch)
+            szUsePro = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.CardMatchTeam)
             If szUsePro Is Nothing OrElse szUsePro.Length = 0 Then
-                m_nCardMatchTeam = TPPCardMatchMethod.HoleByHole
+                m_nCardMatchTeam = TPPCardMatchMethod.HandicapAllocation
             Else
                 m_nCardMatchTeam = CType(System.Enum.Parse(GetType(Infrastructure.TPPCardMatchMethod), szUsePro), Infrastructure.TPPCardMatchMethod)
             End If
@@ -415,7 +415,7 @@ Partial Public Class CTournamentScores
                         m_bUsePro = .AlwaysUsePro
                     End With
 
-                    If m_nScoreMethod = TPPScoringMethod.VariableBestBall Then
+                    If m_nScoreMethod = TPPScoringMethod.BestBallVariable Then
                         SetVariableBestBall()
                     Else
                         ' Methods other than variable best ball use the round's Balls count on
@@ -433,7 +433,7 @@ Partial Public Class CTournamentScores
 
                     ' Team scoring needs both the Teams method and a team group resolved by
                     ' Initialize. Anything else is scored by player.
-                    If m_nScoreMethod = TPPScoringMethod.Teams And m_bTeams Then
+                    If m_nScoreMethod = TPPScoringMethod.Manual And m_bTeams Then
                         tblScoresLocal = GetTournamentScoresByTeams()
                     Else
                         tblScoresLocal = GetTournamentScoresByPlayers()
@@ -484,10 +484,10 @@ Partial Public Class CTournamentScores
 
                 'How do we find out if we need the column?
                 ' Answer: if one of the rounds has 6 at the top, or in a range.
-                bAddedPairing = (m_nTieBreakMethod = TPPTieBreakMethod.TPPTieBreakMethodCourseHandicapAndLowAllocation)
+                bAddedPairing = (m_nTieBreakMethod = TPPTieBreakMethod.Pairing)
                 If Not bAddedPairing AndAlso Not m_objTieBreakRanges Is Nothing Then
                     For Each objTieBreakRange In m_objTieBreakRanges
-                        If objTieBreakRange.TieBreakMethod = TPPTieBreakMethod.TPPTieBreakMethodCourseHandicapAndLowAllocation Then
+                        If objTieBreakRange.TieBreakMethod = TPPTieBreakMethod.Pairing Then
                             bAddedPairing = True
                             Exit For
                         End If
@@ -501,7 +501,7 @@ Partial Public Class CTournamentScores
                 nMethod = m_nCardMatchPlayer
                 ' A team flight scored by any method other than Teams ranks with the team
                 ' card-match method. Otherwise the player method is used.
-                If m_bTeams AndAlso m_nScoreMethod <> CType(TPPScoringMethod.Teams, Integer) Then
+                If m_bTeams AndAlso m_nScoreMethod <> CType(TPPScoringMethod.Manual, Integer) Then
                     nMethod = m_nCardMatchTeam
                 End If
 

@@ -474,7 +474,7 @@ Partial Public Class CTournamentScores
             .PlayerCourseID(nPlayer) = CInt(drCourseTees(0)("TournamentCourseID"))
 
             Select Case m_nRoundLength
-                Case TPPRoundLengths.Thirty_Six_Holes
+                Case TPPRoundLengths.Holes36
                     'course handicap & par
                     If CInt(drT("TournamentTeeID36")) > 0 Then
                         nTeeID = CInt(drT("TournamentTeeID36"))
@@ -512,7 +512,7 @@ Partial Public Class CTournamentScores
                         End If
                     Next
 
-                Case TPPRoundLengths.Eighteen_Holes
+                Case TPPRoundLengths.Holes18
                     For i = 1 To 18
                         If drCourseTees.GetUpperBound(0) >= 0 Then
                             .HandicapAllocation(nPlayer, i) = CInt(drCourseTees(0)("Handicap" & i.ToString))
@@ -531,7 +531,7 @@ Partial Public Class CTournamentScores
                         End If
                     Next
 
-                Case TPPRoundLengths.Nine_Holes
+                Case TPPRoundLengths.Holes9
                     ' Side 1 plays the front nine. Any other side plays the back nine, which is
                     ' stored in slots 1 to 9.
                     If .PlayerSide(nPlayer) = 1 Then
@@ -582,7 +582,7 @@ Partial Public Class CTournamentScores
             ' Playoff holes are placed after the regular holes, offset by the numeric value of
             ' m_nRoundLength. For example, an offset of 18 puts playoff item 1 in slot 19.
             If Not m_objPlayoffHolesRezized Is Nothing Then
-                If GetTournamentPlayerGender(.TournamentPlayerID(nPlayer)) = TPPGender.Women Then
+                If GetTournamentPlayerGender(.TournamentPlayerID(nPlayer)) = TPPGender.Female Then
                     nTeeID = m_objPlayoffHolesRezized.WomenTeeID
                 Else
                     nTeeID = m_objPlayoffHolesRezized.MenTeeID

@@ -152,7 +152,7 @@ Partial Public Class CTournamentScores
             ' least m_nHoles + 1 elements. Element 0 is never read.
             For nHoleNum = 1 To m_nHoles
                 ' Logic elsewhere will handle printing X's and running scores
-                If aPlayerGross(nHoleNum).Score <> TPPConstants.HOLE_INCOMPLETE Then
+                If aPlayerGross(nHoleNum).Score <> gc_nScoreMissing Then
 
                     If m_bLeaveMostLikelyScores Then
                         drPGross("Hole" & nHoleNum.ToString) = aPlayerGross(nHoleNum).Score
@@ -160,11 +160,11 @@ Partial Public Class CTournamentScores
                         drPGross("HoleX" & nHoleNum.ToString) = aPlayerGross(nHoleNum).X
                     Else
                         ' With most-likely scores off, a hole that already holds
-                        ' HOLE_INCOMPLETE_REPLACE or is flagged X is written as
-                        ' HOLE_INCOMPLETE_REPLACE with HoleX True, so the calculated score is not
+                        ' NoScore or is flagged X is written as
+                        ' NoScore with HoleX True, so the calculated score is not
                         ' shown. Used is still copied from the hole.
-                        If aPlayerGross(nHoleNum).Score = TPPConstants.HOLE_INCOMPLETE_REPLACE Or aPlayerGross(nHoleNum).X Then
-                            drPGross("Hole" & nHoleNum.ToString) = TPPConstants.HOLE_INCOMPLETE_REPLACE
+                        If aPlayerGross(nHoleNum).Score = TPPConstants.NoScore Or aPlayerGross(nHoleNum).X Then
+                            drPGross("Hole" & nHoleNum.ToString) = TPPConstants.NoScore
                             drPGross("HoleUsed" & nHoleNum.ToString) = aPlayerGross(nHoleNum).Used
                             drPGross("HoleX" & nHoleNum.ToString) = True
                         Else
@@ -176,10 +176,10 @@ Partial Public Class CTournamentScores
 
                     drPNet("Hole" & nHoleNum.ToString) = aPlayerNet(nHoleNum).Score
                     drPNet("HoleUsed" & nHoleNum.ToString) = aPlayerNet(nHoleNum).Used
-                    ' Net HoleX is True only when the score equals HOLE_INCOMPLETE_REPLACE. The
+                    ' Net HoleX is True only when the score equals NoScore. The
                     ' net hole's own X flag is not read, and m_bLeaveMostLikelyScores has no
                     ' effect on the net row.
-                    drPNet("HoleX" & nHoleNum.ToString) = aPlayerNet(nHoleNum).Score = TPPConstants.HOLE_INCOMPLETE_REPLACE
+                    drPNet("HoleX" & nHoleNum.ToString) = aPlayerNet(nHoleNum).Score = TPPConstants.NoScore
 
                 Else
                     'Leave the Hole and HoleX columns as DBNULL
@@ -291,7 +291,7 @@ Partial Public Class CTournamentScores
                 Next
                 drPNetStableford("PlayOff") = .PlayerNetStablefordPlayOff(nPlayer)
 
-                ' Unlike the stroke-play loop, this loop has no HOLE_INCOMPLETE check, so every
+                ' Unlike the stroke-play loop, this loop has no gc_nScoreMissing check, so every
                 ' Stableford hole from 1 to m_nHoles gets a value.
                 For nHoleNum = 1 To m_nHoles
                     drPGrossStableford("Hole" & nHoleNum.ToString) = aPlayerGrossStableford(nHoleNum).Score

@@ -63,29 +63,29 @@ Partial Public Class CTournamentScores
     'This dataset has team events for 1 team
 
     ' Determine which players play 1 and which one plays 2
-    nSide = TPPSide.PlayerSide1
-    ' The first player on PlayerSide1 or PlayerSide2 decides the side and ends the search.
-    ' BothSides is only kept if no player names a single side, and other values are ignored. A
-    ' team with no recognised side stays on PlayerSide1.
+    nSide = TPPSide.Side18
+    ' The first player on Side18 or Front decides the side and ends the search.
+    ' Back is only kept if no player names a single side, and other values are ignored. A
+    ' team with no recognised side stays on Side18.
     For nPlayer = 1 To nTeamPlayers
       nPlayerSide = CType(scCalculator.PlayerSide(nPlayer), TPPSide)
       Select Case nPlayerSide
-        Case TPPSide.PlayerSide1, TPPSide.PlayerSide2
+        Case TPPSide.Side18, TPPSide.Front
           nSide = nPlayerSide
           Exit For
-        Case TPPSide.BothSides
-          nSide = TPPSide.BothSides
+        Case TPPSide.Back
+          nSide = TPPSide.Back
         Case Else
       End Select
     Next nPlayer
     nMaxBall = 18
-    ' Only PlayerSide1 gets an 18-slot ball array; PlayerSide2 and BothSides get 9. m_nHoles must
+    ' Only Side18 gets an 18-slot ball array; Front and Back get 9. m_nHoles must
     ' not exceed nMaxBall, or the copy loop below runs past the end of balls.
-    If nSide <> TPPSide.PlayerSide1 Then
+    If nSide <> TPPSide.Side18 Then
       nMaxBall = 9
     End If
     ReDim balls(nMaxBall)
-    If nSide = TPPSide.BothSides Then
+    If nSide = TPPSide.Back Then
       nStartBall = 9
     Else
       nStartBall = 0
@@ -93,7 +93,7 @@ Partial Public Class CTournamentScores
 
     'Get balls
     For nHole = 1 To m_nHoles
-      ' For BothSides the counts are read from offset 9, so balls(1) takes m_nBallsTotal(10).
+      ' For Back the counts are read from offset 9, so balls(1) takes m_nBallsTotal(10).
       ' m_nBallsTotal must then reach index m_nHoles + 9.
       balls(nHole) = m_nBallsTotal(nHole + nStartBall)
     Next nHole

@@ -41,9 +41,9 @@ Partial Public Class CTournamentScores
 	Private m_bRoundInProgress As Boolean
 	Private m_bRankFlightsIndividually As Boolean = False
 	Private m_bAlwaysDisplayTie As Boolean = False
-	Private m_nHandicapMethod As TPPHandicapMethod = TPPHandicapMethod.Undefined
-	Private m_nTieBreakMethod As TPPTieBreakMethod = TPPTieBreakMethod.Undefined
-	Private m_nScoreType As TPPScoreType = TPPScoreType.Undefined
+	Private m_nHandicapMethod As TPPHandicapMethod = TPPHandicapMethod.USGA
+	Private m_nTieBreakMethod As TPPTieBreakMethod = TPPTieBreakMethod.None
+	Private m_nScoreType As TPPScoreType = TPPScoreType.GrossNet
 	''' <summary>
 	''' Nine elements, indexes 0 to 8.
 	''' </summary>
@@ -187,12 +187,12 @@ Partial Public Class CTournamentScores
 	End Property
 
 	''' <summary>
-	''' Any score type other than Undefined also turns on loading of Stableford scores.
+	''' Any score type other than GrossNet also turns on loading of Stableford scores.
 	''' </summary>
 	Public WriteOnly Property ScoreType() As TPPScoreType
 		Set(ByVal Value As TPPScoreType)
 			m_nScoreType = Value
-			m_bReturnStablefordScores = Not (m_nScoreType = TPPScoreType.Undefined)
+			m_bReturnStablefordScores = Not (m_nScoreType = TPPScoreType.GrossNet)
 		End Set
 	End Property
 
@@ -243,7 +243,7 @@ Partial Public Class CTournamentScores
 		m_bLeaveMostLikelyScores = False
 
 		m_bUsePro = False
-		m_nScoreMethod = TPPScoringMethod.AllHoles
+		m_nScoreMethod = TPPScoringMethod.BestBall
 		m_bStablefordOverRidden = False
 		m_bBestBallOverRidden = False
 
@@ -256,7 +256,7 @@ Partial Public Class CTournamentScores
 		m_bLeaveMostLikelyScores = False
 
 		m_bUsePro = False
-		m_nScoreMethod = TPPScoringMethod.AllHoles
+		m_nScoreMethod = TPPScoringMethod.BestBall
 		m_bStablefordOverRidden = False
 		m_bBestBallOverRidden = False
 
@@ -350,9 +350,9 @@ Partial Public Class CTournamentScores
 
 			drSide = dtSide.Rows.Find(New Object() {drTeam("TeamID"), drTeam("TournamentRoundID")})
 
-			' A team with no side row for that round gets TPPSide.None.
+			' A team with no side row for that round gets TPPSide.Side18.
 			If drSide Is Nothing Then
-				drTeam("Side") = TPPSide.None
+				drTeam("Side") = TPPSide.Side18
 			Else
 				drTeam("Side") = drSide("Side")
 			End If
@@ -617,15 +617,15 @@ Partial Public Class CTournamentScores
 		End If
 
 		Select Case m_nRoundLength
-			Case TPPRoundLengths.Full 'Note: Assumes that Full indicates 18 holes
+			Case TPPRoundLengths.Holes18 'Note: Assumes that Full indicates 18 holes
 				nStartHole = 1
 				nEndHole = 18
 
-			Case TPPRoundLengths.Half
+			Case TPPRoundLengths.Holes36
 				nStartHole = 1
 				nEndHole = 36
 
-			Case TPPRoundLengths.Nine
+			Case TPPRoundLengths.Holes9
 				' Nine-hole rounds span 1-9 with front rows only, 10-18 with back rows only,
 				' and 1-18 when both sides have rows (see GetNineHole).
 				nStartHole = GetNineHole(dtScores, True)
@@ -656,7 +656,7 @@ Partial Public Class CTournamentScores
 							sb.Append(nTournamentRoundID.ToString)
 							' In this branch only player tables are narrowed by Side. Team
 							' rows from both sides take part.
-							If m_nRoundLength = TPPRoundLengths.Nine And dtScores.TableName.StartsWith("Player") Then
+							If m_nRoundLength = TPPRoundLengths.Holes9 And dtScores.TableName.StartsWith("Player") Then
 								sb.Append(" And Side = ")
 								If nHoleCounter > 9 Then
 									sb.Append(CInt(TPPSide.Back))
@@ -671,7 +671,7 @@ Partial Public Class CTournamentScores
 							nHole = nHoleCounter
 							' Back-nine holes live in columns 1-9 of the row. For hole 14,
 							' nHole becomes 5, so the sort reads HoleX5 and Hole5.
-							If m_nRoundLength = TPPRoundLengths.Nine AndAlso nHole >= 10 Then
+							If m_nRoundLength = TPPRoundLengths.Holes9 AndAlso nHole >= 10 Then
 								nHole -= 9
 							End If
 							sb.Length = 0
@@ -725,7 +725,7 @@ Partial Public Class CTournamentScores
 						sb.Append(nCourseIDs(nCourseCounter).ToString)
 						sb.Append(" And TournamentRoundID = ")
 						sb.Append(CType(rounds(nRoundCounter), CRound).TournamentRoundID.ToString)
-						If m_nRoundLength = TPPRoundLengths.Nine Then
+						If m_nRoundLength = TPPRoundLengths.Holes9 Then
 							sb.Append(" And Side = ")
 							If nHoleCounter > 9 Then
 								sb.Append(CInt(TPPSide.Back))
@@ -737,7 +737,7 @@ Partial Public Class CTournamentScores
 						szCriteria = sb.ToString
 						'  Build a string capturing the column names that hold the score to be compared (Hole01 through Hole18 or HoleX[number])
 						nHole = nHoleCounter
-						If m_nRoundLength = TPPRoundLengths.Nine AndAlso nHole >= 10 Then
+						If m_nRoundLength = TPPRoundLengths.Holes9 AndAlso nHole >= 10 Then
 							nHole -= 9
 						End If
 						sb.Length = 0
@@ -765,8 +765,8 @@ Partial Public Class CTournamentScores
 							' Two or more players had the same score
 							'  Need to see if these scores are the same as the next score.  
 							'  If they are the same, then this is a tie.
-							nScore = Convert.ToInt32(SQLServer.NullToValue(dvSkin(0)("Hole" & nHole.ToString), TPPConstants.HighNormal))
-							nTieScore = Convert.ToInt32(SQLServer.NullToValue(dvSkin(1)("Hole" & nHole.ToString), TPPConstants.HighNormal))
+							nScore = Convert.ToInt32(SQLServer.NullToValue(dvSkin(0)("Hole" & nHole.ToString), TPPConstants.NoScore))
+							nTieScore = Convert.ToInt32(SQLServer.NullToValue(dvSkin(1)("Hole" & nHole.ToString), TPPConstants.NoScore))
 							AddSkin(dt, nHoleCounter, dvSkin(0), (nScore = nTieScore))
 						End If
 					Next nHoleCounter
@@ -857,7 +857,7 @@ Partial Public Class CTournamentScores
 	End Sub
 
 	''' <summary>
-	''' Adds a placeholder for a hole nobody qualified on. It carries HighNormal as the score
+	''' Adds a placeholder for a hole nobody qualified on. It carries NoScore as the score
 	''' and -1 as the player or team id.
 	''' </summary>
 	Public Sub AddSkin(ByVal nTournamentRoundId As Integer, ByVal nRound As Integer, ByVal nFlightID As Integer, ByVal nTournamentCourseID As Integer, ByVal dt As DataTable, ByVal nHole As Integer)
@@ -873,7 +873,7 @@ Partial Public Class CTournamentScores
 			End If
 			dr("TournamentCourseID") = nTournamentCourseID
 			dr("hole") = nHole
-			dr("Score") = TPPConstants.HighNormal   ' Set to HighNormal, not HighInvalid so that there is an asterisk by the player name
+			dr("Score") = TPPConstants.NoScore   ' Set to NoScore, not HighInvalid so that there is an asterisk by the player name
 			dr("TournamentPlayerID") = -1   ' Set -1 so that this record will be removed from the standard data set by the clsLeaderBoard class
 		Else
 			dr("TournamentRoundID") = nTournamentRoundId
@@ -883,7 +883,7 @@ Partial Public Class CTournamentScores
 			End If
 			dr("TournamentCourseID") = nTournamentCourseID
 			dr("Hole") = nHole
-			dr("Score") = TPPConstants.HighNormal   ' Set to HighNormal, not HighInvalid so that there is an asterisk by the team name
+			dr("Score") = TPPConstants.NoScore   ' Set to NoScore, not HighInvalid so that there is an asterisk by the team name
 			dr("TeamID") = -1   ' Set -1 so that this record will be removed from the standard data set by the clsLeaderBoard class
 		End If
 		dt.Rows.Add(dr)

@@ -720,12 +720,12 @@ Public Class ScoreCalculator
     '/// <summary>
     '/// Holds the scoring method for the match.
     '/// </summary>
-    Private m_nScoreMethod As TPPScoringMethod = TPPScoringMethod.Scotch
+    Private m_nScoreMethod As TPPScoringMethod = TPPScoringMethod.BestScore
 
     '/// <summary>
     '/// Determines the score type used for determining the best ball, net, etc...
     '/// </summary>
-    Private m_nScoreType As TPPScoreType = TPPScoreType.NetStroke
+    Private m_nScoreType As TPPScoreType = TPPScoreType.GrossNet
 
     '/// <summary>
     '/// Holds the position of the Pro.
@@ -735,7 +735,7 @@ Public Class ScoreCalculator
     '/// <summary>
     '/// Holds the Handicap Method.
     '/// </summary>
-    Private m_nHandicapMethod As TPPHandicapMethod = TPPHandicapMethod.GARMEREXHandicap
+    Private m_nHandicapMethod As TPPHandicapMethod = TPPHandicapMethod.USGA
 
     '/// <summary>
     '/// Holds the Tie Break Method.
@@ -745,12 +745,12 @@ Public Class ScoreCalculator
     '/// <summary>
     '/// Holds the CardMatchMethod for players.
     '/// </summary>
-    Private m_nCardMatchPlayer As TPPCardMatchMethod = TPPCardMatchMethod.AdjustedGross
+    Private m_nCardMatchPlayer As TPPCardMatchMethod = TPPCardMatchMethod.USGA
 
     '/// <summary>
     '/// Holds the CardMatchMethod for teams.
     '/// </summary>
-    Private m_nCardMatchTeam As TPPCardMatchMethod = TPPCardMatchMethod.NetTeam
+    Private m_nCardMatchTeam As TPPCardMatchMethod = TPPCardMatchMethod.HandicapAllocation
 
 #End Region
 
@@ -1759,10 +1759,10 @@ Public Class ScoreCalculator
     Public ReadOnly Property TeamRoundStarted() As Boolean
         Get
             Select Case Me.m_nScoreMethod
-                Case TPPScoringMethod.Singles
+                Case TPPScoringMethod.Manual
                     '  if the match is singles, teams are not used.
                     Return (Me.m_strucTeam(1).PlayerHolesComplete > 0)
-                Case TPPScoringMethod.Scotch
+                Case TPPScoringMethod.BestScore
                     '  for best score, we have to check if we have enough players started to meet the requirement
                     Dim BestBall As Integer = Me.m_nBalls(1)
                     Dim PlayerCount As Integer
@@ -1787,7 +1787,7 @@ Public Class ScoreCalculator
             Dim nCount As Int32
             Dim i As Int32
             Select Case Me.m_nScoreMethod
-                Case TPPScoringMethod.Scotch
+                Case TPPScoringMethod.BestScore
                     '  we need to find the second best ball here
                     '  get the number of balls that count
                     Dim BestBall As Integer = Me.m_nBalls(1)
@@ -1812,7 +1812,7 @@ Public Class ScoreCalculator
                             Return 0
                         End If
                     End If
-                Case TPPScoringMethod.Singles
+                Case TPPScoringMethod.Manual
                     '  if the match is singles, use the players completion
                     Return Me.m_strucTeam(1).PlayerHolesComplete
                 Case Else
@@ -2477,9 +2477,9 @@ Public Class ScoreCalculator
                         ' first pass that sums it and precede the stroke allocation below. The
                         ' GARMEREX no-Scheid method falls back to Scheid only when the handicap is
                         ' 999.
-                        Case TPPHandicapMethod.ScheidHandicap
+                        Case TPPHandicapMethod.Scheid
                             m_strucTeam(i).CourseHandicap = GetScheidHandicap(i)
-                        Case TPPHandicapMethod.GARMEREXHandicapNoScheid
+                        Case TPPHandicapMethod.ScheidIfNH
                             If m_strucTeam(i).CourseHandicap = 999 Then
                                 m_strucTeam(i).CourseHandicap = GetScheidHandicap(i)
                             End If
@@ -2531,7 +2531,7 @@ Public Class ScoreCalculator
 
                     'Calculate front 9 and back 9.
                     'Figure out our breakpoint (first 9 or last.)
-                    If m_nRoundLength <> TPPRoundLengths.Nine Then
+                    If m_nRoundLength <> TPPRoundLengths.Holes9 Then
                         ' nBreak splits the round in half. For nine-hole rounds it stays 0 and the
                         ' player's side decides: the front side counts every hole as front, any
                         ' other side counts them as back.
@@ -2549,7 +2549,7 @@ Public Class ScoreCalculator
                             .NetRelToParTotal = .NetRelToParTotal + .NetRelToPar(nHole)
                             .NetStablefordTotal.Score = .NetStablefordTotal.Score + .NetStableford(nHole).Score
 
-                            If (m_nRoundLength <> TPPRoundLengths.Nine OrElse .Side <> TPPSide.Front) AndAlso nHole > nBreak Then
+                            If (m_nRoundLength <> TPPRoundLengths.Holes9 OrElse .Side <> TPPSide.Front) AndAlso nHole > nBreak Then
                                 bFront = False
                             Else
                                 bFront = True
@@ -2647,13 +2647,13 @@ Public Class ScoreCalculator
         ClearUsedScores()
         ClearTeamScores()
         Select Case m_nScoreMethod
-            Case TPPScoringMethod.Scotch
+            Case TPPScoringMethod.BestScore
                 MarkScoresToUseBestScore()
-            ' BestBall and Individual pick per hole, Scotch picks whole rounds, and the foursome
+            ' BestBall and BestBallVariable pick per hole, BestScore picks whole rounds, and the foursome
             ' formats pick one gross and one net per hole.
-            Case TPPScoringMethod.BestBall, TPPScoringMethod.Individual
+            Case TPPScoringMethod.BestBall, TPPScoringMethod.BestBallVariable
                 MarkScoresToUseBestBall()
-            Case TPPScoringMethod.BestFourIndividualScores, TPPScoringMethod.BestFoursome
+            Case TPPScoringMethod.GrossPlusNetE, TPPScoringMethod.GrossPlusNetI
                 MarkScoresToUseGrossPlusNet()
         End Select
         TotalScores()
@@ -2967,7 +2967,7 @@ Public Class ScoreCalculator
                 m_strucTeam(i).ESCFront.Score = 0
                 m_strucTeam(i).ESCBack.Score = 0
                 ' Covers 9 or 18 holes by round length.
-                nLoopCount = CType(IIf(m_nRoundLength = TPPRoundLengths.Nine, 9, 18), Int32)
+                nLoopCount = CType(IIf(m_nRoundLength = TPPRoundLengths.Holes9, 9, 18), Int32)
 
                 m_strucTeam(i).PlayerHolesComplete = 0
 
@@ -3085,7 +3085,7 @@ Public Class ScoreCalculator
 #Region " MarkScoresToUse "
 
     ''' <summary>
-    ''' Scotch chooses whole rounds, not holes. The ball count comes from hole 1.
+    ''' BestScore chooses whole rounds, not holes. The ball count comes from hole 1.
     ''' </summary>
     Private Sub MarkScoresToUseBestScore()
 
@@ -3215,7 +3215,7 @@ Public Class ScoreCalculator
             ' For example, A has gross 4 and net 3, the next-best gross is B's 5 and the next-best
             ' net is B's 4. That gives 4 + 4 = 8 against 5 + 3 = 8; the tie keeps A's gross and
             ' takes B's net.
-            If nGrossIndex = nNetIndex And m_nScoreMethod = TPPScoringMethod.BestFourIndividualScores Then
+            If nGrossIndex = nNetIndex And m_nScoreMethod = TPPScoringMethod.GrossPlusNetE Then
                 'We've got 2 players that could score with Net having the lowest score- need to figure
                 'out who's gross and who's net to use.
 
@@ -3266,7 +3266,7 @@ Public Class ScoreCalculator
             nGrossIndex = nGrossSort(0).Index
             nNetIndex = recPlayerGross(0).Index
 
-            If nGrossIndex = nNetIndex And m_nScoreMethod = TPPScoringMethod.BestFourIndividualScores Then
+            If nGrossIndex = nNetIndex And m_nScoreMethod = TPPScoringMethod.GrossPlusNetE Then
                 'We've got 2 players that could score with Net having the lowest score- need to figure
                 'out who's gross and who's net to use.
 
@@ -3289,7 +3289,7 @@ Public Class ScoreCalculator
     End Sub
 
     ''' <summary>
-    ''' Picks whole-round scores for Scotch. While the round is in progress, players are ranked on
+    ''' Picks whole-round scores for BestScore. While the round is in progress, players are ranked on
     ''' relative-to-par, so players with different numbers of holes played can be compared;
     ''' otherwise they are ranked on totals. Stableford totals sort with StablefordComparer.
     ''' </summary>
@@ -3322,13 +3322,13 @@ Public Class ScoreCalculator
             If m_bRoundInProgress Then
                 If m_strucTeam(nPlayer).PlayerHolesComplete > 0 Then
                     If bGross Then
-                        If m_nScoreType = TPPScoreType.NetStroke Then
+                        If m_nScoreType = TPPScoreType.GrossNet Then
                             nPlayerSort(nIndex).Score = m_strucTeam(nPlayer).GrossRelToParTotal
                         Else
                             nPlayerSort(nIndex).Score = m_strucTeam(nPlayer).GrossStablefordTotal.Score
                         End If
                     Else
-                        If m_nScoreType = TPPScoreType.NetStroke Then
+                        If m_nScoreType = TPPScoreType.GrossNet Then
                             nPlayerSort(nIndex).Score = m_strucTeam(nPlayer).NetRelToParTotal
                         Else
                             nPlayerSort(nIndex).Score = m_strucTeam(nPlayer).NetStablefordTotal.Score
@@ -3339,7 +3339,7 @@ Public Class ScoreCalculator
                     nPlayerSort(nIndex).Score = TPPConstants.NoScore
                 End If
             Else
-                If m_nScoreType = TPPScoreType.NetStroke Then
+                If m_nScoreType = TPPScoreType.GrossNet Then
                     If bGross Then
                         nPlayerSort(nIndex).Score = m_strucTeam(nPlayer).GrossTotal.Score
                     Else
@@ -3356,7 +3356,7 @@ Public Class ScoreCalculator
 
         Next
 
-        If m_nScoreType = TPPScoreType.NetStroke Then
+        If m_nScoreType = TPPScoreType.GrossNet Then
             Array.Sort(nPlayerSort)
         Else
             Array.Sort(nPlayerSort, New StablefordComparer)
@@ -3485,7 +3485,7 @@ Public Class ScoreCalculator
         End If
 
         Select Case m_nScoreMethod
-            Case TPPScoringMethod.Scotch
+            Case TPPScoringMethod.BestScore
                 For nLoop = 1 To m_nPlayers
                     If m_strucTeam(nLoop).GrossTotal.Used Then
                         nGrossTotal += 1
@@ -3547,7 +3547,7 @@ Public Class ScoreCalculator
                     nPlayerIndexSort(nLoop - 1) = m_strucTeam(nLoop).ReturnSequence
 
                 Next nLoop
-            Case TPPScoringMethod.BestBall, TPPScoringMethod.Individual
+            Case TPPScoringMethod.BestBall, TPPScoringMethod.BestBallVariable
                 For nLoop = 1 To m_nPlayers
                     For nHole = 1 To m_nHoles
 
@@ -3610,7 +3610,7 @@ Public Class ScoreCalculator
                     End If
                 Next nHole
 
-            Case TPPScoringMethod.BestFourIndividualScores, TPPScoringMethod.BestFoursome
+            Case TPPScoringMethod.GrossPlusNetE, TPPScoringMethod.GrossPlusNetI
 
                 'Foursomes only count 1 score.
                 For nLoop = 1 To m_nPlayers
@@ -3702,7 +3702,7 @@ Public Class ScoreCalculator
         Else
             m_strucTeam(0).GrossChicago = m_strucTeam(0).GrossStablefordTotal.Score - nTotalChicago
 
-            If m_nScoreMethod = TPPScoringMethod.Scotch Then
+            If m_nScoreMethod = TPPScoringMethod.BestScore Then
                 m_strucTeam(0).NetChicago = 0
                 Dim nRoundPlayerCount As Int32
                 Dim nNetChicago(m_nPlayers - 1) As Int32
@@ -3735,7 +3735,7 @@ Public Class ScoreCalculator
                 Next
 
             Else
-                ' Outside Scotch, team handicap times balls divided by players is added back.
+                ' Outside BestScore, team handicap times balls divided by players is added back.
                 m_strucTeam(0).NetChicago = m_strucTeam(0).GrossStablefordTotal.Score - nTotalChicago + RoundUp(((m_strucTeam(0).CourseHandicap * nTotalBalls) / m_nPlayers), 0)
             End If
         End If
@@ -4071,16 +4071,16 @@ Public Class ScoreCalculator
 
         Select Case nCardMatchMethod
 
-            ' AdjustedGross derives net card match from the gross card by handicap share. NetTeam
+            ' USGA derives net card match from the gross card by handicap share. HandicapAllocation
             ' uses the hole-by-hole net scores.
-            Case TPPCardMatchMethod.AdjustedGross, TPPCardMatchMethod.NetTeam
+            Case TPPCardMatchMethod.USGA, TPPCardMatchMethod.HandicapAllocation
                 Select Case cmo
                     Case CardMatchOptions.Gross
                         SetupCardMatch(nPlayer, "Gross", "GrossCardMatch")
                     Case CardMatchOptions.GrossStableford
                         SetupCardMatch(nPlayer, "GrossStableford", "GrossStablefordCardMatch")
                     Case CardMatchOptions.Net
-                        If nCardMatchMethod = TPPCardMatchMethod.AdjustedGross Then
+                        If nCardMatchMethod = TPPCardMatchMethod.USGA Then
                             SetupCardMatchDistribute(nPlayer)
                         Else
                             SetupCardMatch(nPlayer, "Net", "NetCardMatch")
@@ -4091,7 +4091,7 @@ Public Class ScoreCalculator
                         SetupCardMatch(nPlayer, "Net", "NetCardMatch")
                 End Select
 
-            Case TPPCardMatchMethod.HandicapAllocated
+            Case TPPCardMatchMethod.USGAHandicapAllocation
                 Dim nTemp(m_nHoles - 1) As Int32
                 Dim nIndex As Int32
                 Dim nHole As Int32

@@ -27,11 +27,11 @@ Friend Module modScoring
     ''' </summary>
     Friend Function TranslateGender(ByVal nGender As GARMEREX.TPP.Infrastructure.TPPGender) As String
         Select Case nGender
-            Case GARMEREX.TPP.Infrastructure.TPPGender.gnMale
+            Case GARMEREX.TPP.Infrastructure.TPPGender.Male
                 Return gc_szGenderMale
-            Case GARMEREX.TPP.Infrastructure.TPPGender.gnFemale
+            Case GARMEREX.TPP.Infrastructure.TPPGender.Female
                 Return gc_szGenderFemale
-            Case GARMEREX.TPP.Infrastructure.TPPGender.gnMixed
+            Case GARMEREX.TPP.Infrastructure.TPPGender.Mixed
                 Return gc_szGenderMixed
         End Select
     End Function
@@ -43,11 +43,11 @@ Friend Module modScoring
     Friend Function TranslateGender(ByVal szGender As String) As GARMEREX.TPP.Infrastructure.TPPGender
         Select Case szGender
             Case gc_szGenderMale
-                Return GARMEREX.TPP.Infrastructure.TPPGender.gnMale
+                Return GARMEREX.TPP.Infrastructure.TPPGender.Male
             Case gc_szGenderFemale
-                Return GARMEREX.TPP.Infrastructure.TPPGender.gnFemale
+                Return GARMEREX.TPP.Infrastructure.TPPGender.Female
             Case gc_szGenderMixed
-                Return GARMEREX.TPP.Infrastructure.TPPGender.gnMixed
+                Return GARMEREX.TPP.Infrastructure.TPPGender.Mixed
         End Select
     End Function
 

@@ -175,7 +175,7 @@ namespace DataDynamics.ActiveReports
         public int SelectionLength { get { return m_objBox.SelectionLength; } set { m_objBox.SelectionLength = value; } }
         public Font SelectionFont { get { return m_objBox.SelectionFont ?? m_objBox.Font; } set { m_objBox.SelectionFont = value; } }
         public Color SelectionColor { get { return m_objBox.SelectionColor; } set { m_objBox.SelectionColor = value; } }
-        public int SelectionCharOffset { get { return m_objBox.SelectionCharOffset; } set { m_objBox.SelectionCharOffset = value; } }
+        public float SelectionCharOffset { get { return m_objBox.SelectionCharOffset; } set { m_objBox.SelectionCharOffset = (int)System.Math.Round(value); } }
 
         internal override void Bind(object objValue)
         {

@@ -5,7 +5,8 @@
 //   Rows, Cols, Styles, ColumnInfo, DataSource, AutoResize, Item(row, col), Item(row, name),
 //   GetData, SetData, GetDataDisplay, GetCellStyle, SetCellStyle, GetCellStyleDisplay,
 //   GetCellImage, SetCellImage,
-//   GetCellRange, Row, Col, RowSel, ColSel, Selection, Select(r, c), Select(r1, c1, r2, c2),
+//   GetCellRange, Row, Col, RowSel, ColSel, Selection, Select(r, c), Select(r, c, show),
+//   Select(r1, c1, r2, c2),
 //   AddItem, RemoveItem, FindRow, Sort(flags, col), Sort(flags, col1, col2), Sort(comparer),
 //   ShowSortAt, ShowSort, AllowSorting, AllowEditing, AllowAddNew, AllowDelete, AllowMerging,
 //   AllowResizing, AllowDragging, AllowFreezing, SelectionMode, BeginInit, EndInit
@@ -194,7 +195,7 @@ namespace C1.Win.C1FlexGrid
                 c.HeaderValue = value;
             else
             {
-                if (row >= Rows.Fixed && col >= Cols.Fixed && !TryConvert(value, c.DataType, out value)) return false;
+                if (row >= Rows.Fixed && col >= Cols.Fixed && !TryConvert(value, c.DataType ?? r.DataType, out value)) return false;
                 if (r.DataSource is DataRowView drv && c.Name != null && drv.Row.Table.Columns.Contains(c.Name))
                 {
                     drv[c.Name] = value ?? DBNull.Value;
@@ -263,7 +264,7 @@ namespace C1.Win.C1FlexGrid
             CellStyle s = CellStyle.Compose(baseStyle, objOwn, objRow, objCol);
             // The column's alignment comes between the row's and cell's styles and the base style.
             bool bAlignSet = (objOwn?.HasOwn("TextAlign") ?? false) || (objRow?.HasOwn("TextAlign") ?? false) || (objCol?.HasOwn("TextAlign") ?? false);
-            TextAlignEnum? eAlign = row < Rows.Fixed ? Cols[col].m_eTextAlignFixed : Cols[col].m_eTextAlign;
+            TextAlignEnum? eAlign = Rows[row].m_eTextAlign ?? (row < Rows.Fixed ? Cols[col].m_eTextAlignFixed : Cols[col].m_eTextAlign);
             if (!bAlignSet && eAlign.HasValue) s.TextAlign = eAlign.Value;
             return s;
         }
@@ -358,7 +359,13 @@ namespace C1.Win.C1FlexGrid
             }
         }
 
-        private void View_ListChanged(object sender, ListChangedEventArgs e) => Bind();
+        /// <summary>A changed row is only redrawn (the grid keeps its own order); rows added,
+        /// removed or reordered in the view, or a changed table, bind again.</summary>
+        private void View_ListChanged(object sender, ListChangedEventArgs e)
+        {
+            if (e.ListChangedType == ListChangedType.ItemChanged) Invalidate();
+            else Bind();
+        }
 
         private void Bind()
         {
@@ -411,6 +418,13 @@ namespace C1.Win.C1FlexGrid
         public CellRange Selection => new CellRange(this, m_nRow, m_nCol, m_nRowSel, m_nColSel);
 
         public void Select(int row, int col) => Select(row, col, row, col);
+
+        /// <summary>Selects the cell and, when show, scrolls it into view.</summary>
+        public void Select(int row, int col, bool show)
+        {
+            Select(row, col, row, col);
+            if (show) ShowCell(row, col);
+        }
 
         /// <summary>Selects the range; in ListBox mode its rows become the selected rows.</summary>
         public void Select(int row1, int col1, int row2, int col2)

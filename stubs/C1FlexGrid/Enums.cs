@@ -1,6 +1,6 @@
 // Stand-in for ComponentOne's grid control (C1.Win.C1FlexGrid): the enumerations the project uses.
 // Members written: AllowDraggingEnum, AllowFreezingEnum, AllowMergingEnum, AllowResizingEnum,
-// AllowSortingEnum, AutoSearchEnum, BorderDirEnum, BorderStyleEnum, ClearFlags, DrawCellFlags,
+// AllowSortingEnum, AutoSearchEnum, AutoSizeFlags, BorderDirEnum, BorderStyleEnum, ClearFlags, DrawCellFlags,
 // DrawModeEnum, FocusRectEnum, HighLightEnum, HitTestTypeEnum, KeyActionEnum, SelectionModeEnum,
 // ShowButtonsEnum, SortFlags, TextAlignEnum.
 using System;
@@ -17,10 +17,14 @@ namespace C1.Win.C1FlexGrid
 
     public enum AllowResizingEnum { None, Columns, Rows, Both }
 
-    /// <summary>Every mode but None sorts by one column when its header is clicked.</summary>
+    /// <summary>Every mode but None sorts by one column when its header is clicked. The numbers
+    /// match GARMEREXSelectionAllowSort, which is passed in by value.</summary>
     public enum AllowSortingEnum { None, SingleColumn, MultiColumn, Free }
 
     public enum AutoSearchEnum { None, FromTop, FromCursor }
+
+    [Flags]
+    public enum AutoSizeFlags { None = 0 }
 
     public enum BorderDirEnum { Both, Horizontal, Vertical }
 
@@ -45,7 +49,7 @@ namespace C1.Win.C1FlexGrid
     /// <summary>MoveDownAbsolute moves down like MoveDown.</summary>
     public enum KeyActionEnum { None, MoveDown, MoveAcross, MoveAcrossOut, MoveDownAbsolute }
 
-    public enum SelectionModeEnum { Default, Cell, Row, Column, ListBox }
+    public enum SelectionModeEnum { Default, Cell, CellRange, Row, Column, ListBox }
 
     public enum ShowButtonsEnum { WhenEditing, Always }
 

@@ -3,7 +3,7 @@
 // Members written here:
 //   Redraw, TopRow, LeftCol, BottomRow, MouseRow, MouseCol, ScrollBars, ExtendLastCol, DrawMode, FocusRect,
 //   HighLight, KeyActionEnter, KeyActionTab, AutoSearch, AutoSearchDelay, ShowButtons, Editor,
-//   HitTest(x, y), GetCellRect, ShowCell, AutoSizeCols, AutoSizeCol, AutoSizeRows,
+//   HitTest(x, y), GetCellRect, ShowCell, AutoSizeCols, AutoSizeCol, AutoSizeRows, AutoSizeRow,
 //   StartEditing(), StartEditing(row, col), FinishEditing(), FinishEditing(cancel)
 //   events BeforeMouseDown, BeforeEdit, StartEdit, SetupEditor, KeyPressEdit, KeyDownEdit,
 //   ChangeEdit, ValidateEdit, AfterEdit, ComboDropDown, ComboCloseUp, CellButtonClick,
@@ -351,20 +351,25 @@ namespace C1.Win.C1FlexGrid
             Cols[col].Width = w;
         }
 
-        /// <summary>Gives each row the height its word-wrapped text needs (at least the default).</summary>
-        public void AutoSizeRows()
+        public void AutoSizeRows() => AutoSizeRows(0, 0, Rows.Count - 1, Cols.Count - 1, 0, AutoSizeFlags.None);
+
+        public void AutoSizeRow(int row) => AutoSizeRows(row, 0, row, Cols.Count - 1, 0, AutoSizeFlags.None);
+
+        /// <summary>Gives rows row1 to row2 the height the word-wrapped text of columns col1 to col2
+        /// needs plus extraSpace (at least the default height).</summary>
+        public void AutoSizeRows(int row1, int col1, int row2, int col2, int extraSpace, AutoSizeFlags flags)
         {
             using (Graphics g = CreateGraphics())
-                for (int r = 0; r < Rows.Count; r++)
+                for (int r = row1; r <= row2; r++)
                 {
                     int h = Rows.DefaultSize;
-                    for (int c = 0; c < Cols.Count; c++)
+                    for (int c = col1; c <= col2; c++)
                     {
                         if (!Cols[c].Visible) continue;
                         CellStyle s = GetCellStyleDisplay(r, c);
                         int nWidth = Cols[c].WidthDisplay - s.Margins.Left - s.Margins.Right;
                         SizeF size = s.WordWrap ? g.MeasureString(GetDataDisplay(r, c), s.Font, Math.Max(1, nWidth)) : g.MeasureString(GetDataDisplay(r, c), s.Font);
-                        h = Math.Max(h, (int)Math.Ceiling(size.Height) + s.Margins.Top + s.Margins.Bottom);
+                        h = Math.Max(h, (int)Math.Ceiling(size.Height) + s.Margins.Top + s.Margins.Bottom + extraSpace);
                     }
                     if (Rows.MinSize > 0) h = Math.Max(h, Rows.MinSize);
                     if (Rows.MaxSize > 0) h = Math.Min(h, Rows.MaxSize);

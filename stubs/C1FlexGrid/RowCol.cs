@@ -1,16 +1,16 @@
 // Stand-in for ComponentOne's grid control (C1.Win.C1FlexGrid): rows, columns, their collections,
 // cell ranges and hit-test results.
 // Members written:
-//   RowCol: Index, Visible, Selected, UserData, AllowMerging, AllowEditing, AllowResizing,
-//     AllowDragging, Style, StyleNew, StyleDisplay, Move(index)
-//   Row: Height, HeightDisplay, Item(col), DataSource
-//   Column: Name, Caption, DataType, Width, WidthDisplay, Format, EditMask, ComboList, DataMap,
-//     Editor, TextAlign, TextAlignFixed, AllowSorting
+//   RowCol: Index, Visible, Selected, UserData, DataType, TextAlign, AllowMerging, AllowEditing,
+//     AllowResizing, AllowDragging, Style, StyleNew, StyleDisplay, Move(index)
+//   Row: Height, HeightDisplay, Top, Bottom, Item(col), DataSource
+//   Column: Name, Caption, Width, WidthDisplay, Left, Format, EditMask, ComboList, DataMap,
+//     Editor, TextAlignFixed, AllowSorting
 //   RowCollection: Count, Fixed, Item(i), Add(), Insert(i), Remove(i), Move(from, to), Selected,
 //     DefaultSize, MinSize, MaxSize; ColumnCollection: Count, Fixed, Item(i), Item(name), Add(),
 //     Insert(i), Remove(i), DefaultSize
-//   CellRange: r1, c1, r2, c2, TopRow, BottomRow, LeftCol, RightCol, Data, Image, Style,
-//     StyleNew, StyleDisplay, Clear(flags)
+//   CellRange: r1, c1, r2, c2, TopRow, BottomRow, LeftCol, RightCol, ContainsCol, Data,
+//     UserData, Image, Style, StyleNew, StyleDisplay, Clear(flags)
 //   HitTestInfo: Type, Row, Column, X, Y
 using System;
 using System.Collections;
@@ -32,6 +32,8 @@ namespace C1.Win.C1FlexGrid
         public abstract int Index { get; }
         public abstract bool Selected { get; set; }
         public object UserData { get; set; }
+        /// <summary>The type the cells are kept as (a column's wins over a row's).</summary>
+        public Type DataType { get; set; }
         public bool AllowMerging { get; set; }
         public bool AllowEditing { get; set; } = true;
         public bool AllowResizing { get; set; } = true;
@@ -54,6 +56,16 @@ namespace C1.Win.C1FlexGrid
 
         internal CellStyle OwnStyle => m_objStyle;
 
+        internal TextAlignEnum? m_eTextAlign;
+
+        /// <summary>The alignment of the cells (a row's wins over a column's); while unset the cells
+        /// take the alignment of their style.</summary>
+        public TextAlignEnum TextAlign
+        {
+            get => m_eTextAlign ?? TextAlignEnum.GeneralCenter;
+            set { m_eTextAlign = value; Grid.Invalidate(); }
+        }
+
         /// <summary>The style as drawn: the own style over Normal (Fixed for fixed ones).</summary>
         public CellStyle StyleDisplay => CellStyle.Compose(IsFixed ? Grid.Styles.Fixed : Grid.Styles.Normal, m_objStyle);
 
@@ -68,6 +80,7 @@ namespace C1.Win.C1FlexGrid
         internal readonly Dictionary<Column, object> Data = new Dictionary<Column, object>();
         internal readonly Dictionary<Column, CellStyle> CellStyles = new Dictionary<Column, CellStyle>();
         internal readonly Dictionary<Column, Image> Images = new Dictionary<Column, Image>();
+        internal readonly Dictionary<Column, object> CellUserData = new Dictionary<Column, object>();
         private int m_nHeight = -1;
         internal bool m_bSelected;
 
@@ -110,6 +123,19 @@ namespace C1.Win.C1FlexGrid
             set => Height = value;
         }
 
+        /// <summary>Top and bottom edge, counted from the top of the first row (not scrolled).</summary>
+        public int Top
+        {
+            get
+            {
+                int y = 0;
+                for (int r = 0; r < Index; r++) y += Grid.Rows[r].HeightDisplay;
+                return y;
+            }
+        }
+
+        public int Bottom => Top + HeightDisplay;
+
         public object this[int col]
         {
             get => Grid[Index, col];
@@ -134,7 +160,6 @@ namespace C1.Win.C1FlexGrid
         public override void Move(int index) => Grid.Cols.Move(Index, index);
 
         public string Name { get; set; }
-        public Type DataType { get; set; }
         public string Format { get; set; }
         public string EditMask { get; set; }
         /// <summary>Choices split by '|' for a drop-down list (a leading '|' makes the list
@@ -144,16 +169,9 @@ namespace C1.Win.C1FlexGrid
         public IDictionary DataMap { get; set; }
         /// <summary>A control the grid edits this column's cells with instead of its own.</summary>
         public Control Editor { get; set; }
-        internal TextAlignEnum? m_eTextAlign, m_eTextAlignFixed;
+        internal TextAlignEnum? m_eTextAlignFixed;
 
-        /// <summary>The alignment of the column's cells (fixed ones: TextAlignFixed); while unset
-        /// the cells take the alignment of their style.</summary>
-        public TextAlignEnum TextAlign
-        {
-            get => m_eTextAlign ?? TextAlignEnum.GeneralCenter;
-            set { m_eTextAlign = value; Grid.Invalidate(); }
-        }
-
+        /// <summary>The alignment of the column's cells in the fixed rows.</summary>
         public TextAlignEnum TextAlignFixed
         {
             get => m_eTextAlignFixed ?? TextAlignEnum.GeneralCenter;
@@ -192,6 +210,17 @@ namespace C1.Win.C1FlexGrid
         {
             get => Visible ? (m_nWidth < 0 ? Grid.Cols.DefaultSize : m_nWidth) : 0;
             set => Width = value;
+        }
+
+        /// <summary>Left edge, counted from the left of the first column (not scrolled).</summary>
+        public int Left
+        {
+            get
+            {
+                int x = 0;
+                for (int c = 0; c < Index; c++) x += Grid.Cols[c].WidthDisplay;
+                return x;
+            }
         }
     }
 
@@ -345,6 +374,19 @@ namespace C1.Win.C1FlexGrid
         public int BottomRow => Math.Max(r1, r2);
         public int LeftCol => Math.Min(c1, c2);
         public int RightCol => Math.Max(c1, c2);
+
+        public bool ContainsCol(int col) => col >= LeftCol && col <= RightCol;
+
+        /// <summary>The first cell's own user data; setting gives it to every cell of the range.</summary>
+        public object UserData
+        {
+            get => m_objGrid.Rows[TopRow].CellUserData.TryGetValue(m_objGrid.Cols[LeftCol], out object v) ? v : null;
+            set
+            {
+                for (int r = TopRow; r <= BottomRow; r++)
+                    for (int c = LeftCol; c <= RightCol; c++) m_objGrid.Rows[r].CellUserData[m_objGrid.Cols[c]] = value;
+            }
+        }
 
         /// <summary>The first cell's value; setting writes every cell of the range.</summary>
         public object Data

@@ -16,7 +16,9 @@ using System.Windows.Forms;
 
 namespace C1.Win.C1Input
 {
-    public enum FormatTypeEnum { DefaultFormat, ShortDate, ShortDateStandard, ShortTime, LongTime, DateTime, ShortDateWithLongTime, Currency, CustomFormat }
+    /// <summary>How Value is shown. Other numbers (the Designer files also write 18) show it
+    /// plainly: a date alone, a date with its time, a number as it is.</summary>
+    public enum FormatTypeEnum { ShortDate = 1, ShortDateStandard, ShortTime, LongTime, DateTime, ShortDateWithLongTime, Currency, CustomFormat }
 
     [Flags]
     public enum DropDownControlButtonFlags { None = 0, UpDown = 1, DropDown = 2 }
@@ -32,7 +34,7 @@ namespace C1.Win.C1Input
         private object m_objValue = DBNull.Value;
         private FormatTypeEnum m_eFormatType;
         private string m_szNullText = "";
-        private bool m_bShowing;
+        private bool m_bShowing, m_bTyped;
 
         public event EventHandler ValueChanged;
 
@@ -110,7 +112,7 @@ namespace C1.Win.C1Input
                 case FormatTypeEnum.ShortDateWithLongTime: fmt = "G"; break;
                 case FormatTypeEnum.Currency: fmt = "C"; break;
                 case FormatTypeEnum.CustomFormat: fmt = CustomFormat; break;
-                default: fmt = null; break;
+                default: fmt = v is System.DateTime d ? (d.TimeOfDay == TimeSpan.Zero ? "d" : "g") : null; break;
             }
             return v is IFormattable f && fmt != null ? f.ToString(fmt, CultureInfo.CurrentCulture) : Convert.ToString(v, CultureInfo.CurrentCulture);
         }
@@ -121,12 +123,13 @@ namespace C1.Win.C1Input
             m_bShowing = true;
             Text = FormatValue(m_objValue);
             m_bShowing = false;
+            m_bTyped = false;
         }
 
         /// <summary>Turns the typed text into Value; False when it does not convert.</summary>
         protected bool ParseText()
         {
-            if (TextDetached) return true;
+            if (TextDetached || !m_bTyped) return true;
             string s = TrimStart ? Text.TrimStart() : Text;
             if (s.Length == 0 || s == m_szNullText)
             {
@@ -177,7 +180,9 @@ namespace C1.Win.C1Input
         protected override void OnTextChanged(EventArgs e)
         {
             base.OnTextChanged(e);
-            if (m_bShowing || string.IsNullOrEmpty(EditMask)) return;
+            if (m_bShowing) return;
+            m_bTyped = true;
+            if (string.IsNullOrEmpty(EditMask)) return;
             if (MaskInfo.AutoTabWhenFilled && Focused && Text.Length >= EditMask.Length)
                 Parent?.SelectNextControl(this, true, true, true, true);
         }

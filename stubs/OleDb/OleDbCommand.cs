@@ -140,6 +140,15 @@ namespace System.Data.OleDb
                         string szDecl, szBody;
                         if (FindProcedure(objStmt.ProcName, out szDecl, out szBody))
                             throw new InvalidOperationException("Object '" + objStmt.ProcName + "' already exists.");
+                        // Jet checks a query when it is saved: SQLite compiles the body without running it.
+                        foreach (JetStatement objBody in JetSql.Translate(objStmt.ProcBody, JetSql.ParameterNames(objStmt.ProcParameters)))
+                        {
+                            using (SqliteCommand cmd = new SqliteCommand("EXPLAIN " + objBody.Sql, m_cn.Sqlite, m_objTrans == null ? null : m_objTrans.Sqlite))
+                            {
+                                foreach (int n in objBody.Parameters) cmd.Parameters.Add(new SqliteParameter("@p" + n, DBNull.Value));
+                                cmd.ExecuteNonQuery();
+                            }
+                        }
                         Sqlite("INSERT INTO " + mc_szProcedures + " (Name, Parameters, Body) VALUES (@name, @params, @body)", objStmt.ProcName, objStmt.ProcParameters, objStmt.ProcBody);
                         break;
                     case JetAction.DropProcedure:

@@ -1,8 +1,8 @@
 // Stand-in for System.Data.OleDb on Jet, not the real provider (Mono's throws, and there is no
 // Jet here): OleDbConnection, OleDbTransaction and OleDbSchemaGuid. The Data Source of a Jet
 // connection string (Provider=Microsoft.Jet.OLEDB.4.0;Data Source=x.mdb;...) names a SQLite file,
-// opened through Mono.Data.Sqlite with its foreign keys enforced. Jet's workgroup settings (User ID, Password, System Database)
-// have nothing to check on SQLite and are not read.
+// opened through Mono.Data.Sqlite with its foreign keys enforced. Jet's workgroup settings (User
+// ID, Password, System Database) have nothing to check on SQLite and are not read.
 using System.Data.Common;
 using System.IO;
 using Mono.Data.Sqlite;
