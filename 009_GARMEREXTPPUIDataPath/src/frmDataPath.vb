@@ -61,7 +61,9 @@ Public Class frmDataPath
         Dim szDataPath As String
         Dim objSettings As DataPathSettings
 
-        Me.m_objHashSettings = New Collections.Hashtable
+        ' Profile names match ignoring case, as registry key names do (Mono's registry gives them
+        ' back in lower case).
+        Me.m_objHashSettings = New Collections.Hashtable(StringComparer.OrdinalIgnoreCase)
         ' Clearing the selection makes the lstPath.Value assignment below differ from
         ' m_szSelected, so the selection handler reloads the text boxes.
         m_szSelected = Nothing

@@ -14,7 +14,7 @@ Partial Public Class ReportSelectionRound
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 
-    Friend WithEvents lstRound As Infrastructure.Controls.GARMEREXListbox
+    Friend WithEvents lstRound As GARMEREX.Infrastructure.Controls.GARMEREXListbox
     Friend WithEvents cmdClear As System.Windows.Forms.Button
     Friend WithEvents cmdSelectAll As System.Windows.Forms.Button
 

@@ -65,7 +65,7 @@ Partial Public Class ReportSelectionRound
     ''' </summary>
     Public Function SelectedRoundsInClause() As String
         Dim sb As New System.Text.StringBuilder
-        For Each objCItem As Infrastructure.Controls.CItem In lstRound.SelectedItems
+        For Each objCItem As GARMEREX.Infrastructure.Controls.CItem In lstRound.SelectedItems
             If sb.Length > 0 Then
                 sb.Append(",")
             End If
@@ -81,7 +81,7 @@ Partial Public Class ReportSelectionRound
     ''' </summary>
     Public Function SelectedRounds() As Integer()
         Dim list As New ArrayList
-        For Each objCItem As Infrastructure.Controls.CItem In lstRound.SelectedItems
+        For Each objCItem As GARMEREX.Infrastructure.Controls.CItem In lstRound.SelectedItems
             list.Add(CInt(objCItem.Key))
         Next
         Return CType(list.ToArray(GetType(Integer)), Integer())
@@ -248,7 +248,7 @@ Partial Public Class ReportSelectionRound
         Dim i As Integer
         For i = 0 To nRound.Length - 1
             Dim objTR As BusinessLayer.CTournamentRound
-            objTR = objTRList.Find(nRound(i), BusinessLayer.TPPTournamentRoundFind.TournamentRoundID)
+            objTR = objTRList.Find(nRound(i), BusinessLayer.TPPTournamentRoundFind.ID)
             If Not (objTR Is Nothing) Then
                 lstRound.SelectItem(objTR.TournamentRoundID.ToString, True)
             End If

@@ -105,10 +105,10 @@ Public Class TeamScoringOptions
             If Not m_bHBHOnly Then
                 .AddItem("Best Score", TPPScoringMethod.BestScore.ToString)
             End If
-            .AddItem("Gross + Net (Exclusive)", TPPScoringMethod.GrossNetExclusive.ToString)
-            .AddItem("Gross + Net (Inclusive)", TPPScoringMethod.GrossNetInclusive.ToString)
+            .AddItem("Gross + Net (Exclusive)", TPPScoringMethod.GrossPlusNetE.ToString)
+            .AddItem("Gross + Net (Inclusive)", TPPScoringMethod.GrossPlusNetI.ToString)
             .AddItem("Manual", TPPScoringMethod.Manual.ToString) 'no math
-            .AddItem("Variable Best Ball", TPPScoringMethod.VariableBestBall.ToString)
+            .AddItem("Variable Best Ball", TPPScoringMethod.BestBallVariable.ToString)
             .AddItem("Select Per Round", Nothing) 'for UI only
             ' Best Ball is the default until GetLastScoringType finds a stored method. The items
             ' must exist before FindItem runs there.

@@ -140,7 +140,7 @@ Public Class ctlTeamScoringOptionsPerRound
             For i = 0 To nTournamentRounds.Length - 1
                 ' Every ID in nTournamentRounds must be found in objRounds, because objRound is
                 ' used without a Nothing check.
-                objRound = objRounds.Find(nTournamentRounds(i))
+                objRound = objRounds.Find(nTournamentRounds(i), TPPTournamentRoundFind.ID)
                 szRound = objRound.Description
                 If (szRound Is Nothing) OrElse _
                      szRound.Length = 0 Then
@@ -221,9 +221,9 @@ Public Class ctlTeamScoringOptionsPerRound
                 If Not m_bHBHOnly Then
                     slMap.Add(TPPScoringMethod.BestScore, "Best Score")
                 End If
-                slMap.Add(TPPScoringMethod.VariableBestBall, "Variable Best Ball")
-                slMap.Add(TPPScoringMethod.NetExclusive, "Gross + Net (Exclusive)")
-                slMap.Add(TPPScoringMethod.NetInclusive, "Gross + Net (Inclusive)")
+                slMap.Add(TPPScoringMethod.BestBallVariable, "Variable Best Ball")
+                slMap.Add(TPPScoringMethod.GrossPlusNetE, "Gross + Net (Exclusive)")
+                slMap.Add(TPPScoringMethod.GrossPlusNetI, "Gross + Net (Inclusive)")
                 slMap.Add(TPPScoringMethod.Manual, "Manual")
                 .DataMap = slMap
             End With

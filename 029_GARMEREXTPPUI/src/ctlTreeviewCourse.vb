@@ -65,7 +65,7 @@ Public Class ctlTreeviewCourse
             ' case. For example, Gold (W), White (M) and Blue (M) become Blue (M), White (M), Gold
             ' (W).
             If objTee1.Gender <> objTee2.Gender Then
-                If objTee1.Gender = TPPGender.eMale Then
+                If objTee1.Gender = TPPGender.Male Then
                     Return -1
                 Else
                     Return 1
@@ -80,7 +80,7 @@ Public Class ctlTreeviewCourse
 #Region " Class Data "
     Private m_objCourseClubs As CCourseClubs
     Private m_bShowTees As Boolean = True
-    Private m_nGenderToShow As TPPGender = TPPGender.Both
+    Private m_nGenderToShow As TPPGender = TPPGender.Mixed
     ''' <summary>
     ''' Each node's Tag is one of these single letters followed by the record ID, for example "L"
     ''' and CourseClubID 12 give "L12". The getters read the kind from the first character and the
@@ -111,10 +111,10 @@ Public Class ctlTreeviewCourse
         'Add any initialization after the InitializeComponent() call
 
         'Default Side to Front 9
-        ogSide.Value = TPPSide.Front9.ToString
+        ogSide.Value = TPPSide.Front.ToString
     End Sub
 
-    Public Sub SetupControl(ByVal objCourseClubs As CCourseClubs, Optional ByVal nGenderToShow As TPPGender = TPPGender.Both, Optional ByVal bShowTees As Boolean = True, Optional ByVal bShowSide As Boolean = False)
+    Public Sub SetupControl(ByVal objCourseClubs As CCourseClubs, Optional ByVal nGenderToShow As TPPGender = TPPGender.Mixed, Optional ByVal bShowTees As Boolean = True, Optional ByVal bShowSide As Boolean = False)
         '=========================================================================
         ' This routine populates the tree view with the Course Clubs, Courses and Tees passed in.
         '
@@ -149,9 +149,9 @@ Public Class ctlTreeviewCourse
         ' For any gender other than male or female, szGender stays Nothing and the result is the
         ' name followed by a trailing space.
         Select Case objTee.Gender
-            Case TPPGender.eMale
+            Case TPPGender.Male
                 szGender = "(M)"
-            Case TPPGender.eFemale
+            Case TPPGender.Female
                 szGender = "(W)"
         End Select
 
@@ -240,7 +240,7 @@ Public Class ctlTreeviewCourse
                         For Each objTee In objTees
                             'Display the Tee if the tee is the gender requested.
                             'Display the Tee if the gender requested is Both.
-                            If objTee.Gender = m_nGenderToShow OrElse m_nGenderToShow = TPPGender.Both Then
+                            If objTee.Gender = m_nGenderToShow OrElse m_nGenderToShow = TPPGender.Mixed Then
 
                                 szName = GetTeeName(objTee)
 
@@ -382,13 +382,13 @@ Public Class ctlTreeviewCourse
     Public Property Side() As TPPSide
         Get
             ' ogSide.Value must hold the name of a TPPSide member, and Enum.Parse throws
-            ' otherwise. The constructor sets the default to Front9.
+            ' otherwise. The constructor sets the default to Front.
             Return CType([Enum].Parse(GetType(TPPSide), ogSide.Value), TPPSide)
         End Get
         Set(ByVal Value As TPPSide)
-            ' The option group offers only Front and Back, so Both is ignored and the current
+            ' The option group offers only Front and Back, so Side18 is ignored and the current
             ' choice is kept.
-            If Value <> TPPSide.Both Then
+            If Value <> TPPSide.Side18 Then
                 ogSide.Value = Value.ToString
             End If
         End Set

@@ -60,19 +60,19 @@ Module modTPPClientControls
                 ByVal nRoundTypes As ctlComboboxRound.PopulateRoundTypes) As Boolean
 
         Select Case objTR.RoundType
-            ' A round type is listed only when its flag bit is set in nRoundTypes. Several kinds
-            ' map to the single Round flag.
-            Case TPPRoundTypes.LinearScoring, TPPRoundTypes.Match, _
-            TPPRoundTypes.Stroke, TPPRoundTypes.Nassau
-                Return CInt(nRoundTypes And ctlComboboxRound.PopulateRoundTypes.Round) >= 1
-            Case TPPRoundTypes.Practice
-                Return CInt(nRoundTypes And ctlComboboxRound.PopulateRoundTypes.Practice) >= 1
-            Case TPPRoundTypes.Qualification
-                Return CInt(nRoundTypes And ctlComboboxRound.PopulateRoundTypes.Qualification) >= 1
-            Case TPPRoundTypes.QualificationStroke
-                Return CInt(nRoundTypes And ctlComboboxRound.PopulateRoundTypes.StrokeQualification) >= 1
-            Case TPPRoundTypes.QualificationStableford
-                Return CInt(nRoundTypes And ctlComboboxRound.PopulateRoundTypes.StablefordQualification) >= 1
+            ' A round type is listed only when its flag bit is set in nRoundTypes. The stroke
+            ' kinds (Stableford, Chicago, College) map to the single Stroke flag.
+            Case BusinessLayer.TPPRoundTypes.Stroke, BusinessLayer.TPPRoundTypes.Stableford, _
+            BusinessLayer.TPPRoundTypes.Chicago, BusinessLayer.TPPRoundTypes.College
+                Return CInt(nRoundTypes And ctlComboboxRound.PopulateRoundTypes.Stroke) >= 1
+            Case BusinessLayer.TPPRoundTypes.Match
+                Return CInt(nRoundTypes And ctlComboboxRound.PopulateRoundTypes.Match) >= 1
+            Case BusinessLayer.TPPRoundTypes.RoundRobin
+                Return CInt(nRoundTypes And ctlComboboxRound.PopulateRoundTypes.RoundRobin) >= 1
+            Case BusinessLayer.TPPRoundTypes.League
+                Return CInt(nRoundTypes And ctlComboboxRound.PopulateRoundTypes.LeaguePlay) >= 1
+            Case BusinessLayer.TPPRoundTypes.CupMatch
+                Return CInt(nRoundTypes And ctlComboboxRound.PopulateRoundTypes.CupMatch) >= 1
             Case Else
                 ' Any round type not named above is never listed, whatever flags are set.
                 Return False
@@ -197,7 +197,7 @@ Module modTPPClientControls
         Dim nValue As TPPScoringMethod = GetScoringMethodFromString(szValue)
 
         Select Case nValue
-            Case TPPScoringMethod.FourBallStableford, TPPScoringMethod.FourBallNet
+            Case TPPScoringMethod.BestBall, TPPScoringMethod.BestScore
                 Return True
             Case Else
                 Return False

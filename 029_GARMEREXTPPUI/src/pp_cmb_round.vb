@@ -221,7 +221,7 @@ Public Class ctlComboboxRound
                 Case -1
                     Return Nothing
                 Case Else
-                    Return objRounds.Find(lngTRID, TPPTournamentRoundFind.TournamentRoundID)
+                    Return objRounds.Find(lngTRID, TPPTournamentRoundFind.ID)
             End Select
         End If
     End Function
@@ -273,7 +273,7 @@ Public Class ctlComboboxMatchRound
             ' Returns Nothing when nothing is selected or no collection is set.
             If Me.SelectedIndex > -1 AndAlso Not m_objMatchGroupRounds Is Nothing Then
                 Dim lngMGRID As Integer = Integer.Parse(Me.Value)
-                Dim objMGR As CMatchGroupRound = m_objMatchGroupRounds.Find(lngMGRID, TPPMatchGroupRoundFind.MatchGroupRoundID)
+                Dim objMGR As CMatchGroupRound = m_objMatchGroupRounds.Find(lngMGRID, TPPMatchGroupRoundFind.ID)
 
                 Return objMGR
             End If

@@ -10,10 +10,10 @@ Public Class frmScoringOptions
         Me.InitializeComponent()
         Dim bUseTieBreakMethodEnum As Boolean = True
 
-        ' Ranges are read only when the method is CountBackRanges. A single range of 1 to 1 using
-        ' CountBack is treated as CountBackAll, so those earlier setups still produce the same
-        ' reports.
-        If nTieBreakMethod = Infrastructure.TPPTieBreakMethod.CountBackRanges AndAlso objTieBreakRanges.Count = 1 Then
+        ' Ranges are read only when the method is Ranges. A single range of 1 to 1 using
+        ' CardMatch is treated as CardMatch over the entire field, so those earlier setups still
+        ' produce the same reports.
+        If nTieBreakMethod = Infrastructure.TPPTieBreakMethod.Ranges AndAlso objTieBreakRanges.Count = 1 Then
             'Also, if the  tie break method is count back ranges AND it is only one, check to see if it is 1,1,count back all (to determine if this was initially set up from
             'option 3)
             'This allows people who set up inc/exc men in a previous version to continue getting their reports properly.
@@ -22,13 +22,13 @@ Public Class frmScoringOptions
 
             'old client 3 assumed that when using option 1 with tiebreak method of count back all, this used the count back ranges and only one entry
             'that was the count back all.  Thus, check to make sure this is trying to mimic insidecaddie 3
-            bUseTieBreakMethodEnum = Not (objRange.EndPosition = 1 And objRange.StartPosition = 1 And objRange.TieBreakMethod = Infrastructure.TPPTieBreakMethod.CountBack)
+            bUseTieBreakMethodEnum = Not (objRange.EndPosition = 1 And objRange.StartPosition = 1 And objRange.TieBreakMethod = Infrastructure.TPPTieBreakMethod.CardMatch)
             objRange = Nothing
         End If
 
         If Not bUseTieBreakMethodEnum Then
             'Assumes this is a Count back all
-            SetupForm(objTournament, szApplicationName, objTeamGroup, objFlightGroup, objRoundList, nScoreType, PostProcess.TPPTieBreakMethod.CountBackAll, objMaxRound, nGrossNetInfo)
+            SetupForm(objTournament, szApplicationName, objTeamGroup, objFlightGroup, objRoundList, nScoreType, PostProcess.TPPTieBreakMethod.CardMatch, objMaxRound, nGrossNetInfo)
         Else
             ' This cast keeps the numeric value, so both TPPTieBreakMethod enums must give each
             ' method the same underlying value.
@@ -97,16 +97,16 @@ Private Function ScoringTeamOptions(ByVal nTournamentRoundID() As Integer, ByVal
 
         cbo = Me.cboTypeOfScore
         ' GrossOnly or NetOnly shows six gross/net-specific choices, with keys such as
-        ' "Scoring:GrossOnly". GrossAndNet shows three combined choices.
+        ' "GrossNet:GrossOnly". GrossAndNet shows three combined choices.
         If nGrossNet <> GroupScoringGrossNetInfo.GrossAndNet Then
-            cbo.AddItem("Gross", String.Format(mc_szGroupScoringFormat, Infrastructure.TPPScoreType.Scoring.ToString, GroupScoringGrossNetInfo.GrossOnly.ToString))
-            cbo.AddItem("Net", String.Format(mc_szGroupScoringFormat, Infrastructure.TPPScoreType.Scoring.ToString, GroupScoringGrossNetInfo.NetOnly.ToString))
+            cbo.AddItem("Gross", String.Format(mc_szGroupScoringFormat, Infrastructure.TPPScoreType.GrossNet.ToString, GroupScoringGrossNetInfo.GrossOnly.ToString))
+            cbo.AddItem("Net", String.Format(mc_szGroupScoringFormat, Infrastructure.TPPScoreType.GrossNet.ToString, GroupScoringGrossNetInfo.NetOnly.ToString))
             cbo.AddItem("Stableford - Gross", String.Format(mc_szGroupScoringFormat, Infrastructure.TPPScoreType.Stableford.ToString, GroupScoringGrossNetInfo.GrossOnly.ToString))
             cbo.AddItem("Stableford - Net", String.Format(mc_szGroupScoringFormat, Infrastructure.TPPScoreType.Stableford.ToString, GroupScoringGrossNetInfo.NetOnly.ToString))
             cbo.AddItem("Chicago - Gross", String.Format(mc_szGroupScoringFormat, Infrastructure.TPPScoreType.Chicago.ToString, GroupScoringGrossNetInfo.GrossOnly.ToString))
             cbo.AddItem("Chicago - Net", String.Format(mc_szGroupScoringFormat, Infrastructure.TPPScoreType.Chicago.ToString, GroupScoringGrossNetInfo.NetOnly.ToString))
         Else
-            cbo.AddItem("Gross/Net", Infrastructure.TPPScoreType.Scoring.ToString)
+            cbo.AddItem("Gross/Net", Infrastructure.TPPScoreType.GrossNet.ToString)
             cbo.AddItem("Stableford", Infrastructure.TPPScoreType.Stableford.ToString)
             cbo.AddItem("Chicago", Infrastructure.TPPScoreType.Chicago.ToString)
         End If
@@ -194,11 +194,11 @@ Private Function ScoringTeamOptions(ByVal nTournamentRoundID() As Integer, ByVal
 
         If objMaxRound Is Nothing Then
             If objTeamGroup Is Nothing Then
-                Me.rssRound.RoundList(m_objTournament, objRounds, True, True, True, True, GARMEREX.TPP.UI.TPPScoringExists.DontCare, Nothing, True)
+                Me.rssRound.RoundList(m_objTournament, objRounds, True, True, True, True, GARMEREX.TPP.UI.TPPScoringExists.AllRounds, Nothing, True)
             Else
-                ' With a team group, the list is limited by MustToDo for that group. Without one,
-                ' scoring existence does not matter.
-                Me.rssRound.RoundList(m_objTournament, objRounds, True, True, True, True, GARMEREX.TPP.UI.TPPScoringExists.MustToDo, objTeamGroup, True)
+                ' With a team group, the list is limited to rounds scored for that group. Without
+                ' one, scoring existence does not matter.
+                Me.rssRound.RoundList(m_objTournament, objRounds, True, True, True, True, GARMEREX.TPP.UI.TPPScoringExists.Team, objTeamGroup, True)
             End If
         Else
             'Make arraylist of the tournament rounds before the max round
@@ -213,9 +213,9 @@ Private Function ScoringTeamOptions(ByVal nTournamentRoundID() As Integer, ByVal
 
             'Get the round list
             If objTeamGroup Is Nothing Then
-                Me.rssRound.RoundList(m_objTournament, objTournamentRounds, True, True, True, True, GARMEREX.TPP.UI.TPPScoringExists.DontCare, Nothing, True)
+                Me.rssRound.RoundList(m_objTournament, objTournamentRounds, True, True, True, True, GARMEREX.TPP.UI.TPPScoringExists.AllRounds, Nothing, True)
             Else
-                Me.rssRound.RoundList(m_objTournament, objTournamentRounds, True, True, True, True, GARMEREX.TPP.UI.TPPScoringExists.MustToDo, objTeamGroup, True)
+                Me.rssRound.RoundList(m_objTournament, objTournamentRounds, True, True, True, True, GARMEREX.TPP.UI.TPPScoringExists.Team, objTeamGroup, True)
             End If
         End If
 
@@ -250,16 +250,16 @@ Private Function ScoringTeamOptions(ByVal nTournamentRoundID() As Integer, ByVal
     End Sub
 
     ''' <summary>
-    ''' CountBack and CountBackRanges are removed by their enum names. A method passed in as either
+    ''' CardMatch1stOnly and Ranges are removed by their enum names. A method passed in as either
     ''' of them has no matching item when SetupForm sets the value, which is why the first
-    ''' constructor maps the single legacy range to CountBackAll.
+    ''' constructor maps the single legacy range to CardMatch.
     ''' </summary>
     Public Sub PopulateTieBreakMethod(ByVal cbo As GARMEREXComboBox)
         With cbo
             .LoadFromEnum(GetType(PostProcess.TPPTieBreakMethod), True)
             'only allow count back all and count back ranges
-            .RemoveItem(PostProcess.TPPTieBreakMethod.CountBack.ToString)
-            .RemoveItem(PostProcess.TPPTieBreakMethod.CountBackRanges.ToString)
+            .RemoveItem(PostProcess.TPPTieBreakMethod.CardMatch1stOnly.ToString)
+            .RemoveItem(PostProcess.TPPTieBreakMethod.Ranges.ToString)
             .SelectedIndex = 0
         End With
 

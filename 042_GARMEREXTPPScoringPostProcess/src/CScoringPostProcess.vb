@@ -641,7 +641,7 @@ Public Class CScoringPostProcess
             'Cutwire and withdrawn people ... add them if they are defunct.
             For Each objRound As CRound In objRounds
                 ' Every round in objRounds must be found in objTRounds.
-                Dim objRoundDefunct As CTournamentRound = objTRounds.Find(objRound.TournamentRoundID, TPPTournamentRoundFind.TournamentRoundID)
+                Dim objRoundDefunct As CTournamentRound = objTRounds.Find(objRound.TournamentRoundID, TPPTournamentRoundFind.ID)
                 If objRoundDefunct.Round < nRound Then
                     adrSource = dtTableSource.Select(String.Format("Round = {0} and StatusID > 1", objRoundDefunct.Round))
                     For Each drSource In adrSource
@@ -780,7 +780,7 @@ Public Class CScoringPostProcess
             drDestTotal = dtTotal.NewRow
 
             'Get the Side.
-            eSideGolfer = TPPSide.Both
+            eSideGolfer = TPPSide.Side18
             ' Side comes from the row itself when it has a Side column, otherwise from team
             ' member rows with the same TeamID and Round. Both or Front from any member wins
             ' at once, Back is used only when no member has Both or Front, and other values
@@ -793,7 +793,7 @@ Public Class CScoringPostProcess
                     For Each drSide In adrAvailableSides
                         eSideRow = drSide(mc_szColumnSide)
                         Select Case eSideRow
-                            Case TPPSide.Both, TPPSide.Front
+                            Case TPPSide.Side18, TPPSide.Front
                                 eSideGolfer = eSideRow
                                 Exit For
                             Case TPPSide.Back
@@ -987,13 +987,13 @@ Public Class CScoringPostProcess
     Public Shared Function GetScoringDataTable(ByVal dsScoring As DataSet, ByVal bGross As Boolean, ByVal bTeams As Boolean, ByVal nScoreType As TPPScoreType) As DataTable
         If bGross Then
             If bTeams Then
-                If nScoreType = TPPScoreType.Gross Then
+                If nScoreType = TPPScoreType.GrossNet Then
                     Return dsScoring.Tables.Item(ScoringTableTeamGross)
                 Else
                     Return dsScoring.Tables.Item(ScoringTableTeamGrossStableford)
                 End If
             Else
-                If nScoreType = TPPScoreType.Gross Then
+                If nScoreType = TPPScoreType.GrossNet Then
                     Return dsScoring.Tables.Item(ScoringTablePlayerGross)
                 Else
                     Return dsScoring.Tables.Item(ScoringTablePlayerGrossStableford)
@@ -1001,13 +1001,13 @@ Public Class CScoringPostProcess
             End If
         Else
             If bTeams Then
-                If nScoreType = TPPScoreType.Gross Then
+                If nScoreType = TPPScoreType.GrossNet Then
                     Return dsScoring.Tables.Item(ScoringTableTeamNet)
                 Else
                     Return dsScoring.Tables.Item(ScoringTableTeamNetStableford)
                 End If
             Else
-                If nScoreType = TPPScoreType.Gross Then
+                If nScoreType = TPPScoreType.GrossNet Then
                     Return dsScoring.Tables.Item(ScoringTablePlayerNet)
                 Else
                     Return dsScoring.Tables.Item(ScoringTablePlayerNetStableford)
@@ -1027,7 +1027,7 @@ Public Class CScoringPostProcess
     Public Function RunScoringSkins(ByVal bTeam As Boolean, ByVal objRounds As CRounds, _
         Optional ByVal nTeamGroupID As Integer = 0, Optional ByVal nFlightGroupID As Integer = 0) As DataSet
 
-        Dim objScoring As New CTournamentScores(objRounds, TPPScoreType.Gross)
+        Dim objScoring As New CTournamentScores(objRounds, TPPScoreType.GrossNet)
         AddHandler objScoring.ProgressChanged, AddressOf ScoringProgressChanged
         If nFlightGroupID > 0 Then
             objScoring.FlightGroupID = nFlightGroupID
@@ -1060,14 +1060,14 @@ Public Class CScoringPostProcess
         Dim objRounds2 As CTournamentRounds = objTournament.Rounds
         ' The last entry of objRounds is taken as the latest round; its Round number limits
         ' the subtotal tables.
-        objRound = objRounds2.Find(CType(objRounds.Item(objRounds.Count - 1), CRound).TournamentRoundID, TPPTournamentRoundFind.TournamentRoundID)
+        objRound = objRounds2.Find(CType(objRounds.Item(objRounds.Count - 1), CRound).TournamentRoundID, TPPTournamentRoundFind.ID)
         ' CardMatch sets nothing here, CardMatch1stOnly adds a tie range for first place only,
         ' and every other method is passed on as it is.
         Select Case nTieBreak
             Case TPPTieBreakMethod.CardMatch
             Case TPPTieBreakMethod.CardMatch1stOnly
                 Dim objHash As New CTieBreakRanges
-                objHash.Add(1, 1, GARMEREX.TPP.Infrastructure.TPPTieBreakMethod.TieCharacter)
+                objHash.Add(1, 1, GARMEREX.TPP.Infrastructure.TPPTieBreakMethod.CardMatch)
                 objScoring.TieBreakRanges = objHash
             Case Else
                 objScoring.TieBreakMethod = nTieBreak
@@ -1083,7 +1083,7 @@ Public Class CScoringPostProcess
         If bTeam Then
             objScoring.TeamGroupID = nTeamGroupID
         End If
-        objScoring.TieBreakOption = TPPTieBreakOptions.DoTieBreakDataCalculation
+        objScoring.TieBreakOption = TPPTieBreakOptions.SubTotalAndTotal
         objScoring.HandicapMethod = nHandicapMethod
         objScoring.RoundInProgress = bRoundInProgress
         Dim dsDB As DataSet = objScoring.GetTournamentScores
@@ -1134,7 +1134,7 @@ Public Class CScoringPostProcess
         Dim dsScoring As DataSet
         Dim dtNewspaper, dtNewspaperPlayer As DataTable
         Dim objTRounds As CTournamentRounds = objTournament.Rounds
-        Dim objTRound As CTournamentRound = objTRounds.Find(CType(objRounds.Item(objRounds.Count - 1), CRound).TournamentRoundID, TPPTournamentRoundFind.TournamentRoundID)
+        Dim objTRound As CTournamentRound = objTRounds.Find(CType(objRounds.Item(objRounds.Count - 1), CRound).TournamentRoundID, TPPTournamentRoundFind.ID)
         ' bMultiple is always True, so the Round tables needed for the score lines exist.
         dsScoring = RunScoring(objTournament, bTeam, bFlighted, True, nHandicapMethod, nScoreType, nTieBreak, nLeaderboard, objRounds, nTeamGroupID, nLeaderboardValue, nFlightGroupID, bPairing, bESCRequired, bRoundInProgress, bIncludeStatusedPlayers)
         dtNewspaper = NewspaperBuildTable(False, bTeam, objTRound.Round, (objRounds.Count > 1), True, dsScoring, nScoreType)
@@ -1347,7 +1347,7 @@ Public Class CScoringPostProcess
         ' The round used to pick players is the one with the highest Round number, whatever
         ' order objRounds holds.
         For Each objRoundFind In objRounds
-            objTRound = objTRounds.Find(objRoundFind.TournamentRoundID, TPPTournamentRoundFind.TournamentRoundID)
+            objTRound = objTRounds.Find(objRoundFind.TournamentRoundID, TPPTournamentRoundFind.ID)
             If objRound Is Nothing Then
                 objRound = objTRound
             ElseIf objTRound IsNot Nothing AndAlso objRound.Round < objTRound.Round Then
@@ -1357,7 +1357,7 @@ Public Class CScoringPostProcess
 
         ' A single-round gross individual run is used so that the HBH table holds
         ' GrossScoreHoleRaw and NetScoreHoleRaw per hole for each player.
-        Dim dsFinal As DataSet = RunScoring(objTournament, False, bFlighted, False, Nothing, TPPScoreType.Gross, nTieBreak, TPPScoringLeaderboard.None, objRounds, 0, 0, nFlightGroupID, False, False, bRoundInProgress, False)
+        Dim dsFinal As DataSet = RunScoring(objTournament, False, bFlighted, False, Nothing, TPPScoreType.GrossNet, nTieBreak, TPPScoringLeaderboard.None, objRounds, 0, 0, nFlightGroupID, False, False, bRoundInProgress, False)
         Dim ea As New TPPScoringProgressEventArgs("Building Ringer...", 0)
         ScoringProgressChanged(Me, ea)
 
@@ -1423,7 +1423,7 @@ Public Class CScoringPostProcess
             dvHBH = New DataView(dtBHB)
             ' Holes outside nBallStart..nBallEnd are not scored.
             Select Case nSide
-                Case TPPSide.Both
+                Case TPPSide.Side18
                     nBallStart = 1
                     nBallEnd = 18
                 Case TPPSide.Back
@@ -1820,7 +1820,7 @@ Public Class CScoringPostProcess
                             If objRounds.Count > 1 Then
                                 For Each objRound In objRounds
                                     If objRound.TournamentRoundID <> objCutRound.TournamentRoundID Then
-                                        objTRound = objTRounds.Find(objRound.TournamentRoundID, TPPTournamentRoundFind.TournamentRoundID)
+                                        objTRound = objTRounds.Find(objRound.TournamentRoundID, TPPTournamentRoundFind.ID)
                                         drRoundOther = dtPrevious.Rows.Find(New Object() {drCurrent(szIDColumn), objTRound.Round})
                                         If Convert.ToInt32(drRoundOther(mc_szHolesComplete)) < CType(objTRound.RoundLength, Integer) Then
                                             bProjectedCut = False
@@ -1866,7 +1866,7 @@ Public Class CScoringPostProcess
 
         ' Gross lists run low to high. Chicago and Stableford, where more points are better,
         ' run high to low.
-        objCutSort = New CutScoreSort(nScoreType = TPPScoreType.Gross)
+        objCutSort = New CutScoreSort(nScoreType = TPPScoreType.GrossNet)
         objArrayList.Sort(objCutSort)
         drNew = dtResult.NewRow
         drNew("TournamentID") = objTournament.TournamentID
@@ -1908,11 +1908,11 @@ Public Class CScoringPostProcess
             ' over the selected rounds, so all golfers are measured against that par. Chicago
             ' subtracts the quota, and Stableford shows the points themselves.
             Select Case nScoreType
-                Case TPPScoreType.Gross
+                Case TPPScoreType.GrossNet
                     If dtCurrent.Rows.Count > 0 Then
                         Dim dtPreData As DataTable = dsData.Tables.Item(ScoringTablePlayerGrossRound)
                         Dim nIplayer As Integer = Convert.ToInt32(dtPreData.Rows.Item(0)(mc_szIDPlayer))
-                        Dim objPlayer As CTournamentPlayer = objTournament.Players.Find(nIplayer, TPPTournamentPlayerFind.TournamentPlayerID)
+                        Dim objPlayer As CTournamentPlayer = objTournament.Players.Find(nIplayer, TPPTournamentPlayerFind.ID)
                         nToPar = TotalTournamentPar(objPlayer, objRounds)
                         nToPar = nScore - nToPar
                     Else
@@ -1990,7 +1990,7 @@ Public Class CScoringPostProcess
                         ' Stroke play averages strokes. Every other score type averages
                         ' points: a 5 on a par 4 counts as objStableford.Points(1). Holes
                         ' missing from the course list are skipped.
-                        If nScoreType = TPPScoreType.Gross Then
+                        If nScoreType = TPPScoreType.GrossNet Then
                             'STROKE PLAY Cut.
                             objCourseAvgs.AddScore(nHoleRaw, nScoreRawSpecific)
                         Else
@@ -2039,7 +2039,7 @@ Public Class CScoringPostProcess
         objStableford = objTournament.Stableford
         Dim szColumnPrefix As String
         For Each objRound As CRound In objRounds
-            objTRound = objTRounds.Find(objRound.TournamentRoundID, TPPTournamentRoundFind.TournamentRoundID)
+            objTRound = objTRounds.Find(objRound.TournamentRoundID, TPPTournamentRoundFind.ID)
             If objCutRound Is Nothing Then
                 objCutRound = objTRound
             Else

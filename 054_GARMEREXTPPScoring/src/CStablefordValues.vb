@@ -19,9 +19,9 @@ Public Class CStablefordValues
         Dim nNdx As Integer
 
         For nNdx = 0 To 8
-            ' Default is slot minus 2, floored at 0: indexes -4 to -2 get 0, -1 gets 1, rising
-            ' to 6 at index 4.
-            m_nStableford(nNdx) = CInt(IIf(nNdx - 2 > 0, nNdx - 2, 0))
+            ' Default is 6 minus slot, floored at 0: index -4 gets 6, par (index 0) gets 2 and
+            ' indexes 2 to 4 get 0.
+            m_nStableford(nNdx) = CInt(IIf(6 - nNdx > 0, 6 - nNdx, 0))
         Next nNdx
 
     End Sub

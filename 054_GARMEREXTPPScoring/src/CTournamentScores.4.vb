@@ -239,11 +239,11 @@ Partial Public Class CTournamentScores
             m_nStableford = objStableFordValuesTemp.GetValues
             objStableFordValuesTemp = Nothing
         Else
-            ' Default Stableford points are max(index - 2, 0) for indexes 0..8, giving
-            ' 0,0,0,1,2,3,4,5,6. A hole at ToPar 0 (index 4) is worth 2. m_nStableford must
+            ' Default Stableford points are max(6 - index, 0) for indexes 0..8, giving
+            ' 6,5,4,3,2,1,0,0,0. A hole at ToPar 0 (index 4) is worth 2. m_nStableford must
             ' already hold at least 9 slots, because it is not allocated here.
             For nTemp = 0 To 8
-                m_nStableford(nTemp) = CType(IIf((nTemp - 2) > 0, nTemp - 2, 0), Integer)
+                m_nStableford(nTemp) = CType(IIf((6 - nTemp) > 0, 6 - nTemp, 0), Integer)
             Next
 
             ' Stableford values.

@@ -4178,10 +4178,10 @@ Public Class ScoreCalculator
         Dim i As Int32
         Dim nCalcIndex As Int32
 
-        ' Sums from one hole before the end of the round through m_nHoles; for an 18-hole round
-        ' that is holes 17 and 18. The sum is capped at NoScore so a round with an X hole keeps
-        ' the marker.
-        nCalcIndex = m_nRoundLength - 1
+        ' Sums the playoff holes, which follow the round's holes, through m_nHoles; for an
+        ' 18-hole round that is hole 19 on. The sum is capped at NoScore so a round with an X
+        ' hole keeps the marker.
+        nCalcIndex = m_nRoundLength + 1
 
         For i = nCalcIndex To m_nHoles
             If hmScore.GetUpperBound(0) >= i Then
