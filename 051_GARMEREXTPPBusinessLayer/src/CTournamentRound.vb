@@ -450,7 +450,7 @@ Public Class CTournamentRound
                     parms.Add("@nRound", m_nRound)
                     parms.Add("@nMenTournamentTeeID", MenTourTee)
                     parms.Add("@nWomenTournamentTeeID", WomenTourTee)
-                    parms.Add("@nMenSide ", m_nMenSide)
+                    parms.Add("@nMenSide", m_nMenSide)
                     parms.Add("@nWomenSide", m_nWomenSide)
                     parms.Add("@nRoundLength", SqlDbType.Int)
                     'Do not write special values to the db, Other value is in nRoundLengthOther szParent field
