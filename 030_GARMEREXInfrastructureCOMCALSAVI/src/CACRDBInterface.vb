@@ -114,11 +114,19 @@ Public Class CACRDBInterface
     ''' Returns Nothing when no engine is loaded or the list is empty.
     ''' </summary>
     Public Function ACRDBCourseList() As CALSAVIACourseInformation()
+        Return CourseList(m_objACRDB, m_objType)
+    End Function
+
+    ''' <summary>
+    ''' The course walk shared with CEOInterface.EOCourseList: both engines answer GetCourseList
+    ''' and GetClubFromID.
+    ''' </summary>
+    Friend Shared Function CourseList(ByVal objEngine As Object, ByVal objType As Type) As CALSAVIACourseInformation()
         Dim ary2d As Object(,)
         Dim aryCourses() As CALSAVIACourseInformation
-        If m_objACRDB IsNot Nothing Then
+        If objEngine IsNot Nothing Then
             Dim obj As Object
-            obj = ACRDBObjectMethod("GetCourseList")
+            obj = Common.CallObjectMethod(objEngine, objType, "GetCourseList")
             ary2d = CType(obj, Object(,))
             If Not (ary2d Is Nothing) AndAlso ary2d.Length > 0 Then
                 ' Fields run along the first dimension and courses along the second, so the
@@ -138,7 +146,7 @@ Public Class CACRDBInterface
                         .FullName = Convert.ToString(ary2d(CInt(ACRDBCourseColumns.CourseName), i))
                         If .CourseClubID <> dtClubCurrent Then
                             dtClubCurrent = .CourseClubID
-                            objClub = ACRDBObjectMethod("GetClubFromID", dtClubCurrent)
+                            objClub = Common.CallObjectMethod(objEngine, objType, "GetClubFromID", dtClubCurrent)
                         End If
                         ' When the club is not found, ClubName and CourseName stay Nothing.
                         If Not (objClub Is Nothing) Then
@@ -166,10 +174,17 @@ Public Class CACRDBInterface
     ''' Nothing when the club, its courses, the course or its tees cannot be found.
     ''' </summary>
     Public Function ACRDBTeeList(ByVal CourseClubID As Integer, ByVal nCourseID As Integer) As CALSAVIATeeInformation()
+        Return TeeList(m_objACRDB, m_objType, CourseClubID, nCourseID)
+    End Function
+
+    ''' <summary>
+    ''' The tee walk shared with CEOInterface.EOTeeList.
+    ''' </summary>
+    Friend Shared Function TeeList(ByVal objEngine As Object, ByVal objType As Type, ByVal CourseClubID As Integer, ByVal nCourseID As Integer) As CALSAVIATeeInformation()
         Dim objClub As Object
         Dim aryCALSAVIATees() As CALSAVIATeeInformation
 
-        objClub = ACRDBObjectMethod("GetClubFromID", CourseClubID)
+        objClub = Common.CallObjectMethod(objEngine, objType, "GetClubFromID", CourseClubID)
         If objClub IsNot Nothing Then
             Dim objCx As Object
             objCx = Common.CallObjectProperty(objClub, "CoursesObject")

@@ -166,6 +166,26 @@ Public Class CEOInterface
     End Function
 
     ''' <summary>
+    ''' Name of the club at that 1-based position of the engine's Clubs collection; Nothing when
+    ''' there is no such club.
+    ''' </summary>
+    Public Function EOGetClubName(ByVal nClub As Integer) As String
+        Dim objClub As Object = Common.CallObjectPropertyWithParam(EOObjectProperty("Clubs"), "Item", nClub)
+        If objClub IsNot Nothing Then
+            Return Convert.ToString(Common.CallObjectProperty(objClub, "ClubName"))
+        End If
+        Return Nothing
+    End Function
+
+    Public Function EOCourseList() As CALSAVIACourseInformation()
+        Return CACRDBInterface.CourseList(m_objEO, m_objEOType)
+    End Function
+
+    Public Function EOTeeList(ByVal CourseClubID As Integer, ByVal nCourseID As Integer) As CALSAVIATeeInformation()
+        Return CACRDBInterface.TeeList(m_objEO, m_objEOType, CourseClubID, nCourseID)
+    End Function
+
+    ''' <summary>
     ''' Returns Nothing when no engine is loaded. The CType throws if PlayerListTPP returns
     ''' anything other than a two-dimensional Object array.
     ''' </summary>

@@ -762,7 +762,7 @@ Public Class CScoringPostProcess
                     ' Hole1..HoleN, HoleX and HoleUsed columns belong only in the HBH table.
                     ' HolesComplete also starts with "Hole" and is kept by name.
                     If Not .ColumnName.StartsWith(mc_szColumnHole) OrElse String.Compare(.ColumnName, mc_szHolesComplete, True) = 0 Then
-                        dtTotal.Columns.Add(New DataColumn(.ColumnName, .GetType))
+                        dtTotal.Columns.Add(New DataColumn(.ColumnName, .DataType))
                     End If
                 End With
             Next

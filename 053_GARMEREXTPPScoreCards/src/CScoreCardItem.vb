@@ -95,7 +95,7 @@ Friend Class CScorecardRowItemEditor
     ''' </summary>
     Public Overrides Function GetEditStyle(ByVal context As System.ComponentModel.ITypeDescriptorContext) As System.Drawing.Design.UITypeEditorEditStyle
         ' Use modal style
-        Return Drawing.Design.UITypeEditorEditStyle.Modal
+        Return System.Drawing.Design.UITypeEditorEditStyle.Modal
     End Function
 End Class
 #End Region

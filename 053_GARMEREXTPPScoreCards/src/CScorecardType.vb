@@ -119,12 +119,12 @@ Friend Class CScorecardType
             ' So we're going to name files based on the name of the form
             Dim szTmp As String = Me.m_szName ' This is our work area
             Dim c As Char
-            For Each c In IO.Path.InvalidPathChars
+            For Each c In System.IO.Path.InvalidPathChars
                 szTmp = szTmp.Replace(c, "_")
             Next
-            szTmp = szTmp.Replace(IO.Path.VolumeSeparatorChar, "_")
-            szTmp = szTmp.Replace(IO.Path.PathSeparator, "_")
-            szTmp = szTmp.Replace(IO.Path.DirectorySeparatorChar, "_")
+            szTmp = szTmp.Replace(System.IO.Path.VolumeSeparatorChar, "_")
+            szTmp = szTmp.Replace(System.IO.Path.PathSeparator, "_")
+            szTmp = szTmp.Replace(System.IO.Path.DirectorySeparatorChar, "_")
             ' For now we're going to go with scorecard_xxx.xml
             Me.m_szFile = String.Format("scorecard_{0}.xml", szTmp)
         End Set
@@ -392,7 +392,7 @@ Friend Class CScorecardType
                 .Formatting = Formatting.Indented
                 .WriteStartElement("Scorecard")
                 .WriteStartElement("Version")
-                .WriteElementString("VersionNumber", Xml.XmlConvert.ToString(1.0F))
+                .WriteElementString("VersionNumber", System.Xml.XmlConvert.ToString(1.0F))
                 .WriteEndElement()
                 For Each objBase In objCard.ScoreCardItems
                     objBase.ToXML(writer)
@@ -408,7 +408,7 @@ Friend Class CScorecardType
     Public Sub SaveScorecard(ByVal objCard As CScoreCard)
         Dim objStream As StreamWriter
         ' Overwrites the layout file (append False).
-        objStream = New StreamWriter(IO.Path.Combine(Me.m_szPath, Me.m_szFile), False)
+        objStream = New StreamWriter(System.IO.Path.Combine(Me.m_szPath, Me.m_szFile), False)
         SaveScorecardToStream(objCard, objStream)
         objStream.Close()
     End Sub
@@ -449,8 +449,8 @@ Friend Class CScorecardType
     ''' </summary>
     Public Function GetStructureDataset() As DataSet
         Dim ds As New DataSet
-        Dim szFile As String = IO.Path.Combine(Me.m_szPath, Me.m_szFile)
-        If IO.File.Exists(szFile) Then
+        Dim szFile As String = System.IO.Path.Combine(Me.m_szPath, Me.m_szFile)
+        If System.IO.File.Exists(szFile) Then
             ds.ReadXml(szFile)
         End If
         Return ds

@@ -159,8 +159,8 @@ Friend Class CScorecardTypes
         Dim ds As DataSet
         Dim dt As DataTable ' This will only be the physical data we're interested in versus version
         If Me.m_szPath IsNot Nothing Then
-            Dim szFileName As String = IO.Path.Combine(Me.m_szPath, Me.m_szFile)
-            If IO.File.Exists(szFileName) Then
+            Dim szFileName As String = System.IO.Path.Combine(Me.m_szPath, Me.m_szFile)
+            If System.IO.File.Exists(szFileName) Then
                 ds = New DataSet()
                 ' Now we need to load it from disk.
                 ds.ReadXml(szFileName)
@@ -249,9 +249,9 @@ Friend Class CScorecardTypes
     ''' </summary>
     Protected Overrides Sub RemoveItem(ByVal objItem As Object)
         Dim objCard As CScorecardType = CType(objItem, CScorecardType)
-        Dim szFileName As String = IO.Path.Combine(Me.m_szPath, objCard.File)
-        If IO.File.Exists(szFileName) Then
-            IO.File.Delete(szFileName)
+        Dim szFileName As String = System.IO.Path.Combine(Me.m_szPath, objCard.File)
+        If System.IO.File.Exists(szFileName) Then
+            System.IO.File.Delete(szFileName)
         End If
     End Sub
 
@@ -277,7 +277,7 @@ Friend Class CScorecardTypes
         With writer
             .WriteStartElement("Scorecards")
             .WriteStartElement("Version")
-            .WriteElementString("VersionNumber", Xml.XmlConvert.ToString(Me.m_nVersion))
+            .WriteElementString("VersionNumber", System.Xml.XmlConvert.ToString(Me.m_nVersion))
             .WriteEndElement()
             Dim objCard As CScorecardType
             For Each objCard In Me
@@ -286,13 +286,13 @@ Friend Class CScorecardTypes
                 .WriteElementString("File", objCard.File)
                 'I want to display this on the win form - 8/13/2006
                 .WriteElementString("Description", objCard.Description)
-                .WriteElementString("ValidIndividual", Xml.XmlConvert.ToString(objCard.IsValid(ScoreCardScoreCardGroup.Individual)))
-                .WriteElementString("ValidPairingGroup", Xml.XmlConvert.ToString(objCard.IsValid(ScoreCardScoreCardGroup.PairingGroup)))
-                .WriteElementString("ValidTeam", Xml.XmlConvert.ToString(objCard.IsValid(ScoreCardScoreCardGroup.Team)))
-                .WriteElementString("ValidMatch", Xml.XmlConvert.ToString(objCard.IsValid(ScoreCardScoreCardGroup.Match)))
-                .WriteElementString("ValidBlank", Xml.XmlConvert.ToString(objCard.IsValid(ScoreCardScoreCardGroup.Blank)))
-                .WriteElementString("AllowScoring", Xml.XmlConvert.ToString(objCard.AllowScoring))
-                .WriteElementString("ReadOnly", Xml.XmlConvert.ToString(objCard.ReadOnly))
+                .WriteElementString("ValidIndividual", System.Xml.XmlConvert.ToString(objCard.IsValid(ScoreCardScoreCardGroup.Individual)))
+                .WriteElementString("ValidPairingGroup", System.Xml.XmlConvert.ToString(objCard.IsValid(ScoreCardScoreCardGroup.PairingGroup)))
+                .WriteElementString("ValidTeam", System.Xml.XmlConvert.ToString(objCard.IsValid(ScoreCardScoreCardGroup.Team)))
+                .WriteElementString("ValidMatch", System.Xml.XmlConvert.ToString(objCard.IsValid(ScoreCardScoreCardGroup.Match)))
+                .WriteElementString("ValidBlank", System.Xml.XmlConvert.ToString(objCard.IsValid(ScoreCardScoreCardGroup.Blank)))
+                .WriteElementString("AllowScoring", System.Xml.XmlConvert.ToString(objCard.AllowScoring))
+                .WriteElementString("ReadOnly", System.Xml.XmlConvert.ToString(objCard.ReadOnly))
                 .WriteEndElement()
             Next
             .WriteEndElement()
@@ -317,7 +317,7 @@ Friend Class CScorecardTypes
     Public Sub Update()
         ' Set this back into the data table
         If Me.m_szPath IsNot Nothing Then
-            Dim szFileName As String = IO.Path.Combine(Me.m_szPath, Me.m_szFile)
+            Dim szFileName As String = System.IO.Path.Combine(Me.m_szPath, Me.m_szFile)
             Dim sw As New StreamWriter(szFileName) ' We're going to recreate
             UpdateStream(sw)
             sw.Close()

@@ -54,7 +54,7 @@ Friend MustInherit Class ScorecardBase
     ''' Writes one element only when the value differs from the default instance. Nested names
     ''' are joined with an underscore, so prefix P and name N give "P_N".
     ''' </summary>
-    Private Sub SaveScorecardProperty(ByVal objXML As Xml.XmlTextWriter, _
+    Private Sub SaveScorecardProperty(ByVal objXML As System.Xml.XmlTextWriter, _
                 ByVal objSBase As ScorecardBase, ByVal objSBaseEmpty As ScorecardBase, _
                 ByVal objProp As Reflection.PropertyInfo, Optional ByVal szPrefix As String = Nothing)
 
@@ -98,12 +98,12 @@ Friend MustInherit Class ScorecardBase
                 If (objFont.FontFamily.Name <> objFontEmpty.FontFamily.Name) OrElse _
                     (objFont.Size <> objFontEmpty.Size) OrElse (objFont.Style <> objFontEmpty.Style) Then
 
-                    objXML.WriteElementString(String.Format("{0}_FontBold", szName), Xml.XmlConvert.ToString(objFont.Bold))
-                    objXML.WriteElementString(String.Format("{0}_FontItalic", szName), Xml.XmlConvert.ToString(objFont.Italic))
-                    objXML.WriteElementString(String.Format("{0}_FontUnderline", szName), Xml.XmlConvert.ToString(objFont.Underline))
-                    objXML.WriteElementString(String.Format("{0}_FontStrikeout", szName), Xml.XmlConvert.ToString(objFont.Strikeout))
+                    objXML.WriteElementString(String.Format("{0}_FontBold", szName), System.Xml.XmlConvert.ToString(objFont.Bold))
+                    objXML.WriteElementString(String.Format("{0}_FontItalic", szName), System.Xml.XmlConvert.ToString(objFont.Italic))
+                    objXML.WriteElementString(String.Format("{0}_FontUnderline", szName), System.Xml.XmlConvert.ToString(objFont.Underline))
+                    objXML.WriteElementString(String.Format("{0}_FontStrikeout", szName), System.Xml.XmlConvert.ToString(objFont.Strikeout))
                     objXML.WriteElementString(String.Format("{0}_FontName", szName), objFont.FontFamily.Name)
-                    objXML.WriteElementString(String.Format("{0}_FontSize", szName), Xml.XmlConvert.ToString(objFont.Size))
+                    objXML.WriteElementString(String.Format("{0}_FontSize", szName), System.Xml.XmlConvert.ToString(objFont.Size))
                 End If
             ElseIf objProp.PropertyType Is GetType(Color) Then
                 Dim objColor As Color = objProp.GetValue(objSBase, Nothing)
@@ -111,7 +111,7 @@ Friend MustInherit Class ScorecardBase
                 ' Transparent is always written, even when it equals the default. ToArgb makes
                 ' a named color and the same unnamed ARGB value count as equal.
                 If (objColor.ToArgb <> objColorEmpty.ToArgb) OrElse (objColor = Color.Transparent) Then
-                    objXML.WriteElementString(szName, Xml.XmlConvert.ToString(Drawing.FromColor(objColor)))
+                    objXML.WriteElementString(szName, System.Xml.XmlConvert.ToString(Drawing.FromColor(objColor)))
                 End If
 
             Else
@@ -140,7 +140,7 @@ Friend MustInherit Class ScorecardBase
     ''' <summary>
     ''' The element is named after the short type name, for example "ScorecardBox".
     ''' </summary>
-    Public Sub ToXML(ByVal objXML As Xml.XmlTextWriter)
+    Public Sub ToXML(ByVal objXML As System.Xml.XmlTextWriter)
         Dim szTypeFullName As String = Me.GetType.ToString
         Dim szTypeName As String = szTypeFullName
         Dim nLastDot As Integer = szTypeName.LastIndexOf(".")
@@ -165,7 +165,7 @@ Friend MustInherit Class ScorecardBase
     End Sub
     Public Overrides Function ToString() As String
         Dim objStrm As New System.IO.StringWriter
-        Dim objXML As New Xml.XmlTextWriter(objStrm)
+        Dim objXML As New System.Xml.XmlTextWriter(objStrm)
         ToXML(objXML)
         ' Flush before reading, or buffered output would be missing from the string.
         objXML.Flush()

@@ -454,7 +454,7 @@ Public Class frmCustomScorecard
 
 		Application.DoEvents()
 		If objCardType Is Nothing Then objDesigner = New frmDesigner(Me.m_objTppScoreCardEngine, objCardTypeTemplate, szNewName) Else objDesigner = New frmDesigner(Me.m_objTppScoreCardEngine, objCardType)
-		If Forms.SetupModalDialog(objDesigner, False, Me) = Windows.Forms.DialogResult.OK Then
+		If Forms.SetupModalDialog(objDesigner, False, Me) = System.Windows.Forms.DialogResult.OK Then
 			Application.DoEvents()
 			Call SetWaitCursor(True)
 			m_objTppScoreCardEngine.ScorecardTypes.Load()
@@ -618,7 +618,7 @@ Public Class frmCustomScorecard
 
                    If Not frmScoringOptions Is Nothing Then
                        ' Cancelling here leaves bOptionsSet False, so nothing is printed.
-                       If Forms.SetupModalDialog(frmScoringOptions, False, Me) = Windows.Forms.DialogResult.OK Then
+                       If Forms.SetupModalDialog(frmScoringOptions, False, Me) = System.Windows.Forms.DialogResult.OK Then
                            .RoundList = frmScoringOptions.RoundList
                            .ScoreType = frmScoringOptions.ScoreType
                            bOptionsSet = True
@@ -704,7 +704,7 @@ Public Class frmCustomScorecard
                If SetScoreCardEngineOptions() Then
                    objGroups = m_objTppScoreCardEngine.GetSelectGroups(GetScoreCardScoreCardGroup())
                    frmSelect = New frmScoreCardSelect(objGroups, Me.GetScoreCardSortOptions())
-                   If Forms.SetupModalDialog(frmSelect, False, Me) = Windows.Forms.DialogResult.OK Then
+                   If Forms.SetupModalDialog(frmSelect, False, Me) = System.Windows.Forms.DialogResult.OK Then
                        objGroups = frmSelect.Groups
                        If objGroups.Count > 0 Then m_objTppScoreCardEngine.GetScoreCard(objGroups) Else m_objTppScoreCardEngine.ScorecardProgressChanged(Nothing, 0)
                    Else
@@ -759,7 +759,7 @@ Public Class frmCustomScorecard
            If Not objScoreCard Is Nothing Then
                objResult = MessageBox.Show("Would you like to delete this scorecard?", "Tournament Pairing Program", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
 
-               If objResult = Windows.Forms.DialogResult.Yes Then
+               If objResult = System.Windows.Forms.DialogResult.Yes Then
                    szScorecard = objScoreCard.Name
                    m_objTppScoreCardEngine.ScorecardTypes.Remove(szScorecard)
                    nRow = Me.grdCard.FindRow(szScorecard, Me.grdCard.Rows.Fixed, GARMEREXGridColumns.Name, False, True, False)
@@ -787,8 +787,8 @@ Public Class frmCustomScorecard
            If Not objScoreCard Is Nothing Then
                objResult = MessageBox.Show("Would you like to use the selected scorecard as a template?", "Tournament Pairing Program", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
                Select Case objResult
-                   Case Windows.Forms.DialogResult.Yes
-                   Case Windows.Forms.DialogResult.No
+                   Case System.Windows.Forms.DialogResult.Yes
+                   Case System.Windows.Forms.DialogResult.No
                        objScoreCard = Nothing
                    Case Else
                        Exit Sub
@@ -796,7 +796,7 @@ Public Class frmCustomScorecard
            End If
            If Not objScoreCard Is Nothing Then szScorecardName = objScoreCard.Name
            frm = New frmScorecardName(Me.m_objTppScoreCardEngine.ScorecardTypes, szScorecardName)
-           bOK = Forms.SetupModalDialog(frm, False, Me) = Windows.Forms.DialogResult.OK
+           bOK = Forms.SetupModalDialog(frm, False, Me) = System.Windows.Forms.DialogResult.OK
            If bOK Then szScorecardName = frm.ReportName
            frm.Close()
            frm.Dispose()
@@ -840,10 +840,10 @@ Public Class frmCustomScorecard
 
 	End Sub
 	Private Sub picPreview_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picPreview.MouseDown
-		If e.Button = Windows.Forms.MouseButtons.Right Then Me.mnuRC.Show(Me.picPreview, New Point(e.X, e.Y))
+		If e.Button = System.Windows.Forms.MouseButtons.Right Then Me.mnuRC.Show(Me.picPreview, New Point(e.X, e.Y))
 	End Sub
 	Private Sub grdCard_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grdCard.MouseDown
-		If e.Button = Windows.Forms.MouseButtons.Right Then Me.mnuRC.Show(Me.grdCard, New Point(e.X, e.Y))
+		If e.Button = System.Windows.Forms.MouseButtons.Right Then Me.mnuRC.Show(Me.grdCard, New Point(e.X, e.Y))
 	End Sub
 	Private Sub mnuRCShowPreview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRCShowPreview.Click
 		' The toggle is saved at once, so it carries over to later sessions.

@@ -324,17 +324,17 @@ Friend Class frmDesigner
 			Else
 				nResult = System.Windows.Forms.MessageBox.Show("Would you like to save your changes?", _
 				  "Tournament Pairing Program", _
-				  Windows.Forms.MessageBoxButtons.YesNoCancel, _
-				  Windows.Forms.MessageBoxIcon.Question, _
-				  Windows.Forms.MessageBoxDefaultButton.Button1)
+				  System.Windows.Forms.MessageBoxButtons.YesNoCancel, _
+				  System.Windows.Forms.MessageBoxIcon.Question, _
+				  System.Windows.Forms.MessageBoxDefaultButton.Button1)
 			End If
 
 			Select Case nResult
-				Case Windows.Forms.DialogResult.Yes
-					If SaveReport() Then Me.DialogResult = Windows.Forms.DialogResult.OK
+				Case System.Windows.Forms.DialogResult.Yes
+					If SaveReport() Then Me.DialogResult = System.Windows.Forms.DialogResult.OK
 					Return True
-				Case Windows.Forms.DialogResult.No
-					Me.DialogResult = Windows.Forms.DialogResult.Cancel
+				Case System.Windows.Forms.DialogResult.No
+					Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
 					Return True
 				' Choosing Cancel in the prompt keeps the form open.
 				Case Else
@@ -382,7 +382,7 @@ Friend Class frmDesigner
 			' A name is required and must be unique among the engine's scorecard types.
 			If m_objScorecardType.Name Is Nothing OrElse m_objScorecardType.Name.Trim.Length = 0 Then
 
-				MessageBox.Show("Please enter a scorecard name and try again.", "Tournament Pairing Program", Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Warning)
+				MessageBox.Show("Please enter a scorecard name and try again.", "Tournament Pairing Program", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Warning)
 				Return False
 
 			Else
@@ -391,7 +391,7 @@ Friend Class frmDesigner
 				' Finding this same object under the name means the type is being saved under
 				' its own name, which is allowed.
 				If Not objType Is Nothing AndAlso objType IsNot m_objScorecardType Then
-					MessageBox.Show("Please enter an unique name and try again.", "Tournament Pairing Program", Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Warning)
+					MessageBox.Show("Please enter an unique name and try again.", "Tournament Pairing Program", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Warning)
 					Return False
 				End If
 
@@ -1937,7 +1937,7 @@ Friend Class frmDesigner
 	''' </summary>
 	Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
 		If SaveReport() = True Then
-			Me.DialogResult = Windows.Forms.DialogResult.OK
+			Me.DialogResult = System.Windows.Forms.DialogResult.OK
 		End If
 	End Sub
 

@@ -59,7 +59,7 @@ Friend Class frmLogo
             .Filter = "All Image Files (*.bmp, *.gif, *.jpg, *.jpeg, *.png, *.ico)|*.bmp;*.gif;*.jpg;*.jpeg;*.png;*.ico|" & _
                       "All Files (*.*)|*.*"
             .FilterIndex = 0
-            If .ShowDialog() = Windows.Forms.DialogResult.OK Then
+            If .ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 m_objLogoItem(cboLogo.SelectedIndex).Logo = GARMEREX.Infrastructure.Utilities.Drawing.ImageFromFile(.FileName)
                 picLogo.Image = m_objLogoItem(cboLogo.SelectedIndex).Logo
             End If

@@ -199,7 +199,7 @@ Partial Friend Class frmScorecardRowItemEditor
                 GetType(VerticalTextAlignment), _
                 cboVerticalAlignment.Value), VerticalTextAlignment)
 
-            DialogResult = Windows.Forms.DialogResult.OK
+            DialogResult = System.Windows.Forms.DialogResult.OK
         End With
     End Sub
 
