@@ -15,7 +15,7 @@ Public Class GARMEREXProgressBar
   Private m_objBarBackColor As Color = Color.Blue
 
   Private m_nTextWidth As Integer = 100
-  Private m_szText As String = Nothing
+  Private m_szText As String = String.Empty
 
 #End Region ' Member Variables
 

@@ -230,6 +230,19 @@ Public MustInherit Class GARMEREXCollection
     End Sub
 
 
+    ''' <summary>
+    ''' Moves the item at OldIndex, with its key, so that it ends at NewIndex.
+    ''' </summary>
+    Public Overridable Sub Move(ByVal OldIndex As Integer, ByVal NewIndex As Integer)
+        Dim obj As Object = MyBase.InnerList.Item(OldIndex)
+        Dim objKey As Object = m_colKey.Item(OldIndex)
+        MyBase.InnerList.RemoveAt(OldIndex)
+        m_colKey.RemoveAt(OldIndex)
+        MyBase.InnerList.Insert(NewIndex, obj)
+        m_colKey.Insert(NewIndex, objKey)
+    End Sub
+
+
     Public Overridable Sub RemoveAt(ByVal Index As Integer)
         If Index >= 0 And Index < m_colKey.Count Then
             RemoveItem(Me.Item(Index))

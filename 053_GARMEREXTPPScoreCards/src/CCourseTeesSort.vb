@@ -28,7 +28,7 @@ Friend Class CCourseTeesSort
             ' same gender
             Dim objResult As Integer
             ' Negating CompareTo reverses the order, so a 72.1 rating sorts ahead of 70.4.
-            objResult = 0 - objCourseTeeX.Rating(TPPSide.Complete).CompareTo(objCourseTeeY.Rating(TPPSide.Complete))
+            objResult = 0 - objCourseTeeX.Rating(TPPSide.Side18).CompareTo(objCourseTeeY.Rating(TPPSide.Side18))
             If objResult = 0 Then
                 objResult = 0 - objCourseTeeX.Rating(TPPSide.Front).CompareTo(objCourseTeeY.Rating(TPPSide.Front))
             End If

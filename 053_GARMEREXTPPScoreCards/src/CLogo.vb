@@ -37,7 +37,7 @@ Public Class CLogo
     ''' <summary>
     ''' Any position outside 0 to 3 returns Nothing.
     ''' </summary>
-    Default Public ReadOnly Property Logo(ByVal LogoPosition As TPPScorecardLogo) As CLogoItem
+    Default Public ReadOnly Property Item(ByVal LogoPosition As TPPScorecardLogo) As CLogoItem
         Get
             If LogoPosition >= 0 And LogoPosition <= 3 Then
                 Return m_objLogo(LogoPosition)

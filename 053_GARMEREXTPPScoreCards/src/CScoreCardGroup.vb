@@ -507,7 +507,7 @@ Class CScoreCardGroup
             If Not objPlayer Is Nothing Then
                 ' Course handicap from the first player's round in m_objPlayerRounds, formatted by
                 ' General.CourseHandicapFormat.
-                Dim objPlayerRound As CTournamentPlayerRound = m_objPlayerRounds.Find(objPlayer.TournamentPlayerID, TPPTournamentPlayerRoundFind.TournamentPlayer)
+                Dim objPlayerRound As CTournamentPlayerRound = m_objPlayerRounds.Find(objPlayer.TournamentPlayerID, TPPTournamentPlayerRoundFind.TournamentPlayerID)
 
                 Return General.CourseHandicapFormat(objPlayerRound.CourseHandicap)
             End If
@@ -590,7 +590,7 @@ Class CScoreCardGroup
 
                 If m_objMatch.MatchGroupRound.MatchGroup.Flight.FlightGroup.Players Then
                     Select Case m_objMatch.AStatus
-                        Case TPPMatchContestantStatus.None
+                        Case TPPMatchContestantStatus.Active
                             If Not m_objMatch.ATournamentPlayer Is Nothing Then
                                 szA = m_objMatch.ATournamentPlayer.NameReverse()
                             End If
@@ -598,7 +598,7 @@ Class CScoreCardGroup
                             szA = m_objMatch.AStatus.ToString()
                     End Select
                     Select Case m_objMatch.BStatus
-                        Case TPPMatchContestantStatus.None
+                        Case TPPMatchContestantStatus.Active
                             If Not m_objMatch.BTournamentPlayer Is Nothing Then
                                 szB = m_objMatch.BTournamentPlayer.NameReverse()
                             End If
@@ -607,17 +607,17 @@ Class CScoreCardGroup
                     End Select
                 Else
                     Select Case m_objMatch.AStatus
-                        Case TPPMatchContestantStatus.None
+                        Case TPPMatchContestantStatus.Active
                             If Not m_objMatch.ATeam Is Nothing Then
-                                szA = m_objMatch.ATeam.TeamDisplay(CTeam.DisplayOptions.Members, " / ")
+                                szA = m_objMatch.ATeam.TeamDisplay(CTeam.DisplayOptions.FullName, " / ")
                             End If
                         Case Else
                             szA = m_objMatch.AStatus.ToString()
                     End Select
                     Select Case m_objMatch.BStatus
-                        Case TPPMatchContestantStatus.None
+                        Case TPPMatchContestantStatus.Active
                             If Not m_objMatch.BTeam Is Nothing Then
-                                szB = m_objMatch.BTeam.TeamDisplay(CTeam.DisplayOptions.Members, " / ")
+                                szB = m_objMatch.BTeam.TeamDisplay(CTeam.DisplayOptions.FullName, " / ")
                             End If
                         Case Else
                             szB = m_objMatch.BStatus.ToString()
@@ -865,7 +865,7 @@ Class CScoreCardGroup
             If Not m_objGroup Is Nothing Then
                 Dim nTee As Integer = m_objGroup.Tee()
 
-                If m_objGroup.Wave().Pairing().TournamentRound().RoundLength = TPPRoundLengths.Short AndAlso nTee >= 10 Then
+                If m_objGroup.Wave().Pairing().TournamentRound().RoundLength = TPPRoundLengths.Holes9 AndAlso nTee >= 10 Then
                     nTee = nTee - 9
                 End If
 
@@ -1060,7 +1060,7 @@ Class CScoreCardGroup
     Public ReadOnly Property TeamMembers() As String
         Get
             If Not m_objTeam Is Nothing Then
-                Return m_objTeam.TeamDisplay(CTeam.DisplayOptions.Members, " / ")
+                Return m_objTeam.TeamDisplay(CTeam.DisplayOptions.FullName, " / ")
             End If
         End Get
     End Property
@@ -1114,9 +1114,9 @@ Class CScoreCardGroup
             ' is not Match, and with neither flag set every round is rejected.
             Select Case True
                 Case bIncludeMatch AndAlso Not bIncludeStroke
-                    bAccept = objRound.RoundType = TPPRoundTypes.Match
+                    bAccept = objRound.RoundType = BusinessLayer.TPPRoundTypes.Match
                 Case bIncludeStroke AndAlso Not bIncludeMatch
-                    bAccept = Not (objRound.RoundType = TPPRoundTypes.Match)
+                    bAccept = Not (objRound.RoundType = BusinessLayer.TPPRoundTypes.Match)
                 Case bIncludeStroke AndAlso bIncludeMatch
                     bAccept = True
                 Case Else
@@ -1222,7 +1222,7 @@ Class CScoreCardGroup
         Dim objPlayer As CTournamentPlayer = GetFirstPlayer()
 
         If Not objPlayer Is Nothing Then
-            Dim objPlayerRound As CTournamentPlayerRound = m_objPlayerRounds.Find(objPlayer.TournamentPlayerID, TPPTournamentPlayerRoundFind.TournamentPlayer)
+            Dim objPlayerRound As CTournamentPlayerRound = m_objPlayerRounds.Find(objPlayer.TournamentPlayerID, TPPTournamentPlayerRoundFind.TournamentPlayerID)
 
             Return objPlayerRound.Side
         End If
@@ -1283,7 +1283,7 @@ Class CScoreCardGroup
                 End If
             Else
                 For Each objTournamentPlayer1 In m_objScorecardGroupMembers
-                    objPlayerRound = m_objPlayerRounds.Find(objTournamentPlayer1.TournamentPlayerID, TPPTournamentPlayerRoundFind.TournamentPlayer)
+                    objPlayerRound = m_objPlayerRounds.Find(objTournamentPlayer1.TournamentPlayerID, TPPTournamentPlayerRoundFind.TournamentPlayerID)
                     If objPlayerRound.CourseHandicap < nLowCH Then
                         nLowCH = objPlayerRound.CourseHandicap
                     End If

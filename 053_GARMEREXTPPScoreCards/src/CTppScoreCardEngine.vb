@@ -866,7 +866,7 @@ Public Class CTppScoreCardEngine
             ' Perform scoring
             Dim objScoring As New GARMEREX.TPP.Scoring.PostProcess.CScoringPostProcess()
             AddHandler objScoring.ProgressChanged, AddressOf Scoring_ProgressChanged
-            Dim ds As DataSet = objScoring.RunScoring(m_objTournament, bTeams, False, True, GARMEREX.TPP.Infrastructure.TPPHandicapMethod.None, Me.m_nScoreType, GARMEREX.TPP.Scoring.PostProcess.TPPTieBreakMethod.None, GARMEREX.TPP.Scoring.PostProcess.TPPScoringLeaderboard.None, Me.m_objRounds, nTeamGroupID, 0, 0, True, False, False, False)
+            Dim ds As DataSet = objScoring.RunScoring(m_objTournament, bTeams, False, True, GARMEREX.TPP.Infrastructure.TPPHandicapMethod.USGA, Me.m_nScoreType, GARMEREX.TPP.Scoring.PostProcess.TPPTieBreakMethod.None, GARMEREX.TPP.Scoring.PostProcess.TPPScoringLeaderboard.None, Me.m_objRounds, nTeamGroupID, 0, 0, True, False, False, False)
             RemoveHandler objScoring.ProgressChanged, AddressOf Scoring_ProgressChanged
             Dim dt As DataTable = GARMEREX.TPP.Scoring.PostProcess.CScoringPostProcess.GetScoringDataTable(ds, Me.m_nScoreDisplay = ScoreCardScoreDisplayOptions.Gross, bTeams, m_nScoreType)
             If bTeams = True Then
@@ -908,13 +908,13 @@ Public Class CTppScoreCardEngine
     ''' </summary>
     Private Sub SetGroupMemberReferences(ByVal objPairing As CPairing, ByVal objExistingTeamGroup As CTeamGroup, ByRef objTeams As CTeams, ByRef objTeamRounds As CTeamRounds, ByRef objTeamMemberRounds As CTeamMemberRounds)
         Select Case objPairing.Type
-            Case GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Individual
+            Case GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Players
                 If Me.m_objTeamGroup Is Nothing = True Then
                     objTeams = Nothing
                     objTeamRounds = Nothing
                     objTeamMemberRounds = Nothing
                 End If
-            Case GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Team
+            Case GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Teams
                 If Me.m_objTeamGroup Is Nothing = True Then
                     Dim objTeamGroup As CTeamGroup = objPairing.TeamGroup
                     objTeams = objTeamGroup.Teams
@@ -1008,13 +1008,13 @@ Public Class CTppScoreCardEngine
     ''' </summary>
     Private Function GetScorecardGroupsTeamFlightByMember(ByVal objMember As CPairingGroupMember, ByVal objTeams As CTeams, ByVal objFlights As CFlights, ByRef objTeam As CTeam, ByRef objFlight As CFlight) As Boolean
         Select Case objMember.Group().Wave().Pairing().Type
-            Case GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Team
+            Case GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Teams
                 If objMember.TeamID > 0 Then
                     objTeam = objMember.Team
                     GetScorecardGroupsTeamFlightByTeam(objTeam, objFlights, objFlight)
                     Return True
                 End If
-            Case GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Individual
+            Case GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Players
                 If objMember.TournamentPlayerID > 0 Then
                     GetScorecardGroupsTeamFlightByPlayer(objMember.TournamentPlayerID, objTeams, objFlights, objTeam, objFlight)
                     Return True
@@ -1160,10 +1160,10 @@ Public Class CTppScoreCardEngine
                                                     objTeamMemberRounds, objScoreCardGroups, dtScoring, dtScoringTeam, b36HoleFinal, ((objMember.Position - 1) * 2 * nTeamSize) + 1 + nTeamSize)
                                             End If
                                         End If
-                                    Case GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Individual
+                                    Case GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Players
                                         Me.GetScorecardGroupsIndByPlayer(objMember.TournamentPlayer, objPairingGroup, objFlights, objTeams, objPlayerRounds, objTeamRounds, _
                                             objTeamMemberRounds, objScoreCardGroups, dtScoring, False, objMember.Position)
-                                    Case GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Team
+                                    Case GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Teams
                                         ' For team pairings, a team starts at (p - 1) * size + 1.
                                         ' For example, size 4 and p = 3 gives positions 9 to 12.
                                         Me.GetScorecardGroupsIndByTeam(objMember.Team, objPairingGroup, objFlights, objTeams, objPlayerRounds, objTeamRounds, _
@@ -1325,7 +1325,7 @@ Public Class CTppScoreCardEngine
         Dim objTeamRounds As CTeamRounds = Nothing
         Dim objTeamMemberRounds As CTeamMemberRounds = Nothing
         If Me.m_objTeamGroup Is Nothing = False Then
-            bMethodMember = (Me.m_objTeamGroup.Method = TPPTeamMethod.MemberScoreProvidedOutingHandicapGroup)
+            bMethodMember = (Me.m_objTeamGroup.Method = TPPTeamMethod.MemberGuest)
             objTeamRounds = Me.m_objTeamGroup.MemberRounds(m_objRound)
             objTeamMemberRounds = Me.m_objTeamGroup.TeamMemberRounds(m_objRound)
         End If
@@ -1356,9 +1356,9 @@ Public Class CTppScoreCardEngine
                                                 Me.GetScoreCardGroupsTeamByTeam(objMatch.BTeam, objTeams, objFlights, objArrayList, ((objPairingGriupMember.Position - 1) * 2) + 1, bFinal36)
                                             End If
                                         End If
-                                    Case GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Team
+                                    Case GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Teams
                                         Me.GetScoreCardGroupsTeamByTeam(objPairingGriupMember.Team, objTeams, objFlights, objArrayList, objPairingGriupMember.Position, False)
-                                    Case GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Individual
+                                    Case GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Players
                                         Me.GetScoreCardGroupsTeamByPlayer(objPairingGriupMember.TournamentPlayer, objTeams, objFlights, objArrayList, objPairingGriupMember.Position, False, bMethodMember)
                                 End Select
                             Next
@@ -1588,10 +1588,10 @@ Public Class CTppScoreCardEngine
                 Case GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Match
                     Dim objMatch As CMatch = objMember.Match
                     Me.SetGroupMembersMatch(objMatch, objPlayerRounds, objTeamRounds, objTeamMemberRounds, objGroupMembers, objTees)
-                Case GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Individual
+                Case GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Players
                     Dim objPlayer As CTournamentPlayer = objMember.TournamentPlayer
                     Me.SetGroupMembersPlayer(objPlayer, objPlayerRounds, objTeamRounds, objTeamMemberRounds, objGroupMembers, objTees)
-                Case GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Team
+                Case GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Teams
                     Dim objTeam As CTeam = objMember.Team
                     Me.SetGroupMembersTeam(objTeam, objPlayerRounds, objTeamRounds, objTeamMemberRounds, objGroupMembers, objTees)
             End Select
@@ -1603,10 +1603,10 @@ Public Class CTppScoreCardEngine
             Case GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Match
                 Dim objMatch As CMatch = objMember.Match
                 Me.SetGroupMembersMatch(objMatch, objPlayerRounds, objTeamRounds, objTeamMemberRounds, objGroupMembers, objTees)
-            Case GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Individual
+            Case GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Players
                 Dim objPlayer As CTournamentPlayer = objMember.TournamentPlayer
                 Me.SetGroupMembersPlayer(objPlayer, objPlayerRounds, objTeamRounds, objTeamMemberRounds, objGroupMembers, objTees)
-            Case GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Team
+            Case GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Teams
                 Dim objTeam As CTeam = objMember.Team
                 Me.SetGroupMembersTeam(objTeam, objPlayerRounds, objTeamRounds, objTeamMemberRounds, objGroupMembers, objTees)
         End Select

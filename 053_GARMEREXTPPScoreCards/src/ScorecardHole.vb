@@ -87,7 +87,7 @@ Friend Class ScorecardHole
     Public Overrides Sub SetupLayout(ByVal nSide As Infrastructure.TPPSide)
         MyBase.SetupLayout(nSide)
         Dim nStartIndex As Integer
-        If nSide = Infrastructure.TPPSide.Both Then
+        If nSide = Infrastructure.TPPSide.Side18 Then
             nStartIndex = 18
         Else
             nStartIndex = 9

@@ -63,7 +63,7 @@ Friend Class ScorecardPlayer
 
         'Get the Tournament Player round for this player
 
-        objTournamentPlayerRound = objPlayerRounds.Find(objTPlayer.TournamentPlayerID, TPPTournamentPlayerRoundFind.TournamentID)
+        objTournamentPlayerRound = objPlayerRounds.Find(objTPlayer.TournamentPlayerID, TPPTournamentPlayerRoundFind.TournamentPlayerID)
 
         ' The tee of this round names the tee in the captions and supplies the hole handicaps for
         ' the dots.
@@ -141,13 +141,13 @@ Friend Class ScorecardPlayer
                 ' With no team group, the team handicap is just the player's own, so the team
                 ' options print the same value as Player.
                 If nTeamGroupID > 0 Then
-                    objTeamMemRound = objTeamMemberRounds.Find(objTPlayer.TournamentPlayerID, TPPTeamMemberRoundFind.TournamentID)
+                    objTeamMemRound = objTeamMemberRounds.Find(objTPlayer.TournamentPlayerID, TPPTeamMemberRoundFind.TournamentPlayerID)
                     If Not objTeamMemRound Is Nothing Then
 
                         If bUseFoursome Then
                             ' Foursome cards use the handicap of the whole team round; otherwise
                             ' the member's own team handicap is used.
-                            objTeamRound = objTeamRounds.Find(objTeamMemRound.TeamID, TPPTeamRoundFind.ID)
+                            objTeamRound = objTeamRounds.Find(objTeamMemRound.TeamID, TPPTeamRoundFind.TeamID)
                             decCHTeam = objTeamRound.CourseHandicap
 
                         Else
@@ -829,7 +829,7 @@ Friend Class ScorecardParticipant
         '-----------------------------------------------------------------\\
         ' Adjust nStart and nEnd based on tournament nSide(s)        	 \\
         '----------------------------------------------------------------\\
-        If nSide = Infrastructure.TPPSide.Both Then
+        If nSide = Infrastructure.TPPSide.Side18 Then
             ' nEnd is the number of holes printed and nStart the number of holes before the first
             ' one; the back nine is 9 holes after an offset of 9.
             nEnd = 18
@@ -865,7 +865,7 @@ Friend Class ScorecardParticipant
 
                     ' HalfDot is used only for a single nine on an 18-hole basis; otherwise the
                     ' Half options go through FullDot.
-                    If nSide = Infrastructure.TPPSide.Both OrElse (Not bUse18) Then
+                    If nSide = Infrastructure.TPPSide.Side18 OrElse (Not bUse18) Then
                         FullDot(objHoles, nEnd, nStart, nDot, nLowHCP, bUse18)
                     Else
                         HalfDot(objHoles, nEnd, nStart, nDot, nLowHCP)
@@ -1110,7 +1110,7 @@ Friend Class ScorecardPace
         '-----------------------------------------------------------------------\\
         ' Adjust nStart and nEnd based on tournament nSide(s)        			\\
         '-----------------------------------------------------------------------\\
-        If nSide = Infrastructure.TPPSide.Both Then
+        If nSide = Infrastructure.TPPSide.Side18 Then
             nEnd = 18
         Else
             nEnd = 9
@@ -1181,19 +1181,19 @@ Friend Class ScorecardPace
                                 ' without AM or PM, so 13:05 prints as 1:05.
                                 Case ScoreCardPaceOfPlay.Finish
                                     dtTime = dtTime.AddMinutes(ntmp)
-                                    Me.Item(shTemp).Text = dtTime.ToString("h:mm")
+                                    Me.Holes(shTemp).Text = dtTime.ToString("h:mm")
 
                                 Case ScoreCardPaceOfPlay.Start
-                                    Me.Item(shTemp).Text = dtTime.ToString("h:mm")
+                                    Me.Holes(shTemp).Text = dtTime.ToString("h:mm")
                                     dtTime = dtTime.AddMinutes(ntmp)
                             End Select
 
                         Case TPPPaceTypes.Total
                             ' Minutes are shown as hours and minutes, e.g. 135 prints as 2:15.
-                            Me.Item(shTemp).Text = String.Format("{0}:{1:00}", PaceTotal \ 60, PaceTotal Mod 60)
+                            Me.Holes(shTemp).Text = String.Format("{0}:{1:00}", PaceTotal \ 60, PaceTotal Mod 60)
 
                         Case TPPPaceTypes.Pace
-                            Me.Item(shTemp).Text = String.Format("{0}:{1:00}", ntmp \ 60, ntmp Mod 60)
+                            Me.Holes(shTemp).Text = String.Format("{0}:{1:00}", ntmp \ 60, ntmp Mod 60)
                     End Select
                 End If
             Next
@@ -1268,7 +1268,7 @@ Friend Class ScorecardMarker
             '-----------------------------------------------------------------------\\
             For nCtr = 1 To 18
                 ' Boxes 1 to 18 are cleared whatever side the card prints.
-                .Item(nCtr).Text = vbNullString
+                .Holes(nCtr).Text = vbNullString
             Next nCtr
 
         End With

@@ -61,9 +61,9 @@ Imports System.ComponentModel
             Case TeamNameOptions.TeamName
                 szHDCPName = objTeam.Name
             Case TeamNameOptions.LastName
-                szHDCPName = objTeam.TeamDisplay(CTeam.DisplayOptions.GroupsByLastName, " / ")
+                szHDCPName = objTeam.TeamDisplay(CTeam.DisplayOptions.LastNameOnly, " / ")
             Case TeamNameOptions.LastNameFirstInitial
-                szHDCPName = objTeam.TeamDisplay(CTeam.DisplayOptions.GroupsByLastNameFirstInitial, " / ")
+                szHDCPName = objTeam.TeamDisplay(CTeam.DisplayOptions.LastNameFirstInitial, " / ")
             Case TeamNameOptions.UseCard
                 szHDCPName = Caption.Text
         End Select

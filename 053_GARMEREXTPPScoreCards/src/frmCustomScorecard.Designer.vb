@@ -312,7 +312,7 @@ Partial Class frmCustomScorecard
 		'cboStartHoleColor
 		'
 		Me.cboStartHoleColor.AutoComplete = False
-		Me.cboStartHoleColor.ColorDepth = GARMEREX.Infrastructure.Controls.GARMEREXCustomColorInclude.None
+		Me.cboStartHoleColor.ColorDepth = GARMEREX.Infrastructure.Controls.GARMEREXCustomColorInclude.Regular
 		Me.cboStartHoleColor.CustomColor = System.Drawing.Color.Black
 		Me.cboStartHoleColor.DrawMode = System.Windows.Forms.DrawMode.OwnerDrawFixed
 		Me.cboStartHoleColor.DropdownWidthAuto = True

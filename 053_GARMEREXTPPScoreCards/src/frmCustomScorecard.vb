@@ -160,7 +160,7 @@ Public Class frmCustomScorecard
 		' returns Individual here and the first list is filtered for individual cards.
 		Call PopulateCards()
 		arrayLists = GetPairedRounds()
-		Me.cboRound.PopulateRounds(m_objTppScoreCardEngine.Tournament, arrayLists, True, True, True, True, TPPScoringExists.Any, Nothing, False, True)
+		Me.cboRound.PopulateRounds(m_objTppScoreCardEngine.Tournament, arrayLists, True, True, True, True, TPPScoringExists.AllRounds, Nothing, False, True)
 		Call PopulateCourses()
 		Me.cboDotTeam.LoadFromEnum(GetType(ScoreCardDotOptions), True)
 		Me.cboDot.LoadFromEnum(GetType(ScoreCardDotOptions), True)
@@ -312,7 +312,7 @@ Public Class frmCustomScorecard
 				Call .AddItem(EnumeratedTypeGetDescription(ScoreCardScoreCardGroup.Blank), ScoreCardScoreCardGroup.Blank.ToString)
 			Else
 				Call .LoadFromEnum(GetType(ScoreCardScoreCardGroup), True)
-				If Not objRound Is Nothing Then If objRound.RoundType <> TPPRoundTypes.Individual Then Call .RemoveItem(ScoreCardScoreCardGroup.Match.ToString())
+				If Not objRound Is Nothing Then If objRound.RoundType <> BusinessLayer.TPPRoundTypes.Match Then Call .RemoveItem(ScoreCardScoreCardGroup.Match.ToString())
 				objTeamGroup = m_objTeamGroups.Find(Convert.ToInt32(Me.cboTeamGroup.Value))
 				If objTeamGroup Is Nothing Then Call .RemoveItem(ScoreCardScoreCardGroup.Team)
 			End If
@@ -611,9 +611,9 @@ Public Class frmCustomScorecard
                    Select Case objScoreCardScoreCardGroup
                        Case ScoreCardScoreCardGroup.Individual
                            'allow user to select the rounds to be printed for the scorecard 
-                           frmScoringOptions = New frmScoringOptions(m_objTppScoreCardEngine.Tournament, "Tournament Pairing Program", Nothing, Nothing, objPrevRounds, 0, 0, Nothing, objStartRound, GroupScoringGrossNetInfo.None)
+                           frmScoringOptions = New frmScoringOptions(m_objTppScoreCardEngine.Tournament, "Tournament Pairing Program", Nothing, Nothing, objPrevRounds, 0, 0, Nothing, objStartRound, GroupScoringGrossNetInfo.GrossAndNet)
                        Case ScoreCardScoreCardGroup.Team
-                           frmScoringOptions = New frmScoringOptions(m_objTppScoreCardEngine.Tournament, "Tournament Pairing Program", objTeamGroup, Nothing, objPrevRounds, 0, 0, Nothing, objStartRound, GroupScoringGrossNetInfo.None)
+                           frmScoringOptions = New frmScoringOptions(m_objTppScoreCardEngine.Tournament, "Tournament Pairing Program", objTeamGroup, Nothing, objPrevRounds, 0, 0, Nothing, objStartRound, GroupScoringGrossNetInfo.GrossAndNet)
                    End Select
 
                    If Not frmScoringOptions Is Nothing Then

@@ -75,11 +75,11 @@ Partial Class frmImportExport
         '
         'gsReport
         '
-        Me.gsReport.AllowSorting = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionAllowSort.Available
+        Me.gsReport.AllowSorting = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionAllowSort.SingleColumn
         Me.gsReport.AutoResize = True
         Me.gsReport.ButtonStyle = System.Windows.Forms.FlatStyle.Popup
         Me.gsReport.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.gsReport.KeyActionEnter = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionKeyActionEnter.[MoveNextCol]
+        Me.gsReport.KeyActionEnter = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionKeyActionEnter.[None]
         Me.gsReport.Location = New System.Drawing.Point(4, 4)
         Me.gsReport.Name = "gsReport"
         Me.gsReport.Redraw = True

@@ -82,7 +82,7 @@ Public Class frmImportExport
                         Me.Text = "Import Score Cards from GARMEREX Server"
                     End If
                     If m_nMode = ImportExportModes.ImportFromWeb Then
-                        m_objConnect = New CCyraVia(ConnectMethod, TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.eAPIURL))
+                        m_objConnect = New CCyraVia(ConnectMethod, TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetDUNConnection))
                         m_bLoadedOK = m_objConnect.CheckConnection
                     End If
                     If m_bLoadedOK Then
@@ -150,7 +150,7 @@ Public Class frmImportExport
                         .Available.AutoResize()
                     End If
                 End If
-                .Columns.Sort(GARMEREXSelectionSortFlags.SortLeft, 0)
+                .Columns.Sort(GARMEREXSelectionSortFlags.Ascending, 0)
                 .Redraw = True
             End With
 
@@ -303,7 +303,7 @@ Public Class frmImportExport
                         .Available.AutoResize()
                     End If
                 End If
-                .Columns.Sort(GARMEREXSelectionSortFlags.SortLeft, 0)
+                .Columns.Sort(GARMEREXSelectionSortFlags.Ascending, 0)
                 .Redraw = True
             End With
 
@@ -328,7 +328,7 @@ Public Class frmImportExport
 				' In web mode the connection is created if absent and always rechecked before any
 				' download starts.
 				If m_objConnect Is Nothing Then
-					m_objConnect = New CCyraVia(ConnectMethod, TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.eAPIURL))
+					m_objConnect = New CCyraVia(ConnectMethod, TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetDUNConnection))
                 End If
                 bOK = m_objConnect.CheckConnection
 			End If

@@ -134,10 +134,10 @@ Public Class frmScorecardCourseOld
                     nRow = .Rows.Count
                     .Rows.Count += 1
                     ' The displayed number equals the row index, so it starts at 1.
-                    .SetCellValue(nRow, CInt(GARMEREXGridColumns.TeeNumber), nRow)
-                    .SetCellValue(nRow, CInt(GARMEREXGridColumns.TeeID), objTee.CourseTeeID)
+                    .SetData(nRow, CInt(GARMEREXGridColumns.TeeNumber), nRow)
+                    .SetData(nRow, CInt(GARMEREXGridColumns.TeeID), objTee.CourseTeeID)
                     ' Don't add gender and hand and par at this point.
-                    .SetCellValue(nRow, CInt(GARMEREXGridColumns.TeeName), objTee.FullName)
+                    .SetData(nRow, CInt(GARMEREXGridColumns.TeeName), objTee.FullName)
                 Next objTee
             End If
 
@@ -150,10 +150,10 @@ Public Class frmScorecardCourseOld
                     If .FindRow(objCourseTee.CourseTeeID, .Rows.Fixed, CInt(GARMEREXGridColumns.TeeID), True) < 0 Then
                         nRow = .Rows.Count()
                         .Rows.Count += 1
-                        .SetCellValue(nRow, CInt(GARMEREXGridColumns.TeeNumber), nRow)
-                        .SetCellValue(nRow, CInt(GARMEREXGridColumns.TeeID), objCourseTee.CourseTeeID)
+                        .SetData(nRow, CInt(GARMEREXGridColumns.TeeNumber), nRow)
+                        .SetData(nRow, CInt(GARMEREXGridColumns.TeeID), objCourseTee.CourseTeeID)
                         ' Don't add gender and hand and par at this point.
-                        .SetCellValue(nRow, CInt(GARMEREXGridColumns.TeeName), objCourseTee.FullName)
+                        .SetData(nRow, CInt(GARMEREXGridColumns.TeeName), objCourseTee.FullName)
                     End If
                 End If
             Next objCourseTee

@@ -238,7 +238,7 @@ Partial Friend Class frmScorecardRowItemEditor
         Me.cboBorderColor.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.cboBorderColor.AutoComplete = False
-        Me.cboBorderColor.ColorDepth = GARMEREX.Infrastructure.Controls.GARMEREXCustomColorInclude.LoadFromFile
+        Me.cboBorderColor.ColorDepth = GARMEREX.Infrastructure.Controls.GARMEREXCustomColorInclude.Regular
         Me.cboBorderColor.CustomColor = System.Drawing.Color.Black
         Me.cboBorderColor.DrawMode = System.Windows.Forms.DrawMode.OwnerDrawVariable
         Me.cboBorderColor.DropdownWidthAuto = True
@@ -275,7 +275,7 @@ Partial Friend Class frmScorecardRowItemEditor
         Me.cboForeColor.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.cboForeColor.AutoComplete = False
-        Me.cboForeColor.ColorDepth = GARMEREX.Infrastructure.Controls.GARMEREXCustomColorInclude.LoadFromFile
+        Me.cboForeColor.ColorDepth = GARMEREX.Infrastructure.Controls.GARMEREXCustomColorInclude.Regular
         Me.cboForeColor.CustomColor = System.Drawing.Color.Black
         Me.cboForeColor.DrawMode = System.Windows.Forms.DrawMode.OwnerDrawVariable
         Me.cboForeColor.DropdownWidthAuto = True
@@ -312,7 +312,7 @@ Partial Friend Class frmScorecardRowItemEditor
         Me.cboBackColor.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.cboBackColor.AutoComplete = False
-        Me.cboBackColor.ColorDepth = GARMEREX.Infrastructure.Controls.GARMEREXCustomColorInclude.LoadFromFile
+        Me.cboBackColor.ColorDepth = GARMEREX.Infrastructure.Controls.GARMEREXCustomColorInclude.Regular
         Me.cboBackColor.CustomColor = System.Drawing.Color.Black
         Me.cboBackColor.DrawMode = System.Windows.Forms.DrawMode.OwnerDrawVariable
         Me.cboBackColor.DropdownWidthAuto = True

@@ -146,10 +146,10 @@ Public Class frmScorecardTees
         For Each objTee In m_objTees
             ' gNone lists every tee regardless of gender.
             If objTee.Gender = nGender _
-                    OrElse nGender = TPPGender.gNone Then
+                    OrElse nGender = TPPGender.Mixed Then
                 ' Any gender other than female is labelled Mens.
                 sGender = "Mens"
-                If objTee.Gender = TPPGender.gFemale Then sGender = "Womens"
+                If objTee.Gender = TPPGender.Female Then sGender = "Womens"
                 sFullName = String.Format("{0} ({1})", objTee.Name, sGender)
                 sKey = objTee.CourseTeeID.ToString
                 ' Every combo gets the same items in the same order, so a SelectedIndex means the

@@ -229,19 +229,19 @@ Module modScoreCardEngine
             Dim conMethod As GARMEREXConnectionMethod
             ' The preference holds the enum member name written by the setter. A missing, empty or
             ' unrecognised value makes Enum.Parse throw, and the getter then answers FTP.
-            Dim cm As String = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.ScoreCardConnectMethod)
+            Dim cm As String = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetConnectionMethod)
 
             Try
                 conMethod = CType([Enum].Parse(GetType(GARMEREXConnectionMethod), cm), GARMEREXConnectionMethod)
             Catch ex As Exception
-                conMethod = GARMEREXConnectionMethod.FTP
+                conMethod = GARMEREXConnectionMethod.LAN
             End Try
             Return conMethod
         End Get
         Set(ByVal value As GARMEREXConnectionMethod)
             ' Stored as the member name rather than its number, so the getter's Enum.Parse reads
             ' it back.
-            TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.ScoreCardConnectMethod) = value.ToString
+            TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetConnectionMethod) = value.ToString
         End Set
     End Property
 

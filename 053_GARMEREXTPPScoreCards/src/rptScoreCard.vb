@@ -272,8 +272,8 @@ Friend Class rptScoreCard
             ' Total, Net, HCP, ESC. Hole is indexed from 1 to 18. Hidden cells and zero-width
             ' cells are skipped.
             For i = 1 To 9
-                If (.Hole(i).Visible AndAlso .Hole(i).Width > 0) Then
-                    Print(.Hole(i), struc, struc.Top + m_sTop, struc.Height, struc.BackColor, struc.ForeColor, pg, bDiagonal AndAlso m_objScoreCardEngine.DiagonalHBH)
+                If (.Holes(i).Visible AndAlso .Holes(i).Width > 0) Then
+                    Print(.Holes(i), struc, struc.Top + m_sTop, struc.Height, struc.BackColor, struc.ForeColor, pg, bDiagonal AndAlso m_objScoreCardEngine.DiagonalHBH)
                 End If
             Next
             ' Out and In follow the in/out diagonal setting, while hole cells follow the
@@ -282,8 +282,8 @@ Friend Class rptScoreCard
                 Print(.Out, struc, struc.Top + m_sTop, struc.Height, struc.BackColor, struc.ForeColor, pg, bDiagonal AndAlso m_objScoreCardEngine.DiagonalInOut)
             End If
             For i = 10 To 18
-                If (.Hole(i).Visible AndAlso .Hole(i).Width > 0) Then
-                    Print(.Hole(i), struc, struc.Top + m_sTop, struc.Height, struc.BackColor, struc.ForeColor, pg, bDiagonal AndAlso m_objScoreCardEngine.DiagonalHBH)
+                If (.Holes(i).Visible AndAlso .Holes(i).Width > 0) Then
+                    Print(.Holes(i), struc, struc.Top + m_sTop, struc.Height, struc.BackColor, struc.ForeColor, pg, bDiagonal AndAlso m_objScoreCardEngine.DiagonalHBH)
                 End If
             Next
             If (.In.Visible AndAlso .In.Width > 0) Then
@@ -380,7 +380,7 @@ Friend Class rptScoreCard
                 Dim nPenWidth As Short
 
                 ' starting hole
-                Dim sh As ScorecardRowItem = .Hole(.FirstHole)
+                Dim sh As ScorecardRowItem = .Holes(.FirstHole)
 
                 ' Setup rectangle box
                 Dim rct As New RectangleF(sh.Left + 0.5, struc.Top + m_sTop, sh.Width, struc.Height)
@@ -418,7 +418,7 @@ Friend Class rptScoreCard
                 ' Without a Dots collection no hole gets dots. When it is present, all 18 holes
                 ' are read from it.
                 If Not .Dots Is Nothing Then
-                    Dim oRowItem As ScorecardRowItem = .Hole(Counter)
+                    Dim oRowItem As ScorecardRowItem = .Holes(Counter)
                     ' Conditioning values from Dots object if available for printing dots
                     PrintDots(pg, Convert.ToSingle(.Dots(Counter)), oRowItem.Left + 0.5, .Top + m_sTop, oRowItem.Width, .Height)
                     oRowItem = Nothing

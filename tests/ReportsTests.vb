@@ -1,0 +1,162 @@
+Imports System.Data.OleDb
+Imports System.IO
+Imports NUnit.Framework
+Imports GARMEREX.Infrastructure.ADO
+Imports GARMEREX.Infrastructure.Reports
+
+''' <summary>
+''' The report engine (048) on report databases made from the build's Reports_Template.mdb, through the
+''' Jet stand-in (stubs/OleDb): its start, which copies or upgrades the database from the template, and
+''' rules of its reports. Each test works in a folder of its own with a copy of the template that
+''' carries one report group, as the program's template carries its groups.
+''' </summary>
+<TestFixture>
+Public Class ReportsTests
+
+  Private m_szDir As String
+  Private m_szTemplate As String
+  Private m_szReports As String
+  Private m_objEngine As CReportEngine
+
+  <SetUp>
+  Public Sub CopyTemplate()
+    Dim szRoot As String = TestContext.CurrentContext.TestDirectory
+
+    While Not File.Exists(Path.Combine(szRoot, "bin/Reports_Template.mdb"))
+      szRoot = Path.GetDirectoryName(szRoot)
+    End While
+    m_szDir = Path.Combine(Path.GetTempPath(), "Reports" & Guid.NewGuid().ToString("N"))
+    Directory.CreateDirectory(m_szDir)
+    m_szTemplate = Path.Combine(m_szDir, "Reports_Template.mdb")
+    m_szReports = Path.Combine(m_szDir, "Reports.mdb")
+    File.Copy(Path.Combine(szRoot, "bin/Reports_Template.mdb"), m_szTemplate)
+
+    Execute(m_szTemplate, "INSERT INTO ReportGroup (Name, FromClause, SortOrder, AllowCustom) VALUES (?, ?, ?, ?)", "Players", "Players", 1, True)
+    For Each szField As String In New String() {"LastName", "FirstName"}
+      Execute(m_szTemplate, "INSERT INTO AvailableFields (GroupID, Name, [Column], [Database], DataTable) VALUES (?, ?, ?, ?, ?)", 1, szField, szField, True, "Players")
+    Next
+  End Sub
+
+  <TearDown>
+  Public Sub DeleteFolder()
+    If m_objEngine IsNot Nothing Then m_objEngine.Dispose()
+    m_objEngine = Nothing
+    Directory.Delete(m_szDir, True)
+  End Sub
+
+  Private Shared Function Connect(ByVal szFile As String) As String
+    Return OLEDB.BuildAccessConnectString(szFile, "", "Admin", "")
+  End Function
+
+  Private Shared Sub Execute(ByVal szFile As String, ByVal szSQL As String, ByVal ParamArray aValues() As Object)
+    Using cn As New OleDbConnection(Connect(szFile))
+      cn.Open()
+      Using com As New OleDbCommand(szSQL, cn)
+        For Each objValue As Object In aValues
+          com.Parameters.Add("p" & com.Parameters.Count, objValue)
+        Next
+        com.ExecuteNonQuery()
+      End Using
+    End Using
+  End Sub
+
+  Private Function StartEngine() As CReportEngine
+    If m_objEngine IsNot Nothing Then m_objEngine.Dispose()
+    m_objEngine = New CReportEngine("", m_szReports, "", "Reports tests", True)
+    Return m_objEngine
+  End Function
+
+  Private Function Players() As CReportGroup
+    Return m_objEngine.ReportGroups.Find(1)
+  End Function
+
+  <Test>
+  Public Sub StartCopiesTheTemplateThenUpgradesAnOlderDatabaseKeepingItsReports()
+    Dim objReport As CReport
+
+    StartEngine()
+    Assert.IsTrue(File.Exists(m_szReports))
+    objReport = New CReport(Players())
+    objReport.Name = "Leaderboard"
+    Players().Reports.Add(objReport)
+
+    ' The database falls a version behind the template, so the next start rebuilds it from the
+    ' template and imports its reports.
+    Execute(m_szReports, "UPDATE Version SET Version = ?", 0)
+    StartEngine()
+
+    Assert.AreEqual(OLEDB.ExecuteScalar("SELECT Version FROM Version", Connect(m_szTemplate), 0), OLEDB.ExecuteScalar("SELECT Version FROM Version", Connect(m_szReports), 0))
+    Assert.IsTrue(File.Exists(Path.Combine(m_szDir, "Reports_Backup0.mdb")))
+    Assert.IsNotNull(Players().Reports.Find("Leaderboard"))
+  End Sub
+
+  <Test>
+  Public Sub GroupFootersMirrorTheirHeadersAroundTheDetailAndKeepThemWhenReloaded()
+    Dim objReport As CReport
+    Dim objHeaderOuter, objHeaderInner As CSectionGroupHeader
+
+    StartEngine()
+    objReport = New CReport(Players())
+    objReport.Name = "By name"
+    objHeaderOuter = New CSectionGroupHeader(objReport)
+    objHeaderInner = New CSectionGroupHeader(objReport)
+    objReport.Sections.Add(objHeaderOuter, New CSectionGroupFooter(objReport), 0)
+    objReport.Sections.Add(objHeaderInner, New CSectionGroupFooter(objReport), 1)
+    objHeaderOuter.AvailableField = Players().AvailableFields.Find("LastName", False)
+    objHeaderInner.AvailableField = Players().AvailableFields.Find("FirstName", False)
+    objReport.Sections.Find(MelviLorSection.GroupFooter, 0).Height = 0.25F
+    objReport.Sections.Find(MelviLorSection.GroupFooter, 1).Height = 0.75F
+    Players().Reports.Add(objReport)
+
+    StartEngine()
+    With Players().Reports.Find("By name").Sections
+      Assert.AreEqual(New Integer() {2, 3, 4, 5, 6}, New Integer() {.IndexOf(MelviLorSection.GroupHeader, 0), .IndexOf(MelviLorSection.GroupHeader, 1), _
+        .IndexOf(MelviLorSection.Detail), .IndexOf(MelviLorSection.GroupFooter, 1), .IndexOf(MelviLorSection.GroupFooter, 0)})
+      Assert.AreEqual("LastName", CType(.Find(MelviLorSection.GroupHeader, 0), CSectionGroupHeader).AvailableField.Name)
+      Assert.AreEqual("FirstName", CType(.Find(MelviLorSection.GroupHeader, 1), CSectionGroupHeader).AvailableField.Name)
+      Assert.AreEqual(0.25F, .Find(MelviLorSection.GroupFooter, 0).Height)
+      Assert.AreEqual(0.75F, .Find(MelviLorSection.GroupFooter, 1).Height)
+    End With
+  End Sub
+
+  <Test>
+  Public Sub AReportNameTakenInItsGroupGetsTheNextFreeCounter()
+    Dim objReport As CReport
+
+    StartEngine()
+    For Each szName As String In New String() {"Leaderboard", "Leaderboard (2)"}
+      objReport = New CReport(Players())
+      objReport.Name = szName
+      Players().Reports.Add(objReport)
+    Next
+
+    objReport = New CReport(Players())
+    objReport.Name = "LEADERBOARD"
+    Assert.IsFalse(objReport.IsUnique())
+    Assert.AreEqual("LEADERBOARD (3)", objReport.GetUniqueName())
+  End Sub
+
+  <Test>
+  Public Sub FreeTextIsCutToWhatTheDatabaseColumnHolds()
+    Dim objReport As CReport
+    Dim objField As CFieldFreeText
+
+    StartEngine()
+    objReport = New CReport(Players())
+    objField = New CFieldFreeText(objReport.Sections.Find(MelviLorSection.Detail), "")
+    objField.FreeText = New String("x"c, 300)
+
+    Assert.AreEqual(255, objField.FreeText.Length)
+  End Sub
+
+  <Test>
+  Public Sub AStoredPropertyValueEndsAtTheLineOrTabAfterIt()
+    Dim szStored As String = "GARMEREX.Infrastructure.Reports.CFieldFreeText:ObjectType=0" & vbCr & _
+      "System.String:FreeText=Par 72" & vbTab & "x" & vbCr & "System.Boolean:Visible=True"
+
+    Assert.AreEqual("Par 72", CField.FromStringProperty("FreeText", szStored))
+    Assert.IsTrue(CField.FromStringPropertyBoolean("visible", szStored))
+    Assert.IsNull(CField.FromStringProperty("Width", szStored))
+  End Sub
+
+End Class
