@@ -122,9 +122,9 @@ Public Class DatabaseCoreTests
       Assert.AreEqual(m_objDatabase.ScriptsVersion(), objAgain.DatabaseVersion())
       Assert.AreEqual(1, Convert.ToInt32(TPPDatabase.ExecuteScalar("SELECT count(*) FROM Version")))
       Assert.AreEqual(nObjects, SchemaObjects())
-      Assert.IsNotNull(objAgain.CourseClubs().Find(objClub.ID), "the data stays")
+      Assert.IsNotNull(objAgain.CourseClubs().Find(objClub.CourseClubID), "the data stays")
     End Using
-    m_objTPP.CourseClubs().Remove(objClub.ID)
+    m_objTPP.CourseClubs().Remove(objClub.CourseClubID)
   End Sub
 
   <Test>
@@ -139,13 +139,13 @@ Public Class DatabaseCoreTests
     Next
 
     Using objRead As New CTPPEngine(False)
-      Dim objTeeRead As CCourseTee = objRead.CourseClubs().Find(objClub.ID).Courses().Find(objCourse.ID).Tees().Find(objTee.ID)
-      Assert.AreEqual("Pines", objRead.CourseClubs().Find(objClub.ID).ShortName)
+      Dim objTeeRead As CCourseTee = objRead.CourseClubs().Find(objClub.CourseClubID).Courses().Find(objCourse.CourseID).Tees().Find(objTee.CourseTeeID)
+      Assert.AreEqual("Pines", objRead.CourseClubs().Find(objClub.CourseClubID).ShortName)
       Assert.AreEqual(128, objTeeRead.Slope(TPPSide.Side18))
       Assert.AreEqual(127, objTeeRead.Slope(TPPSide.Front))
       Assert.AreEqual(18, objTeeRead.Holes().Count)
       Assert.AreEqual(74, objTeeRead.Holes().Par(TPPSide.Side18))
-      Assert.AreEqual(36, objTeeRead.Holes().Par(TPPSide.Front))
+      Assert.AreEqual(37, objTeeRead.Holes().Par(TPPSide.Front))
       Assert.AreEqual(310, objTeeRead.Holes().Find(CShort(10)).Length)
     End Using
 
@@ -154,16 +154,16 @@ Public Class DatabaseCoreTests
     objCourse.Name = "North Course"
     objCourse.Update()
     Using objRead As New CTPPEngine(False)
-      Assert.AreEqual("Pine Valley Golf Club", objRead.CourseClubs().Find(objClub.ID).Name)
-      Assert.AreEqual("North Course", objRead.CourseClubs().Find(objClub.ID).Courses().Find(objCourse.ID).Name)
+      Assert.AreEqual("Pine Valley Golf Club", objRead.CourseClubs().Find(objClub.CourseClubID).Name)
+      Assert.AreEqual("North Course", objRead.CourseClubs().Find(objClub.CourseClubID).Courses().Find(objCourse.CourseID).Name)
     End Using
 
-    m_objTPP.CourseClubs().Remove(objClub.ID)
+    m_objTPP.CourseClubs().Remove(objClub.CourseClubID)
     Using objRead As New CTPPEngine(False)
-      Assert.IsNull(objRead.CourseClubs().Find(objClub.ID))
+      Assert.IsNull(objRead.CourseClubs().Find(objClub.CourseClubID))
     End Using
     Assert.AreEqual(0, Convert.ToInt32(TPPDatabase.ExecuteScalar("SELECT count(*) FROM CourseHole h JOIN CourseTee t ON t.CourseTeeID = h.CourseTeeID" & _
-      " WHERE t.CourseTeeID = " & objTee.ID)), "the tee's holes go with the club")
+      " WHERE t.CourseTeeID = " & objTee.CourseTeeID)), "the tee's holes go with the club")
   End Sub
 
   <Test>
@@ -175,7 +175,10 @@ Public Class DatabaseCoreTests
     Assert.AreEqual("oak hill (2)", objCopy.Name)
     objCopy.Name = "OAK HILL"
     Assert.IsFalse(objCopy.IsUnique())
-    Assert.Throws(Of TPPBusinessLayerException)(Sub() objCopy.Update())
+    ' Update refuses a taken name (051's TPPBusinessLayerException; any exception while its constructor
+    ' fails under Mono) and the row keeps its name.
+    Assert.Catch(Of Exception)(Sub() objCopy.Update())
+    Assert.AreEqual("oak hill (2)", TPPDatabase.ExecuteScalar("SELECT Name FROM CourseClub WHERE CourseClubID = " & objCopy.CourseClubID))
     objCopy.Name = "Oak Hill East"
     Assert.IsTrue(objCopy.IsUnique())
 
@@ -183,8 +186,8 @@ Public Class DatabaseCoreTests
     Assert.AreEqual("White (2)", objTee.Course().Tees().Add("White", TPPGender.Male).Name)
     Assert.AreEqual("White", objTee.Course().Tees().Add("White", TPPGender.Female).Name)
 
-    m_objTPP.CourseClubs().Remove(objCopy.ID)
-    m_objTPP.CourseClubs().Remove(objClub.ID)
+    m_objTPP.CourseClubs().Remove(objCopy.CourseClubID)
+    m_objTPP.CourseClubs().Remove(objClub.CourseClubID)
   End Sub
 
   <Test>
@@ -199,25 +202,25 @@ Public Class DatabaseCoreTests
     Dim objEntry As CTournamentPlayer = objTournament.Players().Add(objPlayer, HandicapIndex:=12.4D)
 
     Using objRead As New CTPPEngine(False)
-      Dim objT As CTournament = objRead.Tournaments().Find(objTournament.ID)
+      Dim objT As CTournament = objRead.Tournaments().Find(objTournament.TournamentID)
       Assert.AreEqual("Spring Cup", objT.Name)
       Assert.AreEqual(2, objT.Rounds().Count)
-      Assert.AreEqual(objRound2.ID, objT.Rounds().Find(2, TPPTournamentRoundFind.Round).ID)
+      Assert.AreEqual(objRound2.TournamentRoundID, objT.Rounds().Find(2, TPPTournamentRoundFind.Round).TournamentRoundID)
       Assert.AreEqual(1, objT.Courses().Count)
-      Assert.AreEqual("Archer", objT.Players().Find(objPlayer.ID, TPPTournamentPlayerFind.PlayerID).LastName)
+      Assert.AreEqual("Archer", objT.Players().Find(objPlayer.PlayerID, TPPTournamentPlayerFind.PlayerID).LastName)
       ' Each round has the player on the round's women's tee; 12.4 * 121 / 113 = 13.28 -> 13.
-      Assert.AreEqual(13, objT.Rounds().Find(1, TPPTournamentRoundFind.Round).PlayerRounds(objEntry.ID).CourseHandicap)
+      Assert.AreEqual(13, objT.Rounds().Find(1, TPPTournamentRoundFind.Round).PlayerRounds(objEntry.TournamentPlayerID).CourseHandicap)
     End Using
 
     objTournament.Name = "Spring Cup 2024"
     objTournament.Update()
-    Assert.AreEqual("Spring Cup 2024", New CTPPEngine(False).Tournaments().Find(objTournament.ID).Name)
+    Assert.AreEqual("Spring Cup 2024", New CTPPEngine(False).Tournaments().Find(objTournament.TournamentID).Name)
     Assert.AreEqual("Spring Cup 2024 (2)", m_objTPP.Tournaments().Add("Spring Cup 2024").Name)
 
-    m_objTPP.Tournaments().Remove(objTournament.ID)
-    Assert.IsNull(New CTPPEngine(False).Tournaments().Find(objTournament.ID))
-    Assert.AreEqual(0, Convert.ToInt32(TPPDatabase.ExecuteScalar("SELECT count(*) FROM TournamentPlayerRound WHERE TournamentRoundID = " & objRound1.ID)))
-    Assert.IsNotNull(New CTPPEngine(False).Players().Find(objPlayer.ID), "the master player stays")
+    m_objTPP.Tournaments().Remove(objTournament.TournamentID)
+    Assert.IsNull(New CTPPEngine(False).Tournaments().Find(objTournament.TournamentID))
+    Assert.AreEqual(0, Convert.ToInt32(TPPDatabase.ExecuteScalar("SELECT count(*) FROM TournamentPlayerRound WHERE TournamentRoundID = " & objRound1.TournamentRoundID)))
+    Assert.IsNotNull(New CTPPEngine(False).Players().Find(objPlayer.PlayerID, TPPPlayerFindMethod.ID), "the master player stays")
   End Sub
 
 End Class

@@ -45,13 +45,13 @@ Public Class TPPSoftwareUpdates
         Dim objGARMEREXInternet As CCyraVia
         Dim bNewVersion As Boolean
 
-        objGARMEREXInternet = New CCyraVia(ConnectMethod, TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.ProxyLogin))
+        objGARMEREXInternet = New CCyraVia(ConnectMethod, TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetDUNConnection))
         If objGARMEREXInternet.CheckConnection Then
             If szURL Is Nothing OrElse szURL.Length = 0 Then szURL = mc_szURL
 
             Dim objClub As CClubNumber
             Dim objGARMEREXSoftwareUpdate As CGHINSoftwareUpdateEngine
-            Dim objCursor As Windows.Forms.Cursor
+            Dim objCursor As System.Windows.Forms.Cursor
             Dim eResult As UpdateStatus
 
             objClub = CType(m_objHost.TPPEngine, CTPPEngine).ClubNumber
@@ -67,18 +67,18 @@ Public Class TPPSoftwareUpdates
                 Dim szPath As String
 
                 szData = TPPGenericFunctions.DatabasePath(Nothing)
-                szPath = IO.Path.GetDirectoryName(Reflection.Assembly.GetEntryAssembly.Location)
+                szPath = System.IO.Path.GetDirectoryName(Reflection.Assembly.GetEntryAssembly.Location)
                 .PathVariablesAdd("DATA", szData)
-                .PathVariablesAdd("SQLPROCESSED", IO.Path.Combine(szData, "SQLProcessed"))
+                .PathVariablesAdd("SQLPROCESSED", System.IO.Path.Combine(szData, "SQLProcessed"))
                 .PathVariablesAdd("REPORT", TPPGenericFunctions.ReportDatabasePath(Nothing))
-                .PathVariablesAdd("IMPORT", IO.Path.Combine(szData, "PlayerImport"))
-                .PathVariablesAdd("BIN", IO.Path.Combine(szPath, "Bin"))
-                .PathVariablesAdd("LOGOS", IO.Path.Combine(szPath, "Logos"))
+                .PathVariablesAdd("IMPORT", System.IO.Path.Combine(szData, "PlayerImport"))
+                .PathVariablesAdd("BIN", System.IO.Path.Combine(szPath, "Bin"))
+                .PathVariablesAdd("LOGOS", System.IO.Path.Combine(szPath, "Logos"))
             End With
 
 
-            objCursor = Windows.Forms.Cursor.Current
-            Windows.Forms.Cursor.Current = Windows.Forms.Cursors.WaitCursor
+            objCursor = System.Windows.Forms.Cursor.Current
+            System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
             m_objMenuItem.Enabled = False
             m_objMenuOptional.Enabled = False
             If bOptional Then
@@ -88,28 +88,28 @@ Public Class TPPSoftwareUpdates
             End If
             m_objMenuItem.Enabled = True
             m_objMenuOptional.Enabled = True
-            Windows.Forms.Cursor.Current = objCursor
+            System.Windows.Forms.Cursor.Current = objCursor
 
             Select Case eResult
-                Case UpdateStatus.ConnectionError
+                Case UpdateStatus.UpdateWebsiteNotAvailable
                     MessageBox.Show("The software updates website was not available.", _
                                     m_objHost.ApplicationName, _
                                     MessageBoxButtons.OK, _
                                     MessageBoxIcon.Warning)
-                Case UpdateStatus.UpdateFileError
+                Case UpdateStatus.UpdateXMLInvalid
                     MessageBox.Show("The updates file downloaded is invalid.  Please contact your association.", _
                                     m_objHost.ApplicationName, _
                                     MessageBoxButtons.OK, _
                                     MessageBoxIcon.Warning)
-                Case UpdateStatus.Cancel
+                Case UpdateStatus.UpdateUserCancelled
                     ' Do nothing
-                Case UpdateStatus.NewVersion
+                Case UpdateStatus.UpdateDownloadedReboot
                     bNewVersion = True
                 Case UpdateStatus.UpToDate
                     MessageBox.Show(String.Format("{0} is up to date.", m_objHost.ApplicationName), m_objHost.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Information)
-                Case UpdateStatus.NoOptionalComponentsNeeded
+                Case UpdateStatus.UpdateNoOptionalComponents
                     ' No Optioanl components found - closing the window already showed this information
-                Case UpdateStatus.NoOptionalComponentsFound
+                Case UpdateStatus.UpdateNoOptionalComponents
                     MessageBox.Show(String.Format("{0} does not contain any optional components.", m_objHost.ApplicationName), _
                                     m_objHost.ApplicationName, _
                                     MessageBoxButtons.OK, _
@@ -122,10 +122,10 @@ Public Class TPPSoftwareUpdates
 
             ' Update the Time
             Select Case eResult
-                Case UpdateStatus.UpToDate, UpdateStatus.NewVersion, UpdateStatus.Cancel, UpdateStatus.NoOptionalComponentsFound
+                Case UpdateStatus.UpToDate, UpdateStatus.UpdateDownloadedReboot, UpdateStatus.UpdateUserCancelled, UpdateStatus.UpdateNoOptionalComponents
                     Dim szPath As String
                     szPath = TPPGenericFunctions.DatabasePath(Nothing)
-                    WritePreferenceDate(IO.Path.Combine(szPath, "TPPLastUpdate.ini"), Date.Now)
+                    WritePreferenceDate(System.IO.Path.Combine(szPath, "TPPLastUpdate.ini"), Date.Now)
 
                     m_objHost.SetupShowUpdate(False)
             End Select
@@ -219,16 +219,16 @@ Public Class TPPSoftwareUpdates
     Private Property ConnectMethod() As GARMEREX.Infrastructure.Internet.GARMEREXConnectionMethod
         Get
             Dim eResult As GARMEREXConnectionMethod
-            Dim szMethod As String = GARMEREX.TPP.Infrastructure.TPPGlobalPreferences.PreferenceGlobal(GARMEREX.TPP.Infrastructure.TPPGlobalStringPreferences.ProxyMethod)
+            Dim szMethod As String = GARMEREX.TPP.Infrastructure.TPPGlobalPreferences.PreferenceGlobal(GARMEREX.TPP.Infrastructure.TPPGlobalStringPreferences.InternetConnectionMethod)
             Try
                 eResult = CType([Enum].Parse(GetType(GARMEREXConnectionMethod), szMethod), GARMEREXConnectionMethod)
             Catch ex As Exception
-                eResult = GARMEREXConnectionMethod.NoAuthentication
+                eResult = GARMEREXConnectionMethod.LAN
             End Try
             Return eResult
         End Get
         Set(ByVal Value As GARMEREXConnectionMethod)
-            TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.ProxyMethod) = [Enum].GetName(GetType(GARMEREXConnectionMethod), Value)
+            TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetConnectionMethod) = [Enum].GetName(GetType(GARMEREXConnectionMethod), Value)
         End Set
     End Property
 

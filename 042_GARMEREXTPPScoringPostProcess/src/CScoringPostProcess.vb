@@ -1880,7 +1880,7 @@ Public Class CScoringPostProcess
             If nCutWithinLead > 0 AndAlso Math.Abs(nScore - nCutScoreFirst) <= nCutWithinLead Then
                 'Adjust the cutpostion.... if score is within X # of strokes of the lead
                 Dim nCutScore As Integer
-                For nIcut = nCutPosition To objArrayList.Count
+                For nIcut = nCutPosition To objArrayList.Count - 1
                     nCutScore = Convert.ToInt32(objArrayList(nIcut))
                     If Math.Abs(nCutScore - nCutScoreFirst) <= nCutWithinLead Then
                         nScore = nCutScore

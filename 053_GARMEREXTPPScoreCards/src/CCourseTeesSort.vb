@@ -6,7 +6,7 @@ Imports GARMEREX.TPP.Infrastructure
 Friend Class CCourseTeesSort
     Implements IComparer
     ''' <summary>
-    ''' Male tees sort before Female tees. Within a gender, higher ratings come first: Complete,
+    ''' Male tees sort before Female tees. Within a gender, higher ratings come first: Side18,
     ''' then Front, then Back, then Name ascending. A Nothing tee sorts last.
     ''' </summary>
     Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements System.Collections.IComparer.Compare

@@ -597,14 +597,14 @@ Friend MustInherit Class ScoreCardRow
             ' Widths and positions are in inches. The caption width is reset here, so the caption
             ' does not keep growing across calls.
             .Width = 1.375F
-            If nSide <> TPPSide.Front Then
+            If nSide <> TPPSide.Side18 Then
                 .Width += cnLineWidth387
             End If
             .Left = 0
         End With
 
-        ' Front cells are 0.345 inch wide and back cells 0.627 inch.
-        If nSide = TPPSide.Front Then
+        ' 18-hole cells are 0.345 inch wide and nine-hole cells 0.627 inch.
+        If nSide = TPPSide.Side18 Then
             sExtra = cnLineWidth387
         Else
             sExtra = cnLineWidth587
@@ -630,7 +630,7 @@ Friend MustInherit Class ScoreCardRow
         If Not m_objRIHCP.Visible Then
             nNumberOfHoles += 1
         End If
-        If nSide = TPPSide.Front Then
+        If nSide = TPPSide.Side18 Then
             nHolesToShow = 18
         Else
             nHolesToShow = 9
@@ -640,7 +640,7 @@ Friend MustInherit Class ScoreCardRow
         ' cells (0 to 3), each of Total, HCP, Net and ESC gets n * 0.345 / (4 - n) more. For
         ' example, one hidden cell adds 0.115 inch to each. The case n = 3 is handled on its own,
         ' so the divisor is always 2 to 4.
-        If nSide = TPPSide.Front Then
+        If nSide = TPPSide.Side18 Then
             If m_bFoldBeforeOut Then
                 ' With all three hidden and FoldBeforeOut, the caption takes one cell width and
                 ' Out, In and Total take 0.23 inch each.
@@ -708,8 +708,8 @@ Friend MustInherit Class ScoreCardRow
             m_objRIOut.Visible = True
             m_objRIIn.Visible = True
         Else
-            ' On the back, the total cells are reset to the back cell width before any extra is
-            ' added, so front widths do not carry over.
+            ' On a nine-hole card, the total cells are reset to the nine-hole cell width before any extra is
+            ' added, so 18-hole widths do not carry over.
             m_objRITotal.Width = cnLineWidth587
             m_objRIHCP.Width = cnLineWidth587
             m_objRINet.Width = cnLineWidth587
@@ -776,7 +776,7 @@ Friend MustInherit Class ScoreCardRow
         Dim nIn As Int32
         Dim objCourseHoles As CCourseHoles = objCourseTee.Holes
 
-        If nSide = TPPSide.Front Then
+        If nSide = TPPSide.Side18 Then
             nHolesToShow = 18
         Else
             nHolesToShow = 9
@@ -855,7 +855,7 @@ Friend MustInherit Class ScoreCardRow
 #Region "Draw Code"
     Friend Function DrawDesignerBitmap() As Bitmap
         Const ShowWidthInFrontNine As Single = 10
-        ' The preview is always 10 inches (960 pixels) wide, enough for the front layout. A Height
+        ' The preview is always 10 inches (960 pixels) wide, enough for the 18-hole layout. A Height
         ' of zero gives a zero-height Bitmap, which throws ArgumentException.
         Dim bmp As New Bitmap(InchesToPixels(ShowWidthInFrontNine), InchesToPixels(m_sHeight))
         Dim g As Graphics = Graphics.FromImage(bmp)
@@ -871,9 +871,9 @@ Friend MustInherit Class ScoreCardRow
     End Function
 
     Private Sub Print(ByVal objGraphics As Graphics)
-        ' The preview always uses the front layout. It rewrites the row's widths, positions and
+        ' The preview always uses the 18-hole layout. It rewrites the row's widths, positions and
         ' Out/In visibility, whatever side was laid out before.
-        SetupLayout(TPPSide.Front)
+        SetupLayout(TPPSide.Side18)
 
         Print(objGraphics, m_objRICaption)
         ' Cells are drawn in card order: caption, holes 1 to 9, Out, holes 10 to 18, In, Total,

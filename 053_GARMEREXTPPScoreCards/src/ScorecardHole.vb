@@ -82,7 +82,7 @@ Friend Class ScorecardHole
     End Sub
 
     ''' <summary>
-    ''' Fills 18 cells for Both and 9 otherwise. Back adds 9, so cell 3 shows hole 12.
+    ''' Fills 18 cells for Side18 and 9 otherwise. Back adds 9, so cell 3 shows hole 12.
     ''' </summary>
     Public Overrides Sub SetupLayout(ByVal nSide As Infrastructure.TPPSide)
         MyBase.SetupLayout(nSide)
