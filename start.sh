@@ -1,0 +1,28 @@
+#!/bin/bash
+# Starts one of the project's programs after ./build.sh, on this machine's stand-ins:
+#   ./start.sh [main]        the main program (GARMEREX.TPP.UI.exe) with its plug-ins
+#   ./start.sh starter       the software starter (005), which starts the main program
+#   ./start.sh datapath      the data path and connection settings (009)
+#   ./start.sh copy          the database copy: backup, restore, upload (007)
+#   ./start.sh installer     copies the *.sql scripts into each data path (031)
+#   ./start.sh compact FILE  compacts a report database file, keeping a backup (038)
+# It starts PostgreSQL and the SQL Server stand-in when they are not running, and on a fresh
+# machine seeds the program's data path setting (Mono's registry) with ./data.
+# Runs under xvfb-run when there is no display.
+set -e
+cd "$(dirname "$0")"
+bash stubs/SqlServer/start.sh
+export MONO_IOMAP=all
+data="${GARMEREX_DATA:-$PWD/data}"
+mkdir -p "$data"
+csharp -e 'var k = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(@"Software\ELDETIA\Tournament Pairing Program\Settings"); if (k.GetValue("DataPath") == null) k.SetValue("DataPath", "'"$data"'"); k.Close();' >/dev/null
+run() { if [ -n "$DISPLAY" ]; then mono "$@"; else xvfb-run -a -s "-screen 0 1280x1024x24" mono "$@"; fi; }
+case "${1:-main}" in
+  main)      mono bin/GARMEREXTPPInstaller.exe >/dev/null; run bin/GARMEREX.TPP.UI.exe ;;
+  starter)   mono bin/GARMEREXTPPInstaller.exe >/dev/null; run bin/GARMEREXInfrastructureUpdatesSta.exe ;;
+  datapath)  run bin/GARMEREXTPPUIDataPath.exe ;;
+  copy)      run bin/GARMEREXTPPUITPPCopy.exe ;;
+  installer) mono bin/GARMEREXTPPInstaller.exe ;;
+  compact)   mono bin/GARMEREXInfrastructureCompact.exe "$2" ;;
+  *) echo "usage: ./start.sh [main|starter|datapath|copy|installer|compact FILE]"; exit 2 ;;
+esac
