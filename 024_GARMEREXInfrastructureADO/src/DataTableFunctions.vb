@@ -92,6 +92,7 @@ Public Class DataTableFunctions
     Public Enum JoinDataTablesType
         InnerJoin = 0
         LeftJoin = 1
+        FullOuterJoin = 2
     End Enum
 
     Public Shared Function JoinDataTables(ByVal dtLeft As DataTable, ByVal dtRight As DataTable, ByVal dcColLeft As DataColumn, ByVal dcColRight As DataColumn, ByVal nJoinType As JoinDataTablesType, ByVal bAppendTableToColumnNameLeft As Boolean, ByVal bAppendTableToColumnNameRight As Boolean) As DataTable
@@ -171,7 +172,7 @@ Public Class DataTableFunctions
                 End If
 
                 Select Case nJoinType
-                    Case JoinDataTablesType.LeftJoin
+                    Case JoinDataTablesType.LeftJoin, JoinDataTablesType.FullOuterJoin
                         drJoined = dtJoined.NewRow
                     Case JoinDataTablesType.InnerJoin
                         If Not drRight Is Nothing Then
@@ -197,6 +198,7 @@ Public Class DataTableFunctions
 
                 If nRowRight < 0 Then nRowLeft += 1
             End While
+            If nJoinType = JoinDataTablesType.FullOuterJoin Then AddRightOnlyRows(dtJoined, dtLeft, dtRight, dcColLeft, dcColRight)
         End Try
 
         Return dtJoined
@@ -248,7 +250,7 @@ Public Class DataTableFunctions
             ' left join and drops the row for an inner join.
             drRight = dtRight.Rows.Find(vaFind)
             Select Case nJoinType
-                Case JoinDataTablesType.LeftJoin
+                Case JoinDataTablesType.LeftJoin, JoinDataTablesType.FullOuterJoin
                     drJoined = dtJoined.NewRow
                 Case JoinDataTablesType.InnerJoin
                     If Not drRight Is Nothing Then
@@ -269,8 +271,30 @@ Public Class DataTableFunctions
             End If
         Next
 
+        If nJoinType = JoinDataTablesType.FullOuterJoin Then AddRightOnlyRows(dtJoined, dtLeft, dtRight, dcColLeft, dcColRight)
+
         Return dtJoined
     End Function
+
+    ''' <summary>
+    ''' Full outer join: adds each right row that no left row matched, with the right key values
+    ''' also written into the left key columns.
+    ''' </summary>
+    Private Shared Sub AddRightOnlyRows(ByVal dtJoined As DataTable, ByVal dtLeft As DataTable, ByVal dtRight As DataTable, ByVal dcColLeft As DataColumn(), ByVal dcColRight As DataColumn())
+        Dim nCol As Integer
+        For Each drRight As DataRow In dtRight.Rows
+            If FindRow(dtLeft, drRight, dcColLeft, dcColRight, 0) < 0 Then
+                Dim drJoined As DataRow = dtJoined.NewRow
+                For nCol = 0 To dtRight.Columns.Count - 1
+                    drJoined.Item(dtLeft.Columns.Count + nCol) = drRight.Item(nCol)
+                Next
+                For nCol = 0 To dcColLeft.Length - 1
+                    drJoined.Item(dcColLeft(nCol).Ordinal) = drRight.Item(dcColRight(nCol).ColumnName)
+                Next
+                dtJoined.Rows.Add(drJoined)
+            End If
+        Next
+    End Sub
 
     Public Shared Function JoinDataTablesNTo1(ByVal dtLeft As DataTable, ByVal dtRight As DataTable, ByVal dcColLeft As DataColumn, ByVal dcColRight As DataColumn, ByVal nJoinType As JoinDataTablesType, ByVal bAppendTableToColumnNameLeft As Boolean, ByVal bAppendTableToColumnNameRight As Boolean) As DataTable
         Return JoinDataTablesNTo1(dtLeft, dtRight, New DataColumn() {dcColLeft}, New DataColumn() {dcColRight}, nJoinType, bAppendTableToColumnNameLeft, bAppendTableToColumnNameRight)

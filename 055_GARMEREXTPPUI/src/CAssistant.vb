@@ -8,7 +8,7 @@ Imports System.Configuration
 Public Class CAssistant
     Implements IDisposable
 
-    Private WithEvents m_objBalloon As Infrastructure.Controls.GARMEREXBalloonPopup
+    Private WithEvents m_objBalloon As GARMEREX.Infrastructure.Controls.GARMEREXBalloonPopup
 
 #Region "Constants"
     Private Const mc_szConfigurationRoot As String = "GARMEREX.TPP.UI.Balloon."
@@ -42,9 +42,9 @@ Public Class CAssistant
     Private m_dblOpacity As Double = 1 '< 0 to 1
     Private m_objColorFore As Color = Color.FromKnownColor(KnownColor.InfoText)
     Private m_objColorBack As Color = Color.FromKnownColor(KnownColor.Info)
-    Private m_nAlignment As Infrastructure.Controls.GARMEREXBalloonPopup.BalloonAlignment = Infrastructure.Controls.GARMEREXBalloonPopup.BalloonAlignment.BottomRight
+    Private m_nAlignment As GARMEREX.Infrastructure.Controls.GARMEREXBalloonPopup.BalloonAlignment = GARMEREX.Infrastructure.Controls.GARMEREXBalloonPopup.BalloonAlignment.BottomRight
     Private m_nMaxWidth As Integer = 400
-    Private m_nToolTipIcon As Infrastructure.Controls.GARMEREXBalloonPopup.TooltipIcon = Infrastructure.Controls.GARMEREXBalloonPopup.TooltipIcon.Info
+    Private m_nToolTipIcon As GARMEREX.Infrastructure.Controls.GARMEREXBalloonPopup.TooltipIcon = GARMEREX.Infrastructure.Controls.GARMEREXBalloonPopup.TooltipIcon.Info
     ''' <summary>
     ''' Passed to TimeDisplay unchanged, so 0 is used when no timeout setting is given.
     ''' </summary>
@@ -124,13 +124,13 @@ Public Class CAssistant
             ' Own Try so an absent or unknown alignment name keeps the default without skipping
             ' the icon setting.
             Try
-                m_nAlignment = CType(System.Enum.Parse(GetType(Infrastructure.Controls.GARMEREXBalloonPopup.BalloonAlignment), ConfigurationSettings.AppSettings(mc_szConfigurationAlignment)), Infrastructure.Controls.GARMEREXBalloonPopup.BalloonAlignment)
+                m_nAlignment = CType(System.Enum.Parse(GetType(GARMEREX.Infrastructure.Controls.GARMEREXBalloonPopup.BalloonAlignment), ConfigurationSettings.AppSettings(mc_szConfigurationAlignment)), GARMEREX.Infrastructure.Controls.GARMEREXBalloonPopup.BalloonAlignment)
             Catch
                 'nothing
             End Try
 
             Try
-                m_nToolTipIcon = CType(System.Enum.Parse(GetType(Infrastructure.Controls.GARMEREXBalloonPopup.TooltipIcon), ConfigurationSettings.AppSettings(mc_szConfigurationToolTipIcon)), Infrastructure.Controls.GARMEREXBalloonPopup.TooltipIcon)
+                m_nToolTipIcon = CType(System.Enum.Parse(GetType(GARMEREX.Infrastructure.Controls.GARMEREXBalloonPopup.TooltipIcon), ConfigurationSettings.AppSettings(mc_szConfigurationToolTipIcon)), GARMEREX.Infrastructure.Controls.GARMEREXBalloonPopup.TooltipIcon)
             Catch
                 'nothing
             End Try
@@ -139,7 +139,7 @@ Public Class CAssistant
         End Try
 
         ' Created outside the Try so the balloon exists even when configuration failed.
-        m_objBalloon = New Infrastructure.Controls.GARMEREXBalloonPopup
+        m_objBalloon = New GARMEREX.Infrastructure.Controls.GARMEREXBalloonPopup
         With m_objBalloon
             .Align = m_nAlignment
             .CenterStem = False
@@ -360,7 +360,7 @@ Public Class CAssistant
                     ' In ShowForm debug mode the title always shows form type and control name,
                     ' and the text does too when the file has none.
                     If Me.m_bShowFormName Then
-                        If Infrastructure.Utilities.General.StringEmpty(szText) Then
+                        If GARMEREX.Infrastructure.Utilities.General.StringEmpty(szText) Then
                             szText = Me.m_frm.GetType.ToString & " - " & Me.m_ctl.Name
                         End If
                         szTitle = Me.m_frm.GetType.ToString & " - " & Me.m_ctl.Name
@@ -368,9 +368,9 @@ Public Class CAssistant
 
                     ' The balloon is shown only for non-empty text, and a missing title falls back
                     ' to the form caption.
-                    If Not Infrastructure.Utilities.General.StringEmpty(szText) Then
+                    If Not GARMEREX.Infrastructure.Utilities.General.StringEmpty(szText) Then
 
-                        If Infrastructure.Utilities.General.StringEmpty(szTitle) Then
+                        If GARMEREX.Infrastructure.Utilities.General.StringEmpty(szTitle) Then
                             szTitle = Me.m_frm.Text
                         End If
 

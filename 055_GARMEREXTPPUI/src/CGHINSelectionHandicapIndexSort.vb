@@ -4,7 +4,7 @@ Imports C1.Win.C1FlexGrid
 ''' nine- and eighteen-hole indexes compare on one scale.
 ''' </summary>
 Public Class CGHINSelectionHandicapIndexSort
-    Inherits Infrastructure.Controls.Grid.GARMEREXSelectionSort
+    Inherits GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionSort
 
     Private m_bAscending As Boolean
     Private m_nColIndexRaw As Integer
@@ -31,10 +31,10 @@ Public Class CGHINSelectionHandicapIndexSort
             dec2 = CType(.Item(row2.Index, Me.m_nColIndexRaw), Decimal)
 
             If CType(.Item(row1.Index, Me.m_nCol9Holes), Boolean) = True Then
-                dec1 = Infrastructure.Utilities.General.HandicapIndex9to18(dec1)
+                dec1 = GARMEREX.Infrastructure.Utilities.General.HandicapIndex9to18(dec1)
             End If
             If CType(.Item(row2.Index, Me.m_nCol9Holes), Boolean) = True Then
-                dec2 = Infrastructure.Utilities.General.HandicapIndex9to18(dec2)
+                dec2 = GARMEREX.Infrastructure.Utilities.General.HandicapIndex9to18(dec2)
             End If
         End With
 

@@ -775,8 +775,8 @@ Public Class frmCourseAdd
             .AllowMerging = C1.Win.C1FlexGrid.AllowMergingEnum.None
             .AllowResizing = C1.Win.C1FlexGrid.AllowResizingEnum.Both
             .AllowSorting = C1.Win.C1FlexGrid.AllowSortingEnum.SingleColumn
-            .Styles.Focus.BackColor = Drawing.Color.FromKnownColor(Drawing.KnownColor.Highlight)
-            .Styles.Focus.ForeColor = Drawing.Color.FromKnownColor(Drawing.KnownColor.HighlightText)
+            .Styles.Focus.BackColor = System.Drawing.Color.FromKnownColor(System.Drawing.KnownColor.Highlight)
+            .Styles.Focus.ForeColor = System.Drawing.Color.FromKnownColor(System.Drawing.KnownColor.HighlightText)
 
             'Setup the ID column
             colID = .Cols(CInt(CourseClubGridColumns.ID))

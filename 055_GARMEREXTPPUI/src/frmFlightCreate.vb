@@ -219,7 +219,7 @@ Public Class frmFlightCreate
             End If
 
             If MessageBox.Show(szMessage, "Tournament Pairing Program", _
-             MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
+             MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.Yes Then
                 SetWaitCursor(True)
                 ' After removal, the choice goes back to <New>, and advanced mode is re-evaluated
                 ' because the group count changed.
@@ -398,7 +398,7 @@ Public Class frmFlightCreate
                 If Not m_objFlightGroup Is Nothing Then
                     If m_objFlightGroup.Flights.Count > 0 Then
                         bDoFlights = (MessageBox.Show("Flights already exist in this group.  Would you like to remove the existing flights, and re-flight this group?", _
-                         "Tournament Pairing Program", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes)
+                         "Tournament Pairing Program", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.Yes)
                     End If
                 End If
             Else
@@ -484,7 +484,7 @@ Public Class frmFlightCreate
 
                     End With
                     bDoFlights = (MessageBox.Show(sbMessage.ToString(), "Tournament Pairing Program", _
-                      MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes)
+                      MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.Yes)
                 End If
 
             End If
@@ -621,7 +621,7 @@ Public Class frmFlightCreate
 
                     ' The result is True only when management closes with OK, so cmdOK_Click
                     ' closes this dialog only then.
-                    bDoFlights = (modTPPFunctions.SetupModalDialog(frmManagement, True) = Windows.Forms.DialogResult.OK)
+                    bDoFlights = (modTPPFunctions.SetupModalDialog(frmManagement, True) = System.Windows.Forms.DialogResult.OK)
                     frmManagement = Nothing
 
                 End If
@@ -1010,7 +1010,7 @@ Public Class frmFlightCreate
         ' After a rename, the group list is rebuilt and the renamed group is remembered as last
         ' used.
         Dim frmRename As New frmTeamFlightRename(m_objFlightGroups, m_objFlightGroup)
-        If GARMEREX.Infrastructure.Utilities.Forms.SetupModalDialog(frmRename, True, Me) = Windows.Forms.DialogResult.OK Then
+        If GARMEREX.Infrastructure.Utilities.Forms.SetupModalDialog(frmRename, True, Me) = System.Windows.Forms.DialogResult.OK Then
             FlightGroupIDLastUsed = m_objFlightGroup.FlightGroupID
             PopulateFlightGroups()
         End If

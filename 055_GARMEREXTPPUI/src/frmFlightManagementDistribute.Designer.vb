@@ -14,10 +14,10 @@ Partial Class frmFlightManagementDistribute
   'Required by the Windows Form Designer
   Private components As System.ComponentModel.IContainer
 
-  Friend WithEvents txtSize As Infrastructure.Controls.GARMEREXTextboxNumeric
+  Friend WithEvents txtSize As GARMEREX.Infrastructure.Controls.GARMEREXTextboxNumeric
   Friend WithEvents lblSize As System.Windows.Forms.Label
   Friend WithEvents lblDistribution As System.Windows.Forms.Label
-  Friend WithEvents optChoice As Infrastructure.Controls.GARMEREXOptionGroup
+  Friend WithEvents optChoice As GARMEREX.Infrastructure.Controls.GARMEREXOptionGroup
   Friend WithEvents chkNew As System.Windows.Forms.CheckBox
 
   'NOTE: The following procedure is required by the Windows Form Designer
@@ -25,10 +25,10 @@ Partial Class frmFlightManagementDistribute
   'Do not modify it using the code editor.
   <System.Diagnostics.DebuggerStepThrough()> _
   Private Sub InitializeComponent()
-    Me.txtSize = New Infrastructure.Controls.GARMEREXTextboxNumeric
+    Me.txtSize = New GARMEREX.Infrastructure.Controls.GARMEREXTextboxNumeric
     Me.lblSize = New System.Windows.Forms.Label
     Me.lblDistribution = New System.Windows.Forms.Label
-    Me.optChoice = New Infrastructure.Controls.GARMEREXOptionGroup
+    Me.optChoice = New GARMEREX.Infrastructure.Controls.GARMEREXOptionGroup
     Me.chkNew = New System.Windows.Forms.CheckBox
     Me.pnlButtons.SuspendLayout()
     Me.SuspendLayout()
@@ -83,11 +83,11 @@ Partial Class frmFlightManagementDistribute
     Me.optChoice.Appearance = System.Windows.Forms.Appearance.Normal
     Me.optChoice.CheckAlign = System.Drawing.ContentAlignment.TopLeft
     Me.optChoice.FlatStyle = System.Windows.Forms.FlatStyle.Standard
-    Me.optChoice.Items.AddRange(New Infrastructure.Controls.CItem() {New Infrastructure.Controls.CItem("Max", "Maximum Number per Flight"), New Infrastructure.Controls.CItem("Recreate", "Recreate using Flighted Players")})
+    Me.optChoice.Items.AddRange(New GARMEREX.Infrastructure.Controls.CItem() {New GARMEREX.Infrastructure.Controls.CItem("Max", "Maximum Number per Flight"), New GARMEREX.Infrastructure.Controls.CItem("Recreate", "Recreate using Flighted Players")})
     Me.optChoice.ItemSize = New System.Drawing.Size(184, 20)
     Me.optChoice.Location = New System.Drawing.Point(136, 28)
     Me.optChoice.Name = "optChoice"
-    Me.optChoice.Orientation = Infrastructure.Controls.GARMEREXOptionGroupOrientation.Vertical
+    Me.optChoice.Orientation = GARMEREX.Infrastructure.Controls.GARMEREXOptionGroupOrientation.Vertical
     Me.optChoice.Size = New System.Drawing.Size(188, 40)
     Me.optChoice.TabIndex = 3
     Me.optChoice.TextAlign = System.Drawing.ContentAlignment.TopLeft

@@ -69,7 +69,7 @@ Public Class frmFlightManagementDistribute
     If Me.chkNew.Checked Then
       frmRename = New frmGroupManagementRename(sName, "Add Flight", m_objCache, Nothing)
 
-      If SetupModalDialog(frmRename, False) = Windows.Forms.DialogResult.OK Then
+      If SetupModalDialog(frmRename, False) = System.Windows.Forms.DialogResult.OK Then
         sName = frmRename.NewName
       Else
         bCancel = True
@@ -223,7 +223,7 @@ Public Class frmFlightManagementDistribute
 #Region "Form/Control Events"
   Private Sub cmdOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdOK.Click
     If Redistribute() Then
-      Me.DialogResult = Windows.Forms.DialogResult.OK
+      Me.DialogResult = System.Windows.Forms.DialogResult.OK
     End If
   End Sub
 #End Region

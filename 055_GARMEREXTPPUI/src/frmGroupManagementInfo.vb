@@ -89,7 +89,7 @@ Public Class frmGroupManagementInfo
     ''' assumes objITEM has been verified as either player or team
     ''' appends statistic when statistics are shown
     ''' </summary>
-    Protected Overridable Function GetItemDisplayWithStat(ByVal objStats As BusinessLayer.CGroupStatistics, ByVal nID As Integer, ByVal objItem As Object) As String
+    Protected Overridable Function GetItemDisplayWithStat(ByVal objStats As CGroupStatistics, ByVal nID As Integer, ByVal objItem As Object) As String
         Dim strItem As String
         Dim strStat As String = Nothing
 
@@ -209,8 +209,8 @@ Public Class frmGroupManagementInfo
 
     End Sub
 
-    Protected Overridable Sub PopulateInfoGridRow(ByVal objStats As BusinessLayer.CGroupStatistics, ByVal nRow As Integer, _
-        ByVal objCacheItem As BusinessLayer.CGroupCacheItem, ByVal bAlone As Boolean)
+    Protected Overridable Sub PopulateInfoGridRow(ByVal objStats As CGroupStatistics, ByVal nRow As Integer, _
+        ByVal objCacheItem As CGroupCacheItem, ByVal bAlone As Boolean)
 
     End Sub
 
@@ -222,11 +222,11 @@ Public Class frmGroupManagementInfo
 
     End Function
 
-    Protected Overridable Function GetNewCacheItem(ByVal nPosition As Integer) As BusinessLayer.CGroupCacheItem
+    Protected Overridable Function GetNewCacheItem(ByVal nPosition As Integer) As CGroupCacheItem
 
     End Function
 
-    Protected Overridable Function GetCacheItemDisplayName(ByVal objCacheItem As BusinessLayer.CGroupCacheItem) As String
+    Protected Overridable Function GetCacheItemDisplayName(ByVal objCacheItem As CGroupCacheItem) As String
         'return name from cacheitem
         Return objCacheItem.Name
     End Function
@@ -238,8 +238,8 @@ Public Class frmGroupManagementInfo
     Protected Overridable Sub AddExtraGroups(ByVal nAvailable As Integer, ByVal nTeamSize As Integer)
 
         Dim nTotal, nGroups, nGroup, nMember, nPerson, nAvailableMember As Integer, nCacheItemPosition As Integer
-        Dim objCache As BusinessLayer.CGroupCache
-        Dim objCacheItem As BusinessLayer.CGroupCacheItem
+        Dim objCache As CGroupCache
+        Dim objCacheItem As CGroupCacheItem
 
         objCache = Me.Cache()
         nTotal = objCache.Count
@@ -280,8 +280,8 @@ Public Class frmGroupManagementInfo
 
         Dim bCheck As Boolean
         Dim nColSize, nTotal, nCol, nRow As Integer
-        Dim objCache As BusinessLayer.CGroupCache
-        Dim objCacheItem As BusinessLayer.CGroupCacheItem
+        Dim objCache As CGroupCache
+        Dim objCacheItem As CGroupCacheItem
         Dim arlMembers As New ArrayList
         Dim objPlayer As BusinessLayer.CTournamentPlayer, bSuccess As Boolean
         Dim strMsg As String
@@ -438,9 +438,9 @@ ExitSub:
     Protected Overridable Sub PopulateInfoGrid()
 
         Dim nCache, nRow As Integer
-        Dim objCache As BusinessLayer.CGroupCache
-        Dim objCacheItem As BusinessLayer.CGroupCacheItem
-        Dim objStats As BusinessLayer.CGroupStatistics
+        Dim objCache As CGroupCache
+        Dim objCacheItem As CGroupCacheItem
+        Dim objStats As CGroupStatistics
 
         objCache = Me.Cache
         nCache = objCache.Count
@@ -463,7 +463,7 @@ ExitSub:
         End With
     End Sub
 
-    Protected Overridable Sub PopulateInfoGridItem(ByVal objStats As BusinessLayer.CGroupStatistics, _
+    Protected Overridable Sub PopulateInfoGridItem(ByVal objStats As CGroupStatistics, _
             ByVal nRow As Integer, ByVal nCol As Integer, ByVal objItem As Object)
 
         Dim nID As Integer
@@ -495,7 +495,7 @@ ExitSub:
 
 
         Dim nID, nRemoveID, nRemoveRow As Integer
-        Dim objCache As BusinessLayer.CGroupCache, objCacheItem As BusinessLayer.CGroupCacheItem
+        Dim objCache As CGroupCache, objCacheItem As CGroupCacheItem
         Dim objItem, objRemove As Object
         Dim strData As String
         Dim bSuccess, bCheck As Boolean
@@ -567,8 +567,8 @@ ExitSub:
 
 
         Dim nCol2, nID, nID2, nLoop As Integer
-        Dim objCache As BusinessLayer.CGroupCache
-        Dim objCacheItemSource, objCacheItemTarget As BusinessLayer.CGroupCacheItem
+        Dim objCache As CGroupCache
+        Dim objCacheItemSource, objCacheItemTarget As CGroupCacheItem
         Dim objStat As BusinessLayer.TPPGroupingTypes
         Dim objItem, objItem2 As Object
         Dim bMultiple, bCheck As Boolean
@@ -701,7 +701,7 @@ ExitSub:
 
         If bCheck Then
             Me.SetChanges(True)
-            Dim objStats As BusinessLayer.CGroupStatistics = Me.GroupStatistics
+            Dim objStats As CGroupStatistics = Me.GroupStatistics
             ' When source and target are the same group, that row is simply refreshed twice.
             PopulateInfoGridRow(objStats, objData.Row, objCacheItemSource, True)
             PopulateInfoGridRow(objStats, nRow, objCacheItemTarget, True)
@@ -711,8 +711,8 @@ ExitSub:
 
         Dim nRow, nColSave, nRowSave, nTotal As Integer
 
-        Dim objCache As BusinessLayer.CGroupCache
-        Dim objCacheItem As BusinessLayer.CGroupCacheItem
+        Dim objCache As CGroupCache
+        Dim objCacheItem As CGroupCacheItem
 
         objCache = Me.Cache
         ' -1 means append after the last group.
@@ -753,10 +753,10 @@ ExitSub:
     Protected Overridable Sub AssignHonors()
 
         Dim nTotal, nGroup As Integer
-        Dim objCache As BusinessLayer.CGroupCache
-        Dim objCacheItem As BusinessLayer.CGroupCacheItem
-        Dim objMembers As BusinessLayer.CGroupCacheItemMembers
-        Dim objSort As New BusinessLayer.CGroupCacheItemMembersSort(Me.GroupStatistics, Nothing)
+        Dim objCache As CGroupCache
+        Dim objCacheItem As CGroupCacheItem
+        Dim objMembers As CGroupCacheItemMembers
+        Dim objSort As New CGroupCacheItemMembersSort(Me.GroupStatistics, Nothing)
 
         objCache = Me.Cache
         nTotal = objCache.Count
@@ -774,8 +774,8 @@ ExitSub:
     Protected Overridable Sub DeleteItem(ByVal nRow As Integer)
 
         Dim nTotal, nLoop, nCol As Integer
-        Dim objCache As BusinessLayer.CGroupCache
-        Dim objCacheItem As BusinessLayer.CGroupCacheItem
+        Dim objCache As CGroupCache
+        Dim objCacheItem As CGroupCacheItem
         Dim strData As String
 
         objCache = Me.Cache
@@ -783,7 +783,7 @@ ExitSub:
         ' Rows outside the cache are ignored.
         If (nRow >= 0) AndAlso (nRow < objCache.Count) Then
             Dim bCheck As Boolean
-            Dim objMembers As BusinessLayer.CGroupCacheItemMembers
+            Dim objMembers As CGroupCacheItemMembers
             If Me.ConfirmationsValue() Then
                 objCacheItem = objCache.Item(nRow)
             End If
@@ -841,10 +841,10 @@ ExitSub:
     Protected Overridable Sub MoveUp(ByVal nRow As Integer, ByVal nCol As Integer)
 
         Dim nTotal, nLoop As Integer
-        Dim objCache As BusinessLayer.CGroupCache
-        Dim objCacheItem As BusinessLayer.CGroupCacheItem
+        Dim objCache As CGroupCache
+        Dim objCacheItem As CGroupCacheItem
         Dim objRemove, objLast, objAdded As Object
-        Dim objMembers As BusinessLayer.CGroupCacheItemMembers
+        Dim objMembers As CGroupCacheItemMembers
         Dim strData As String
         Dim bCheck As Boolean
 
@@ -924,10 +924,10 @@ ExitSub:
     Protected Overridable Sub MoveDown(ByVal nRow As Integer, ByVal nCol As Integer)
 
         Dim bCheck As Boolean
-        Dim objCache As BusinessLayer.CGroupCache
-        Dim objCacheItem As BusinessLayer.CGroupCacheItem
+        Dim objCache As CGroupCache
+        Dim objCacheItem As CGroupCacheItem
         Dim objMove, objAdded As Object
-        Dim objMembers As BusinessLayer.CGroupCacheItemMembers
+        Dim objMembers As CGroupCacheItemMembers
         Dim nTotal, nLoop, nColSize, nCol2 As Integer
 
         objCache = Me.Cache
@@ -997,8 +997,8 @@ ExitSub:
     ''' </summary>
     Protected Overridable Sub MoveLeftRight(ByVal nRow As Integer, ByVal nCol As Integer, ByVal bLeft As Boolean)
 
-        Dim objCache As BusinessLayer.CGroupCache
-        Dim objCacheItem As BusinessLayer.CGroupCacheItem
+        Dim objCache As CGroupCache
+        Dim objCacheItem As CGroupCacheItem
         Dim objObject As Object
         Dim nTotal, nLoop, nRemoveCol As Integer, bCheck As Boolean
         Dim arlMembers As ArrayList
@@ -1103,8 +1103,8 @@ ExitSub:
     Private Sub grdInfo_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grdInfo.MouseDown
         With Me.grdInfo
             Dim nStart, nCol, nRow, nTotal, nIndex, nID As Integer
-            Dim objCache As BusinessLayer.CGroupCache
-            Dim objCacheItem As BusinessLayer.CGroupCacheItem
+            Dim objCache As CGroupCache
+            Dim objCacheItem As CGroupCacheItem
             Dim arlData() As Integer
 
             nRow = .MouseRow

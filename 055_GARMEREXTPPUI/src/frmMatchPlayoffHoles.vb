@@ -14,7 +14,7 @@ Public Class frmMatchPlayoffHoles
 	Private m_objMatchGroupRounds As BusinessLayer.CMatchGroupRounds
 	Private m_objMGR As BusinessLayer.CMatchGroupRound
 	Private m_objMGRHoles As BusinessLayer.CMatchGroupRoundPlayoffHoles
-	Private m_cboHoles() As Infrastructure.Controls.GARMEREXComboBox
+	Private m_cboHoles() As GARMEREX.Infrastructure.Controls.GARMEREXComboBox
 	Private m_bChanges As Boolean
 	Private m_bLoading As Boolean
 	Private m_objPairings As BusinessLayer.CPairings
@@ -42,8 +42,8 @@ Public Class frmMatchPlayoffHoles
 
 		' The array order is the play order: index 0 is the first extra hole and index 17 the
 		' eighteenth. Save, LoadHoles and EnableBoxes all rely on this order.
-		m_cboHoles = New Infrastructure.Controls.GARMEREXComboBox() {cboExtra1, cboExtra2, cboExtra3, cboExtra4, cboExtra5, cboExtra6, cboExtra7, cboExtra8, cboExtra9, cboExtra10, cboExtra11, cboExtra12, cboExtra13, cboExtra14, cboExtra15, cboExtra16, cboExtra17, cboExtra18}
-		For Each c As Infrastructure.Controls.GARMEREXComboBox In m_cboHoles
+		m_cboHoles = New GARMEREX.Infrastructure.Controls.GARMEREXComboBox() {cboExtra1, cboExtra2, cboExtra3, cboExtra4, cboExtra5, cboExtra6, cboExtra7, cboExtra8, cboExtra9, cboExtra10, cboExtra11, cboExtra12, cboExtra13, cboExtra14, cboExtra15, cboExtra16, cboExtra17, cboExtra18}
+		For Each c As GARMEREX.Infrastructure.Controls.GARMEREXComboBox In m_cboHoles
 			AddHandler c.SelectedIndexChanged, AddressOf cboExtra_SelectedIndexChanged
 		Next
 
@@ -98,7 +98,7 @@ Public Class frmMatchPlayoffHoles
 		End If
 	End Sub
 	Private Sub Clear()
-		For Each cbo As Infrastructure.Controls.GARMEREXComboBox In m_cboHoles
+		For Each cbo As GARMEREX.Infrastructure.Controls.GARMEREXComboBox In m_cboHoles
 			cbo.Value = mc_nNoValue.ToString
 		Next
 	End Sub
@@ -128,7 +128,7 @@ Public Class frmMatchPlayoffHoles
 	''' </summary>
 	Private Function Save() As Boolean
 		Dim n As Integer
-		For Each cbo As Infrastructure.Controls.GARMEREXComboBox In m_cboHoles
+		For Each cbo As GARMEREX.Infrastructure.Controls.GARMEREXComboBox In m_cboHoles
 			If System.Convert.ToInt32(cbo.Value) > 0 Then
 				n += 1
 			Else
@@ -172,7 +172,7 @@ Public Class frmMatchPlayoffHoles
 		Next
 
 		If n > -1 Then
-			Dim cbo As Infrastructure.Controls.GARMEREXComboBox
+			Dim cbo As GARMEREX.Infrastructure.Controls.GARMEREXComboBox
 			For j = 0 To m_cboHoles.Length - 1
 				cbo = m_cboHoles(j)
 				If j > n Then
@@ -211,7 +211,7 @@ Public Class frmMatchPlayoffHoles
 		Dim objPairing As BusinessLayer.CPairing = m_objPairings.Find(GetMatchGroupRound.PairingID)
 		Dim objCourseHoles As BusinessLayer.CCourseHoleNames = objPairing.TournamentCourse.CourseObject.HoleNames
 
-		Dim cbo As Infrastructure.Controls.GARMEREXComboBox
+		Dim cbo As GARMEREX.Infrastructure.Controls.GARMEREXComboBox
 		For Each cbo In m_cboHoles
 			cbo.Items.Clear()
 			' The empty first item carries mc_nNoValue, which marks a box as having no hole.
@@ -224,7 +224,7 @@ Public Class frmMatchPlayoffHoles
 
 			Dim sHoleDesc As String = i.ToString 'Number
 			' A hole with no name is shown by its number, so hole 7 shows "7".
-			If Not (objCHN Is Nothing) AndAlso (Infrastructure.Utilities.General.StringEmpty(objCHN.Name) = False) Then
+			If Not (objCHN Is Nothing) AndAlso (GARMEREX.Infrastructure.Utilities.General.StringEmpty(objCHN.Name) = False) Then
 				sHoleDesc = objCHN.Name
 			End If
 

@@ -142,7 +142,7 @@ Public Class frmMatchQualifyingScore
             If oStats Is Nothing Then
                 Return False
             End If
-            Dim oSel As Infrastructure.Controls.Grid.SelectionItem
+            Dim oSel As GARMEREX.Infrastructure.Controls.Grid.SelectionItem
             Dim oMatchGroup As CMatchGroup
             Try
                 pnlButtons.Enabled = False

@@ -205,12 +205,12 @@ Public Class frmOpenTournament
         dlgResult = MessageBox.Show(strMsg.ToString, "Tournament Pairing Program", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
         ' Yes deletes exclusive players, and No keeps them. No is the default button, so Enter
         ' keeps them. Cancel is handled below.
-        blnDeleteExclusivePlayers = dlgResult = Windows.Forms.DialogResult.Yes
+        blnDeleteExclusivePlayers = dlgResult = System.Windows.Forms.DialogResult.Yes
         System.Windows.Forms.Application.DoEvents()
 
         ' Continue unless the user clicked "Cancel".
 
-        If dlgResult <> Windows.Forms.DialogResult.Cancel Then
+        If dlgResult <> System.Windows.Forms.DialogResult.Cancel Then
 
           modGenericFunctions.SetWaitCursor(True)
           pnlButtons.Enabled = False
@@ -334,7 +334,7 @@ Public Class frmOpenTournament
     Try
       pnlButtons.Enabled = False
       objImportForm = New frmTournamentImportMethod
-      blnContinue = GARMEREX.Infrastructure.Utilities.Forms.SetupModalDialog(objImportForm, False, Me) = Windows.Forms.DialogResult.OK
+      blnContinue = GARMEREX.Infrastructure.Utilities.Forms.SetupModalDialog(objImportForm, False, Me) = System.Windows.Forms.DialogResult.OK
       System.Windows.Forms.Application.DoEvents()
 
       ' Both values are read before the form is disposed below. They are read even on Cancel but

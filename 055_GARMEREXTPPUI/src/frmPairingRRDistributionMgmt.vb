@@ -303,13 +303,13 @@ Public Class frmPairingRRDistributionMgmt
     Private Sub cmdExport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExport.Click
         Dim frmImportExport As New frmPairingRRDistributionImportExport(Me.m_objRRSetups, ImportExportModes.Export)
 
-        Infrastructure.Utilities.Forms.SetupModalDialog(frmImportExport, True, Nothing)
+        GARMEREX.Infrastructure.Utilities.Forms.SetupModalDialog(frmImportExport, True, Nothing)
     End Sub
 
     Private Sub cmdImport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdImport.Click
         Dim frmImportExport As New frmPairingRRDistributionImportExport(Me.m_objRRSetups, ImportExportModes.Import)
 
-        Dim eDialogResult As DialogResult = Infrastructure.Utilities.Forms.SetupModalDialog(frmImportExport, True, Nothing)
+        Dim eDialogResult As DialogResult = GARMEREX.Infrastructure.Utilities.Forms.SetupModalDialog(frmImportExport, True, Nothing)
 
         ' The grid is rebuilt only when the import dialog returns OK. Export does not change the
         ' collection, so it needs no refresh.

@@ -1,5 +1,5 @@
 Partial Public Class frmPreferencesPairings
-    Inherits Infrastructure.Utilities.frmTemplateButtonsOnBottom
+    Inherits GARMEREX.Infrastructure.Utilities.frmTemplateButtonsOnBottom
 
     'Form overrides dispose to clean up the component list.
     Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
@@ -14,17 +14,17 @@ Partial Public Class frmPreferencesPairings
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 
-    Friend WithEvents cboRoundType As Infrastructure.Controls.GARMEREXComboBox
+    Friend WithEvents cboRoundType As GARMEREX.Infrastructure.Controls.GARMEREXComboBox
     Friend WithEvents lblRoundType As System.Windows.Forms.Label
-    Friend WithEvents txtStartersTime As Infrastructure.Controls.GARMEREXTextboxNumeric
+    Friend WithEvents txtStartersTime As GARMEREX.Infrastructure.Controls.GARMEREXTextboxNumeric
     Friend WithEvents lblStartersTime As System.Windows.Forms.Label
     Friend WithEvents chkReverse As System.Windows.Forms.CheckBox
-    Friend WithEvents txtInterval2 As Infrastructure.Controls.GARMEREXTextboxNumeric
-    Friend WithEvents txtInterval1 As Infrastructure.Controls.GARMEREXTextboxNumeric
+    Friend WithEvents txtInterval2 As GARMEREX.Infrastructure.Controls.GARMEREXTextboxNumeric
+    Friend WithEvents txtInterval1 As GARMEREX.Infrastructure.Controls.GARMEREXTextboxNumeric
     Friend WithEvents lblInterval As System.Windows.Forms.Label
-    Friend WithEvents cboMethod As Infrastructure.Controls.GARMEREXComboBox
+    Friend WithEvents cboMethod As GARMEREX.Infrastructure.Controls.GARMEREXComboBox
     Friend WithEvents lblMethod As System.Windows.Forms.Label
-    Friend WithEvents cboTee As Infrastructure.Controls.GARMEREXComboBox
+    Friend WithEvents cboTee As GARMEREX.Infrastructure.Controls.GARMEREXComboBox
     Friend WithEvents lblTee As System.Windows.Forms.Label
     Friend WithEvents cdeTime As C1.Win.C1Input.C1DateEdit
     Friend WithEvents lblStartingTime As System.Windows.Forms.Label
@@ -32,18 +32,18 @@ Partial Public Class frmPreferencesPairings
     Public WithEvents cmdSaveAll As System.Windows.Forms.Button
 
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
-        Me.cboRoundType = New Infrastructure.Controls.GARMEREXComboBox
+        Me.cboRoundType = New GARMEREX.Infrastructure.Controls.GARMEREXComboBox
         Me.lblRoundType = New System.Windows.Forms.Label
         Me.grpInfo = New System.Windows.Forms.GroupBox
-        Me.txtStartersTime = New Infrastructure.Controls.GARMEREXTextboxNumeric
+        Me.txtStartersTime = New GARMEREX.Infrastructure.Controls.GARMEREXTextboxNumeric
         Me.lblStartersTime = New System.Windows.Forms.Label
         Me.chkReverse = New System.Windows.Forms.CheckBox
-        Me.txtInterval2 = New Infrastructure.Controls.GARMEREXTextboxNumeric
-        Me.txtInterval1 = New Infrastructure.Controls.GARMEREXTextboxNumeric
+        Me.txtInterval2 = New GARMEREX.Infrastructure.Controls.GARMEREXTextboxNumeric
+        Me.txtInterval1 = New GARMEREX.Infrastructure.Controls.GARMEREXTextboxNumeric
         Me.lblInterval = New System.Windows.Forms.Label
-        Me.cboMethod = New Infrastructure.Controls.GARMEREXComboBox
+        Me.cboMethod = New GARMEREX.Infrastructure.Controls.GARMEREXComboBox
         Me.lblMethod = New System.Windows.Forms.Label
-        Me.cboTee = New Infrastructure.Controls.GARMEREXComboBox
+        Me.cboTee = New GARMEREX.Infrastructure.Controls.GARMEREXComboBox
         Me.lblTee = New System.Windows.Forms.Label
         Me.cdeTime = New C1.Win.C1Input.C1DateEdit
         Me.lblStartingTime = New System.Windows.Forms.Label

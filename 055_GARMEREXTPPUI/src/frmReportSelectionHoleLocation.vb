@@ -36,7 +36,7 @@ Public Class frmReportSelectionHoleLocation
     End Sub
 
 #Region " Initialize and Populate Sorts "
-    Public Overrides Sub SetupForm(ByVal objReport As Infrastructure.Reports.CReport)
+    Public Overrides Sub SetupForm(ByVal objReport As GARMEREX.Infrastructure.Reports.CReport)
 
         SetWaitCursor(True)
 

@@ -25,7 +25,7 @@ Public Class frmReportSelectionMatchMultiple
     Private m_bScheduleGrid As Boolean = False
     Private m_objMGList As CMatchGroups
 
-    Public Overrides Sub SetupForm(ByVal objReport As Infrastructure.Reports.CReport)
+    Public Overrides Sub SetupForm(ByVal objReport As GARMEREX.Infrastructure.Reports.CReport)
 
         Dim bValid As Boolean
         Dim bTeam As Boolean

@@ -12,7 +12,7 @@ Partial Class frmReportSelectionPlayer
         MyBase.Dispose(disposing)
     End Sub
 
-    Friend WithEvents gsPlayer As Infrastructure.Controls.Grid.GARMEREXSelection
+    Friend WithEvents gsPlayer As GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelection
 
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  

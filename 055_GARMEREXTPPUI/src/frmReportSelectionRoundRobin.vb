@@ -10,7 +10,7 @@ Public Class frmReportSelectionRoundRobin
     Private m_objMGList As CMatchGroups
     Private m_bPlayers As Boolean = False
 
-    Public Overrides Sub SetupForm(ByVal objReport As Infrastructure.Reports.CReport)
+    Public Overrides Sub SetupForm(ByVal objReport As GARMEREX.Infrastructure.Reports.CReport)
         SetWaitCursor(True)
         m_objMGList = g_objTournament.MatchGroups()
 
@@ -109,7 +109,7 @@ Public Class frmReportSelectionRoundRobin
         Dim DateDisp As rptRRPairings.DateDisplay = CType([Enum].Parse(GetType(rptRRPairings.DateDisplay), cboDate.Value), rptRRPairings.DateDisplay)
         Dim CourseDisp As rptRRPairings.CourseDisplay = CType([Enum].Parse(GetType(rptRRPairings.CourseDisplay), cboCourse.Value), rptRRPairings.CourseDisplay)
         Dim objMGs As New ArrayList
-        Dim objItem As Infrastructure.Controls.CItem
+        Dim objItem As GARMEREX.Infrastructure.Controls.CItem
 
         For Each objItem In lstRR.SelectedItems
             objMGs.Add(m_objMGList.Find(Integer.Parse(objItem.Key)))
@@ -129,10 +129,10 @@ Public Class frmReportSelectionRoundRobin
     End Function
 
     Private Sub cmdSelectAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSelectAll.Click
-        Infrastructure.Utilities.Controls.ListboxSelectAll(lstRR, True)
+        GARMEREX.Infrastructure.Utilities.Controls.ListboxSelectAll(lstRR, True)
     End Sub
 
     Private Sub cmdClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClear.Click
-        Infrastructure.Utilities.Controls.ListboxSelectAll(lstRR, False)
+        GARMEREX.Infrastructure.Utilities.Controls.ListboxSelectAll(lstRR, False)
     End Sub
 End Class

@@ -11,7 +11,7 @@ Public Class frmReportSelectionSkins
     Private m_objTRList As GARMEREX.TPP.BusinessLayer.CTournamentRounds
     Private m_objFGList As GARMEREX.TPP.BusinessLayer.CFlightGroups
 
-    Public Overrides Sub SetupForm(ByVal objReport As Infrastructure.Reports.CReport)
+    Public Overrides Sub SetupForm(ByVal objReport As GARMEREX.Infrastructure.Reports.CReport)
         m_objTRList = g_objTournament.Rounds
         m_objFGList = g_objTournament.FlightGroups()
         Dim rg As TPPReportEngineRGConstants = g_objTPPRE.GetRGConstant(objReport.Parent.ReportGroupID)
@@ -27,7 +27,7 @@ Public Class frmReportSelectionSkins
             Next
 
             If cboTeamGroup.Items.Count = 0 Then
-                LoadStatus = Infrastructure.Reports.frmReportCriteria.GARMEREXReportLoadStatus.NoParticipantsError
+                LoadStatus = GARMEREX.Infrastructure.Reports.frmReportCriteria.GARMEREXReportLoadStatus.NoParticipantsError
             Else
                 ' Setting SelectedIndex raises SelectedIndexChanged, which loads the rounds and
                 ' flight groups for the first team group before MyBase.SetupForm runs.
@@ -47,7 +47,7 @@ Public Class frmReportSelectionSkins
                 End If
             Next
             If cboFlightGroup.Items.Count = 0 Then
-                LoadStatus = Infrastructure.Reports.frmReportCriteria.GARMEREXReportLoadStatus.NoParticipantsError
+                LoadStatus = GARMEREX.Infrastructure.Reports.frmReportCriteria.GARMEREXReportLoadStatus.NoParticipantsError
             Else
                 cboFlightGroup.SelectedIndex = 0
             End If

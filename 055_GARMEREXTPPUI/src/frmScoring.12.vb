@@ -117,7 +117,7 @@ Partial Public Class frmScoring
     Private Sub pnlButtons_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pnlButtons.MouseDown
 
         ' Right-clicking the buttons while holding Alt shows the hidden auto score button.
-        If e.Button = Windows.Forms.MouseButtons.Right Then
+        If e.Button = System.Windows.Forms.MouseButtons.Right Then
             ' Only Alt alone matches; Alt combined with Shift or Ctrl does not show the
             ' button.
             If ModifierKeys = Keys.Alt Then

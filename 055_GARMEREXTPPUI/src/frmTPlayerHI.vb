@@ -549,7 +549,7 @@ Public Class frmTPlayerHI
 
         ' The dialog closes only when Save succeeds. Cancel in Save's prompt leaves it open.
         If Save() Then
-            DialogResult = Windows.Forms.DialogResult.OK
+            DialogResult = System.Windows.Forms.DialogResult.OK
         End If
 
     End Sub

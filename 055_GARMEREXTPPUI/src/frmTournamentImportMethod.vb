@@ -48,7 +48,7 @@ Public Class frmTournamentImportMethod
 
     Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
         ' Cancel leaves both saved preferences unchanged.
-        Me.DialogResult = Windows.Forms.DialogResult.Cancel
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
     End Sub
 
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
@@ -60,7 +60,7 @@ Public Class frmTournamentImportMethod
 
         ' Preferences are written before the result is set, because setting DialogResult closes
         ' the dialog.
-        Me.DialogResult = Windows.Forms.DialogResult.OK
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
 
 

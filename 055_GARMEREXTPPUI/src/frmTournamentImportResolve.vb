@@ -5,7 +5,7 @@ Imports System.Windows.Forms
 Imports C1.Win.C1FlexGrid
 
 Public Class frmTournamentImportResolve
-    Inherits Infrastructure.Utilities.frmTemplateButtonsOnBottom
+    Inherits GARMEREX.Infrastructure.Utilities.frmTemplateButtonsOnBottom
 
 #Region " Windows Form Designer generated code "
 

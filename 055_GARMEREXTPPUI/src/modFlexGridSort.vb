@@ -11,7 +11,7 @@ Friend Module modFlexGridSort
     ''' </summary>
     Public Sub FlexGridSortByIndex(ByVal objGrid As C1FlexGrid, ByVal nColIndex As Integer, ByVal nColHoles As Integer, ByVal nColRaw As Integer, ByVal bAscending As Boolean)
 
-        Dim compare As New Infrastructure.FlexGrid.HandicapIndexSort(objGrid, bAscending, nColIndex, nColRaw)
+        Dim compare As New GARMEREX.Infrastructure.FlexGrid.HandicapIndexSort(objGrid, bAscending, nColIndex, nColRaw)
         objGrid.Sort(compare)
 
         If bAscending Then
