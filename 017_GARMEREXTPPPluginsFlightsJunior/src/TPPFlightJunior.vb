@@ -63,7 +63,7 @@ Public Class TPPFlightJunior
 
 #End Region
 
-    Public Function Show() As System.Windows.Forms.DialogResult
+    Public Function Show() As System.Windows.Forms.DialogResult Implements ITPPPlugIn.Show
 
         Dim objForm As New frmFlightJunior(Me)
 

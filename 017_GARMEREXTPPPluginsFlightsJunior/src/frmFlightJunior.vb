@@ -239,7 +239,7 @@ Public Class frmFlightJunior
             Else
                 szMsg = "Would you like to remove the Flights?"
             End If
-            If MessageBox.Show(szMsg, m_objTPP.Host.ApplicationName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
+            If MessageBox.Show(szMsg, m_objTPP.Host.ApplicationName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.Yes Then
                 ' delete the flights
                 SetWaitCursor(True)
                 ' After removal "<New>" is selected and the advanced flag recomputed, since
@@ -386,7 +386,7 @@ Public Class frmFlightJunior
                 ' Declining leaves bOK False, and the function then ends with its default
                 ' value of False, so the dialog stays open.
                 If m_objFlightGroup.Flights.Count > 0 Then
-                    bOK = (MessageBox.Show("Flights already exist in this group.  Would you like to remove the existing flights, and re-flight this group?", m_objTPP.Host.ApplicationName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes)
+                    bOK = (MessageBox.Show("Flights already exist in this group.  Would you like to remove the existing flights, and re-flight this group?", m_objTPP.Host.ApplicationName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.Yes)
                 End If
             End If
             If bOK Then
@@ -522,7 +522,7 @@ Public Class frmFlightJunior
         objForm = New frmFlightRename(m_objFlightGroups, m_objFlightGroup)
         ' On OK the renamed group is saved as last used and the list rebuilt to show the new
         ' name.
-        If Forms.SetupModalDialog(objForm, True, Me) = Windows.Forms.DialogResult.OK Then
+        If Forms.SetupModalDialog(objForm, True, Me) = System.Windows.Forms.DialogResult.OK Then
             FlightGroupIDLastUsed = m_objFlightGroup.FlightGroupID
             PopulateFlightGroups()
         End If

@@ -331,7 +331,7 @@ Public Class frmWaitingListMgmt
         ' shows the message below.
         Dim nIDs() As Integer = SelectedToArray(grdWaiting, GARMEREXGridColumns.PlayerID, True)
         If Not nIDs Is Nothing AndAlso nIDs.Length > 0 Then
-            If MessageBox.Show("Would you like to remove the selected players from the waiting list?", m_objTPP.Host.ApplicationName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
+            If MessageBox.Show("Would you like to remove the selected players from the waiting list?", m_objTPP.Host.ApplicationName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.Yes Then
                 With grdWaiting
                     .Redraw = False
                     Me.SetWaitCursor(True)
@@ -371,7 +371,7 @@ Public Class frmWaitingListMgmt
     Private Sub AddToTournament()
         Dim nIDs() As Integer = SelectedToArray(grdWaiting, GARMEREXGridColumns.PlayerID, True)
         If Not nIDs Is Nothing AndAlso nIDs.Length > 0 Then
-            If MessageBox.Show("Would you like to add the selected players from the tournament?", m_objTPP.Host.ApplicationName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
+            If MessageBox.Show("Would you like to add the selected players from the tournament?", m_objTPP.Host.ApplicationName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.Yes Then
                 With grdWaiting
                     .Redraw = False
                     Me.SetWaitCursor(True)
@@ -433,7 +433,7 @@ Public Class frmWaitingListMgmt
         End Select
 
         Dim frmFindPlayer As New frmSelectMasterPlayer(m_objTPlayers, m_objPlayers, nMasterColumn, m_objWaiting, m_objTPP)
-        Dim bAddPlayer As Boolean = (SetupModalDialog(frmFindPlayer, False, Me) = Windows.Forms.DialogResult.OK)
+        Dim bAddPlayer As Boolean = (SetupModalDialog(frmFindPlayer, False, Me) = System.Windows.Forms.DialogResult.OK)
 
         ' get player info for user
         Dim objPlayer As CPlayer = Nothing

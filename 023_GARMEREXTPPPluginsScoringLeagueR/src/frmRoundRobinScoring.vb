@@ -115,7 +115,7 @@ Public Class frmRoundRobinScoring
         Dim bOK As Boolean
         Dim objForm As New frmScoreWinner(m_objTPP, m_objScoringInfo)
 
-        bOK = (Forms.SetupModalDialog(objForm, True, Me) = Windows.Forms.DialogResult.OK)
+        bOK = (Forms.SetupModalDialog(objForm, True, Me) = System.Windows.Forms.DialogResult.OK)
         objForm.Close()
         objForm.Dispose()
         'Close the Modeless Progress Dialog
@@ -442,13 +442,13 @@ Public Class frmRoundRobinScoring
         Static nLevel As Integer
 
         If bOn Then
-            Windows.Forms.Cursor.Current = Cursors.WaitCursor
+            System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
             nLevel += 1
         Else
             nLevel -= 1
             If nLevel <= 0 Then
                 nLevel = 0
-                Windows.Forms.Cursor.Current = Cursors.Default()
+                System.Windows.Forms.Cursor.Current = Cursors.Default()
             End If
         End If
 

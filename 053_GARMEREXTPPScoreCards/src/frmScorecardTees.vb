@@ -144,7 +144,7 @@ Public Class frmScorecardTees
         Dim objTee As CCourseTee, sGender As String, sKey As String
         Dim sFullName As String
         For Each objTee In m_objTees
-            ' gNone lists every tee regardless of gender.
+            ' Mixed lists every tee regardless of gender.
             If objTee.Gender = nGender _
                     OrElse nGender = TPPGender.Mixed Then
                 ' Any gender other than female is labelled Mens.

@@ -228,7 +228,7 @@ Module modScoreCardEngine
         Get
             Dim conMethod As GARMEREXConnectionMethod
             ' The preference holds the enum member name written by the setter. A missing, empty or
-            ' unrecognised value makes Enum.Parse throw, and the getter then answers FTP.
+            ' unrecognised value makes Enum.Parse throw, and the getter then answers LAN.
             Dim cm As String = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetConnectionMethod)
 
             Try

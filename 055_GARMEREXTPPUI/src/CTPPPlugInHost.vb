@@ -12,7 +12,7 @@ Public Class CTPPPlugInHost
     Implements PlugIn.ITPPHost
 
 #Region " ITPPHost implementation "
-    Public Function CloseAllPlugIns() As Boolean Implements PlugIn.ITPPHost.CloseAllPlugIns
+    Public Function CloseAllPlugIns() As Boolean
         Dim pi As PlugIn.TPPPlugInServices.AvailablePlugin
         Dim bOK As Boolean = True
 
@@ -29,7 +29,7 @@ Public Class CTPPPlugInHost
         Return bOK
     End Function
 
-    Public Function FindPluginByNamespace(ByVal szNamespace As String) As PlugIn.TPPPlugInServices.AvailablePlugin Implements PlugIn.ITPPHost.FindPluginByNamespace
+    Public Function FindPluginByNamespace(ByVal szNamespace As String) As PlugIn.TPPPlugInServices.AvailablePlugin
         Dim pi As PlugIn.TPPPlugInServices.AvailablePlugin
 
         For Each pi In g_objPlugInList
@@ -40,7 +40,7 @@ Public Class CTPPPlugInHost
         Next
     End Function
 
-    Public Sub NotifyTournamentChange() Implements PlugIn.ITPPHost.NotifyTournamentChange
+    Public Sub NotifyTournamentChange()
         Dim pi As PlugIn.TPPPlugInServices.AvailablePlugin
 
         For Each pi In g_objPlugInList
@@ -191,7 +191,7 @@ Public Class CTPPPlugInHost
             rpt = DirectCast(objReport, DataDynamics.ActiveReports.ActiveReport)
             ifrm = New frmViewer(g_objTPPRE.ReportEngine, rpt, szTitle, False)
             ifrm.WindowState = FormWindowState.Maximized
-            Call SetupModalDialog(ifrm, True, g_frmMain)
+            Call GARMEREX.Infrastructure.Utilities.Forms.SetupModalDialog(ifrm, True, g_frmMain)
             ifrm = Nothing
         End If
     End Sub
@@ -232,7 +232,7 @@ Public Class CTPPPlugInHost
         frm = New frmTPlayerGuest(Nothing, DirectCast(objPlayers, CTournamentPlayers), Nothing)
         ' The guest is only returned when the dialog ends with OK. Otherwise the function returns
         ' Nothing.
-        bAdded = (SetupModalDialog(frm, False, g_frmMain) = DialogResult.OK)
+        bAdded = (GARMEREX.Infrastructure.Utilities.Forms.SetupModalDialog(frm, False, g_frmMain) = DialogResult.OK)
         If (bAdded) Then
             ' PlayerAdded is read before the form is closed and disposed below.
             AddGuest = frm.PlayerAdded()
@@ -243,7 +243,7 @@ Public Class CTPPPlugInHost
         frm.Dispose()
     End Function
 
-    Public Sub Hide3rdPartyMenu() Implements PlugIn.ITPPHost.Hide3rdPartyMenu
+    Public Sub Hide3rdPartyMenu()
         ' Despite the name, this shows the menu again whenever it has at least one item, so
         ' plug-ins that add entries keep it visible.
         g_frmMain.mnu3rdParty.Visible = (g_frmMain.mnu3rdParty.MenuItems.Count > 0)

@@ -109,11 +109,11 @@ Public Class CTPPScoringSettings
     Private Sub SetupScoreEntryMethod()
         Dim oRound As BusinessLayer.CTournamentRound
         ' If the round is not found, the entry method is left as it is.
-        oRound = m_objRounds.Find(TournamentRoundID)
+        oRound = m_objRounds.Find(TournamentRoundID, BusinessLayer.TPPTournamentRoundFind.ID)
         If oRound IsNot Nothing Then
             Select Case ScoreEntryMethod
                 Case ScoreEntryMethod.PlayerFB, ScoreEntryMethod.TeamFB
-                    If oRound.RoundLength = BusinessLayer.TPPRoundLengths._9 Then
+                    If oRound.RoundLength = Infrastructure.TPPRoundLengths._9 Then
                         Select Case ScoreEntryMethod
                             Case ScoreEntryMethod.PlayerFB
                                 ScoreEntryMethod = ScoreEntryMethod.PlayerHBH
@@ -143,7 +143,7 @@ Public Class CTPPScoringSettings
         'Save the round
         oPreferences = New Infrastructure.TPPPreferences(g_objTournament.TournamentID, 0, mc_szPreferencesScoring)
         If oPreferences.Count = 0 Then
-            oPreferences.Add(g_objTournament.TournamentID, 0, mc_szPreferencesScoring, , , , , Me.TournamentRoundID)
+            oPreferences.Add(g_objTournament.TournamentID, 0, mc_szPreferencesScoring, Nothing, Nothing, Nothing, Nothing, Me.TournamentRoundID, 0)
         Else
             oPreferences.Item(0).ValueInteger = Me.TournamentRoundID
         End If
@@ -158,16 +158,16 @@ Public Class CTPPScoringSettings
             oFieldType = oField.FieldType
 
             If oFieldType Is GetType(Integer) Then
-                oPreferencesRound.Add(g_objTournament.TournamentID, TournamentRoundID, mc_szPreferencesScoring, oField.Name, , , , Convert.ToInt32(oField.GetValue(Me)))
+                oPreferencesRound.Add(g_objTournament.TournamentID, TournamentRoundID, mc_szPreferencesScoring, oField.Name, Nothing, Nothing, Nothing, Convert.ToInt32(oField.GetValue(Me)), 0)
             ElseIf oFieldType Is GetType(Boolean) Then
                 ' True is saved as 1 and False as 0, which Populate reads back with
                 ' Convert.ToBoolean.
-                oPreferencesRound.Add(g_objTournament.TournamentID, TournamentRoundID, mc_szPreferencesScoring, oField.Name, , , , Convert.ToInt32(oField.GetValue(Me)))
+                oPreferencesRound.Add(g_objTournament.TournamentID, TournamentRoundID, mc_szPreferencesScoring, oField.Name, Nothing, Nothing, Nothing, Convert.ToInt32(oField.GetValue(Me)), 0)
             ElseIf oFieldType Is GetType(String) Then
-                oPreferencesRound.Add(g_objTournament.TournamentID, TournamentRoundID, mc_szPreferencesScoring, oField.Name, , , oField.GetValue(Me).ToString)
+                oPreferencesRound.Add(g_objTournament.TournamentID, TournamentRoundID, mc_szPreferencesScoring, oField.Name, Nothing, Nothing, oField.GetValue(Me).ToString, 0, 0)
             Else
                 ' Enums are saved by member name, which Populate parses back.
-                oPreferencesRound.Add(g_objTournament.TournamentID, TournamentRoundID, mc_szPreferencesScoring, oField.Name, , , oField.GetValue(Me).ToString)
+                oPreferencesRound.Add(g_objTournament.TournamentID, TournamentRoundID, mc_szPreferencesScoring, oField.Name, Nothing, Nothing, oField.GetValue(Me).ToString, 0, 0)
             End If
         Next
 

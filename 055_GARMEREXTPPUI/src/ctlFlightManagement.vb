@@ -928,8 +928,8 @@ Public Class ctlFlightManagement
             ' buttons.
             Me.Width = mc_nMinWidth
         Else
-            CenterButtonsSeparator(pnlFlightBottom.Width, 0, cmdUp, cmdDown, cmdRename)
-            CenterButtonsSeparator(pnlFlightBottom.Width, 0, cmdAdd, cmdDelete)
+            GARMEREX.Infrastructure.Utilities.Controls.CenterButtonsSeparator(pnlFlightBottom.Width, 0, cmdUp, cmdDown, cmdRename)
+            GARMEREX.Infrastructure.Utilities.Controls.CenterButtonsSeparator(pnlFlightBottom.Width, 0, cmdAdd, cmdDelete)
         End If
     End Sub
     Private Sub cboFlight_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboFlight.SelectedIndexChanged

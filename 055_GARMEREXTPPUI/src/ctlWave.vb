@@ -604,7 +604,7 @@ Public Class ctlWave
             If Me.StartTee(i) = TPPPairingWaveTee.Shotgun Then
                 objWaveInfo = objWavesInfo.Add(i, Me.GroupCount(i))
                 If Not objWaves Is Nothing Then
-                    objWave = objWaves.Find(i)
+                    objWave = objWaves.Find(i, TPPPairingWaveFind.Wave)
                     If Not objWave Is Nothing Then
                         ' Copying from the stored wave comes first, then the group count from
                         ' this control replaces the copied one. Reversing the order would lose

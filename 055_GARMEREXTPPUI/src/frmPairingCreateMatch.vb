@@ -1272,7 +1272,7 @@ Public Class frmPairingCreateMatch
                 Dim objRound As BusinessLayer.CTournamentRound
                 objRound = m_objRounds.Item(nPos)
                 Dim nCourse As Integer = -1
-                Dim bSideAFront As Boolean = (objRound.RoundLength = BusinessLayer.TPPRoundLengths.NineHoles)
+                Dim bSideAFront As Boolean = (objRound.RoundLength = Infrastructure.TPPRoundLengths.NineHoles)
 
 
                 Dim nFlight As Integer
@@ -1936,7 +1936,7 @@ Public Class frmPairingCreateMatch
         Next
 
         With objRound.WavesInfo
-            .NineHoles = (objTRound.RoundLength = BusinessLayer.TPPRoundLengths.NineHoles)
+            .NineHoles = (objTRound.RoundLength = Infrastructure.TPPRoundLengths.NineHoles)
             .GroupCount = nSideTotal
             .GroupCountFront = nFrontTotal
             .GroupCountBack = nBackTotal
@@ -1984,7 +1984,7 @@ Public Class frmPairingCreateMatch
         Me.Text = String.Format("{0} - {1}", mc_szFormTitle, lblRound.Text)
 
         With objRoundInfo
-            PopulateWaveTeeCombo(objRound.RoundLength = BusinessLayer.TPPRoundLengths.NineHoles)
+            PopulateWaveTeeCombo(objRound.RoundLength = Infrastructure.TPPRoundLengths.NineHoles)
             cdeDate36.Visible = .Final36
             lblTime36.Visible = .Final36
             If .Final36 Then

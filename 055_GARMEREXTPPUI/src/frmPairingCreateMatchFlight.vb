@@ -61,7 +61,7 @@ Public Class frmPairingCreateMatchFlight
         Dim nPlayers As Integer = 1
         Dim objRound As CTournamentRound
         For Each objRound In objRounds
-            If objRound.RoundType = TPPRoundTypes.Prelims Then
+            If objRound.RoundType = GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Prelims Then
                 nPlayers *= 2
             End If
         Next

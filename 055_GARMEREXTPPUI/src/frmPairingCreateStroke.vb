@@ -851,7 +851,7 @@ SetSelection:
 
             ' Nine-hole rounds allow one wave; longer rounds allow 1 to 8. The previous choice is
             ' kept when it is still listed. A round must be selected.
-            If objRound.RoundLength = GARMEREX.TPP.BusinessLayer.TPPRoundLengths.Nine Then
+            If objRound.RoundLength = GARMEREX.TPP.Infrastructure.TPPRoundLengths.Nine Then
                 .AddItem("1", "1")
             Else
                 For nWave = 1 To 8
@@ -1113,7 +1113,7 @@ SetSelection:
 
             ' A nine-hole round only offers one wave, so only the first wave gets front and back
             ' group counts, each computed separately by side.
-            If Not objWaveInfo Is Nothing AndAlso objWaveInfo.Count > 0 AndAlso objRound.RoundLength = GARMEREX.TPP.BusinessLayer.TPPRoundLengths.Nine Then
+            If Not objWaveInfo Is Nothing AndAlso objWaveInfo.Count > 0 AndAlso objRound.RoundLength = GARMEREX.TPP.Infrastructure.TPPRoundLengths.Nine Then
                 With objWaveInfo(0)
                     .NineHoles = True
                     .GroupCountFront = Me.GroupCount(GARMEREX.TPP.Infrastructure.TPPSide.Front)

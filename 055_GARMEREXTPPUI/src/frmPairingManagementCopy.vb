@@ -91,7 +91,7 @@ Public Class frmPairingManagementCopy
             End If
             ' Nine-hole rounds count groups for the front nine only. Other rounds use the full
             ' course.
-            If objRound.RoundLength = TPPRoundLengths.Nine Then
+            If objRound.RoundLength = Infrastructure.TPPRoundLengths.Nine Then
                 eSide = GARMEREX.TPP.Infrastructure.TPPSide.FrontNine
             Else
                 eSide = GARMEREX.TPP.Infrastructure.TPPSide.FullCourse
@@ -101,7 +101,7 @@ Public Class frmPairingManagementCopy
 
             ' Save only tests this result against zero, so adding a second count for nine-hole
             ' rounds does not change that outcome.
-            If objRound.RoundLength = TPPRoundLengths.Nine Then
+            If objRound.RoundLength = Infrastructure.TPPRoundLengths.Nine Then
                 intResult += CPairing.GroupCount(.Type, .Size, eSide, objRound, objCourse, _
                     .Method, .TeamGroup, .FlightMethod, .FlightGroup, Nothing, objFlightIDs, .CollegeDistribution, .CollegeSize)
             End If

@@ -364,7 +364,7 @@ Public Class frmPairingRRDistributionImportExport
                             obj(CInt(GARMEREXGridColumns.Name)) = .Name
                             obj(CInt(GARMEREXGridColumns.Size)) = .Size
                             obj(CInt(GARMEREXGridColumns.ID)) = .RoundRobinSetupID
-                            objItem = .Add(obj)
+                            objItem = gsReport.Available.Add(obj)
                         End If
                     End With
                 Next

@@ -299,8 +299,6 @@ Public Class frmPairingReassignMatch
         Dim objPairingWaveInfos As CPairingWavesInfo
         Dim objPairingWave As CPairingWave
         Dim objPairingWaveInfo As CPairingWaveInfo
-        Dim objPairingWindow As CPairingTimes
-        Dim objCurrentPairingWindow As CPairingTime
         Dim nWaveID As Integer
         Dim nWaveNumber As Integer
 

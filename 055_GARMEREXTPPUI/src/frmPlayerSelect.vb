@@ -337,7 +337,7 @@ Public Class frmPlayerSelect
                                 ' A birthdate on or before 12/31/1899 counts as unset, so the age
                                 ' shows blank.
                                 If dtBirthdate > #12/31/1899# Then
-                                    nHashValue = CalculateAge(dtBirthdate)
+                                    nHashValue = GARMEREX.Infrastructure.Utilities.General.CalculateAge(dtBirthdate)
                                 Else
                                     nHashValue = 0
                                 End If

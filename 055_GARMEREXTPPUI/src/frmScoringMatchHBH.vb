@@ -18,7 +18,7 @@ Public Class frmScoringMatchHBH
     Private m_objMatch As BusinessLayer.CMatch
     Private Sub SetupForm(ByVal objMatch As BusinessLayer.CMatch, ByVal nTeeNumber As Int32)
         SetWaitCursor(True)
-        Dim eRound As BusinessLayer.TPPRoundLengths = objMatch.MatchGroupRound.TournamentRound.RoundLength
+        Dim eRound As Infrastructure.TPPRoundLengths = objMatch.MatchGroupRound.TournamentRound.RoundLength
         m_objMatch = objMatch
         Dim objTee As BusinessLayer.CTournamentTee
         Dim nID As Int32 = m_objMatch.MatchTournamentTeeID
@@ -32,10 +32,10 @@ Public Class frmScoringMatchHBH
         '4/12/04     Updated for VISA rules
         '            GARMEREX_CALSAVIA-535 Incorrect 1st 18 score filled in for second 9
         If m_b36 Then
-            If eRound = BusinessLayer.TPPRoundLengths.NineHoles Then
-                eRound = BusinessLayer.TPPRoundLengths.EighteenHoles
+            If eRound = Infrastructure.TPPRoundLengths.NineHoles Then
+                eRound = Infrastructure.TPPRoundLengths.EighteenHoles
             Else
-                eRound = BusinessLayer.TPPRoundLengths.ThirtySixHoles
+                eRound = Infrastructure.TPPRoundLengths.ThirtySixHoles
             End If
         End If
 
@@ -219,7 +219,7 @@ Public Class frmScoringMatchHBH
             b_IsFocusSet = True
             Select Case m_objMatch.HolesPlayed()
                 Case 0 To 17
-                    If Me.m_b36 OrElse (m_objMatch.MatchGroupRound.TournamentRound.RoundLength = BusinessLayer.TPPRoundLengths.EighteenHoles) Then
+                    If Me.m_b36 OrElse (m_objMatch.MatchGroupRound.TournamentRound.RoundLength = Infrastructure.TPPRoundLengths.EighteenHoles) Then
                         Me.mcFirst.Focus()
                     Else
                         If Me.m_objMatch.HolesPlayed >= 10 Then

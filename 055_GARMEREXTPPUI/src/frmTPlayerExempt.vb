@@ -212,12 +212,12 @@ Partial Public Class frmTPlayerExempt
                 ' Trims the spare row. With no players the array is left alone and never added, so
                 ' an empty row never reaches the grid.
                 ReDim Preserve arrayAvailable(mc_nCols - 1, nAvailableRow - 1)
-                .Available.Add(CType(arrayAvailable, System.Array), False)
+                .Available.Add(arrayAvailable, False)
             End If
 
             If nSelectedRow > 0 Then
                 ReDim Preserve arraySelected(mc_nCols - 1, nSelectedRow - 1)
-                .Selected.Add(CType(arraySelected, System.Array), False)
+                .Selected.Add(arraySelected, False)
             End If
 
             .Available.AutoResize()

@@ -166,7 +166,7 @@ Public Class frmTPlayerSkins
                 SaveChanges(m_objPlayerRounds)
             End If
         End If
-        If SetupModalDialog(objRoundSelect, False, Me) = DialogResult.OK Then
+        If GARMEREX.Infrastructure.Utilities.Forms.SetupModalDialog(objRoundSelect, False, Me) = DialogResult.OK Then
 
             Application.DoEvents()
             'Get the selected round

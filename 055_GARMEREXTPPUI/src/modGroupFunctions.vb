@@ -78,7 +78,7 @@ Module modGroupFunctions
                                          ByRef objRounds As CRounds, _
                                          ByRef objTeamGroup As BusinessLayer.CTeamGroup, _
                                          ByRef objFlightGroup As BusinessLayer.CFlightGroup, _
-                                         ByRef objTieBreakRanges As CTieBreakRanges, _
+                                         ByRef objTieBreakRanges As Scoring.CTieBreakRanges, _
                                          Optional ByRef objMaxRound As BusinessLayer.CTournamentRound = Nothing, _
                                          Optional ByRef nGrossAndNet As GroupScoringGrossNetInfo = GroupScoringGrossNetInfo.UseDefaults, _
                                          Optional ByVal szFormTitle As String = Nothing) As Boolean
@@ -106,7 +106,7 @@ Module modGroupFunctions
             ' 1, total18).
             If (nTieBreak = GARMEREX.TPP.Scoring.PostProcess.TPPTieBreakMethod.bestBase18) Then
                 nTieBreakMethod = GARMEREX.TPP.Infrastructure.TPPTieBreakMethod.bestBase18
-                objTieBreakRanges = New CTieBreakRanges
+                objTieBreakRanges = New Scoring.CTieBreakRanges
                 objTieBreakRanges.Add(1, 1, GARMEREX.TPP.Infrastructure.TPPTieBreakMethod.total18)
             Else
                 ' The two TPPTieBreakMethod enums are converted by numeric value, so every other

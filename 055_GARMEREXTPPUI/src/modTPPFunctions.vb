@@ -67,7 +67,7 @@ Module modTPPFunctions
         Next
     End Function
 
-    Public Sub SetProgressBar(ByVal szText As String, ByVal nPct As Integer)
+    Public Sub SetProgressBar(Optional ByVal szText As String = Nothing, Optional ByVal nPct As Integer = 0)
         g_frmMain.SetProgressBar(szText, nPct)
     End Sub
 
