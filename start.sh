@@ -18,7 +18,7 @@ mkdir -p "$data"
 csharp -e 'var k = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(@"Software\ELDETIA\Tournament Pairing Program\Settings"); if (k.GetValue("DataPath") == null) k.SetValue("DataPath", "'"$data"'"); k.Close();' >/dev/null
 run() { if [ -n "$DISPLAY" ]; then mono "$@"; else xvfb-run -a -s "-screen 0 1280x1024x24" mono "$@"; fi; }
 case "${1:-main}" in
-  main)      mono bin/GARMEREXTPPInstaller.exe >/dev/null; run bin/GARMEREX.TPP.UI.exe ;;
+  main)      mono bin/GARMEREXTPPInstaller.exe >/dev/null; cd bin; run GARMEREX.TPP.UI.exe ;;
   starter)   mono bin/GARMEREXTPPInstaller.exe >/dev/null; run bin/GARMEREXInfrastructureUpdatesSta.exe ;;
   datapath)  run bin/GARMEREXTPPUIDataPath.exe ;;
   copy)      run bin/GARMEREXTPPUITPPCopy.exe ;;

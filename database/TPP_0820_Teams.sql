@@ -110,29 +110,25 @@ CREATE TRIGGER trgTeamRoundsCreate AFTER INSERT ON TournamentRound FOR EACH ROW 
 -- when the group says so, else rounded half up.
 CREATE FUNCTION TeamRoundHandicap(nTeamID integer, nTournamentRoundID integer) RETURNS TABLE (HandicapIndex numeric,
   TotalDifferential numeric, CourseHandicap numeric) LANGUAGE sql STABLE AS $$
-SELECT sum(m.HandicapIndex), sum(m.TotalDifferential),
-       CASE WHEN count(m.CourseHandicap) = 0 THEN NULL
-            WHEN bool_or(m.CHTenth) THEN round(sum(m.CourseHandicap * m.Pct / 100), 1)
-            ELSE RoundUp(sum(m.CourseHandicap * m.Pct / 100), 0) END
-  FROM (SELECT tpr.HandicapIndex, tpr.TotalDifferential, tpr.CourseHandicap, g.CHTenth,
-               coalesce((SELECT d.HandicapPct FROM TeamGroupDistribution d
-                          WHERE d.TeamGroupID = g.TeamGroupID AND d.TournamentRoundID = nTournamentRoundID
-                            AND d.Position = x.Place AND d.Gender IN (x.Gender, 'X')
-                          ORDER BY d.Gender = 'X' LIMIT 1),
-                        CASE WHEN EXISTS (SELECT 1 FROM TeamGroupDistribution d WHERE d.TeamGroupID = g.TeamGroupID
-                                             AND d.TournamentRoundID = nTournamentRoundID) THEN 0 ELSE 100 END) AS Pct
-          FROM (SELECT tm.TournamentPlayerID, p.Gender,
-                       row_number() OVER (ORDER BY CASE WHEN coalesce(tg.ApplyPctByHIRank, false) THEN r.HandicapIndex
+SELECT sum(x.HandicapIndex), sum(x.TotalDifferential),
+       CASE WHEN count(x.CourseHandicap) = 0 THEN NULL
+            WHEN bool_or(x.CHTenth) THEN round(sum(x.CourseHandicap * x.Pct / 100), 1)
+            ELSE RoundUp(sum(x.CourseHandicap * x.Pct / 100), 0) END
+  FROM (SELECT m.*, coalesce(d.HandicapPct, CASE WHEN EXISTS (SELECT 1 FROM TeamGroupDistribution a
+                      WHERE a.TeamGroupID = m.TeamGroupID AND a.TournamentRoundID = nTournamentRoundID) THEN 0 ELSE 100 END) AS Pct
+          FROM (SELECT r.HandicapIndex, r.TotalDifferential, r.CourseHandicap, g.CHTenth, g.TeamGroupID, p.Gender,
+                       row_number() OVER (ORDER BY CASE WHEN coalesce(g.ApplyPctByHIRank, false) THEN r.HandicapIndex
                                                         ELSE r.CourseHandicap END NULLS LAST, tm.Position) AS Place
-                  FROM TeamMember tm JOIN Team t ON t.TeamID = tm.TeamID JOIN TeamGroup tg ON tg.TeamGroupID = t.TeamGroupID
+                  FROM TeamMember tm JOIN Team t ON t.TeamID = tm.TeamID JOIN TeamGroup g ON g.TeamGroupID = t.TeamGroupID
                        JOIN TournamentPlayer tp ON tp.TournamentPlayerID = tm.TournamentPlayerID
                        JOIN Player p ON p.PlayerID = tp.PlayerID
                        LEFT JOIN TournamentPlayerRound r ON r.TournamentPlayerID = tm.TournamentPlayerID
                                                         AND r.TournamentRoundID = nTournamentRoundID
-                 WHERE tm.TeamID = nTeamID) x
-               JOIN Team t ON t.TeamID = nTeamID JOIN TeamGroup g ON g.TeamGroupID = t.TeamGroupID
-               LEFT JOIN TournamentPlayerRound tpr ON tpr.TournamentPlayerID = x.TournamentPlayerID
-                                                  AND tpr.TournamentRoundID = nTournamentRoundID) m
+                 WHERE tm.TeamID = nTeamID) m
+               LEFT JOIN LATERAL (SELECT d.HandicapPct FROM TeamGroupDistribution d
+                                   WHERE d.TeamGroupID = m.TeamGroupID AND d.TournamentRoundID = nTournamentRoundID
+                                     AND d.Position = m.Place AND d.Gender IN (m.Gender, 'X')
+                                   ORDER BY d.Gender = 'X' LIMIT 1) d ON true) x
 $$
 GO
 -- ---------------------------------------------------------------------------------------------
@@ -245,7 +241,7 @@ $$;
 
 -- Round and position 0 leave that filter out.
 CREATE FUNCTION TeamGroupDistributionList(nTeamGroupID integer, nTournamentRoundID integer, nPosition integer)
-  RETURNS TABLE (TeamGroupID integer, TournamentRoundID integer, Round integer, Position integer, Gender char(1),
+  RETURNS TABLE (TeamGroupID integer, TournamentRoundID integer, Round integer, "position" integer, Gender char(1),
   HandicapPct numeric) LANGUAGE sql STABLE AS $$
 SELECT d.TeamGroupID, d.TournamentRoundID, tr.Round, d.Position, d.Gender, d.HandicapPct
   FROM TeamGroupDistribution d JOIN TournamentRound tr ON tr.TournamentRoundID = d.TournamentRoundID

@@ -3,10 +3,12 @@ Imports C1.Win.C1FlexGrid
 Imports GARMEREX.Infrastructure.Controls
 Imports GARMEREX.TPP.Infrastructure
 Imports GARMEREX.TPP.UI
+Imports GARMEREX.TPP.Scoring.OptionForms
 
 ''' <summary>
-''' Rules of 029's client controls that need no database: the round list, the round combo boxes,
-''' the per-round team scoring grid and the address block.
+''' Rules of 029's client controls and 035's scoring option form that need no database: the round
+''' list, the round combo boxes, the per-round team scoring grid, the address block and the
+''' tie-break choices.
 ''' </summary>
 <TestFixture>
 Public Class ClientControlsTests
@@ -114,6 +116,20 @@ Public Class ClientControlsTests
       ctl.Email = "pro@club.example"
       ctl.LoadFromAddress(Nothing)
       Assert.IsTrue(ctl.IsEmpty())
+    End Using
+  End Sub
+
+  <Test>
+  Public Sub TieBreakListOffersCardMatchButNotFirstPlaceOnlyOrRanges()
+    ' PopulateTieBreakMethod reads nothing of the form, whose constructors need a tournament.
+    Dim frm As frmScoringOptions = CType(System.Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(frmScoringOptions)), frmScoringOptions)
+    GC.SuppressFinalize(frm)
+    Using cbo As New GARMEREXComboBox()
+      frm.PopulateTieBreakMethod(cbo)
+      Assert.IsNotNull(cbo.FindItem(GARMEREX.TPP.Scoring.PostProcess.TPPTieBreakMethod.CardMatch.ToString))
+      Assert.IsNull(cbo.FindItem(GARMEREX.TPP.Scoring.PostProcess.TPPTieBreakMethod.CardMatch1stOnly.ToString))
+      Assert.IsNull(cbo.FindItem(GARMEREX.TPP.Scoring.PostProcess.TPPTieBreakMethod.Ranges.ToString))
+      Assert.AreEqual(0, cbo.SelectedIndex)
     End Using
   End Sub
 

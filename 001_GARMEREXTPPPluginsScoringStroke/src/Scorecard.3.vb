@@ -250,7 +250,7 @@ Partial Public Class Scorecard
       ' Nine-hole sides keep their nine scores in the first nine boxes, so the front subtotal is
       ' their total. Any other side matches no case and returns 0.
       Select Case m_nSide
-        Case TPPSide.FullCard
+        Case TPPSide.Side18
           If lblESCTotal.Text Is Nothing OrElse lblESCTotal.Text.Length = 0 Then
             Return 0
 
@@ -258,7 +258,7 @@ Partial Public Class Scorecard
             Return Convert.ToInt32(lblESCTotal.Text)
           End If
 
-        Case TPPSide.FrontNine, TPPSide.BackNine
+        Case TPPSide.Front, TPPSide.Back
           If lblESCFront.Text Is Nothing OrElse lblESCFront.Text.Length = 0 Then
             Return 0
           Else
@@ -275,14 +275,14 @@ Partial Public Class Scorecard
   Public ReadOnly Property GrossTotal() As Integer
     Get
       Select Case m_nSide
-        Case TPPSide.FullCard
+        Case TPPSide.Side18
           If lblGrossTotal.Text Is Nothing OrElse lblGrossTotal.Text.Length = 0 Then
             Return 0
           Else
             Return Convert.ToInt32(lblGrossTotal.Text)
           End If
 
-        Case TPPSide.FrontNine, TPPSide.BackNine
+        Case TPPSide.Front, TPPSide.Back
           If lblGrossFront.Text Is Nothing OrElse lblGrossFront.Text.Length = 0 Then
             Return 0
           Else
@@ -301,7 +301,7 @@ Partial Public Class Scorecard
       Dim nScoreMax As Integer
       Select Case m_nSide
         ' Only the first nine boxes are read for a nine-hole side, whichever nine it is.
-        Case TPPSide.FrontNine, TPPSide.BackNine
+        Case TPPSide.Front, TPPSide.Back
           nScoreMax = 9
 
         Case Else
@@ -363,12 +363,12 @@ Partial Public Class Scorecard
 
     ' On a nine-hole side a back-nine tee maps onto the first nine boxes, e.g. tee 12 gives index
     ' 2.
-    If m_nSide = TPPSide.FullCard OrElse m_nStartTee <= 9 Then
+    If m_nSide = TPPSide.Side18 OrElse m_nStartTee <= 9 Then
       nIndexStart = m_nStartTee - 1
     ElseIf m_nStartTee >= 10 Then
       nIndexStart = m_nStartTee - 10
     End If
-    If m_nSide = TPPSide.FullCard Then
+    If m_nSide = TPPSide.Side18 Then
       nIndexEnd = 18
     Else
       nIndexEnd = 9
@@ -481,7 +481,7 @@ Partial Public Class Scorecard
         If m_bEnterAutoAdvance OrElse e.KeyCode = Keys.Right Then
 
           Select Case m_nSide
-            Case TPPSide.FullCard
+            Case TPPSide.Side18
               bIsLastTextbox = (sender Is txtGross18)
             Case Else
               bIsLastTextbox = (sender Is txtGross9)
@@ -670,11 +670,11 @@ Partial Public Class Scorecard
 
     CardCompleted = True
     Select Case m_nSide
-      Case TPPSide.FrontNine, TPPSide.BackNine
+      Case TPPSide.Front, TPPSide.Back
         nIndexStart = 0
         nIndexMax = 8
 
-      Case TPPSide.FullCard
+      Case TPPSide.Side18
         nIndexStart = 0
         nIndexMax = 17
 
@@ -722,7 +722,7 @@ Partial Public Class Scorecard
 
     Dim bFullCard As Boolean
 
-    bFullCard = (m_nSide = TPPSide.FullCard)
+    bFullCard = (m_nSide = TPPSide.Side18)
     ' The back ESC panel needs both a full card and ShowESC, while the front ESC panel follows
     ' ShowESC alone.
     bShowESC = (bFullCard AndAlso m_bShowESC)
@@ -740,7 +740,7 @@ Partial Public Class Scorecard
       nHolesInFirstSet = 9
     End If
 
-    If m_nSide = TPPSide.BackNine Then
+    If m_nSide = TPPSide.Back Then
       nHoleStart = 10
     Else
       nHoleStart = 1
@@ -759,9 +759,9 @@ Partial Public Class Scorecard
       End If
     Next nIndex
     Select Case m_nSide
-      Case TPPSide.FullCard
+      Case TPPSide.Side18
         lblHoleFront.Text = "Out"
-      Case TPPSide.FrontNine, TPPSide.BackNine
+      Case TPPSide.Front, TPPSide.Back
         lblHoleFront.Text = "Total"
     End Select
 

@@ -50,7 +50,7 @@ Public Class TPPStrokeScoring
     ' The handler is detached and the item removed from the host menu before it is disposed, so
     ' the host is not left showing a disposed item.
     RemoveHandler m_objMenu.Click, AddressOf Me.MenuItemScoring_Click
-    m_objHost.FindMenu(TPPHostMenu.ToolsPlugins).MenuItems.Remove(m_objMenu)
+    m_objHost.FindMenu(TPPHostMenu.OtherPlugins).MenuItems.Remove(m_objMenu)
     If Not (m_objMenu Is Nothing) Then m_objMenu.Dispose()
     m_objMenu = Nothing
     ' After this, Tournament returns Nothing and TPPEngine cannot be called until Initialize runs
@@ -65,7 +65,7 @@ Public Class TPPStrokeScoring
     Dim objMenuItemTPPPreferences As MenuItem
 
     m_objHost = objHost
-    objMenu = objHost.FindMenu(TPPHostMenu.ToolsPlugins)
+    objMenu = objHost.FindMenu(TPPHostMenu.OtherPlugins)
 
     ' The new item goes directly after "Stroke Play Scoring" when that item exists, e.g. found at
     ' index 2 means insertion at index 3; otherwise it is appended to the end of the Tools Plugins

@@ -290,7 +290,7 @@ Public Class frmScoring
         ' BEGIN TASK 353 ABOVE HOLE DETAILS
         Me.chkAutoSave.Checked = CTPPScoringSettings.AutoSave(m_objTPP)
         ' END TASK 353
-        Me.cboRound.PopulateRounds(Me.m_objTPP.Tournament, m_objRounds, True, False, True, True, TPPScoringExists.Scores, Nothing, False, True)
+        Me.cboRound.PopulateRounds(Me.m_objTPP.Tournament, m_objRounds, True, False, True, True, TPPScoringExists.Player, Nothing, False, True)
 
         Dim nRound As Integer = CTPPScoringSettings.Round(m_objTPP)
         If nRound > 0 Then
@@ -975,7 +975,7 @@ Public Class frmScoring
             'BEGIN TASK TPP-824 CLEAR SCORE AND PARS IF NO PLAYER
             Me.scScore.ClearCard()
             'END TASK TPP-824
-            Me.cboStatus.Value = TPPStatus.Playing.ToString
+            Me.cboStatus.Value = TPPStatus.Active.ToString
             Me.grpScorecard.Text = Nothing
             Me.grpScorecard.Enabled = False
         End If

@@ -58,7 +58,7 @@ Friend Class StructureImport
     ''' <summary>
     ''' Throws when Courses is Nothing or Index is out of range.
     ''' </summary>
-    Default Public ReadOnly Property Courses(ByVal Index As Integer) As CALSAVIACourseInformation
+    Public ReadOnly Property Courses(ByVal Index As Integer) As CALSAVIACourseInformation
         Get
             Return Me.m_Courses(Index)
         End Get

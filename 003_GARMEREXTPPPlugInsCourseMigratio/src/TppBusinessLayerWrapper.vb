@@ -260,8 +260,8 @@ Friend Class TppBusinessLayerWrapper
 
     Private Sub ImportTee(ByVal Tee As DataRow, ByVal ExistingTee As TppBL.CCourseTee)
         ExistingTee.Name = CType(OLEDB.NullToValue(Tee("Name"), ""), String)
-        ExistingTee.Rating(TppInfra.TPPSide.All) = CType(Tee("Rating18"), Decimal)
-        ExistingTee.Slope(TppInfra.TPPSide.All) = CType(Tee("Slope18"), Int16)
+        ExistingTee.Rating(TppInfra.TPPSide.Side18) = CType(Tee("Rating18"), Decimal)
+        ExistingTee.Slope(TppInfra.TPPSide.Side18) = CType(Tee("Slope18"), Int16)
         ExistingTee.Rating(TppInfra.TPPSide.Front) = CType(Tee("RatingFront9"), Decimal)
         ExistingTee.Slope(TppInfra.TPPSide.Front) = CType(Tee("SlopeFront9"), Int16)
         ExistingTee.Rating(TppInfra.TPPSide.Back) = CType(Tee("RatingBack9"), Decimal)
@@ -304,8 +304,8 @@ Friend Class TppBusinessLayerWrapper
 
     Private Sub ImportTeeStructure(ByVal TeeStructure As CALSAVIAInterface.CALSAVIATeeInformation, ByVal ExistingTee As TppBL.CCourseTee)
         ExistingTee.Name = CType(OLEDB.NullToValue(TeeStructure.TeeName, ""), String)
-        ExistingTee.Rating(TppInfra.TPPSide.All) = CType(TeeStructure.Rating18, Decimal)
-        ExistingTee.Slope(TppInfra.TPPSide.All) = CType(TeeStructure.Slope18, Int16)
+        ExistingTee.Rating(TppInfra.TPPSide.Side18) = CType(TeeStructure.Rating18, Decimal)
+        ExistingTee.Slope(TppInfra.TPPSide.Side18) = CType(TeeStructure.Slope18, Int16)
         ExistingTee.Rating(TppInfra.TPPSide.Front) = CType(TeeStructure.RatingFront9, Decimal)
         ExistingTee.Slope(TppInfra.TPPSide.Front) = CType(TeeStructure.SlopeFront9, Int16)
         ExistingTee.Rating(TppInfra.TPPSide.Back) = CType(TeeStructure.RatingBack9, Decimal)

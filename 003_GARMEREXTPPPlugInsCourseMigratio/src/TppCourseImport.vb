@@ -17,7 +17,7 @@ Public Class TppCourseImport
         Variables.g_objHost = objHost
 
         ' Add our menu to the Plugins menu
-        m_objMenuRoot = Variables.g_objHost.FindMenu(TPPHostMenu.Utilities)
+        m_objMenuRoot = Variables.g_objHost.FindMenu(TPPHostMenu.OtherPlugins)
 
         ' Add a separator between our plugins and the base menu (If we are the first)
         m_objMenuRoot.MenuItems.Add(New System.Windows.Forms.MenuItem("-"))
@@ -66,7 +66,7 @@ Public Class TppCourseImport
 
         Dim strOldDatabasePath As String
 
-        strOldDatabasePath = GARMEREX.TPP.Infrastructure.TPPGlobalPreferences.PreferenceGlobal(GARMEREX.TPP.Infrastructure.TPPGlobalStringPreferences.OldDatabasePath)
+        strOldDatabasePath = GARMEREX.TPP.Infrastructure.TPPGlobalPreferences.PreferenceGlobal(GARMEREX.TPP.Infrastructure.TPPGlobalStringPreferences.CourseMigrationDB)
 
         ' A stored preference is used as it stands; it is not checked for existence here.
         If Not IsNothing(strOldDatabasePath) Then

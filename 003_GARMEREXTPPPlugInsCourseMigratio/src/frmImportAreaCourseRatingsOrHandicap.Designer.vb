@@ -62,7 +62,7 @@ Partial Class frmImportAreaCourseRatingsOrHandicap
         '
         'lstCourses
         '
-        Me.lstCourses.AllowSorting = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionAllowSort.Selected
+        Me.lstCourses.AllowSorting = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionAllowSort.SingleColumn
         Me.lstCourses.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
             Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
@@ -70,7 +70,7 @@ Partial Class frmImportAreaCourseRatingsOrHandicap
         Me.lstCourses.ButtonStyle = System.Windows.Forms.FlatStyle.Popup
         Me.lstCourses.CaptionFont = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Underline, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lstCourses.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.lstCourses.KeyActionEnter = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionKeyActionEnter.[SendTo]
+        Me.lstCourses.KeyActionEnter = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionKeyActionEnter.MoveToSelected
         Me.lstCourses.Location = New System.Drawing.Point(10, 22)
         Me.lstCourses.Name = "lstCourses"
         Me.lstCourses.Redraw = True

@@ -109,7 +109,7 @@ Partial Friend Class frmImportTpp2002
         '
         'lstCourses
         '
-        Me.lstCourses.AllowSorting = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionAllowSort.Selected
+        Me.lstCourses.AllowSorting = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionAllowSort.SingleColumn
         Me.lstCourses.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
                     Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
@@ -117,7 +117,7 @@ Partial Friend Class frmImportTpp2002
         Me.lstCourses.ButtonStyle = System.Windows.Forms.FlatStyle.Popup
         Me.lstCourses.CaptionFont = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Underline, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lstCourses.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.lstCourses.KeyActionEnter = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionKeyActionEnter.MoveSelectedFocused
+        Me.lstCourses.KeyActionEnter = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionKeyActionEnter.MoveToSelected
         Me.lstCourses.Location = New System.Drawing.Point(10, 22)
         Me.lstCourses.Name = "lstCourses"
         Me.lstCourses.Redraw = True

@@ -79,10 +79,10 @@ Friend Class frmImportTpp2002
             If (IsDBNull(clubcourse.Item("CourseName.Name"))) OrElse (clubcourse.Item("CourseName.Name").ToString().Trim().Length = 0) Then
                 'No course name, show the club name only
                 strName = clubcourse.Item("CourseClub.Name").ToString()
-                lstCourses.Available.Add(clubcourse.Item("ClubID"), clubcourse.Item("CourseID"), strName)
+                lstCourses.Available.Add(New Object() {clubcourse.Item("ClubID"), clubcourse.Item("CourseID"), strName})
             Else
                 strName = String.Format("{0} - {1}", clubcourse.Item("CourseClub.Name").ToString(), clubcourse.Item("CourseName.Name").ToString())
-                lstCourses.Available.Add(clubcourse.Item("ClubID"), clubcourse.Item("CourseID"), strName)
+                lstCourses.Available.Add(New Object() {clubcourse.Item("ClubID"), clubcourse.Item("CourseID"), strName})
             End If
         Next
 
@@ -111,7 +111,7 @@ Friend Class frmImportTpp2002
                 ' ahead of the registry.
                 g_strOldDatabasePath = pathInfo.DirectoryName
 
-                GARMEREX.TPP.Infrastructure.TPPGlobalPreferences.PreferenceGlobal(GARMEREX.TPP.Infrastructure.TPPGlobalStringPreferences.OldDatabasePath) = g_strOldDatabasePath
+                GARMEREX.TPP.Infrastructure.TPPGlobalPreferences.PreferenceGlobal(GARMEREX.TPP.Infrastructure.TPPGlobalStringPreferences.CourseMigrationDB) = g_strOldDatabasePath
 
                 m_TppAccess = Nothing
                 m_TppAccess = New TppAccess(dlgOpen.FileName)

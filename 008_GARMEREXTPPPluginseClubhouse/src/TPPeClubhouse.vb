@@ -64,7 +64,7 @@ Public Class TPPeClubhouse
         m_objHost = objHost
 
         'Menu Setup
-        m_objMenuRoot = m_objHost.FindMenu(TPPHostMenu.tppMenuTournament)
+        m_objMenuRoot = m_objHost.FindMenu(TPPHostMenu.Tournament)
 
         'create menu items
         'add item after InsertPlayerviaGARMEREX menu items

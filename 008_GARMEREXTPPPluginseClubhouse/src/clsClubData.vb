@@ -236,7 +236,7 @@ Public Class CClubDataViaWeb
 
     ' Every failure path below returns Nothing after any message is shown.
     connMethod = ConnectMethod
-    If connMethod = GARMEREXConnectionMethod.ATTDailerAPI Then
+    If connMethod = GARMEREXConnectionMethod.ATT Then
       MessageBox.Show("This function requires an existing LAN or dial-up networking connection.  AT&T Dialer is not supported for this feature.", objHost.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
     Else
       szISPName = TPPGlobalPreferences.PreferenceGlobal(PreferenceGlobalInternetServerProvider)
@@ -251,7 +251,7 @@ Public Class CClubDataViaWeb
           garmerexWeb = New CGHINWeb
           garmerexWeb.URL = mc_szURL
 
-          garmerexWeb.PostMethod = GARMEREXWebPostMethod.GARMEREX
+          garmerexWeb.PostMethod = GARMEREXWebPostMethod.Post
           gcliClub = objHost.TPPEngine.ClubNumber
           ' Slot 1 is always sent. Slots 2 to 4 are added only when both their association and
           ' club numbers are positive, so the query may carry assno1, clubno1, assno3, clubno3
@@ -493,7 +493,7 @@ Public Class CClubDataViaWeb
   ' Returns caddie request from database field
   Public Shared Function PlayerCaddieRequest( _
     dr As DataRow, _
-    Optional nDefault As TPPCaddieRequest = TPPCaddieRequest.Unselected _
+    Optional nDefault As TPPCaddieRequest = TPPCaddieRequest._Parent _
   ) As TPPCaddieRequest
 
     Dim szValue As String = StringFromDataRow(dr, "CartCaddie")
@@ -671,7 +671,7 @@ Public Class CClubDataViaWeb
   ' Returns gender from database field
   Public Shared Function PlayerGender(dr As DataRow) As TPPGender
     If FieldIsNull(dr, "Gender") Then
-      Return TPPGender.Unselected
+      Return TPPGender.Mixed
     Else
       Return modTPPeClubhouse.ConvertGender(dr.Item("Gender").ToString)
     End If

@@ -71,7 +71,7 @@ Public Class frmImport
 
         m_objRounds = objTPP.Tournament.Rounds
 
-        Call cboRound.PopulateRounds(objTPP.Tournament, m_objRounds, True, True, True, True, TPPScoringExists.Unimportant, Nothing, False, True)
+        Call cboRound.PopulateRounds(objTPP.Tournament, m_objRounds, True, True, True, True, TPPScoringExists.AllRounds, Nothing, False, True)
 
         ' advanced team configuration
         m_objTeamGroups = m_objTPP.Tournament.TeamGroups
@@ -103,7 +103,7 @@ Public Class frmImport
     End Sub
 
     Private Sub SetAdvancedFlag()
-        m_bAdvanced = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.eClubhouseAdvanced, False)
+        m_bAdvanced = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.AdvancedFeatures, False)
         If m_bAdvanced = False Then
             m_bAdvanced = m_objTeamGroups.Count > 1
         End If
@@ -202,7 +202,7 @@ Public Class frmImport
 
             pnlButtons.Enabled = False
             cboMethod.Enabled = False
-            objInternet = New CCyraVia(ConnectMethod, TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetProxyAddress))
+            objInternet = New CCyraVia(ConnectMethod, TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetDUNConnection))
             If objInternet.CheckConnection Then
                 Dim nTournamentID As Integer = m_objTPP.SelectTournament()
                 If nTournamentID > 0 Then
@@ -261,7 +261,7 @@ Public Class frmImport
 
                 Dim objTeamGroup As CTeamGroup = m_objTeamGroup
                 If objTeamGroup Is Nothing Then
-                    objTeamGroup = m_objTeamGroups.Add(txtTeamGroupNew.Text, 2, TPPTeamMethod.Random, TPPTeamMethod.Standard, TPPTeamMethod.Random, False, Nothing, 0, False, False, False, False, False, False, TPPScoreType.Individual, TPPTieBreakMethod.Random, Nothing, False, 0, False, 10, True)
+                    objTeamGroup = m_objTeamGroups.Add(txtTeamGroupNew.Text, 2, TPPTeamMethod.Random, TPPTeamMethod.Standard, TPPTeamMethod.Random, False, Nothing, 0, False, False, False, False, False, False, TPPScoreType.GrossNet, TPPTieBreakMethod.Random, Nothing, False, 0, False, 10, True)
                 Else
                     objTeamGroup.Teams.Clear()
                 End If
@@ -403,9 +403,9 @@ Public Class frmImport
                 eGenderTournament = m_objTPP.Tournament.Gender
 
                 eGender = eGenderImport
-                If eGender = TPPGender.None Then
+                If eGender = TPPGender.Mixed Then
                     eGender = eGenderTournament
-                    If eGender = TPPGender.None Then
+                    If eGender = TPPGender.Mixed Then
                         eGender = TPPGender.Male
                     End If
                 End If
@@ -418,7 +418,7 @@ Public Class frmImport
 
 
                 ' all optional fields
-                Dim objpro As TPPPro = TPPPro.Nonpro
+                Dim objpro As TPPPro = TPPPro.Amateur
                 If CClubDataViaWeb.PlayerPro(rowPlayer) Then
                     objpro = TPPPro.Pro
                 End If
@@ -428,7 +428,7 @@ Public Class frmImport
                 Dim eCaddieRequest As TPPCaddieRequest = CClubDataViaWeb.PlayerCaddieRequest(rowPlayer, caddiedefault)
                 If eCaddieRequest = -1 Then
                     ' unknown value
-                    eCaddieRequest = TPPCaddieRequest.None
+                    eCaddieRequest = TPPCaddieRequest.Walk
                 End If
 
                 ' all address fields
@@ -471,26 +471,26 @@ Public Class frmImport
 
                 Dim objPlayer As CPlayer = Nothing
                 Dim objTPlayer As CTournamentPlayer
-                objTPlayer = objTournamentPlayers.Find(nGARMEREXNumber, TPPTournamentPlayerFind.ByGARMEREXNumber)
+                objTPlayer = objTournamentPlayers.Find(nGARMEREXNumber, TPPTournamentPlayerFind.GARMEREXNumber)
                 If objTPlayer Is Nothing Then
-                    objPlayer = objPlayers.Find(nGARMEREXNumber, TPPPlayerFindMethod.GARMEREX)
+                    objPlayer = objPlayers.Find(nGARMEREXNumber, TPPPlayerFindMethod.GARMEREXNumber)
                 Else
                     objPlayer = objTPlayer.Player
                 End If
 
                 If objTPlayer Is Nothing AndAlso objPlayer Is Nothing Then
                     Select Case nCompare
-                        Case TPPTournamentImportResolution.AskPrompt
-                        Case TPPTournamentImportResolution.ResolveGARMEREX_LocalFirst
-                        Case TPPTournamentImportResolution.ResolveLocal
+                        Case TPPTournamentImportResolution.GARMEREXLocalName
+                        Case TPPTournamentImportResolution.GARMEREXLocal
+                        Case TPPTournamentImportResolution.GARMEREXLocalPromptName
                         Case Else
                             GoTo CheckResolution
                     End Select
 
                     If nLocal > 0 Then
-                        objTPlayer = objTournamentPlayers.Find(nLocal, TPPTournamentPlayerFind.ByLocalNumber)
+                        objTPlayer = objTournamentPlayers.Find(nLocal, TPPTournamentPlayerFind.LocalNumber)
                         If objTPlayer Is Nothing Then
-                            objPlayer = objPlayers.Find(nLocal, TPPPlayerFindMethod.Local)
+                            objPlayer = objPlayers.Find(nLocal, TPPPlayerFindMethod.LocalNumber)
                         Else
                             objPlayer = objTPlayer.Player
                         End If
@@ -520,10 +520,10 @@ CheckResolution:
                     End If
 
                     Select Case nCompare
-                        Case TPPTournamentImportResolution.AskPrompt
-                        Case TPPTournamentImportResolution.ResolveName
-                        Case TPPTournamentImportResolution.ResolveName_LocalFirst
-                        Case TPPTournamentImportResolution.ResolveLocal
+                        Case TPPTournamentImportResolution.GARMEREXLocalName
+                        Case TPPTournamentImportResolution.GARMEREXPromptName
+                        Case TPPTournamentImportResolution.GARMEREXAndName
+                        Case TPPTournamentImportResolution.GARMEREXLocalPromptName
                         Case Else
                             GoTo CheckHandicapIndex
                     End Select
@@ -539,7 +539,7 @@ CheckResolution:
 
                     If Not objTPlayer Is Nothing Then
                         Select Case nCompare
-                            Case TPPTournamentImportResolution.AskPrompt, TPPTournamentImportResolution.ResolveName_LocalFirst
+                            Case TPPTournamentImportResolution.GARMEREXLocalName, TPPTournamentImportResolution.GARMEREXAndName
                                 nStatus = ImportStatus.Exists
                                 GoTo CheckHandicapIndex
                             Case Else
@@ -550,7 +550,7 @@ CheckResolution:
 
                     If Not objPlayer Is Nothing Then
                         Select Case nCompare
-                            Case TPPTournamentImportResolution.AskPrompt, TPPTournamentImportResolution.ResolveName_LocalFirst
+                            Case TPPTournamentImportResolution.GARMEREXLocalName, TPPTournamentImportResolution.GARMEREXAndName
                                 nStatus = ImportStatus.OK
                             Case Else
                                 nStatus = ImportStatus.ResolutionNeeded
@@ -717,7 +717,7 @@ CheckHandicapIndex:
 
     Private Sub cmdAdvanced_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAdvanced.Click
         m_bAdvanced = Not m_bAdvanced
-        TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.eClubhouseAdvanced, False) = m_bAdvanced
+        TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.AdvancedFeatures, False) = m_bAdvanced
 
         Call SetupAdvanced()
     End Sub

@@ -28,10 +28,10 @@ Public Class frmPrompt : Inherits GARMEREX.Infrastructure.Utilities.frmTemplateB
             nTotalRecords += nCounts(s)
         Next
         lblRecords.Text = nTotalRecords.ToString
-        lblAdded.Text = nCounts(frmImport.ImportStatus.Added)
-        lblErrors.Text = nCounts(frmImport.ImportStatus.Err)
-        lblExisted.Text = nCounts(frmImport.ImportStatus.Duplicate)
-        lblSkipped.Text = nCounts(frmImport.ImportStatus.Skipped)
+        lblAdded.Text = nCounts(frmImport.ImportStatus.OK)
+        lblErrors.Text = nCounts(frmImport.ImportStatus.Error)
+        lblExisted.Text = nCounts(frmImport.ImportStatus.Exists)
+        lblSkipped.Text = nCounts(frmImport.ImportStatus.Skip)
         lblTeams.Text = nTeamCount.ToString()
 
     End Sub

@@ -104,16 +104,16 @@ Friend Module modTPPeClubhouse
     Public Property ConnectMethod() As GARMEREXConnectionMethod
         Get
             Dim szMethod As String
-            szMethod = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.ConnectionMethod)
+            szMethod = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetConnectionMethod)
 
             Try
                 Return CType([Enum].Parse(GetType(GARMEREXConnectionMethod), szMethod), GARMEREXConnectionMethod)
             Catch ex As Exception
-                Return GARMEREXConnectionMethod.tppCyraVia
+                Return GARMEREXConnectionMethod.ATT
             End Try
         End Get
         Set(ByVal Value As GARMEREXConnectionMethod)
-            TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.ConnectionMethod) = Value.ToString
+            TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetConnectionMethod) = Value.ToString
         End Set
     End Property
 
@@ -124,7 +124,7 @@ Friend Module modTPPeClubhouse
 
             If szNew = "M" Then Return TPPGender.Male
             If szNew = "F" Then Return TPPGender.Female
-            If szNew = "X" Then Return TPPGender.OverAll
+            If szNew = "X" Then Return TPPGender.Mixed
         Else
             Return TPPGender.Male
         End If

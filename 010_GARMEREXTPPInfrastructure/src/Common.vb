@@ -12,6 +12,12 @@ Public Enum TPPHandicapMethod
     <Description("USGA")> USGA
     <Description("Scheid")> Scheid
     <Description("Use Scheid if No USGA")> ScheidIfNH
+    <Description("Flight")> Flt
+    <Description("Combination")> Combination
+    <Description("Match Play")> MatchPlay
+    <Description("100%")> OneHundredPercent
+    <Description("Shot Value")> ShotValue
+    <Description("None")> None
 End Enum
 ''' <summary>
 ''' Values equal the hole counts; HolesOther is 0, which is also the value of an unset field.

@@ -1,7 +1,7 @@
 Imports GARMEREX.Infrastructure
 
 ''' <summary>
-''' Values run from 0 to 17 without gaps.
+''' Values run from 0 to 21 without gaps.
 ''' </summary>
 Public Enum TPPGlobalBooleanPreferences
 	' tournament (global) preferences
@@ -23,6 +23,10 @@ Public Enum TPPGlobalBooleanPreferences
 	AdvancedFeatures = 15
 	ScoringAutoAdvanceX = 16
     UseHandicapLimitCH = 17
+    ScoringDisableMostLikely = 18	' Scoring: do not fill in the most likely score
+    ShowStatistic = 19		' Group management: show the statistic column
+    TeamManagementMultipleDragDrop = 20	' Group management: drag several entries at once
+    TournamentImportOverwriteResolution = 21	' Tournament import: overwrite the saved resolution
 End Enum
 ''' <summary>
 ''' LastTeeIDMen is 1 and the members after it follow on, up to LastTeeSideWomen at 4.
@@ -60,4 +64,14 @@ Public Enum TPPGlobalStringPreferences
 	CardMatchTeam
 	CardMatchPlayer
     CartAssignment
+    ImportFile					' player import file and format
+    ImportFormat
+    PlayerListShowColumn		' tournament player list column shown
+    ExemptPlayerShowPreference
+    PlayerlistShowValue			' waiting list column shown
+    pfsTPPPlayerListFilter		' player select filter
+    PlayerListFilterFromMaster
+    TournamentImportResolution
+    eClubhouseImportMethod
+    Season_Long_ManualEntry_SelectPlayerFilter
 End Enum

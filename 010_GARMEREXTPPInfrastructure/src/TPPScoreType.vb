@@ -6,4 +6,8 @@ Public Enum TPPScoreType
     <Description("Gross/Net")> GrossNet
     <Description("Stableford")> Stableford
     <Description("Chicago")> Chicago
+    <Description("Match")> Match
+    <Description("No Score")> NoScore
+    <Description("Stableford (Handicap Off Individual Hole)")> Stbl_HndOff_IndHole
+    <Description("ESC Score")> ESCScore
 End Enum

@@ -6,4 +6,5 @@ Public Enum TPPSide
 	<Description("18")> Side18 'used to display scores for both nines in one column
 	Front 'used to display scores for 9 holes in one column
 	Back
+	Team
 End Enum

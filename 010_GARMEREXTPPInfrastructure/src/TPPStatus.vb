@@ -1,5 +1,5 @@
 ''' <summary>
-''' Active is 1 and the rest count up to Inactive 7; no member is 0.
+''' Active is 1 and the rest count up to Postponed 13; no member is 0.
 ''' </summary>
 Public Enum TPPStatus
     Active = 1
@@ -9,4 +9,10 @@ Public Enum TPPStatus
     WD
     NS
     Inactive
+    Incomplete
+    IncompleteActive
+    Mover
+    EndOfRound
+    Verified
+    Postponed
 End Enum

@@ -18,6 +18,12 @@ Public Class GARMEREXOptionGroup
     ' Persistence variables
     Private m_szValue As String
 
+    Public Sub New()
+        MyBase.New()
+        InitializeComponent()
+        m_optItems = New CItems
+    End Sub
+
 #Region "Events"
 
     ''' <summary>
@@ -25,7 +31,7 @@ Public Class GARMEREXOptionGroup
     ''' </summary>
     Public Event Change(ByVal sender As Object, ByVal e As GARMEREXOptionGroupChangeEventArgs)
 
-    Private Sub UserControl_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub UserControl_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Draw the control
         DrawControl()
     End Sub

@@ -102,7 +102,7 @@ Public Class CClubDataViaWeb
 
     Public Shared Overloads Function LoadFromWeb(ByVal objHost As ITPPHost, ByVal delProgress As ProgressIndicator) As CClubDataViaWeb
         Dim eConnMethod As GARMEREXConnectionMethod = ConnectMethod()
-        Dim szATTDialer As String = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.ATTDialer)
+        Dim szATTDialer As String = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetDUNConnection)
         Dim objClubData As New CClubDataViaWeb
         Dim msXML As MemoryStream
 
@@ -111,7 +111,7 @@ Public Class CClubDataViaWeb
         m_delIndicator = delProgress
 
         ' The dial-up check runs before any connection attempt.
-        If eConnMethod = GARMEREXConnectionMethod.DialUp Then
+        If eConnMethod = GARMEREXConnectionMethod.DUN Then
             ' Dial-Up connections not supported
             MessageBox.Show("This function requires an existing LAN or dial-up networking connection.  AT&T Dialer is not supported for this feature.", objHost.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return Nothing

@@ -66,7 +66,7 @@ Public Class TPPInterfaceES
     Public Sub Initialize(ByVal objHost As ITPPHost) Implements ITPPPlugIn.Initialize
         m_objHost = objHost
 
-        m_objMenuRoot = m_objHost.FindMenu(TPPHostMenu.Roster)
+        m_objMenuRoot = m_objHost.FindMenu(TPPHostMenu.MasterPlayer)
 
         m_objMenuItemEO = New MenuItem("Add/Remove Players from Club List", New EventHandler(AddressOf MenuItemEO_Click))
         ' The fixed indexes 0, 1 and 2 put the commands ahead of the host's own Roster items:

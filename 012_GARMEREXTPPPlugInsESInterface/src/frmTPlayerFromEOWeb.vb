@@ -289,7 +289,7 @@ Public Class frmTPlayerFromEOWeb
         ReDim objItemSelected(nColMax, 0)
 
         dGenderCheck = m_objTPP.Tournament.Gender
-        If dGenderCheck = TPPGender.Both Then
+        If dGenderCheck = TPPGender.Mixed Then
             bAddGender = True
         Else
             bAddGender = False
@@ -415,7 +415,7 @@ Public Class frmTPlayerFromEOWeb
         End If
         Me.lblSelectedCount.Text = nRowSelected.ToString
 
-        garmerexGrid.Columns.Sort(GARMEREXSelectionSortFlags.Column, GARMEREXGridColumns.Name)
+        garmerexGrid.Columns.Sort(GARMEREXSelectionSortFlags.Ascending, GARMEREXGridColumns.Name)
         garmerexGrid.AutoResize = True
         garmerexGrid.Redraw = True
 
@@ -457,7 +457,7 @@ Public Class frmTPlayerFromEOWeb
                 For nCur = 0 To nCountAvail - 1
                     nTPPID = Convert.ToInt32(objA.Item(nCur, GARMEREXGridColumns.TPPID).ToString())
                     If nTPPID > 0 Then
-                        m_objPlayers.Remove(nTPPID, TPPTournamentPlayerFind.TournamentPlayerID)
+                        m_objPlayers.Remove(nTPPID, TPPTournamentPlayerFind.ID)
                         ' Reset to 0 so that if this row is moved back to Selected, the next
                         ' save treats it as a new player and adds it again.
                         objA.Item(nCur, GARMEREXGridColumns.TPPID) = 0
@@ -523,7 +523,7 @@ Public Class frmTPlayerFromEOWeb
 
                         nGARMEREXNumber = CClubDataViaWeb.PlayerGARMEREXNumber(dr)
                         nLocalNumber = CClubDataViaWeb.PlayerLocal(dr)
-                        objPlayer = m_objMasterPlayers.Find(nGARMEREXNumber, TPPPlayerFindMethod.GARMEREX)
+                        objPlayer = m_objMasterPlayers.Find(nGARMEREXNumber, TPPPlayerFindMethod.GARMEREXNumber)
 
                         dGender = ConvertGender(dr.Item("Gender").ToString())
                         dlBirthdate = CClubDataViaWeb.PlayerBirthdate(dr)
@@ -545,7 +545,7 @@ Public Class frmTPlayerFromEOWeb
                         If objPlayer Is Nothing Then
                             objPlayer = m_objMasterPlayers.Add(objNames.Prefix, objNames.FirstName, objNames.MiddleName, _
                                 objNames.LastName, objNames.Suffix, dGender, True, 0, nGARMEREXNumber, nLocalNumber, _
-                                New CAddress(sAddress, sCity, sState, sZip, Nothing, Nothing, sEmail), dlBirthdate, TPPPro.No, objCaddieDefault, Nothing, _
+                                New CAddress(sAddress, sCity, sState, sZip, Nothing, Nothing, sEmail), dlBirthdate, TPPPro.Amateur, objCaddieDefault, Nothing, _
                                 szClub, Nothing, nIGNAssoc, szIGNNumber, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, szOptional1, szOptional2, _
                                 szOptional3, szOptional4)
                         Else
@@ -603,7 +603,7 @@ Public Class frmTPlayerFromEOWeb
                             dDiffRaw2004 = TotalDifferential18To9(dDiffRaw)
                         End If
                         objTournamentPlayer = m_objPlayers.Add(objPlayer, Nothing, Nothing, Nothing, Nothing, Nothing, 0, dIndexRaw, dIndexRaw2004, dDiffRaw, _
-                            dDiffRaw2004, 999D, False, False, nAge, TPPPro.Yes, objCaddieDefault, Nothing, Nothing, Nothing, 0, 0, 0, 0, Nothing, Nothing)
+                            dDiffRaw2004, 999D, False, False, nAge, TPPPro.Pro, objCaddieDefault, Nothing, Nothing, Nothing, 0, 0, 0, 0, Nothing, Nothing)
 
                         ' Records the new ID in the grid row so a later save neither adds this
                         ' player twice nor misses removing them.
@@ -706,7 +706,7 @@ Public Class frmTPlayerFromEOWeb
             gsPlayer.Columns.Sort(New CGHINSelectionHandicapIndexSort(m_bSortAscending, GARMEREXGridColumns.HandicapIndexRaw, GARMEREXGridColumns.HandicapHoles))
             gsPlayer.Columns.ShowSort(m_bSortAscending, nColShow)
         Else
-            gsPlayer.Columns.Sort(GARMEREXSelectionSortFlags.Column, nColShow)
+            gsPlayer.Columns.Sort(GARMEREXSelectionSortFlags.Ascending, nColShow)
         End If
         m_nColLastSort = nColShow    'Update.  If the combo changes this resets the sort
     End Sub

@@ -68,7 +68,7 @@ Public Class frmTPlayerFromES
         m_objInquiry = New CGHINInquiry(objClub.AssociationNumber1, objClub.ClubNumber1, objClub.Password)
 
         cboReconcile.LoadFromEnum(GetType(InquiryMultipleSelector), False)
-        m_objTPP.Host().LoadPreferences(Me, Nothing)
+        m_objTPP.Host().LoadPreferences(Me)
         ' Falls back to the second entry when saved preferences chose nothing.
         If cboReconcile.SelectedIndex = -1 Then
             cboReconcile.SelectedIndex = 1
@@ -201,7 +201,7 @@ Public Class frmTPlayerFromES
             If objResult.LoginOK Then
                 If objResult.InquiryList.Count > 0 Then
                     InquiryGolfer = objResult.InquiryList(0)
-                    If InquiryGolfer.Status <> CGHINInquiryItem.GolferStatus.Successful Then _
+                    If InquiryGolfer.Status <> CGHINInquiryItem.GolferStatus.OK Then _
                         Return Nothing
                 End If
             Else
@@ -220,9 +220,9 @@ Public Class frmTPlayerFromES
         Dim fReturn As Boolean
 
         Dim ConnectMethod As GARMEREXConnectionMethod = modInterfaceES.ConnectMethod()
-        Dim szConnect As String = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.GolfServerCustomConnectString)
+        Dim szConnect As String = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetDUNConnection)
 
-        If ConnectMethod = GARMEREXConnectionMethod.AT_T_Dialer Then
+        If ConnectMethod = GARMEREXConnectionMethod.ATT Then
             MessageBox.Show("This function requires an existing LAN or dial-up networking connection.  AT&T Dialer is not supported for this feature.", m_objTPP.Host.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         End If
@@ -247,7 +247,7 @@ Public Class frmTPlayerFromES
             Else
 
                 'Now search the already selected players
-                objTP = objTPs.Find(nGARMEREX, TPPTournamentPlayerFind.GolfersID)
+                objTP = objTPs.Find(nGARMEREX, TPPTournamentPlayerFind.GARMEREXNumber)
                 If objTP Is Nothing Then
                     fReturn = False
 
@@ -326,7 +326,7 @@ Public Class frmTPlayerFromES
         Dim objTournamentPlayers As GARMEREX.TPP.BusinessLayer.CTournamentPlayers = m_objTPP.Tournament.Players()
         objPlayers = m_objTPP.TPPEngine().Players()
         ' The handicap update is applied against the first round.
-        objTR = m_objTPP.Tournament().Rounds.Find(1, TPPTournamentRoundFind.First)
+        objTR = m_objTPP.Tournament().Rounds.Find(1, TPPTournamentRoundFind.Round)
         nTotal = m_objArrayInquiryList.Count
 
         objCaddieDefault = CTPPPreferences.CaddieRequestDefault()
@@ -337,11 +337,11 @@ Public Class frmTPlayerFromES
             Dim objCurrentInquiry As CGHINInquiryItem = objInquiry
             ' The check is repeated here so a golfer who joined the tournament after the lookup is
             ' skipped rather than added twice.
-            objTournamentPlayer = objTournamentPlayers.Find(objCurrentInquiry.GARMEREXNumber, TPPTournamentPlayerFind.GolfersID)
+            objTournamentPlayer = objTournamentPlayers.Find(objCurrentInquiry.GARMEREXNumber, TPPTournamentPlayerFind.GARMEREXNumber)
             If objTournamentPlayer Is Nothing Then
                 ' An existing player record with this number is reused, and a new one is created
                 ' only when none exists.
-                objPlayer = objPlayers.Find(objCurrentInquiry.GARMEREXNumber, TPPPlayerFindMethod.GolfersID)
+                objPlayer = objPlayers.Find(objCurrentInquiry.GARMEREXNumber, TPPPlayerFindMethod.GARMEREXNumber)
                 If objPlayer Is Nothing Then
                     ' Any gender other than Male is stored as Female.
                     If objCurrentInquiry.Gender = InquiryGender.Male Then
@@ -358,18 +358,18 @@ Public Class frmTPlayerFromES
 
                     ' A new player gets NONE when the default is unset, while the tournament entry
                     ' below keeps the default as it is.
-                    If objCaddieDefault = TPPCaddieRequest.NOT_SET Then
-                        objRequest = TPPCaddieRequest.NONE
+                    If objCaddieDefault = TPPCaddieRequest._Parent Then
+                        objRequest = TPPCaddieRequest.Walk
                     Else
                         objRequest = objCaddieDefault
                     End If
                     objPlayer = objPlayers.Add(objName.Prefix, objName.FirstName, objName.MiddleName, objName.LastName, objName.Suffix, nGender, False, Nothing, objCurrentInquiry.GARMEREXNumber, Nothing, objAddress, #12/31/1899#, Nothing, objRequest, Nothing, objInquiry.Club, Nothing, 0, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing)
                 End If
-                objTournamentPlayer = objTournamentPlayers.Add(objPlayer, Nothing, Nothing, Nothing, Nothing, Nothing, 0, 999D, 999D, 9999D, 9999D, 999D, False, False, 0, TPPPro.NOT_SET, objCaddieDefault, Nothing, Nothing, Nothing, 0, 0, 0, 0, Nothing, Nothing)
+                objTournamentPlayer = objTournamentPlayers.Add(objPlayer, Nothing, Nothing, Nothing, Nothing, Nothing, 0, 999D, 999D, 9999D, 9999D, 999D, False, False, 0, TPPPro._Parent, objCaddieDefault, Nothing, Nothing, Nothing, 0, 0, 0, 0, Nothing, Nothing)
                 decHandicapIndex = objCurrentInquiry.HandicapIndex
                 decDifferential = objCurrentInquiry.Differential
                 ' Nine-hole values are converted to 18-hole values before they are stored.
-                If objCurrentInquiry.Holes = InquiryHoles.Nine Then
+                If objCurrentInquiry.Holes = InquiryHoles.Holes9 Then
                     decHandicapIndex = GARMEREX.Infrastructure.Utilities.General.HandicapIndex9to18(decHandicapIndex)
                     decDifferential = GARMEREX.Infrastructure.Utilities.General.TotalDifferential9to18(decDifferential)
                 End If

@@ -41,15 +41,15 @@ Friend Module modInterfaceES
         Get
             ' The preference holds the enum member name written by the setter. A missing or
             ' unparseable value falls back to Terminal.
-            Dim szGC As String = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.CommunicationMethod)
+            Dim szGC As String = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetConnectionMethod)
             Try
                 Return CType(System.Enum.Parse(GetType(GARMEREX.Infrastructure.Internet.GARMEREXConnectionMethod), szGC), GARMEREX.Infrastructure.Internet.GARMEREXConnectionMethod)
             Catch ex As Exception
-                Return GARMEREX.Infrastructure.Internet.GARMEREXConnectionMethod.Terminal
+                Return GARMEREX.Infrastructure.Internet.GARMEREXConnectionMethod.LAN
             End Try
         End Get
         Set(ByVal ghc As GARMEREX.Infrastructure.Internet.GARMEREXConnectionMethod)
-            TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.CommunicationMethod) = ghc.ToString
+            TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetConnectionMethod) = ghc.ToString
         End Set
     End Property
 
@@ -61,9 +61,9 @@ Friend Module modInterfaceES
         Dim obj As TPPGender
         Select Case szGender.ToUpper
             Case gc_szGenderAbbrMen
-                obj = TPPGender.Men
+                obj = TPPGender.Male
             Case gc_szGenderAbbrWomen
-                obj = TPPGender.Women
+                obj = TPPGender.Female
             Case gc_szGenderAbbrMixed
                 obj = TPPGender.Mixed
         End Select

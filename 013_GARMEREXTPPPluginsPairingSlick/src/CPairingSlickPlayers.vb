@@ -39,7 +39,7 @@ Public Class CPairingSlickPlayers
 
             ' A positive player ID counts as an individual only in an Individual pairing.
             ' Otherwise the member falls through to the team check.
-            If (objORPGM.TournamentPlayerID > 0) AndAlso (objPairing.Type = TPPPairingTypes.Individual) Then
+            If (objORPGM.TournamentPlayerID > 0) AndAlso (objPairing.Type = TPPPairingTypes.Players) Then
               If Not (objORPGM.TournamentPlayerID = nTournamentPlayerID) Then Continue For
 
               Return objORPGM
@@ -88,7 +88,7 @@ Public Class CPairingSlickPlayers
 
           For Each objPGM As CPairingGroupMember In objGroup.Members
 
-            If (objPGM.TournamentPlayerID > 0) AndAlso (objPairing.Type = TPPPairingTypes.Individual) Then
+            If (objPGM.TournamentPlayerID > 0) AndAlso (objPairing.Type = TPPPairingTypes.Players) Then
 
               Dim objORPGM As CPairingGroupMember = PairingFindRound(objArrayRound2, objPGM.TournamentPlayerID)
 

@@ -47,7 +47,7 @@ Partial Public Class frmPairingSlick
     ''' </summary>
     Private Function GetCourse(ByVal cbo As GARMEREXComboBox) As CTournamentCourse
         If cbo.SelectedIndex >= 0 Then
-            Return m_objCourses.Find(Convert.ToInt32(cbo.Value), TPPTournamentCourseFind.TournamentCourseID)
+            Return m_objCourses.Find(Convert.ToInt32(cbo.Value), TPPTournamentCourseFind.ID)
         End If
         Return Nothing
     End Function
@@ -62,7 +62,7 @@ Partial Public Class frmPairingSlick
     ''' </summary>
     Private Function GetRound(ByVal cbo As GARMEREXComboBox) As CTournamentRound
         If cbo.SelectedIndex >= 0 Then
-            Return m_objRounds.Find(Convert.ToInt32(cbo.Value), TPPTournamentRoundFind.TournamentRoundID)
+            Return m_objRounds.Find(Convert.ToInt32(cbo.Value), TPPTournamentRoundFind.ID)
         End If
         Return Nothing
     End Function
@@ -347,7 +347,7 @@ Partial Public Class frmPairingSlick
         ' is skipped.
         If cboFirst156Course.Items.Count = 0 OrElse _
             cboFirst156Round.Items.Count = 0 Then
-            Me.LoadStatus = frmReportCriteria.GARMEREXReportLoadStatus.ErrorLoading
+            Me.LoadStatus = frmReportCriteria.GARMEREXReportLoadStatus.NoData
         Else
             MyBase.SetupForm(objReport)
         End If
@@ -376,8 +376,8 @@ Partial Public Class frmPairingSlick
 
         objCanvas = New CPairingSlickCanvas
         With objLogos
-            imgELDETIALogo = .Logo(MelviLorLogo.ELDETIA)
-            imgPrivoniaLogo = .Logo(MelviLorLogo.Privonia)
+            imgELDETIALogo = .Logo(MelviLorLogo.Logo1)
+            imgPrivoniaLogo = .Logo(MelviLorLogo.Logo2)
         End With
 
         nFirstRoundID = Convert.ToInt32(Me.cboFirst156Round.Value)

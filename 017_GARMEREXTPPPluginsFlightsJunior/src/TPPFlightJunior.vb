@@ -38,7 +38,7 @@ Public Class TPPFlightJunior
         m_objHost = objHost
 
         ' Add the menu item to the Flights menu
-        objMenu = m_objHost.FindMenu(TPPHostMenu.Flights)
+        objMenu = m_objHost.FindMenu(TPPHostMenu.Flight)
         If Not objMenu Is Nothing Then
             ' Prefer the "Create/Remove Flights" submenu, and fall back to the Flights menu itself
             ' when that submenu isn't found.

@@ -436,7 +436,7 @@ Public Class ctlFlightGenderAge
         End Get
         Set(ByVal Value As TPP.Infrastructure.TPPGender)
             ' None is ignored. Any other non-Male value produces the Girls/Women names.
-            If Value <> Infrastructure.TPPGender.None Then
+            If Value <> Infrastructure.TPPGender.Mixed Then
                 m_nGender = Value
                 ' Renames every row whose name the user has not typed. Typed names are kept.
                 RenameFlights()

@@ -302,7 +302,7 @@ Public Class frmFlightJunior
     ''' </summary>
     Private Sub SetAdvancedFlag()
         ' check the global settings
-        m_bAdvanced = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.UseTPP2004AFlightGroups, False)
+        m_bAdvanced = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.AdvancedFeatures, False)
 
         ' if the global setting is off, make sure there is not more than 1 flight
         If Not m_bAdvanced Then
@@ -397,8 +397,8 @@ Public Class frmFlightJunior
                     ' set up the flight group
                     If m_objFlightGroup Is Nothing Then
                         m_objFlightGroup = m_objFlightGroups.Add(txtFlightGroupNew.Text, _
-                                16, TPPFlightMethod.ByGenderAge, TPPFlightSizeMethod.Fixed, _
-                                True, TPPScoreType.GrossStroke, TPPTieBreakMethod.None, _
+                                16, TPPFlightMethod.ByGenderAge, TPPFlightSizeMethod.Size, _
+                                True, TPPScoreType.GrossNet, TPPTieBreakMethod.None, _
                                 True, False, Nothing, Nothing, True)
                     Else
                         With m_objFlightGroup
@@ -406,7 +406,7 @@ Public Class frmFlightJunior
                             ' Players = True keeps it in the combo list.
                             .Size = 16
                             .Method = TPPFlightMethod.ByGenderAge
-                            .FlightSizeMethod = TPPFlightSizeMethod.Fixed
+                            .FlightSizeMethod = TPPFlightSizeMethod.Size
                             .Players = True
                             .GroupByGender = True
                             .Exempt = False
@@ -513,7 +513,7 @@ Public Class frmFlightJunior
     Private Sub cmdAdvanced_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAdvanced.Click
         m_bAdvanced = Not (m_bAdvanced)
         ' The choice is written to the global preference, so it outlasts this dialog.
-        TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.UseTPP2004AFlightGroups, False) = m_bAdvanced
+        TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.AdvancedFeatures, False) = m_bAdvanced
         SetupAdvanced()
     End Sub
 

@@ -58,7 +58,7 @@ Friend Class CImport
     Private m_objTPP As TPPPlayerImportExport
     Private m_objIE As CImportExport
     Private m_nCaddieRequestDefault As GARMEREX.TPP.BusinessLayer.TPPCaddieRequest
-    Private m_nImportResolution As GARMEREX.TPP.BusinessLayer.TPPTournamentImportResolution = BusinessLayer.TPPTournamentImportResolution.ResolveAll
+    Private m_nImportResolution As GARMEREX.TPP.BusinessLayer.TPPTournamentImportResolution = BusinessLayer.TPPTournamentImportResolution.GARMEREXPromptName
 #End Region
 
 
@@ -337,7 +337,7 @@ Friend Class CImport
                         Case "Y", "PRO", "2"
                             eTPPPro = BusinessLayer.TPPPro.Pro
                         Case "N", "AMATEUR", "AM", "1"
-                            eTPPPro = BusinessLayer.TPPPro.Am
+                            eTPPPro = BusinessLayer.TPPPro.Amateur
                     End Select
                     SetSpecificValue(objProp, objField, eTPPPro, objIndex)
                 ElseIf objPropType Is GetType(BusinessLayer.TPPCaddieRequest) Then
@@ -375,7 +375,7 @@ Friend Class CImport
                     ' tournament gender is None. Otherwise the tournament gender set by Clear
                     ' stands. A first letter other than M or F stores the default value of
                     ' TPPGender.
-                    If (m_objTPP.Tournament Is Nothing) OrElse (m_objTPP.Tournament.Gender = Infrastructure.TPPGender.None) Then
+                    If (m_objTPP.Tournament Is Nothing) OrElse (m_objTPP.Tournament.Gender = Infrastructure.TPPGender.Mixed) Then
                         Select Case szValue.Substring(0, 1).ToUpper()
                             Case "M"
                                 eTPPGender = Infrastructure.TPPGender.Male
@@ -414,7 +414,7 @@ Friend Class CImport
             Me.Gender = Infrastructure.TPPGender.Male
 
 
-        ElseIf m_objTPP.Tournament.Gender = Infrastructure.TPPGender.None Then
+        ElseIf m_objTPP.Tournament.Gender = Infrastructure.TPPGender.Mixed Then
             Me.Gender = Infrastructure.TPPGender.Male
         Else
             Me.Gender = m_objTPP.Tournament.Gender
@@ -431,7 +431,7 @@ Friend Class CImport
         Me.NameFull = Nothing
         Me.NamePhonics = Nothing
         Me.Prefix = Nothing
-        Me.Pro = BusinessLayer.TPPPro.Am
+        Me.Pro = BusinessLayer.TPPPro.Amateur
         Me.School = Nothing
         Me.Suffix = Nothing
         Me.Exempt = False
@@ -635,7 +635,7 @@ Friend Class CImport
         If (objTournamentPlayer Is Nothing) AndAlso (objPlayer Is Nothing) Then
             Select Case m_nImportResolution
                 ' Local-number matching is skipped under ResolveAll.
-                Case BusinessLayer.TPPTournamentImportResolution.ResolveIfLocalAssigned, BusinessLayer.TPPTournamentImportResolution.ResolveByProvidedAssignedOrName, BusinessLayer.TPPTournamentImportResolution.ResolveByName
+                Case BusinessLayer.TPPTournamentImportResolution.GARMEREXLocalPromptName, BusinessLayer.TPPTournamentImportResolution.GARMEREXLocalName, BusinessLayer.TPPTournamentImportResolution.GARMEREXLocalName
                     If LocalNumber > 0 Then
                         If bMasterPlayerOnly = False Then objTournamentPlayer = objTournamentPlayers.Find(LocalNumber, BusinessLayer.TPPTournamentPlayerFind.LocalNumber)
                         If objTournamentPlayer Is Nothing Then
@@ -662,7 +662,7 @@ Friend Class CImport
                 eImportStatus = ImportLine.ImportLineStatus.Error
             Else
                 Select Case m_nImportResolution
-                    Case BusinessLayer.TPPTournamentImportResolution.ResolveByProvidedAssignedOrName, BusinessLayer.TPPTournamentImportResolution.ResolveIfLocalAssigned, BusinessLayer.TPPTournamentImportResolution.ResolveAll, BusinessLayer.TPPTournamentImportResolution.ResolveByName
+                    Case BusinessLayer.TPPTournamentImportResolution.GARMEREXLocalName, BusinessLayer.TPPTournamentImportResolution.GARMEREXLocalPromptName, BusinessLayer.TPPTournamentImportResolution.GARMEREXPromptName, BusinessLayer.TPPTournamentImportResolution.GARMEREXLocalName
                         szNameFull = BusinessLayer.CPlayer.BuildNameFull(Me.Prefix, Me.FirstName, Me.MiddleName, Me.LastName, Me.Suffix)
                         If bMasterPlayerOnly = False Then objTournamentPlayer = objTournamentPlayers.Find(szNameFull)
                         If (objTournamentPlayer Is Nothing) Then
@@ -670,18 +670,18 @@ Friend Class CImport
                         End If
                         If (Not objTournamentPlayer Is Nothing) Then
                             Select Case m_nImportResolution
-                                Case BusinessLayer.TPPTournamentImportResolution.ResolveByProvidedAssignedOrName, BusinessLayer.TPPTournamentImportResolution.ResolveByName
+                                Case BusinessLayer.TPPTournamentImportResolution.GARMEREXLocalName, BusinessLayer.TPPTournamentImportResolution.GARMEREXLocalName
                                     eImportStatus = ImportLine.ImportLineStatus.Exists
                                 ' ResolveAll and ResolveIfLocalAssigned ask the user before
                                 ' accepting a name match; the other modes accept it directly.
-                                Case BusinessLayer.TPPTournamentImportResolution.ResolveAll, BusinessLayer.TPPTournamentImportResolution.ResolveIfLocalAssigned
+                                Case BusinessLayer.TPPTournamentImportResolution.GARMEREXPromptName, BusinessLayer.TPPTournamentImportResolution.GARMEREXLocalPromptName
                                     eImportStatus = ImportLine.ImportLineStatus.ResolutionNeeded
                             End Select
                         ElseIf Not objPlayer Is Nothing Then
                             Select Case m_nImportResolution
-                                Case BusinessLayer.TPPTournamentImportResolution.ResolveByProvidedAssignedOrName, BusinessLayer.TPPTournamentImportResolution.ResolveByName
+                                Case BusinessLayer.TPPTournamentImportResolution.GARMEREXLocalName, BusinessLayer.TPPTournamentImportResolution.GARMEREXLocalName
                                     eImportStatus = ImportLine.ImportLineStatus.OK
-                                Case BusinessLayer.TPPTournamentImportResolution.ResolveAll, BusinessLayer.TPPTournamentImportResolution.ResolveIfLocalAssigned
+                                Case BusinessLayer.TPPTournamentImportResolution.GARMEREXPromptName, BusinessLayer.TPPTournamentImportResolution.GARMEREXLocalPromptName
                                     eImportStatus = ImportLine.ImportLineStatus.ResolutionNeeded
                             End Select
                         End If
@@ -760,7 +760,7 @@ Friend Class CImport
                         ' For a newly added player, name, pro and caddie values sit on the player
                         ' record. The tournament entry gets Nothing or Undefined for them, and 999
                         ' as course handicap.
-                        objTournamentPlayer = objTournamentPlayers.Add(objPlayer, Nothing, Nothing, Nothing, Nothing, Nothing, Me.EntryNumber, Me.HandicapIndex, Me.HandicapIndex9Hole, Me.TotalDifferential, Me.TotalDifferential9Hole, 999, Me.Exempt, Me.Paid, Me.Age, BusinessLayer.TPPPro.Undefined, BusinessLayer.TPPCaddieRequest.Undefined, Nothing, Nothing, Nothing, Me.SortSequence(1), Me.SortSequence(2), Me.SortSequence(3), Me.SortSequence(4), Me.SortSequenceAlpha(1), Me.SortSequenceAlpha(2))
+                        objTournamentPlayer = objTournamentPlayers.Add(objPlayer, Nothing, Nothing, Nothing, Nothing, Nothing, Me.EntryNumber, Me.HandicapIndex, Me.HandicapIndex9Hole, Me.TotalDifferential, Me.TotalDifferential9Hole, 999, Me.Exempt, Me.Paid, Me.Age, BusinessLayer.TPPPro._Parent, BusinessLayer.TPPCaddieRequest._Parent, Nothing, Nothing, Nothing, Me.SortSequence(1), Me.SortSequence(2), Me.SortSequence(3), Me.SortSequence(4), Me.SortSequenceAlpha(1), Me.SortSequenceAlpha(2))
                         If bAdjustHI Then objTournamentPlayer.UpdateHandicapIndex(decHI, decTD, bAdjustHI, nCourseHandicap, Nothing, True)
                     End If
                 Else

@@ -5,6 +5,7 @@ Friend Structure ImportLine
         ResolutionNeeded
         [Error]
         Skip
+        Abort
 
     End Enum
 

@@ -90,11 +90,11 @@ Public Class TPPPlayerImportExport
         ' remove the items again.
         Dim menuRootMaster As System.Windows.Forms.MenuItem
         m_objHost = objHost
-        m_objMenuRoot = m_objHost.FindMenu(TPPHostMenu.MenuTournament)
-        m_objMenuRootMaster = m_objHost.FindMenu(TPPHostMenu.MenuMaster)
-        m_objMenuRootAdd = m_objHost.FindMenu(TPPHostMenu.MenuTournamentAdd)
+        m_objMenuRoot = m_objHost.FindMenu(TPPHostMenu.Player)
+        m_objMenuRootMaster = m_objHost.FindMenu(TPPHostMenu.MasterPlayer)
+        m_objMenuRootAdd = m_objHost.FindMenu(TPPHostMenu.PlayerAdvancedAdd)
 
-        menuRootMaster = m_objHost.FindMenu(TPPHostMenu.MenuMaster)
+        menuRootMaster = m_objHost.FindMenu(TPPHostMenu.MasterPlayer)
         m_objMenuCustom = New System.Windows.Forms.MenuItem("Custom Player Entry", New System.EventHandler(AddressOf MenuItemCustom_Click))
         m_objMenuCustomSep = New System.Windows.Forms.MenuItem("-")
         ' The separator is added first so it sits above the custom entry at the end of the add

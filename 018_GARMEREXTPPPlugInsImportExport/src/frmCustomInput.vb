@@ -66,7 +66,7 @@ Public Class frmCustomInput
 
     Private Function GetDuplicateMethod() As TPPTournamentImportResolution
         If Me.cboDuplicate.SelectedIndex < 0 Then
-            Return TPPTournamentImportResolution.Undefined
+            Return TPPTournamentImportResolution.GARMEREX
         Else
             ' Enum.Parse throws if the combo value is not a member name of
             ' TPPTournamentImportResolution.
@@ -112,7 +112,7 @@ Public Class frmCustomInput
 
         Me.cboDuplicate.LoadFromEnum(GetType(TPPTournamentImportResolution), True)
         ' The resolution chosen at the last save becomes the default here.
-        Dim strDuplicate As String = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.DuplicatePlayerMethod)
+        Dim strDuplicate As String = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.PlayerImportMethod)
         If Not strDuplicate Is Nothing AndAlso strDuplicate.Length > 0 Then
             Me.cboDuplicate.Value = strDuplicate
         End If
@@ -230,21 +230,21 @@ Public Class frmCustomInput
                         ' A Men tournament offers only Men and a Women tournament only Women. Any
                         ' other value offers both.
                         Dim objGender As TPPGender = m_objTPP.Tournament.Gender
-                        If objGender <> TPPGender.Women Then
-                            objList.Add(TPPGender.Men.ToString, TPPGender.Men.ToString)
+                        If objGender <> TPPGender.Female Then
+                            objList.Add(TPPGender.Male.ToString, TPPGender.Male.ToString)
                         End If
-                        If objGender <> TPPGender.Men Then
-                            objList.Add(TPPGender.Women.ToString, TPPGender.Women.ToString)
+                        If objGender <> TPPGender.Male Then
+                            objList.Add(TPPGender.Female.ToString, TPPGender.Female.ToString)
                         End If
 
 
                         ' Column UserData is the default that new rows receive. A tournament
                         ' gender other than Undefined, Men or Women leaves no default.
                         Select Case objGender
-                            Case TPPGender.Undefined, TPPGender.Men
-                                .UserData = TPPGender.Men.ToString
-                            Case TPPGender.Women
-                                .UserData = TPPGender.Women.ToString
+                            Case TPPGender.Mixed, TPPGender.Male
+                                .UserData = TPPGender.Male.ToString
+                            Case TPPGender.Female
+                                .UserData = TPPGender.Female.ToString
                         End Select
 
                         .DataType = GetType(String)
@@ -258,7 +258,7 @@ Public Class frmCustomInput
                         Dim objCaddieRequestDefault As TPPCaddieRequest = CTPPPreferences.CaddieRequestDefault
                         ' -1 means no caddie preference is set, so the default falls back to None.
                         If objCaddieRequestDefault = -1 Then
-                            objCaddieRequestDefault = TPPCaddieRequest.None
+                            objCaddieRequestDefault = TPPCaddieRequest.Walk
                         End If
                         For Each objEnum As [Enum] In [Enum].GetValues(objDataType)
                             ' Members whose names start with "_" are not offered.
@@ -465,7 +465,7 @@ Public Class frmCustomInput
                 Loop
 
                 ' The preference is stored only when every row was processed without an exception.
-                TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.DuplicatePlayerMethod) = GetDuplicateMethod.ToString
+                TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.PlayerImportMethod) = GetDuplicateMethod.ToString
 
                 MessageBox.Show(ImportLine.NotificationMessage(nSaved, nExists, nErrors, Nothing), m_objTPP.Host.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Information)
 

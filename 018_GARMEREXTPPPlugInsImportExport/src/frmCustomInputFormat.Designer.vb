@@ -58,7 +58,7 @@ Partial Class frmCustomInputFormat
         Me.gsFormat.CaptionSelected = "Selected"
         Me.gsFormat.CaptionShow = True
         Me.gsFormat.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.gsFormat.KeyActionEnter = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionKeyActionEnter.NotSet
+        Me.gsFormat.KeyActionEnter = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionKeyActionEnter.None
         Me.gsFormat.Location = New System.Drawing.Point(0, 0)
         Me.gsFormat.Name = "gsFormat"
         Me.gsFormat.Redraw = True

@@ -78,7 +78,7 @@ Partial Class frmPlayerExport
         '
         'gsPlayer
         '
-        Me.gsPlayer.AllowSorting = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionAllowSort.BothWithoutSwap
+        Me.gsPlayer.AllowSorting = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionAllowSort.MultiColumn
         Me.gsPlayer.AutoResize = True
         Me.gsPlayer.ButtonStyle = System.Windows.Forms.FlatStyle.Popup
         Me.gsPlayer.CaptionAvailable = "Available Players"

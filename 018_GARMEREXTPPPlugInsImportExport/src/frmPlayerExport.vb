@@ -37,14 +37,14 @@ Public Class frmPlayerExport
         MyBase.SetupForm(objTPP, ImportExportMode.Export)
 
         'Get the default format and select it if it is allowed
-        Dim strDefaultFormat As String = GARMEREX.TPP.Infrastructure.TPPGlobalPreferences.PreferenceGlobal(GARMEREX.TPP.Infrastructure.TPPGlobalStringPreferences.ImportExportFormat)
+        Dim strDefaultFormat As String = GARMEREX.TPP.Infrastructure.TPPGlobalPreferences.PreferenceGlobal(GARMEREX.TPP.Infrastructure.TPPGlobalStringPreferences.PlayerExportFormat)
         ' A saved format that is no longer in the list is ignored.
         If cboFormat.FindItem(strDefaultFormat) IsNot Nothing Then
             cboFormat.Value = strDefaultFormat
         End If
 
         'Get the default export file if any
-        strDefaultFormat = GARMEREX.TPP.Infrastructure.TPPGlobalPreferences.PreferenceGlobal(GARMEREX.TPP.Infrastructure.TPPGlobalStringPreferences.ImportExportExportFile)
+        strDefaultFormat = GARMEREX.TPP.Infrastructure.TPPGlobalPreferences.PreferenceGlobal(GARMEREX.TPP.Infrastructure.TPPGlobalStringPreferences.PlayerExportFile)
         ' An empty saved file name leaves txtFile unchanged.
         If strDefaultFormat IsNot Nothing AndAlso strDefaultFormat.Length > 0 Then
             txtFile.Text = strDefaultFormat
@@ -108,7 +108,7 @@ Public Class frmPlayerExport
             objCol = .Columns.Add(GetType(Int32), "GARMEREX Number")
 
             .Available.Add(arrCombinedData, True)
-            .Columns.Sort(GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionSortFlags.SortAscending, 0)
+            .Columns.Sort(GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionSortFlags.Ascending, 0)
             .AutoResize = True
 
             ' Only runs when no players are already in the selected list.
@@ -191,9 +191,9 @@ Public Class frmPlayerExport
                 arrSelected.Clear()
 
                 If m_bMasterPlayerOnly Then
-                    objPlayer = Me.m_objMasterPlayers.Find(nPlayerID, GARMEREX.TPP.BusinessLayer.TPPPlayerFindMethod.PlayerID)
+                    objPlayer = Me.m_objMasterPlayers.Find(nPlayerID, GARMEREX.TPP.BusinessLayer.TPPPlayerFindMethod.ID)
                 Else
-                    objTPPPlayer = Me.m_objPlayers.Find(nPlayerID, GARMEREX.TPP.BusinessLayer.TPPTournamentPlayerFind.TournamentPlayerID)
+                    objTPPPlayer = Me.m_objPlayers.Find(nPlayerID, GARMEREX.TPP.BusinessLayer.TPPTournamentPlayerFind.ID)
                 End If
 
                 If typeFormat = CImportExport.FormatTypes.XML Then
@@ -290,8 +290,8 @@ Public Class frmPlayerExport
                 MessageBox.Show("The export file was created at: " & txtFile.Text, Me.TPP.Host.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 ' Defaults are saved only after a successful export, so a failed path is not
                 ' remembered.
-                GARMEREX.TPP.Infrastructure.TPPGlobalPreferences.PreferenceGlobal(GARMEREX.TPP.Infrastructure.TPPGlobalStringPreferences.ImportExportFormat) = cboFormat.Value
-                GARMEREX.TPP.Infrastructure.TPPGlobalPreferences.PreferenceGlobal(GARMEREX.TPP.Infrastructure.TPPGlobalStringPreferences.ImportExportExportFile) = txtFile.Text
+                GARMEREX.TPP.Infrastructure.TPPGlobalPreferences.PreferenceGlobal(GARMEREX.TPP.Infrastructure.TPPGlobalStringPreferences.PlayerExportFormat) = cboFormat.Value
+                GARMEREX.TPP.Infrastructure.TPPGlobalPreferences.PreferenceGlobal(GARMEREX.TPP.Infrastructure.TPPGlobalStringPreferences.PlayerExportFile) = txtFile.Text
                 Me.Close()
             Else
                 MessageBox.Show("The export file could not be created.", Me.TPP.Host.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Warning)

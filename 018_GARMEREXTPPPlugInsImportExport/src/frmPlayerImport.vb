@@ -53,12 +53,12 @@ Public Class frmPlayerImport
     If m_bMasterPlayerOnly = False Then
       m_objRounds = objTPP.Tournament.Rounds
       cboRound.PopulateRounds(objTPP.Tournament, m_objRounds, _
-        True, True, True, True, TPPScoringExists.Complete, Nothing, False, True)
+        True, True, True, True, TPPScoringExists.Player, Nothing, False, True)
     End If
 
     'Comparison
     cboDuplicate.LoadFromEnum(GetType(TPPTournamentImportResolution), True)
-    sValue = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.ImportComparison)
+    sValue = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.PlayerImportMethod)
     If sValue IsNot Nothing AndAlso sValue.Length > 0 Then
       cboDuplicate.Value = sValue
     End If
@@ -193,7 +193,7 @@ Public Class frmPlayerImport
         ' This stores the enum name, which GetDuplicateMethod parses back with Enum.Parse. The
         ' comparison preference must therefore always hold a member name of
         ' TPPTournamentImportResolution.
-        TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.ImportComparison) = GetDuplicateMethod.ToString
+        TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.PlayerImportMethod) = GetDuplicateMethod.ToString
         SaveApplyHISettings()
         Me.Close()
       Else

@@ -112,7 +112,7 @@ Public Class TPPScorecards
         ' report view and progress bar.
         m_objEngine = New CTppScoreCardEngine(TPPEngine())
 
-        objToolsMenu = m_objHost.FindMenu(TPPHostMenu.ToolMenu)
+        objToolsMenu = m_objHost.FindMenu(TPPHostMenu.OtherPlugins)
 
         m_objMenuRoot = New MenuItem("Score Cards")
         ' Stays disabled until TournamentChange reports a tournament.

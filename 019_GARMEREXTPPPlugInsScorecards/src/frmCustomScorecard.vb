@@ -10,9 +10,9 @@ Partial Public Class frmCustomScorecard
 
         'Add any initialization after the InitializeComponent() call
         m_objTPP = objTPP
-        m_objTPP.Host().LoadPreferences(Me, Nothing)
+        m_objTPP.Host().LoadPreferences(Me)
 
-        m_objTPP.Host().LoadPreferences(Me, Nothing)
+        m_objTPP.Host().LoadPreferences(Me)
         ' Runs after the preferences are loaded, so the size and location it sets replace the
         ' loaded ones.
         SizeForm()

@@ -65,7 +65,7 @@ Public Class frmSelectMasterPlayer
             ' Column 0 holds the PlayerID even after sorting, because whole rows move together.
             ' When no data row is selected the property returns Nothing.
             Return m_objMasterPlayers.Find(Integer.Parse(grdPlayer(grdPlayer.Row, 0).ToString), _
-               TPPPlayerFindMethod.ByPlayerID)
+               TPPPlayerFindMethod.ID)
          End If
       End Get
    End Property
@@ -260,7 +260,7 @@ Public Class frmSelectMasterPlayer
 
       nGender = m_objTPP.Tournament.Gender
       ' A TBoth tournament accepts players of either gender.
-      blnAllGenders = (nGender = TPPGender.TBoth)
+      blnAllGenders = (nGender = TPPGender.Mixed)
 
       With grdPlayer
          .Redraw = False
@@ -279,7 +279,7 @@ Public Class frmSelectMasterPlayer
             tmpPlayer = m_objMasterPlayers(c)
             ' The Hashtable indexer returns Nothing for a player who is not in the tournament.
             tmpTournamentPlayer = objHash(tmpPlayer.PlayerID)
-            objWaitingListPlayer = m_objWaitingList.Find(tmpPlayer.PlayerID, TPPTournamentWLFind.ByPlayerID)
+            objWaitingListPlayer = m_objWaitingList.Find(tmpPlayer.PlayerID, TPPTournamentWLFind.PlayerID)
             ' Deleted players and players already in the tournament or on the waiting list are
             ' never offered.
             If Not (tmpPlayer.Deleted) AndAlso tmpTournamentPlayer Is Nothing AndAlso objWaitingListPlayer Is Nothing Then

@@ -334,7 +334,7 @@ Public Class frmWaitingListMgmt
             If MessageBox.Show("Would you like to remove the selected players from the waiting list?", m_objTPP.Host.ApplicationName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.Yes Then
                 With grdWaiting
                     .Redraw = False
-                    Me.SetWaitCursor(True)
+                    SetWaitCursor(True)
 
                     Dim nCount As Integer = nIDs.Length
                     Dim nCurrent As Integer = 0
@@ -359,7 +359,7 @@ Public Class frmWaitingListMgmt
                     Next
                     ' Passing Nothing and 0 resets the host progress bar.
                     m_objTPP.Host.SetProgressBar(Nothing, 0)
-                    Me.SetWaitCursor(False)
+                    SetWaitCursor(False)
                     .Redraw = True
                 End With
             End If
@@ -374,7 +374,7 @@ Public Class frmWaitingListMgmt
             If MessageBox.Show("Would you like to add the selected players from the tournament?", m_objTPP.Host.ApplicationName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.Yes Then
                 With grdWaiting
                     .Redraw = False
-                    Me.SetWaitCursor(True)
+                    SetWaitCursor(True)
 
                     Dim nCount As Integer = nIDs.Length
                     Dim nCurrent As Integer = 0
@@ -385,7 +385,7 @@ Public Class frmWaitingListMgmt
                     Dim objPlayer As GARMEREX.TPP.BusinessLayer.CTournamentPlayer
                     For Each nID In nIDs
                         ' add player to tournament player list
-                        objPlayer = m_objTPlayers.Add(m_objPlayers.Find(nID, TPPPlayerFindMethod.PlayerID), Nothing, Nothing, Nothing, Nothing, Nothing, 0, 999D, 999D, 9999D, 9999D, 999D, False, False, 0, TPPPro.None, CTPPPreferences.CaddieRequestDefault(), Nothing, Nothing, Nothing, 0, 0, 0, 0, Nothing, Nothing)
+                        objPlayer = m_objTPlayers.Add(m_objPlayers.Find(nID, TPPPlayerFindMethod.ID), Nothing, Nothing, Nothing, Nothing, Nothing, 0, 999D, 999D, 9999D, 9999D, 999D, False, False, 0, TPPPro._Parent, CTPPPreferences.CaddieRequestDefault(), Nothing, Nothing, Nothing, 0, 0, 0, 0, Nothing, Nothing)
 
                         ' always remove player from grid
                         nRow = .FindRow(nID, .Rows.Fixed, GARMEREXGridColumns.PlayerID, False)
@@ -403,7 +403,7 @@ Public Class frmWaitingListMgmt
                     ' The host's tournament display is refreshed so the newly added players show
                     ' there.
                     m_objTPP.Host.SetupTournamentDisplay()
-                    Me.SetWaitCursor(False)
+                    SetWaitCursor(False)
                     .Redraw = True
                 End With
             End If

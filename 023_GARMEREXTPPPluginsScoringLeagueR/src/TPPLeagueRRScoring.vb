@@ -72,7 +72,7 @@ Public Class TPPLeagueRRScoring
         m_objHost = objHost
 
         'Find our Extras menu
-        m_objMenuRoot = m_objHost.FindMenu(TPPHostMenu.Extras)
+        m_objMenuRoot = m_objHost.FindMenu(TPPHostMenu.Scoring)
 
         'Find the last menu item on that menu
         objMenuStart = FindMenuItem(m_objMenuRoot, "-", 1)

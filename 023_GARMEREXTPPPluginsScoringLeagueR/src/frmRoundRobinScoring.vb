@@ -89,10 +89,10 @@ Public Class frmRoundRobinScoring
                 nWinner = CType(.Item(nRow, GARMEREXGridColumns.WinnerID), TPPMatchWinner)
                 .Item(nRow, GARMEREXGridColumns.Changes) = True
                 Select Case nWinner
-                    Case TPPMatchWinner.AWon
+                    Case TPPMatchWinner.A
                         .Item(nRow, GARMEREXGridColumns.AScore) = m_objScoringInfo.Winner
                         .Item(nRow, GARMEREXGridColumns.BScore) = m_objScoringInfo.Loser
-                    Case TPPMatchWinner.BWon
+                    Case TPPMatchWinner.B
                         .Item(nRow, GARMEREXGridColumns.AScore) = m_objScoringInfo.Loser
                         .Item(nRow, GARMEREXGridColumns.BScore) = m_objScoringInfo.Winner
                     Case TPPMatchWinner.Halved
@@ -241,7 +241,7 @@ Public Class frmRoundRobinScoring
             bOK = False
             For Each objMatch In objMatches
                 With objMatch
-                    If .AStatus = TPPMatchContestantStatus.Ok AndAlso .BStatus = TPPMatchContestantStatus.Ok Then
+                    If .AStatus = TPPMatchContestantStatus.Active AndAlso .BStatus = TPPMatchContestantStatus.Active Then
                         ' A match counts as having a result when a winner is set or either score
                         ' differs from 9999, the value for "no score".
                         If .Winner <> TPPMatchWinner.NONE OrElse (Convert.ToDouble(.AMatchScore) <> 9999.ToString() OrElse Convert.ToDouble(.BMatchScore) <> 9999.ToString()) Then
@@ -479,7 +479,7 @@ Public Class frmRoundRobinScoring
                     bChanged = Convert.ToBoolean(.Item(nRow, GARMEREXGridColumns.Changes))
                     If bChanged Then
                         nMatchID = Convert.ToInt32(.Item(nRow, GARMEREXGridColumns.MatchID))
-                        objMatch = m_objMatches.Find(nMatchID, TPPMatchFind.MatchID)
+                        objMatch = m_objMatches.Find(nMatchID, TPPMatchFind.ID)
                         nWinner = CType(.Item(nRow, GARMEREXGridColumns.WinnerID), TPPMatchWinner)
                         objMatch.Winner = nWinner
                         objMatch.AMatchScore = Convert.ToDecimal(.Item(nRow, GARMEREXGridColumns.AScore))
@@ -519,18 +519,18 @@ Public Class frmRoundRobinScoring
         Dim szAText As String
         Dim szBText As String
         With grdScoring
-            If objMatch.AStatus = TPPMatchContestantStatus.Ok AndAlso objMatch.BStatus = TPPMatchContestantStatus.Ok Then
+            If objMatch.AStatus = TPPMatchContestantStatus.Active AndAlso objMatch.BStatus = TPPMatchContestantStatus.Active Then
                 .Item(nIndex, GARMEREXGridColumns.MatchID) = objMatch.MatchID
                 .Item(nIndex, GARMEREXGridColumns.Match) = objMatch.MatchNumber
                 .Item(nIndex, GARMEREXGridColumns.Changes) = False
                 .Item(nIndex, GARMEREXGridColumns.AScore) = objMatch.AMatchScore
                 .Item(nIndex, GARMEREXGridColumns.BScore) = objMatch.BMatchScore
                 If m_bPlayers Then
-                    szAText = m_objPlayers.Find(objMatch.AMemberID, TPPTournamentPlayerFind.TournamentPlayerID).NameFull
-                    szBText = m_objPlayers.Find(objMatch.BMemberID, TPPTournamentPlayerFind.TournamentPlayerID).NameFull
+                    szAText = m_objPlayers.Find(objMatch.AMemberID, TPPTournamentPlayerFind.ID).NameFull
+                    szBText = m_objPlayers.Find(objMatch.BMemberID, TPPTournamentPlayerFind.ID).NameFull
                 Else
-                    szAText = objMatch.ATeam.TeamDisplay(CTeam.DisplayOptions.ShortName + CTeam.DisplayOptions.FirstNames, " / ")
-                    szBText = objMatch.BTeam.TeamDisplay(CTeam.DisplayOptions.ShortName + CTeam.DisplayOptions.FirstNames, " / ")
+                    szAText = objMatch.ATeam.TeamDisplay(CTeam.DisplayOptions.ReverseName, " / ")
+                    szBText = objMatch.BTeam.TeamDisplay(CTeam.DisplayOptions.ReverseName, " / ")
                 End If
                 .Item(nIndex, GARMEREXGridColumns.APlayer) = szAText
                 .Item(nIndex, GARMEREXGridColumns.BPlayer) = szBText
@@ -543,9 +543,9 @@ Public Class frmRoundRobinScoring
                         .Item(nIndex, GARMEREXGridColumns.Winner) = mc_szWinnerNone
                     Case TPPMatchWinner.Halved
                         .Item(nIndex, GARMEREXGridColumns.Winner) = mc_szWinnerTied
-                    Case TPPMatchWinner.AWon
+                    Case TPPMatchWinner.A
                         .Item(nIndex, GARMEREXGridColumns.Winner) = szAText
-                    Case TPPMatchWinner.BWon
+                    Case TPPMatchWinner.B
                         .Item(nIndex, GARMEREXGridColumns.Winner) = szBText
                 End Select
                 ' Stored as an integer so it can be compared with the combo's selected index.
@@ -624,11 +624,11 @@ Public Class frmRoundRobinScoring
             .Item(nRow, GARMEREXGridColumns.WinnerID) = Convert.ToInt32(nWinner)
             If m_objScoringInfo.ScoreAutomatic Then
                 Select Case nWinner
-                    Case TPPMatchWinner.AWon
+                    Case TPPMatchWinner.A
 
                         .Item(nRow, GARMEREXGridColumns.AScore) = m_objScoringInfo.Winner
                         .Item(nRow, GARMEREXGridColumns.BScore) = m_objScoringInfo.Loser
-                    Case TPPMatchWinner.BWon
+                    Case TPPMatchWinner.B
 
                         .Item(nRow, GARMEREXGridColumns.AScore) = m_objScoringInfo.Loser
                         .Item(nRow, GARMEREXGridColumns.BScore) = m_objScoringInfo.Winner
@@ -651,9 +651,9 @@ Public Class frmRoundRobinScoring
             ' passes False because the grid commits the combo text itself.
             If bSetDisplay Then
                 Select Case nWinner
-                    Case TPPMatchWinner.AWon
+                    Case TPPMatchWinner.A
                         sz = Convert.ToString(.Item(.Row, GARMEREXGridColumns.APlayer))
-                    Case TPPMatchWinner.BWon
+                    Case TPPMatchWinner.B
                         sz = Convert.ToString(.Item(.Row, GARMEREXGridColumns.BPlayer))
                     Case TPPMatchWinner.Halved
                         sz = mc_szWinnerTied

@@ -67,7 +67,7 @@ Public Class TPPOnCourseSetup
    m_objHost = objHost
 
    ' Inserting at the Reports menu's index places OnCourse just before Reports.
-   Dim mnuHost As MenuItem = objHost.FindMenu(TPPHostMenu.mnuReports)
+   Dim mnuHost As MenuItem = objHost.FindMenu(TPPHostMenu.Reports)
 
    m_objMenuRoot = New MenuItem("OnCourse")
    objHost.MainMenu.Add(mnuHost.Index, m_objMenuRoot)

@@ -78,7 +78,7 @@ Public Class frmLeaderboard
                 Dim nRoundID() As Integer = m_objRT.SelectedRounds
                 ' Only the first selected round is used, so SelectedRounds must hold at least one
                 ' round ID.
-                Dim objRound As CTournamentRound = objRTS.Find(nRoundID(0), TPPTournamentRoundFind.TournamentRoundID)
+                Dim objRound As CTournamentRound = objRTS.Find(nRoundID(0), TPPTournamentRoundFind.ID)
 
                 Dim objMatchGroups As CMatchGroups = m_objTPP.Tournament.MatchGroups
                 Dim sorted_list As SortedList = New SortedList()
@@ -106,7 +106,7 @@ Public Class frmLeaderboard
                         Dim objRounds As CMatchGroupRounds = objMatchGroup.Rounds
                         Dim objMGR As CMatchGroupRound
                         For Each objMGR In objRounds
-                            Dim objRound2 As CTournamentRound = objRTS.Find(objMGR.TournamentRoundID, TPPTournamentRoundFind.TournamentRoundID)
+                            Dim objRound2 As CTournamentRound = objRTS.Find(objMGR.TournamentRoundID, TPPTournamentRoundFind.ID)
                             ' Only rounds at or after the selected round are offered.
                             If (objRound.Round <= objRound2.Round) Then
                                 sorted_list.Add(objMGR.TournamentRound.Round, objMGR)

@@ -54,7 +54,7 @@ Partial Class frmVerification
         '
         'gsVerified
         '
-        Me.gsVerified.AllowSorting = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionAllowSort.Columns
+        Me.gsVerified.AllowSorting = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionAllowSort.MultiColumn
         Me.gsVerified.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
                     Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
@@ -63,7 +63,7 @@ Partial Class frmVerification
         Me.gsVerified.CaptionAvailable = "Unverified"
         Me.gsVerified.CaptionFont = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Underline, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.gsVerified.CaptionSelected = "Verified"
-        Me.gsVerified.KeyActionEnter = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionKeyActionEnter.Move
+        Me.gsVerified.KeyActionEnter = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionKeyActionEnter.MoveToSelected
         Me.gsVerified.Location = New System.Drawing.Point(4, 52)
         Me.gsVerified.Name = "gsVerified"
         Me.gsVerified.Redraw = True

@@ -80,7 +80,7 @@ Public Class frmVerification
 
         m_objTPP.Host.SetProgressBar("Initializing...", 75)
 
-        psSelect.SetupControl(m_objPairings, ctlPairingSelection.RoundTypes.MedalPlay, False)
+        psSelect.SetupControl(m_objPairings, ctlPairingSelection.RoundTypes.StrokeOnly, False)
 
         Call LoadPlayerRounds()
         m_objTPP.Host.SetProgressBar("Initializing...", 100)
@@ -131,7 +131,7 @@ Public Class frmVerification
 
         End If
 
-        objTR = m_objRounds.Find(psSelect.TournamentRoundID, TPPTournamentRoundFind.TournamentRoundID)
+        objTR = m_objRounds.Find(psSelect.TournamentRoundID, TPPTournamentRoundFind.ID)
 
         If Not objTR Is Nothing Then
 
@@ -184,7 +184,7 @@ Public Class frmVerification
 
             objPairing = psSelect.Pairing
 
-            objWave = objPairing.Waves.Find(psSelect.WaveNumber, TPPPairingWaveFind.WaveNumber)
+            objWave = objPairing.Waves.Find(psSelect.WaveNumber, TPPPairingWaveFind.Wave)
 
             objGroups = objWave.Groups
 
@@ -205,7 +205,7 @@ Public Class frmVerification
 
                     For Each objRow In objRows
 
-                        objTPP = m_objTPlayers.Find(Convert.ToInt32(objRow("TournamentPlayerID")), TPPTournamentPlayerFind.TournamentPlayerID)
+                        objTPP = m_objTPlayers.Find(Convert.ToInt32(objRow("TournamentPlayerID")), TPPTournamentPlayerFind.ID)
 
                         If Not objTPP Is Nothing Then
 

@@ -85,7 +85,7 @@ Public Class frmCourseStatistics
 
         If Not bCancelLoad Then
             m_objRounds = m_objTPP.Tournament.Rounds
-            Me.rssRound.RoundList(m_objTPP.Tournament, m_objRounds, True, True, True, True, TPPScoringExists.All, Nothing, True)
+            Me.rssRound.RoundList(m_objTPP.Tournament, m_objRounds, True, True, True, True, TPPScoringExists.AllRounds, Nothing, True)
 
             'course
             m_objCourses = m_objTPP.Tournament.Courses
@@ -101,7 +101,7 @@ Public Class frmCourseStatistics
 
         ' A cancelled load skips the base SetupForm.
         If bCancelLoad Then
-            LoadStatus = GARMEREXReportLoadStatus.LoadCancel
+            LoadStatus = GARMEREXReportLoadStatus.NoData
         Else
             MyBase.SetupForm(objReport)
         End If
@@ -128,7 +128,7 @@ Public Class frmCourseStatistics
         ' The combo key is the TournamentCourseID, but the filter uses the course's own CourseID,
         ' so the key is mapped through m_objCourses. For "<All>" an empty string is returned.
         If nCourseID <> gc_nAll Then
-            Dim objCourse As CTournamentCourse = m_objCourses.Find(nCourseID, TPPTournamentCourseFind.TournamentCourseID)
+            Dim objCourse As CTournamentCourse = m_objCourses.Find(nCourseID, TPPTournamentCourseFind.ID)
             sb.AppendFormat("CourseID = {0}", objCourse.CourseObject.CourseID)
         End If
 
@@ -163,8 +163,8 @@ Public Class frmCourseStatistics
         ' ValidateForm requires at least one selected round. The first and last entries set the
         ' date span: begin of the first round to end of the last.
         Dim nRounds() As Integer = Me.rssRound.SelectedRounds
-        Dim objRoundStart As CTournamentRound = m_objRounds.Find(nRounds(0), TPPTournamentRoundFind.TournamentRoundID)
-        Dim objRoundEnd As CTournamentRound = m_objRounds.Find(nRounds(nRounds.Length - 1), TPPTournamentRoundFind.TournamentRoundID)
+        Dim objRoundStart As CTournamentRound = m_objRounds.Find(nRounds(0), TPPTournamentRoundFind.ID)
+        Dim objRoundEnd As CTournamentRound = m_objRounds.Find(nRounds(nRounds.Length - 1), TPPTournamentRoundFind.ID)
         dr("RoundDates") = GARMEREX.Infrastructure.Utilities.General.DateRangeDisplay(objRoundStart.DatePlayedBegin, objRoundEnd.DatePlayedEnd)
 
         Dim sb As New Text.StringBuilder()

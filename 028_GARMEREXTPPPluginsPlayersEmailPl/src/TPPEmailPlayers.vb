@@ -29,7 +29,7 @@ Public Class TPPEmailPlayers
 
     Public Sub Initialize(ByVal objHost As GARMEREX.TPP.Infrastructure.PlugIn.ITPPHost) Implements GARMEREX.TPP.Infrastructure.PlugIn.ITPPPlugIn.Initialize
         m_objHost = objHost
-        m_objMenuRoot = m_objHost.FindMenu(GARMEREX.TPP.Infrastructure.PlugIn.TPPHostMenu.Players)
+        m_objMenuRoot = m_objHost.FindMenu(GARMEREX.TPP.Infrastructure.PlugIn.TPPHostMenu.Player)
 
         ' The "-" caption makes a separator line, added first so it sits between the existing
         ' entries and "Email Players".
@@ -69,7 +69,7 @@ Public Class TPPEmailPlayers
         TPPEngine = CType(m_objHost.TPPEngine, CTPPEngine)
     End Function
 
-    Public Sub Test() Implements GARMEREX.TPP.Infrastructure.PlugIn.ITPPPlugIn.Test
+    Public Sub Test()
         Show()
     End Sub
 End Class

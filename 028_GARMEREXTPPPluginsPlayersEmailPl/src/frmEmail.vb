@@ -402,7 +402,7 @@ Partial Public Class frmEmail
 		' The text is rebuilt at launch, so it reflects the current lists and subject.
 		szMailTo = GetMailToString()
 
-		ShellExecute(0, szMailTo, "", "", "", 1)
+		ShellExecute(0, "open", szMailTo, "", "", 1)
 	End Sub
 
 #End Region

@@ -59,7 +59,7 @@ Public Class TPPPlayerAgeCalculation
 
 
         m_objHost = objHost
-        m_objMenuRoot = m_objHost.FindMenu(TPPHostMenu.MENU_ROOT_MANAGEPLAYERS)
+        m_objMenuRoot = m_objHost.FindMenu(TPPHostMenu.PlayerAdvancedMgmt)
 
         objAssigns = m_objMenuRoot.MenuItems
         objMenuItemInsert = GARMEREX.Infrastructure.Utilities.Forms.FindMenuItem(m_objMenuRoot, "Assign Players for Skins", 1)

@@ -90,14 +90,14 @@ Partial Class frmPlayerAgeCalculation
         '
         'gsPlayers
         '
-        Me.gsPlayers.AllowSorting = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionAllowSort.SelectionAndAvailable
+        Me.gsPlayers.AllowSorting = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionAllowSort.MultiColumn
         Me.gsPlayers.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
                     Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
         Me.gsPlayers.AutoResize = True
         Me.gsPlayers.ButtonStyle = System.Windows.Forms.FlatStyle.Flat
         Me.gsPlayers.CaptionFont = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, CType((System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Italic), System.Drawing.FontStyle), System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.gsPlayers.KeyActionEnter = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionKeyActionEnter.MoveToNextControl
+        Me.gsPlayers.KeyActionEnter = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionKeyActionEnter.None
         Me.gsPlayers.Location = New System.Drawing.Point(4, 28)
         Me.gsPlayers.Name = "gsPlayers"
         Me.gsPlayers.Redraw = True

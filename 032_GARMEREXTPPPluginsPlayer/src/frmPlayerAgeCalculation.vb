@@ -131,7 +131,7 @@ Public Class frmPlayerAgeCalculation
 
     Private Sub SetupForm(ByVal objTPP As TPPPlayerAgeCalculation)
 
-        Windows.Forms.Cursor.Current = Cursors.WaitCursor
+        System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
 
         m_objTPP = objTPP
         m_objRounds = objTPP.Tournament.Rounds
@@ -145,13 +145,13 @@ Public Class frmPlayerAgeCalculation
 
         ' Preferences are loaded after the combo and grid are filled so saved choices have
         ' something to apply to. SetupCalculationDate then runs for the restored method.
-        m_objTPP.Host.LoadPreferences(Me, Nothing)
+        m_objTPP.Host.LoadPreferences(Me)
 
         SetupCalculationDate()
 
         EnableOK()
 
-        Windows.Forms.Cursor.Current = Windows.Forms.Cursors.Default
+        System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
 
     End Sub 'SetupForm
 
@@ -226,7 +226,7 @@ Public Class frmPlayerAgeCalculation
         Dim nTotal As Integer = gsPlayers.Selected.Count
         Dim nCount As Integer
 
-        Windows.Forms.Cursor.Current = Cursors.WaitCursor
+        System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
 
         m_objTPP.SetProgressBar("Calculating Ages...", 0)
 
@@ -235,7 +235,7 @@ Public Class frmPlayerAgeCalculation
             Dim dtmBirthday As Date
             Dim nTPPID As Integer = Convert.ToInt32(objItem(0))
 
-            objPlayer = m_objTPlayers.Find(nTPPID, TPPTournamentPlayerFind.TournamentPlayerID)
+            objPlayer = m_objTPlayers.Find(nTPPID, TPPTournamentPlayerFind.ID)
             ' The birth date comes from the grid cell loaded in PopulateGrid.
             dtmBirthday = Convert.ToDateTime(objItem(2))
 
@@ -250,7 +250,7 @@ Public Class frmPlayerAgeCalculation
         m_objTPP.SetProgressBar(Nothing, 0)
         ' Preferences are saved only when ages are calculated. Cancel does not save them.
         m_objTPP.Host.SavePreferences(Me, Nothing, Nothing)
-        Windows.Forms.Cursor.Current = Windows.Forms.Cursors.Default
+        System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
 
         Return True
 
@@ -270,7 +270,7 @@ Public Class frmPlayerAgeCalculation
             ' 150 = 192.
             nWidth = Width \ 2 - 150
 
-            gsPlayers.Columns(CType(GARMEREXGridColumns.BirthDate, Integer)).Width = nWidth
+            gsPlayers.Columns.Width(CType(GARMEREXGridColumns.BirthDate, Integer)) = nWidth
 
             'auto-size the sel grids
             gsPlayers.Selected.AutoResize()

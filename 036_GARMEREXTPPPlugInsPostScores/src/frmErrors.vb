@@ -148,7 +148,7 @@ Public Class frmErrors
                 If objError.ScoreX Then
                     objRow(GARMEREXGridColumns.Score) = "X"
                 Else
-                    objRow(GARMEREXGridColumns.Score) = objError.Score()
+                    objRow(GARMEREXGridColumns.Score) = objError.Score
                 End If
                 ' Rating is padded to two digits and one decimal. A rating of 71.3 with slope 125
                 ' gives "71.3/125", and 9.5 gives "09.5/...".
@@ -347,6 +347,8 @@ Public Class frmErrors
     ''' -------------------------------------------------------------------------
     Private Sub cmdOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdOK.Click
         ' =========================================================================
+        ' The report groups by error, then round, so the list is put in that order first.
+        m_objArrayErrors.Sort(New frmScoringPost.PostErrorSort)
         Dim objReport As New rptError(m_objTPP.Tournament().Name(), _
             Convert.ToInt32(lblSuccessful.Text), _
             Convert.ToInt32(lblPosted.Text), _

@@ -91,7 +91,6 @@ Public Class frmScoringPost
 #Region "Constants"
     Private Const mc_szProgress As String = "Posting Scores..."
 
-    Private Const mc_szPostURL As String = "http://scores.example/cgi/post.cgi"
     Private Const mc_szPostedOK As String = "SCORE ADDED"
     Private Const mc_szPosted18Score9Member As String = "ERROR - 18HOLE SCORE/9HOLE"
     Private Const mc_szQueryGARMEREX As String = "playno"
@@ -144,7 +143,7 @@ Public Class frmScoringPost
             rssRound.RoundList(m_objTPP.Tournament, m_objRounds, True, True, True, True, 0, Nothing, True)
 
             cboType.LoadFromEnum(GetType(PostingScoreType), True)
-            m_objTPP.Host.LoadPreferences(Me, Nothing)
+            m_objTPP.Host.LoadPreferences(Me)
             EnableOK()
         End If
         SetWaitCursor(False)
@@ -166,7 +165,7 @@ Public Class frmScoringPost
                         'we are only looking for the first 5 letters
                         If sb.Length >= 5 Then Exit For
                     Next
-                    If nHoles = TPPRoundLengths._Nine Then
+                    If nHoles = TPPRoundLengths.Holes9 Then
                         nIN = 2
                     Else
                         nIN = 1
@@ -206,7 +205,7 @@ Public Class frmScoringPost
             Case TPPSide.Front
                 szPrefix = "ESCFront"
                 szPrefixX = "ESCFrontX"
-            Case TPPSide.Total
+            Case TPPSide.Side18
                 szPrefix = "ESCTotal"
                 szPrefixX = "ESCTotalX"
         End Select
@@ -294,7 +293,7 @@ Public Class frmScoringPost
                 Dim objRounds As New CRounds
                 Dim al As New ArrayList
                 For Each nRoundID In aryRounds
-                    objRound = m_objRounds.Find(nRoundID, TPPTournamentRoundFind.TournamentRoundID)
+                    objRound = m_objRounds.Find(nRoundID, TPPTournamentRoundFind.ID)
                     If Not objRound Is Nothing Then
                         objRounds.Add(nRoundID)
                         al.Add(objRound)
@@ -311,12 +310,13 @@ Public Class frmScoringPost
                 'verify that the posting method is setup correctly
                 If m_nMode = PostingMode.ES Then
                     nPostingMethod = ConnectMethod
-                    objInternet = New GARMEREX.Infrastructure.Internet.CCyraVia(nPostingMethod, PreferenceGlobal(TPPGlobalStringPreferences.GHN))
+                    objInternet = New GARMEREX.Infrastructure.Internet.CCyraVia(nPostingMethod, PreferenceGlobal(TPPGlobalStringPreferences.InternetDUNConnection))
                     'verify that we have a connection to the internet
                     If objInternet.CheckConnection() Then
                         'establish the web object
                         objPost = New CGHINWeb
-                        objPost.URL = mc_szPostURL
+                        'the posting address is a setting (<namespace>.PostURL), so it can point at this machine
+                        objPost.URL = System.Configuration.ConfigurationSettings.AppSettings.Item(String.Format("{0}.PostURL", Me.GetType.Namespace))
                     Else
                         MessageBox.Show("A connection to the internet could not be established.", m_objTPP.Host.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         Exit Function
@@ -353,8 +353,8 @@ Public Class frmScoringPost
                             bScoreX = True
                             nScore = 0
                         Else
-                            GetScoreValues(TPPSide.Total, drScore, nScore, bScoreX)
-                            If nRoundLengthN <> TPPRoundLengths._Nine Then
+                            GetScoreValues(TPPSide.Side18, drScore, nScore, bScoreX)
+                            If nRoundLengthN <> TPPRoundLengths.Holes9 Then
                                 GetScoreValues(TPPSide.Front, drScore, nFrontScore, bFrontX)
                                 GetScoreValues(TPPSide.Back, drScore, nBackScore, bBackX)
                             End If
@@ -400,7 +400,7 @@ Public Class frmScoringPost
                                 nTypeFull = nType
 
                             Else
-                                If (nRoundLengthN = TPPRoundLengths._Eighteen OrElse bIs9Hole) Then
+                                If (nRoundLengthN = TPPRoundLengths.Holes18 OrElse bIs9Hole) Then
                                     nType = GARMEREX.TPP.Infrastructure.CALSAVIAInterface.CTPPGHPInterface.EOScoreType.Tournament
                                 ElseIf bIsMember Then
                                     nType = GARMEREX.TPP.Infrastructure.CALSAVIAInterface.CTPPGHPInterface.EOScoreType.Home
@@ -434,9 +434,9 @@ Public Class frmScoringPost
                                             If decFrontRating > 0 AndAlso nFrontSlope > 0 AndAlso decBackRating > 0 AndAlso nBackSlope > 0 Then
                                                 'if both the front and back scores are valid
                                                 If bFrontX = False AndAlso bBackX = False Then
-                                                    nResults = PostHTTPToES(objPost, objPlayer.GARMEREXNumber, objTournamentPlayer.LastName, objPlayerRound.DatePlayed, decFrontRating, nFrontScore, nFrontSlope, nTypeFull, TPPRoundLengths._Nine, objClubNumber.AssociationNumber1, objClubNumber.ClubNumber1, objClubNumber.Password, szCourseName)
+                                                    nResults = PostHTTPToES(objPost, objPlayer.GARMEREXNumber, objTournamentPlayer.LastName, objPlayerRound.DatePlayed, decFrontRating, nFrontScore, nFrontSlope, nTypeFull, TPPRoundLengths.Holes9, objClubNumber.AssociationNumber1, objClubNumber.ClubNumber1, objClubNumber.Password, szCourseName)
                                                     If nResults = PostToESError.OK Then
-                                                        nResults = PostHTTPToES(objPost, objPlayer.GARMEREXNumber, objTournamentPlayer.LastName, objPlayerRound.DatePlayed, decBackRating, nBackScore, nBackSlope, nTypeFull, TPPRoundLengths._Nine, objClubNumber.AssociationNumber1, objClubNumber.ClubNumber1, objClubNumber.Password, szCourseName)
+                                                        nResults = PostHTTPToES(objPost, objPlayer.GARMEREXNumber, objTournamentPlayer.LastName, objPlayerRound.DatePlayed, decBackRating, nBackScore, nBackSlope, nTypeFull, TPPRoundLengths.Holes9, objClubNumber.AssociationNumber1, objClubNumber.ClubNumber1, objClubNumber.Password, szCourseName)
                                                     End If
 
                                                     Select Case nResults
@@ -493,7 +493,7 @@ Public Class frmScoringPost
                                                     nFrontSlope, _
                                                     nTypeFull, _
                                                     objPlayerRound.DatePlayed, _
-                                                    TPPRoundLengths._Nine, _
+                                                    TPPRoundLengths.Holes9, _
                                                     objTournamentPlayer.LastName, _
                                                     nEOGender, _
                                                     szCourseName _
@@ -506,7 +506,7 @@ Public Class frmScoringPost
                                                     nBackSlope, _
                                                     nTypeFull, _
                                                     objPlayerRound.DatePlayed, _
-                                                    TPPRoundLengths._Nine, _
+                                                    TPPRoundLengths.Holes9, _
                                                     objTournamentPlayer.LastName, _
                                                     nEOGender, _
                                                     szCourseName _

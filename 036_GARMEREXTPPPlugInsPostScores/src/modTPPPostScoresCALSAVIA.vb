@@ -38,15 +38,15 @@ Module modTPPPostScoresCALSAVIA
   ''' </summary>
   Public Property ConnectMethod() As GARMEREXConnectionMethod
     Get
-      Dim szMethod As String = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.ConnectionMethod)
+      Dim szMethod As String = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetConnectionMethod)
       Try
         Return CType([Enum].Parse(GetType(GARMEREXConnectionMethod), szMethod), GARMEREXConnectionMethod)
       Catch ex As Exception
-        Return GARMEREXConnectionMethod.Network
+        Return GARMEREXConnectionMethod.LAN
       End Try
     End Get
     Set(value As GARMEREXConnectionMethod)
-      TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.ConnectionMethod) = value.ToString
+      TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetConnectionMethod) = value.ToString
     End Set
   End Property
 

@@ -50,7 +50,7 @@ Public Class TPPMerchandise
     ''' </summary>
     Public Sub Initialize(ByVal objHost As GARMEREX.TPP.Infrastructure.PlugIn.ITPPHost) Implements ITPPPlugInReport.Initialize
         m_objHost = objHost
-        m_objMenuRoot = m_objHost.FindMenu(TPPHostMenu.PrizeDistribution)
+        m_objMenuRoot = m_objHost.FindMenu(TPPHostMenu.OtherPlugins)
         ' The separator is added first so it sits above the two plug-in entries.
         m_objMenuSep = m_objMenuRoot.MenuItems.Add("-")
         m_objMenuBuild = New MenuItem("Merchandise/Points Management", AddressOf MenuItemBuild_Click)

@@ -161,7 +161,7 @@ Partial Public Class frmDistributionMultipleManual : Inherits Infrastructure.Uti
   End Sub
   Private Sub PopulateGridRow(ByVal nRow As Integer, ByVal nID As Integer, ByVal decValue As Decimal)
 
-    Dim objPlayer As CPlayer = m_objPlayers.Find(nID, TPPPlayerFindMethod.PlayerID)
+    Dim objPlayer As CPlayer = m_objPlayers.Find(nID, TPPPlayerFindMethod.ID)
 
     With grdPoints
       Dim r As Row = .Rows(nRow)

@@ -160,7 +160,7 @@ Public Class frmDistributionRun
         End If
 
         If bEmpty Then
-            MyBase.LoadStatus = GARMEREXReportLoadStatus.Error1
+            MyBase.LoadStatus = GARMEREXReportLoadStatus.NoData
         Else
             MyBase.SetupForm(objReport)
         End If
@@ -486,7 +486,7 @@ Public Class frmDistributionRun
         ' Nothing gives the enum's zero value, so rounds are filtered by team scoring only when a
         ' team group is selected.
         constScoringTeam = Nothing
-        If Not objTF Is Nothing Then constScoringTeam = TPPScoringExists.TeamExists
+        If Not objTF Is Nothing Then constScoringTeam = TPPScoringExists.Team
 
         rssRound.RoundList(m_objTPP.Tournament, m_objTRounds, True, False, True, True, constScoringTeam, objTF, True)
 

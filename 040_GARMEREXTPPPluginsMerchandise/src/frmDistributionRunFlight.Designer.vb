@@ -45,7 +45,7 @@ Partial Public Class frmDistributionRunFlight
         '
         'gsFlight
         '
-        Me.gsFlight.AllowSorting = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionAllowSort.[False]
+        Me.gsFlight.AllowSorting = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionAllowSort.None
         Me.gsFlight.AutoResize = True
         Me.gsFlight.ButtonStyle = System.Windows.Forms.FlatStyle.Popup
         Me.gsFlight.Dock = System.Windows.Forms.DockStyle.Bottom

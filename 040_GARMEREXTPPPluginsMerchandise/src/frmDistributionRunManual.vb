@@ -333,11 +333,11 @@ Public Class frmDistributionRunManual
     ''' </summary>
     Private Property Confirmations() As Boolean
         Get
-            Return TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.gbpMerchandiseConfirmations, False)
+            Return TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.Confirmations, False)
         End Get
         Set(ByVal bValue As Boolean)
             m_bConfirm = bValue
-            TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.gbpMerchandiseConfirmations, False) = m_bConfirm
+            TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.Confirmations, False) = m_bConfirm
         End Set
     End Property
 

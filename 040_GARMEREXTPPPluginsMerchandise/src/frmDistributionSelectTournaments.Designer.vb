@@ -45,11 +45,11 @@ Partial Class frmDistributionSelectTournaments
         '
         'gsTournament
         '
-        Me.gsTournament.AllowSorting = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionAllowSort.Both
+        Me.gsTournament.AllowSorting = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionAllowSort.MultiColumn
         Me.gsTournament.AutoResize = True
         Me.gsTournament.ButtonStyle = System.Windows.Forms.FlatStyle.Flat
         Me.gsTournament.CaptionFont = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, CType((System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Underline), System.Drawing.FontStyle), System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.gsTournament.KeyActionEnter = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionKeyActionEnter.MoveSelection
+        Me.gsTournament.KeyActionEnter = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionKeyActionEnter.MoveToSelected
         Me.gsTournament.Location = New System.Drawing.Point(4, 4)
         Me.gsTournament.Name = "gsTournament"
         Me.gsTournament.Redraw = True

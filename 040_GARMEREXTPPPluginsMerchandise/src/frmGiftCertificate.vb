@@ -496,7 +496,7 @@ Public Class frmGiftCertificate
                             dtScore = dtNet
                         End If
                         If bIndividual Then
-                            objTournamentPlayer = objPlayers.Find(nParentID, TPPTournamentPlayerFind.TournamentPlayerID)
+                            objTournamentPlayer = objPlayers.Find(nParentID, TPPTournamentPlayerFind.ID)
                             objNewGC = CreateIndividualGC(objTournamentPlayer, nNumber, dtScore, nParentID, drPrize, dtIssued, dtExpired, , szFlightName)
                             objListGC.Add(objNewGC)
                         Else
@@ -618,7 +618,7 @@ Public Class frmGiftCertificate
     Public Overrides Sub SetupForm(ByVal objReport As Reports.CReport)
         m_objReport = objReport
         Me.ControlBox = False
-        Me.LoadStatus = frmReportCriteria.GARMEREXReportLoadStatus.System
+        Me.LoadStatus = frmReportCriteria.GARMEREXReportLoadStatus.NoData
         MyBase.SetupForm(objReport)
     End Sub
 

@@ -260,7 +260,7 @@ Partial Public Class frmSelectPlayer
                 End Select
             Next
             ' Rows are re-sorted ascending by the newly shown column.
-            .Columns.Sort(GARMEREXSelectionSortFlags.ColumnAscending, CType(nSort, Integer))
+            .Columns.Sort(GARMEREXSelectionSortFlags.Ascending, CType(nSort, Integer))
         End With
     End Sub
 #End Region

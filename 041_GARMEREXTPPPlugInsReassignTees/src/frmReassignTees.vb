@@ -159,7 +159,7 @@ Friend Class frmReassignTees
         m_objRounds = m_objTPP.Tournament.Rounds
 
         With cboRound
-            .PopulateRounds(m_objTPP.Tournament(), m_objRounds, True, True, True, True, TPPScoringExists.Gross, Nothing, True, True)
+            .PopulateRounds(m_objTPP.Tournament(), m_objRounds, True, True, True, True, TPPScoringExists.Player, Nothing, True, True)
         End With
         cboField.LoadFromEnum(GetType(ReassignField), True)
         ' Teams and Flights are offered only when the tournament has team or flight groups.
@@ -203,7 +203,7 @@ Friend Class frmReassignTees
         ' The round is restored first because the sort list offers Starting Time/Tee only when a
         ' round is selected. A stored round of 0 leaves the combo as populated.
         If nRound > 0 Then
-            cboRound.SetRound(m_objRounds.Find(nRound, TPPTournamentRoundFind.Normal))
+            cboRound.SetRound(m_objRounds.Find(nRound, TPPTournamentRoundFind.Round))
         End If
         ' With no stored side, objSide keeps the enum's default value.
         ctvCourse.Side = objSide
@@ -447,7 +447,7 @@ Friend Class frmReassignTees
 
                                     End If
 
-                                Case TPP.BusinessLayer.TPPPairingTypes.Stroke
+                                Case TPP.BusinessLayer.TPPPairingTypes.Players
                                     If objMember.TournamentPlayerID > 0 Then
                                         szKey = String.Format("{0}{1}", mc_szPairingKeyPlayer, objMember.TournamentPlayerID)
                                         If Not objHash.ContainsKey(szKey) Then
@@ -455,7 +455,7 @@ Friend Class frmReassignTees
                                         End If
                                     End If
 
-                                Case TPP.BusinessLayer.TPPPairingTypes.Team
+                                Case TPP.BusinessLayer.TPPPairingTypes.Teams
                                     If objMember.TeamID > 0 Then
                                         szKey = String.Format("{0}{1}", mc_szPairingKeyTeam, objMember.TeamID)
                                         If Not objHash.ContainsKey(szKey) Then
@@ -651,9 +651,9 @@ Friend Class frmReassignTees
             If b9 AndAlso b18 Then
                 szTeeName = GetTeeName(Nothing, nSide, False)
             ElseIf b18 Then
-                szTeeName = GetTeeName(objTee, TPP.Infrastructure.TPPSide.BothSides, False)
+                szTeeName = GetTeeName(objTee, TPP.Infrastructure.TPPSide.Side18, False)
             Else
-                If nSide = TPP.Infrastructure.TPPSide.BothSides Then nSide = TPP.Infrastructure.TPPSide.FrontSide
+                If nSide = TPP.Infrastructure.TPPSide.Side18 Then nSide = TPP.Infrastructure.TPPSide.Front
                 szTeeName = GetTeeName(objTee, nSide, False)
             End If
 
@@ -697,9 +697,9 @@ Friend Class frmReassignTees
         szTee = objTee.FullName(True)
 
         Select Case nSide
-            Case TPP.Infrastructure.TPPSide.BackSide
+            Case TPP.Infrastructure.TPPSide.Back
                 szTee = String.Format("{0} - Back 9", szTee)
-            Case TPP.Infrastructure.TPPSide.FrontSide
+            Case TPP.Infrastructure.TPPSide.Front
                 szTee = String.Format("{0} - Front 9", szTee)
 
         End Select
@@ -763,7 +763,7 @@ Friend Class frmReassignTees
 
                 Select Case objRound.RoundType
                     '   Stroke Play Round
-                    Case TPPRoundTypes.StrokePlay, TPPRoundTypes.StableFordModified, TPPRoundTypes.StableFordPure, TPPRoundTypes.Criteria
+                    Case TPPRoundTypes.Stroke, TPPRoundTypes.Stableford, TPPRoundTypes.Stableford, TPPRoundTypes.Criteria
                         ' For stroke-type rounds, every paired player on any tournament course who
                         ' is also being moved is listed for the prompt.
                         For Each objCourse As CTournamentCourse In objCourses
@@ -777,7 +777,7 @@ Friend Class frmReassignTees
                         Next
 
                     '   Match Play or Scramble play round
-                    Case TPPRoundTypes.MatchPlayIndividual, TPPRoundTypes.MatchPlayTeam, TPPRoundTypes.Scramble
+                    Case TPPRoundTypes.Match, TPPRoundTypes.Match, TPPRoundTypes.Scramble
                         ' Match groups are loaded once and reused for later rounds.
                         If objMatchGroups Is Nothing Then objMatchGroups = m_objTPP.Tournament.MatchGroups
                         For Each objMatchGroup As CMatchGroup In objMatchGroups
@@ -786,7 +786,7 @@ Friend Class frmReassignTees
                             objMatchGroupRounds = objMatchGroup.Rounds
                             Dim objMatchGroupRound As CMatchGroupRound
                             ' Only match group rounds that have matches in this round are checked.
-                            objMatchGroupRound = objMatchGroupRounds.Find(objRound.TournamentRoundID, TPPMatchGroupRoundFind.WithMatches)
+                            objMatchGroupRound = objMatchGroupRounds.Find(objRound.TournamentRoundID, TPPMatchGroupRoundFind.TournamentRoundID)
                             If Not objMatchGroupRound Is Nothing Then
                                 objMatches = objMatchGroupRound.Matches
 
@@ -1059,10 +1059,10 @@ Friend Class frmReassignTees
             If objRound.RoundLength = TPPRoundLengths.Front9 Then
                 nSide = ctvCourse.Side
             Else
-                nSide = TPP.Infrastructure.TPPSide.BothSides
+                nSide = TPP.Infrastructure.TPPSide.Side18
             End If
-            b9 = nSide <> TPP.Infrastructure.TPPSide.BothSides
-            b18 = nSide = TPP.Infrastructure.TPPSide.BothSides
+            b9 = nSide <> TPP.Infrastructure.TPPSide.Side18
+            b18 = nSide = TPP.Infrastructure.TPPSide.Side18
         Else
             nSide = ctvCourse.Side
             For Each objRoundOne In m_objRounds
@@ -1333,7 +1333,7 @@ Friend Class frmReassignTees
                                 nDecimal = objPlayer.HandicapIndex
                             Case ReassignField.Teams
                                 objTeam = m_objHashDisplay.Item(nID)
-                                nDecimal = objTeam.HandicapDisplay(CTeam.HandicapDisplayOptions.NonRounded)
+                                nDecimal = objTeam.HandicapDisplay(CTeam.HandicapDisplayOptions.Sum)
                         End Select
                         ' The numeric value drives HandicapIndexSort, while the Sort column shows
                         ' the formatted index.
@@ -1655,7 +1655,7 @@ Friend Class frmReassignTees
                         ' player's gender, and the other pair stays empty. bMale and bFemale are
                         ' never set in this branch, so a player whose tee comes back Nothing shows
                         ' "Multiple Tees".
-                        nSide = TPP.Infrastructure.TPPSide.BothSides
+                        nSide = TPP.Infrastructure.TPPSide.Side18
                         objTeeMale = GetPlayerTee(objPlayer, objRound, objHashTees, nSide)
                         nTeeMale = 0
                         If objTeeMale Is Nothing Then
@@ -1666,7 +1666,7 @@ Friend Class frmReassignTees
                         If objPlayer.Player.Gender = TPP.Infrastructure.TPPGender.Male Then
                             objTeeFemale = Nothing
                             nTeeFemale = 0
-                            nSideFemale = TPP.Infrastructure.TPPSide.BothSides
+                            nSideFemale = TPP.Infrastructure.TPPSide.Side18
                             nSideMale = nSide
                             szMale = GetTeeName(objTeeMale, nSideMale, bMale)
                             szFemale = Nothing
@@ -1677,7 +1677,7 @@ Friend Class frmReassignTees
                             szFemale = GetTeeName(objTeeFemale, nSideFemale, bFemale)
                             objTeeMale = Nothing
                             nTeeMale = 0
-                            nSideMale = TPP.Infrastructure.TPPSide.BothSides
+                            nSideMale = TPP.Infrastructure.TPPSide.Side18
                             szMale = Nothing
                         End If
                         PopulateGridRow(nRow, objPlayer.NameFull, objPlayer.TournamentPlayerID, nTeeMale, nSideMale, nTeeFemale, nSideFemale, szMale, szFemale)
@@ -1711,7 +1711,7 @@ Friend Class frmReassignTees
                             szFemale = GetTeeName(objTeeFemale, nSideFemale, bFemale)
                             ' Teams show their members' last names, falling back to the team name
                             ' when that text is empty.
-                            szNameTeam = objTeam.TeamDisplay(CTeam.DisplayOptions.MemberNamesLastOnly, " / ")
+                            szNameTeam = objTeam.TeamDisplay(CTeam.DisplayOptions.LastNameOnly, " / ")
                             If GARMEREX.Infrastructure.Utilities.General.StringEmpty(szNameTeam) Then
                                 szNameTeam = objTeam.Name
                             End If
@@ -1762,7 +1762,7 @@ Friend Class frmReassignTees
             If bPlayers Then
                 objPlayer = objMember.TournamentPlayer
                 objGender = objPlayer.Player.Gender
-                If nGender = TPP.Infrastructure.TPPGender.Any OrElse _
+                If nGender = TPP.Infrastructure.TPPGender.Mixed OrElse _
                    nGender = objGender Then
                     bUnassigned = False
                     objTeeCur = GetPlayerTee(objMember.TournamentPlayer, objRound, objHashTees, nSideLcl)
@@ -1820,7 +1820,7 @@ Friend Class frmReassignTees
 
     ''' <summary>
     ''' Returns the single tee and side shared by every team member of the requested gender, across
-    ''' all rounds when objRound is Nothing. TPPGender.Any matches every member. Any difference in
+    ''' all rounds when objRound is Nothing. TPPGender.Mixed matches every member. Any difference in
     ''' tee id or side returns Nothing with bUnassigned False.
     ''' </summary>
     Private Function GetTeamTee( _
@@ -1848,7 +1848,7 @@ Friend Class frmReassignTees
             objPlayer = objMember.Member
             If Not objPlayer Is Nothing Then
                 objGender = objPlayer.Player.Gender
-                If nGender = TPP.Infrastructure.TPPGender.Any OrElse _
+                If nGender = TPP.Infrastructure.TPPGender.Mixed OrElse _
                    nGender = objGender Then
                     '   At least one person on the team has the gender that we want
 
@@ -2114,12 +2114,12 @@ Friend Class frmReassignTees
                 For Each objRound In m_objRounds
                     ' Set the side to suit a 9 hole or an 18 hole round
                     If objRound.RoundLength = TPPRoundLengths.Front9 Then
-                        If nSide = TPP.Infrastructure.TPPSide.BothSides Then
-                            nSide = TPP.Infrastructure.TPPSide.FrontSide
+                        If nSide = TPP.Infrastructure.TPPSide.Side18 Then
+                            nSide = TPP.Infrastructure.TPPSide.Front
                         End If
                     Else
-                        If nSide <> TPP.Infrastructure.TPPSide.BothSides Then
-                            nSide = TPP.Infrastructure.TPPSide.BothSides
+                        If nSide <> TPP.Infrastructure.TPPSide.Side18 Then
+                            nSide = TPP.Infrastructure.TPPSide.Side18
                         End If
                     End If
                     SetPlayerTee = SetPlayerTee Or SetPlayerTeeRound(objPlayer, objRound, objNewTee, nSide, bCheckOnly, objRepairPairings)

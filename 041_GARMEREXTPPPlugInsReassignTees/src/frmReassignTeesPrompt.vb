@@ -211,7 +211,7 @@ Friend Class frmReassignTeesPrompt
           ' A row below Rows.Fixed means the team was not found.
           If nRowTeam < .Rows.Fixed Then
             bAdvance = True
-            .Item(nRow, GARMEREXGridColumns.DisplayColumn) = objTeam.TeamDisplay(CTeam.DisplayOptions.PartNumberDivisionName, " / ")
+            .Item(nRow, GARMEREXGridColumns.DisplayColumn) = objTeam.TeamDisplay(CTeam.DisplayOptions.FullName, " / ")
             .Item(nRow, GARMEREXGridColumns.DisplayID) = objTeam.TeamID
           End If
         End With

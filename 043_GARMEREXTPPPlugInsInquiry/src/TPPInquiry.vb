@@ -67,7 +67,7 @@ Public Class TPPInquiry
         ' get the root menu and hook
         m_objMenuRoot = m_objHost.FindMenu(TPPHostMenu.Tournament)
         ' add menu item for the inquiry
-        Dim objMenuRootInquiry As MenuItem = m_objHost.FindMenu(TPPHostMenu.Interface_UpdateGARMEREXInquiry)
+        Dim objMenuRootInquiry As MenuItem = m_objHost.FindMenu(TPPHostMenu.PlayerUpdateHandicapIndexes)
         ' Without the host menu no item is created, and TournamentChange then does nothing.
         If objMenuRootInquiry IsNot Nothing Then
             m_objMenuRootInquiry = objMenuRootInquiry

@@ -63,7 +63,7 @@ Public Class frmTPlayerHIUpdateInquiry
         m_objRounds = m_objTPP.Tournament.Rounds()
 
         'Load List of Rounds
-        Me.cboRound.PopulateRounds(m_objTPP.Tournament, m_objRounds, True, True, True, True, TPPScoringExists.Entered, Nothing, False, True)
+        Me.cboRound.PopulateRounds(m_objTPP.Tournament, m_objRounds, True, True, True, True, TPPScoringExists.Player, Nothing, False, True)
 
         'Set up golfer grid
         SetupGrid()
@@ -203,7 +203,7 @@ Public Class frmTPlayerHIUpdateInquiry
 
         'Perform inquiry
         Dim objInquiry As New CGHINInquiry(m_objClubInfo.AssociationNumber1, m_objClubInfo.ClubNumber1, m_objClubInfo.Password)
-        Dim objConnect As New CCyraVia(ConnectMethod, TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.Phone))
+        Dim objConnect As New CCyraVia(ConnectMethod, TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetDUNConnection))
         If objConnect.CheckConnection Then
             Dim objReturn As CGHINInquiryList
             Dim bCancelled As Boolean
@@ -261,13 +261,13 @@ Public Class frmTPlayerHIUpdateInquiry
                     m_objTPP.SetProgressBar(mc_szProgress, 0)
                     Dim intCount As Integer = 0
                     For Each p As CGHINInquiryItem In objReturn
-                        If p.Status = CGHINInquiryItem.GolferStatus.GolferOK Then
+                        If p.Status = CGHINInquiryItem.GolferStatus.OK Then
                             With m_objPlayers.Find(p.GARMEREXNumber, TPPTournamentPlayerFind.GARMEREXNumber)
                                 decHI = p.HandicapIndex
                                 decSDI = p.Differential
                                 ' Nine-hole values are converted so every stored index and
                                 ' differential is on the eighteen-hole basis.
-                                If p.Holes = InquiryHoles.Nine Then 'Translate HI and SDI to being after a round. Pass in nine hole record
+                                If p.Holes = InquiryHoles.Holes9 Then 'Translate HI and SDI to being after a round. Pass in nine hole record
                                     decHI = HandicapIndex9to18(decHI)
                                     decSDI = TotalDifferential9to18(decSDI)
                                 End If

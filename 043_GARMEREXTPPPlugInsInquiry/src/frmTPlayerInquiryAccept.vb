@@ -89,23 +89,23 @@ Public Class frmTPlayerInquiryAccept
 					' Current Index
 					.Item(InquiryAcceptGridColumns.OldHandicapIndexSort) = HandicapIndexFormat(objPlayerRound.HandicapIndex, Nothing)
 					.Item(InquiryAcceptGridColumns.OldHandicapIndex) = objPlayerRound.HandicapIndex
-					If objInquiry.Status = CGHINInquiryItem.GolferStatus.Successful Then
+					If objInquiry.Status = CGHINInquiryItem.GolferStatus.OK Then
 						' Inquiry result columns
 						.Item(InquiryAcceptGridColumns.Club) = objInquiry.Club
 						' For example, association 5 and club 42 show as "05-042".
-						.Item(InquiryAcceptGridColumns.Association) = String.Format("{0:00}-{1:#000}", objInquiry.Association, objInquiry.ClubNumber)
+						.Item(InquiryAcceptGridColumns.ClubNumber) = String.Format("{0:00}-{1:#000}", objInquiry.Association, objInquiry.ClubNumber)
 						.Item(InquiryAcceptGridColumns.Gender) = objInquiry.Gender.ToString
 						.Item(InquiryAcceptGridColumns.HandicapIndexSort) = HandicapIndexFormat(objInquiry.HandicapIndex, objInquiry.HandicapIndexSuffix)
 						' Records the row's position in m_objList so it can be found again after
 						' sorting. Failed rows leave this cell empty.
-						.Item(InquiryAcceptGridColumns.ItemNumberHidden) = nItem
+						.Item(InquiryAcceptGridColumns.ListIndex) = nItem
 						.Item(InquiryAcceptGridColumns.InquiryName) = CPlayer.BuildNameFull(Nothing, objInquiry.FirstName, Nothing, objInquiry.LastName, Nothing)
 						.Item(InquiryAcceptGridColumns.RevisionDate) = objInquiry.RevisionDate
 						' Nine-hole indexes are converted before being stored in the hidden value
 						' column. The "H.I." string keeps the index exactly as returned, with its
 						' suffix.
 						decHIWork = objInquiry.HandicapIndex
-						If objInquiry.Holes = InquiryHoles.Nine Then
+						If objInquiry.Holes = InquiryHoles.Holes9 Then
 							decHIWork = HandicapIndex9to18(decHIWork)
 						End If
 						.Item(InquiryAcceptGridColumns.HandicapIndex) = decHIWork
@@ -175,7 +175,7 @@ Public Class frmTPlayerInquiryAccept
             .Cols.Fixed = 0
 
 			' Hidden: Item Number
-			With .Cols(InquiryAcceptGridColumns.ItemNumberHidden)
+			With .Cols(InquiryAcceptGridColumns.ListIndex)
 				.DataType = GetType(Integer)
 				.Visible = False
 			End With
@@ -211,7 +211,7 @@ Public Class frmTPlayerInquiryAccept
 				.StyleDisplay.WordWrap = True
 			End With
 			' Assoc
-			With .Cols(InquiryAcceptGridColumns.Association)
+			With .Cols(InquiryAcceptGridColumns.ClubNumber)
 				.Caption = "Club #"
 				.DataType = GetType(String)
 				.Width = 50
@@ -250,7 +250,7 @@ Public Class frmTPlayerInquiryAccept
 				.StyleDisplay.WordWrap = True
 				.AllowEditing = False
 			End With
-			With .Cols(InquiryAcceptGridColumns.ItemNumberHidden)
+			With .Cols(InquiryAcceptGridColumns.ListIndex)
 				.DataType = GetType(Integer)
 				.Visible = False
 			End With

@@ -42,20 +42,20 @@ Friend Module modTPPInquiry
     Public Property ConnectMethod() As Internet.GARMEREXConnectionMethod
         Get
             ' The preference holds the enum member name, as written by the setter.
-            Dim szValue As String = CStr(TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.g_szConnectMethod))
+            Dim szValue As String = CStr(TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetConnectionMethod))
 
             Try
                 ' Enum.Parse throws on an empty or unknown name, and every failure falls back
                 ' to Default. A numeric string parses to that number even if no member has it.
                 ConnectMethod = CType([Enum].Parse(GetType(Internet.GARMEREXConnectionMethod), szValue), Internet.GARMEREXConnectionMethod)
             Catch ex As Exception
-                ConnectMethod = Internet.GARMEREXConnectionMethod.Default
+                ConnectMethod = Internet.GARMEREXConnectionMethod.ATT
             End Try
         End Get
 
         Set(ByVal value As Internet.GARMEREXConnectionMethod)
             ' Stores the member name so the getter can parse it back.
-            TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.g_szConnectMethod) = CType(value, Internet.GARMEREXConnectionMethod).ToString
+            TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetConnectionMethod) = CType(value, Internet.GARMEREXConnectionMethod).ToString
         End Set
     End Property
 

@@ -25,7 +25,7 @@ Friend Class CGeneralFunctions
     ''' </summary>
     Public Shared Function PopulatePairedRounds(ByVal objTournament As TPP.BusinessLayer.CTournament, ByVal cboRound As TPP.UI.ctlComboboxRound) As Object
         Dim objRounds As ArrayList = GetPairedRounds(objTournament)
-        cboRound.PopulateRounds(objTournament, objRounds, True, True, True, True, TPP.UI.TPPScoringExists.DontCare, Nothing, False, True)
+        cboRound.PopulateRounds(objTournament, objRounds, True, True, True, True, TPP.UI.TPPScoringExists.AllRounds, Nothing, False, True)
     End Function
 
     ''' <summary>

@@ -48,7 +48,7 @@ Public Class TPPChelsea
         ' The guard lets Close run safely when Initialize never created the menu. Both references
         ' are then cleared so the host and menu items are not kept alive.
         If Not m_objMenuRoot Is Nothing Then
-            m_objHost.MainMenu.Remove(m_objMenuRoot)
+            m_objMenuRoot.Parent.MenuItems.Remove(m_objMenuRoot)
         End If
         m_objMenuRoot = Nothing
         m_objHost = Nothing
@@ -61,7 +61,7 @@ Public Class TPPChelsea
 
         ' The root menu goes under the host's plug-in menu. The item fields are kept so they stay
         ' reachable after Initialize returns.
-        objMenu = m_objHost.FindMenu(TPPHostMenu.Plugin)
+        objMenu = m_objHost.FindMenu(TPPHostMenu.OtherPlugins)
         m_objMenuRoot = New MenuItem("Chelsea")
         objMenu.MenuItems.Add(m_objMenuRoot)
         With m_objMenuRoot.MenuItems

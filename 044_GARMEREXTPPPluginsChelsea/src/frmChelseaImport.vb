@@ -36,7 +36,7 @@ Partial Public Class frmChelseaImport
         SetAdvancedFlag()
 
         'get the combo box setting
-        m_objTPP.Host.LoadPreferences(Me, Nothing)
+        m_objTPP.Host.LoadPreferences(Me)
 
         ' This runs after LoadPreferences so the last used group overrides any saved combo
         ' setting.
@@ -61,7 +61,7 @@ Partial Public Class frmChelseaImport
 
     Private Sub SetAdvancedFlag()
 
-        m_bAdvanced = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.TeamGroupAdvanced, False)
+        m_bAdvanced = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.AdvancedFeatures, False)
 
         If Not m_bAdvanced Then
             ' Advanced is forced on when more than one group exists. In simple mode the first
@@ -237,7 +237,7 @@ Partial Public Class frmChelseaImport
                     Dim nPosition As Integer = GetValueInteger(szInput, 114, 2)
                     ' The file's gender is only used when the tournament has no gender of its own.
                     ' Any value other than "M" or "m", blank included, becomes Female.
-                    If objGender = TPPGender.NotSpecified Then
+                    If objGender = TPPGender.Mixed Then
                         If String.Compare(szGender, "M", True) = 0 Then
                             objGender = TPPGender.Male
                         Else
@@ -260,12 +260,12 @@ Partial Public Class frmChelseaImport
                             If objPlayer Is Nothing Then
                                 'doesn't exist in Players or TournamentPlayers, so add it to Players
                                 'NOTE:  for now, don't fill in the Home Club, State Assoc, Association or DOB.  Ultimately, perhaps, we can get this information from IDS, but not yet.
-                                objPlayer = objPlayerNew.Add(Nothing, szFirstName, Nothing, szLastName, Nothing, objGender, bMember, 0, nGARMEREX, 0, Nothing, #12/31/1899#, TPPPro.NotSpecified, TPPCaddieRequest.NotSpecified, Nothing, Nothing, Nothing, 0, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing)
+                                objPlayer = objPlayerNew.Add(Nothing, szFirstName, Nothing, szLastName, Nothing, objGender, bMember, 0, nGARMEREX, 0, Nothing, #12/31/1899#, TPPPro.Amateur, TPPCaddieRequest.Walk, Nothing, Nothing, Nothing, 0, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing)
                             Else
                                 'found the player in Players (but did not find the player in the TournamentPlayers)
                             End If
                             'add the player to TournamentPlayers
-                            objTournamentPlayer = objPlayers.Add(objPlayer, Nothing, Nothing, Nothing, Nothing, Nothing, 0, New Decimal(999), New Decimal(999), New Decimal(9999), New Decimal(9999), New Decimal(999), False, False, 0, TPPPro.NotSet, TPPCaddieRequest.NotSet, Nothing, Nothing, Nothing, 0, 0, 0, 0, Nothing, Nothing)
+                            objTournamentPlayer = objPlayers.Add(objPlayer, Nothing, Nothing, Nothing, Nothing, Nothing, 0, New Decimal(999), New Decimal(999), New Decimal(9999), New Decimal(9999), New Decimal(999), False, False, 0, TPPPro._Parent, TPPCaddieRequest._Parent, Nothing, Nothing, Nothing, 0, 0, 0, 0, Nothing, Nothing)
                             nPlayersNew += 1
                         Else
                             'found the player as a TournamentPlayer so 
@@ -316,7 +316,7 @@ Partial Public Class frmChelseaImport
                     Dim objTeams As CTeams
                     If m_objTeamGroup Is Nothing Then
                         'add a team group object
-                        m_objTeamGroup = m_objTeamGroups.Add(txtTeamGroupNew.Text, nMaxSize, TPPTeamMethod.SkillsBalanced, TPPTeamMethod.NotSet, TPPTeamMethod.SkillsBalanced, False, Nothing, 0, False, False, False, False, False, False, CType(0, TPPScoreType), CType(0, TPPTieBreakMethod), Nothing, False, 0, False, 10, True)  'v2.1.10934.30339
+                        m_objTeamGroup = m_objTeamGroups.Add(txtTeamGroupNew.Text, nMaxSize, TPPTeamMethod.SkillsBalanced, TPPTeamMethod.None, TPPTeamMethod.SkillsBalanced, False, Nothing, 0, False, False, False, False, False, False, CType(0, TPPScoreType), CType(0, TPPTieBreakMethod), Nothing, False, 0, False, 10, True)  'v2.1.10934.30339
                         objTeams = m_objTeamGroup.Teams
                     Else
                         'remove all members from all teams
@@ -606,7 +606,7 @@ Partial Public Class frmChelseaImport
         m_bAdvanced = Not m_bAdvanced
         ' The toggle is saved as a global preference, so SetAdvancedFlag reads it back on the next
         ' open.
-        TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.TeamGroupAdvanced, False) = m_bAdvanced
+        TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.AdvancedFeatures, False) = m_bAdvanced
         SetupAdvanced()
 
     End Sub

@@ -1,5 +1,6 @@
 ''' <summary>
-''' Orders flights by name, ignoring case, or by flight number. Name is the default.
+''' Orders flights by name, ignoring case, by flight number, or by names read as numbers. Name is
+''' the default.
 ''' </summary>
 Public Class CFlightSort : Implements IComparer
 
@@ -7,6 +8,7 @@ Public Class CFlightSort : Implements IComparer
     Public Enum SortOptions
         Name
         Number
+        NumericName
     End Enum
 
     ' Member variables.
@@ -33,6 +35,14 @@ Public Class CFlightSort : Implements IComparer
 
             Case SortOptions.Number
                 Return A.Number.CompareTo(B.Number)
+
+            Case SortOptions.NumericName
+                ' Names that are both whole numbers sort by value, so "2" comes before "10".
+                Dim nA, nB As Integer
+                If Integer.TryParse(A.Name, nA) AndAlso Integer.TryParse(B.Name, nB) Then
+                    Return nA.CompareTo(nB)
+                End If
+                Return String.Compare(A.Name, B.Name, True)
 
         End Select
 

@@ -332,6 +332,7 @@ Public Class CTeam
         Sum
         Low
         High
+        Average
     End Enum
 
     ''' <summary>
@@ -395,6 +396,9 @@ Public Class CTeam
                 decHI = decHighHI
             Case HandicapDisplayOptions.Low
                 decHI = decLowHI
+            Case HandicapDisplayOptions.Average
+                ' A team without a full set of indexes keeps the no-index value 999.
+                decHI = If(decSumHI >= 999, 999D, Math.Round(decSumHI / objTeamMembers.Count, 1))
         End Select
 
         Return decHI

@@ -35,6 +35,22 @@ Public Enum TPPTeamMethod
     ''' </summary>
     <System.ComponentModel.Description("Manual")> Manual = 999
     <System.ComponentModel.Description("Rapid Team Entry")> RapidEntry = 998
+    <System.ComponentModel.Description("None")> None = 100
+    <System.ComponentModel.Description("Member/Multiple Guests")> MemberMultipleGuests = 102
+    <System.ComponentModel.Description("Alpha Sort Sequence Group")> AlphaSortSequenceGroup
+    <System.ComponentModel.Description("Numeric Sort Sequence Group")> NumericSortSequenceGroup
+    <System.ComponentModel.Description("Flight Letter within Team")> FlightLetterWithinTeam
+    <System.ComponentModel.Description("Round Alpha Sort Sequence Tie")> RoundAlphaSortSequenceTie
+    <System.ComponentModel.Description("Round Numeric Sort Sequence Tie")> RoundNumericSortSequenceTie
+    <System.ComponentModel.Description("Round Scores, Ties by Count")> RoundScoresTiesByCount
+    <System.ComponentModel.Description("Round Scores, Ties with Team")> RoundScoresTiesWithTeam
+    <System.ComponentModel.Description("Round Scores, Ties without Team")> RoundScoresTiesWithoutTeam
+    <System.ComponentModel.Description("Players on Team")> PlayersOnTeam
+    <System.ComponentModel.Description("Net Best Ball 2")> NetBestBall2
+    <System.ComponentModel.Description("Team")> Team
+    <System.ComponentModel.Description("Sub Method")> SubMethod
+    <System.ComponentModel.Description("Skills Balanced")> SkillsBalanced
+    <System.ComponentModel.Description("Standard")> Standard
 End Enum
 
 ''' <summary>
@@ -73,6 +89,9 @@ Public Enum TPPPairingMethod
     <System.ComponentModel.Description("High Player H.I.")> HighIndex = 22
     <System.ComponentModel.Description("Random")> [Random] = 20
     <System.ComponentModel.Description("Manual")> Manual = 999
+    <System.ComponentModel.Description("Custom")> Custom = 101
+    <System.ComponentModel.Description("Match Play")> MatchPlay = 102
+    <System.ComponentModel.Description("Sort")> Sort = 103
 End Enum
 
 ''' <summary>
@@ -119,6 +138,8 @@ Public Enum TPPPairingTypes
     Players = 0         ' Pairing is broken by the pairing's players in the round.
     Teams = 1           ' Pairing is broken by the pairing's teams in the round.
     Match = 2           ' Pairing is broken by the pairing's match in the round.
+    ScorePairings = 3   ' Pairing is broken by the scores of the round.
+    Practice = 4        ' Practice pairing.
 End Enum
 
 Public Enum TPPPairingGroupFind
@@ -169,6 +190,8 @@ Public Enum TPPPairingWaveTee
     <System.ComponentModel.Description("1st/10th")> [Tee1_10] = 2
     <System.ComponentModel.Description("10th/1st")> [Tee10_1] = 3
     <System.ComponentModel.Description("Shotgun")> [Shotgun] = 4
+    <System.ComponentModel.Description("All Whites")> [AllWhites] = 5
+    <System.ComponentModel.Description("All Colors")> [AllColors] = 6
 End Enum
 
 Public Enum TPPPlayerFindMethod
@@ -213,6 +236,15 @@ Public Enum TPPRoundTypes
     <System.ComponentModel.Description("College")> [College] = 5
     <System.ComponentModel.Description("League Play")> [League] = 6
     <System.ComponentModel.Description("Cup Match")> [CupMatch] = 7
+    <System.ComponentModel.Description("Match Play Double Elimination")> [MatchPlayDoubleElim] = 8
+    <System.ComponentModel.Description("Preliminary")> [Prelims] = 9
+    <System.ComponentModel.Description("Qualifying")> [Qualifying] = 10
+    <System.ComponentModel.Description("Match Qualifying")> [MatchQualifying] = 11
+    <System.ComponentModel.Description("Final Four Round Robin")> [Final_Four_Roundrobin] = 12
+    <System.ComponentModel.Description("Round Robin Parent")> [RoundRobinParent] = 13
+    <System.ComponentModel.Description("Team Group Stage")> [GroupStageTeam] = 14
+    <System.ComponentModel.Description("Criteria")> [Criteria] = 15
+    <System.ComponentModel.Description("Scramble")> [Scramble] = 16
 End Enum
 
 ''' <summary>

@@ -85,12 +85,12 @@ Public Class CGroupStatistics
             Select Case nMethod
                 Case TPPGroupingTypes.Pairing, TPPGroupingTypes.SortSequence1, _
                  TPPGroupingTypes.SortSequence2, TPPGroupingTypes.SortSequence3, TPPGroupingTypes.SortSequence4, _
-                 TPPGroupingTypes.Age, TPPGroupingTypes.Flight, TPPGroupingTypes.MatchesWon, TPPGroupingTypes.MatchesHalved
+                 TPPGroupingTypes.Age, TPPGroupingTypes.FlightSeed, TPPGroupingTypes.MatchesWon, TPPGroupingTypes.MatchesHalved
                     nReturnValue = Me.IntegerValue.CompareTo(objOther.IntegerValue)
-                Case TPPGroupingTypes.HandicapIndex, TPPGroupingTypes.CourseHandicap, TPPGroupingTypes.ScoringGross, _
-                 TPPGroupingTypes.ScoringNet, TPPGroupingTypes.MaxHandicapIndex, TPPGroupingTypes.MinHandicapIndex
+                Case TPPGroupingTypes.HandicapIndex, TPPGroupingTypes.CourseHandicap, TPPGroupingTypes.Gross, _
+                 TPPGroupingTypes.Net, TPPGroupingTypes.HighIndex, TPPGroupingTypes.LowIndex
                     nReturnValue = Me.DecimalValue.CompareTo(objOther.DecimalValue)
-                Case TPPGroupingTypes.AlphaSequence1, TPPGroupingTypes.ClubName, TPPGroupingTypes.School, _
+                Case TPPGroupingTypes.SortSequenceAlpha1, TPPGroupingTypes.Club, TPPGroupingTypes.School, _
                  TPPGroupingTypes.State
                     ' The final True makes this comparison case-insensitive. The comparers in
                     ' CStatisticsDisplayItemSort and Compare below are case-sensitive, so the same
@@ -470,7 +470,7 @@ Public Class CGroupStatistics
         Dim szScoringTableName As String
 
         Select Case nScoreType
-            Case TPPScoreType.Stroke
+            Case TPPScoreType.GrossNet
                 ' Select Case True takes the first case that holds, and the four cases cover every
                 ' combination of the two flags.
                 Select Case True
@@ -643,7 +643,7 @@ Public Class CGroupStatistics
         Dim objAddress As BusinessLayer.CAddress
 
         Select Case nStat
-            Case TPPGroupingTypes.ScoringGross, TPPGroupingTypes.ScoringNet
+            Case TPPGroupingTypes.Gross, TPPGroupingTypes.Net
                 ' This branch requires objHashCH to be set, since ContainsKey on Nothing throws.
                 ' GetHashTable only reaches here for scoring when the scoring table is not
                 ' Nothing.
@@ -684,7 +684,7 @@ Public Class CGroupStatistics
             Case TPPGroupingTypes.Age
                 nScore = objPlayer.Age
             ' All of these grouping types show and sort by the entry number.
-            Case TPPGroupingTypes.Pairing, TPPGroupingTypes.Number, _
+            Case TPPGroupingTypes.Pairing, TPPGroupingTypes.EntryNumber, _
              TPPGroupingTypes.MatchesLost, TPPGroupingTypes.Stableford, _
              TPPGroupingTypes.StablefordGross, TPPGroupingTypes.StablefordNet
                 nScore = objPlayer.EntryNumber
@@ -700,11 +700,11 @@ Public Class CGroupStatistics
                 nScore = objPlayer.SortSequence(3)
             Case TPPGroupingTypes.SortSequence4
                 nScore = objPlayer.SortSequence(4)
-            Case TPPGroupingTypes.AlphaSequence1
+            Case TPPGroupingTypes.SortSequenceAlpha1
                 szScore = objPlayer.SortSequenceAlpha(1)
-            Case TPPGroupingTypes.AlphaSequence2
+            Case TPPGroupingTypes.SortSequenceAlpha2
                 szScore = objPlayer.SortSequenceAlpha(2)
-            Case TPPGroupingTypes.ClubName
+            Case TPPGroupingTypes.Club
                 szScore = objPlayer.ClubName
             Case TPPGroupingTypes.School
                 szScore = objPlayer.School
@@ -716,7 +716,7 @@ Public Class CGroupStatistics
                 Else
                     szScore = objAddress.State
                 End If
-            Case TPPGroupingTypes.Flight
+            Case TPPGroupingTypes.FlightSeed
                 ' Seed is 0 when there is no flight group or the entrant is in no flight.
                 nScore = GetFlightSeed(objPlayer.TournamentPlayerID)
         End Select
@@ -743,7 +743,7 @@ Public Class CGroupStatistics
         Dim szUseIndex As String
 
         Select Case nStat
-            Case TPPGroupingTypes.ScoringGross, TPPGroupingTypes.ScoringNet
+            Case TPPGroupingTypes.Gross, TPPGroupingTypes.Net
                 ' As in the player version, scoring needs objHashCH to be set.
                 If objHashCH.ContainsKey(objTeam.TeamID) Then
                     objGroupStatScoring = CType(objHashCH.Item(objTeam.TeamID), GroupStatScoring)
@@ -777,23 +777,23 @@ Public Class CGroupStatistics
                 deUseDecimal = objTeam.HandicapDisplay(CTeam.HandicapDisplayOptions.Average)
                 szScore = HandicapIndexFormat(deUseDecimal, Nothing)
                 nUseInteger = 18
-            Case TPPGroupingTypes.MaxHandicapIndex
-                deUseDecimal = objTeam.HandicapDisplay(CTeam.HandicapDisplayOptions.Max)
+            Case TPPGroupingTypes.HighIndex
+                deUseDecimal = objTeam.HandicapDisplay(CTeam.HandicapDisplayOptions.High)
                 szScore = HandicapIndexFormat(deUseDecimal, Nothing)
                 nUseInteger = 18
-            Case TPPGroupingTypes.MinHandicapIndex
-                deUseDecimal = objTeam.HandicapDisplay(CTeam.HandicapDisplayOptions.Min)
+            Case TPPGroupingTypes.LowIndex
+                deUseDecimal = objTeam.HandicapDisplay(CTeam.HandicapDisplayOptions.Low)
                 szScore = HandicapIndexFormat(deUseDecimal, Nothing)
                 nUseInteger = 18
             Case TPPGroupingTypes.SortSequence1
                 nScore = objTeam.SortSequence
-            Case TPPGroupingTypes.AlphaSequence1
+            Case TPPGroupingTypes.SortSequenceAlpha1
                 szScore = objTeam.SortSequenceAlpha
-            Case TPPGroupingTypes.Pairing, TPPGroupingTypes.Number, _
+            Case TPPGroupingTypes.Pairing, TPPGroupingTypes.EntryNumber, _
              TPPGroupingTypes.MatchesLost, TPPGroupingTypes.Stableford, _
              TPPGroupingTypes.StablefordGross, TPPGroupingTypes.StablefordNet
                 nScore = objTeam.Number
-            Case TPPGroupingTypes.Flight
+            Case TPPGroupingTypes.FlightSeed
                 nScore = GetFlightSeed(objTeam.TeamID)
         End Select
 
@@ -844,10 +844,10 @@ Public Class CGroupStatistics
                 ' With no team group, this falls back to the per-player range list.
                 objHashCH = CourseHandicapRangeList(m_objTeamGroup)
                 SetWaitCursor(False)
-            Case TPPGroupingTypes.ScoringGross
+            Case TPPGroupingTypes.Gross
                 objHashCH = ScoringHashTable(m_nScoreType, m_nTieBreakMethod, m_objRoundList, _
                  m_objTieBreakRanges, True, m_objTeamGroup, bSilent)
-            Case TPPGroupingTypes.ScoringNet
+            Case TPPGroupingTypes.Net
                 objHashCH = ScoringHashTable(m_nScoreType, m_nTieBreakMethod, m_objRoundList, _
                  m_objTieBreakRanges, False, m_objTeamGroup, bSilent)
         End Select
@@ -855,7 +855,7 @@ Public Class CGroupStatistics
         ' Only the statistics that need a side table can fail here. Any other statistic always
         ' builds.
         Select Case nStat
-            Case TPPGroupingTypes.CourseHandicap, TPPGroupingTypes.ScoringGross, TPPGroupingTypes.ScoringNet
+            Case TPPGroupingTypes.CourseHandicap, TPPGroupingTypes.Gross, TPPGroupingTypes.Net
                 bGoDoIt = Not objHashCH Is Nothing
             Case Else
                 bGoDoIt = True
@@ -886,9 +886,9 @@ Public Class CGroupStatistics
      Optional ByVal nColRaw As Integer = -1)
 
         If Me.m_objTeamGroup Is Nothing Then
-            DisplayStatistics(grd, TPPPairingTypes.Individual, nIDCol, nStatCol, nStatAlphaCol, nColHoles, nColRaw)
+            DisplayStatistics(grd, TPPPairingTypes.Players, nIDCol, nStatCol, nStatAlphaCol, nColHoles, nColRaw)
         Else
-            DisplayStatistics(grd, TPPPairingTypes.Team, nIDCol, nStatCol, nStatAlphaCol, nColHoles, nColRaw)
+            DisplayStatistics(grd, TPPPairingTypes.Teams, nIDCol, nStatCol, nStatAlphaCol, nColHoles, nColRaw)
         End If
 
     End Sub
@@ -925,9 +925,9 @@ Public Class CGroupStatistics
      ByVal nStatCol As Integer, ByVal nStatAlphaCol As Integer)
 
         If bTeams Then
-            SetupGrid(grd, nStat, TPPPairingTypes.Team, nStatCol, nStatAlphaCol)
+            SetupGrid(grd, nStat, TPPPairingTypes.Teams, nStatCol, nStatAlphaCol)
         Else
-            SetupGrid(grd, nStat, TPPPairingTypes.Individual, nStatCol, nStatAlphaCol)
+            SetupGrid(grd, nStat, TPPPairingTypes.Players, nStatCol, nStatAlphaCol)
         End If
 
     End Sub
@@ -944,37 +944,37 @@ Public Class CGroupStatistics
             Select Case nStat
                 Case TPPGroupingTypes.Age
                     szStatCaption = "Age"
-                Case TPPGroupingTypes.ClubName
+                Case TPPGroupingTypes.Club
                     szStatCaption = "ClubName"
                 Case TPPGroupingTypes.School
                     szStatCaption = "School"
                 Case TPPGroupingTypes.State
                     szStatCaption = "State"
-                Case TPPGroupingTypes.Flight
+                Case TPPGroupingTypes.FlightSeed
                     szStatCaption = "Seed"
                 Case TPPGroupingTypes.CourseHandicap
                     szStatCaption = "C.H."
-                Case TPPGroupingTypes.Pairing, TPPGroupingTypes.Number, _
+                Case TPPGroupingTypes.Pairing, TPPGroupingTypes.EntryNumber, _
                  TPPGroupingTypes.MatchesLost, _
                  TPPGroupingTypes.Stableford, TPPGroupingTypes.StablefordGross, TPPGroupingTypes.StablefordNet
                     ' Reassigning the ByVal parameter only affects the visibility choice below; it
                     ' folds these types into Pairing so they use the numeric column.
                     nStat = TPPGroupingTypes.Pairing
                     Select Case nStyle
-                        Case TPPPairingTypes.Team
+                        Case TPPPairingTypes.Teams
                             szStatCaption = "Team #"
-                        Case TPPPairingTypes.Individual
+                        Case TPPPairingTypes.Players
                             szStatCaption = "Entry #"
-                        Case TPPPairingTypes.Ryder
+                        Case TPPPairingTypes.Match
                             szStatCaption = "Match #"
                     End Select
-                Case TPPGroupingTypes.ScoringGross, TPPGroupingTypes.ScoringNet
+                Case TPPGroupingTypes.Gross, TPPGroupingTypes.Net
                     szStatCaption = "Score"
-                Case TPPGroupingTypes.HandicapIndex, TPPGroupingTypes.MaxHandicapIndex, TPPGroupingTypes.MinHandicapIndex
+                Case TPPGroupingTypes.HandicapIndex, TPPGroupingTypes.HighIndex, TPPGroupingTypes.LowIndex
                     szStatCaption = "H.I."
                 Case TPPGroupingTypes.SortSequence1, TPPGroupingTypes.SortSequence2, TPPGroupingTypes.SortSequence3, TPPGroupingTypes.SortSequence4
                     szStatCaption = "Sort"
-                Case TPPGroupingTypes.AlphaSequence1, TPPGroupingTypes.AlphaSequence2
+                Case TPPGroupingTypes.SortSequenceAlpha1, TPPGroupingTypes.SortSequenceAlpha2
                     szStatCaption = "Alpha"
             End Select
             ' Types in neither list, such as Age, Flight and Number, keep bAlphaDisplay at False
@@ -983,9 +983,9 @@ Public Class CGroupStatistics
                 Case TPPGroupingTypes.Pairing, TPPGroupingTypes.SortSequence1, TPPGroupingTypes.SortSequence2, _
                  TPPGroupingTypes.SortSequence3, TPPGroupingTypes.SortSequence4, TPPGroupingTypes.MatchesLost
                     bAlphaDisplay = False
-                Case TPPGroupingTypes.HandicapIndex, TPPGroupingTypes.CourseHandicap, TPPGroupingTypes.AlphaSequence1, _
-                 TPPGroupingTypes.AlphaSequence2, TPPGroupingTypes.ClubName, TPPGroupingTypes.School, _
-                 TPPGroupingTypes.State, TPPGroupingTypes.ScoringGross, TPPGroupingTypes.ScoringNet, TPPGroupingTypes.MaxHandicapIndex, TPPGroupingTypes.MinHandicapIndex
+                Case TPPGroupingTypes.HandicapIndex, TPPGroupingTypes.CourseHandicap, TPPGroupingTypes.SortSequenceAlpha1, _
+                 TPPGroupingTypes.SortSequenceAlpha2, TPPGroupingTypes.Club, TPPGroupingTypes.School, _
+                 TPPGroupingTypes.State, TPPGroupingTypes.Gross, TPPGroupingTypes.Net, TPPGroupingTypes.HighIndex, TPPGroupingTypes.LowIndex
                     bAlphaDisplay = True
             End Select
             With .Cols.Item(nStatAlphaCol)
@@ -1033,14 +1033,14 @@ Public Class CGroupStatistics
         Dim objItemDisplay As StatisticsDisplayItem
         objItemDisplay = CType(m_objHash.Item(nID), StatisticsDisplayItem)
         Select Case m_nStat
-            Case TPPGroupingTypes.Pairing, TPPGroupingTypes.Number, TPPGroupingTypes.SortSequence1, TPPGroupingTypes.SortSequence2, _
+            Case TPPGroupingTypes.Pairing, TPPGroupingTypes.EntryNumber, TPPGroupingTypes.SortSequence1, TPPGroupingTypes.SortSequence2, _
              TPPGroupingTypes.SortSequence3, TPPGroupingTypes.SortSequence4, TPPGroupingTypes.Stableford, _
              TPPGroupingTypes.StablefordGross, TPPGroupingTypes.StablefordNet, TPPGroupingTypes.Age, _
-             TPPGroupingTypes.Flight, TPPGroupingTypes.MatchesLost
+             TPPGroupingTypes.FlightSeed, TPPGroupingTypes.MatchesLost
                 nReturnValue = objItemDisplay.IntegerValue.ToString
-            Case TPPGroupingTypes.ScoringGross, TPPGroupingTypes.ScoringNet, TPPGroupingTypes.HandicapIndex, TPPGroupingTypes.MaxHandicapIndex, TPPGroupingTypes.MinHandicapIndex, _
-             TPPGroupingTypes.CourseHandicap, TPPGroupingTypes.AlphaSequence1, TPPGroupingTypes.AlphaSequence2, _
-             TPPGroupingTypes.ClubName, TPPGroupingTypes.School, TPPGroupingTypes.State
+            Case TPPGroupingTypes.Gross, TPPGroupingTypes.Net, TPPGroupingTypes.HandicapIndex, TPPGroupingTypes.HighIndex, TPPGroupingTypes.LowIndex, _
+             TPPGroupingTypes.CourseHandicap, TPPGroupingTypes.SortSequenceAlpha1, TPPGroupingTypes.SortSequenceAlpha2, _
+             TPPGroupingTypes.Club, TPPGroupingTypes.School, TPPGroupingTypes.State
                 nReturnValue = objItemDisplay.StringValue
         End Select
         Return nReturnValue
@@ -1060,15 +1060,15 @@ Public Class CGroupStatistics
         objItemDisplay2 = CType(m_objHash.Item(nID2), StatisticsDisplayItem)
 
         Select Case m_nStat
-            Case TPPGroupingTypes.Pairing, TPPGroupingTypes.Number, TPPGroupingTypes.SortSequence1, TPPGroupingTypes.SortSequence2, _
+            Case TPPGroupingTypes.Pairing, TPPGroupingTypes.EntryNumber, TPPGroupingTypes.SortSequence1, TPPGroupingTypes.SortSequence2, _
              TPPGroupingTypes.SortSequence3, TPPGroupingTypes.SortSequence4, TPPGroupingTypes.Stableford, _
              TPPGroupingTypes.StablefordGross, TPPGroupingTypes.StablefordNet, TPPGroupingTypes.Age, _
-             TPPGroupingTypes.Flight, TPPGroupingTypes.MatchesLost
+             TPPGroupingTypes.FlightSeed, TPPGroupingTypes.MatchesLost
                 nReturnValue = objItemDisplay1.IntegerValue.CompareTo(objItemDisplay2.IntegerValue)
-            Case TPPGroupingTypes.AlphaSequence1, TPPGroupingTypes.AlphaSequence2, TPPGroupingTypes.ClubName, _
+            Case TPPGroupingTypes.SortSequenceAlpha1, TPPGroupingTypes.SortSequenceAlpha2, TPPGroupingTypes.Club, _
              TPPGroupingTypes.School, TPPGroupingTypes.State
                 nReturnValue = String.Compare(objItemDisplay1.StringValue, objItemDisplay2.StringValue)
-            Case TPPGroupingTypes.ScoringGross, TPPGroupingTypes.ScoringNet, TPPGroupingTypes.HandicapIndex, TPPGroupingTypes.MaxHandicapIndex, TPPGroupingTypes.MinHandicapIndex, _
+            Case TPPGroupingTypes.Gross, TPPGroupingTypes.Net, TPPGroupingTypes.HandicapIndex, TPPGroupingTypes.HighIndex, TPPGroupingTypes.LowIndex, _
              TPPGroupingTypes.CourseHandicap
                 nReturnValue = objItemDisplay1.DecimalValue.CompareTo(objItemDisplay2.DecimalValue)
         End Select

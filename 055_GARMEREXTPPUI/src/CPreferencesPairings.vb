@@ -10,8 +10,8 @@ Public Class CPreferencesPairings
     ''' Only the time of day is saved, as minutes after midnight, so 8:00 AM is stored as 480.
     ''' </summary>
     Private m_dtStartingTime As Date = #8:00:00 AM# ' 08:00 AM
-    Private m_nStartingTee As BusinessLayer.TPPPairingWaveTee = BusinessLayer.TPPPairingWaveTee.WaveTeeFirst
-    Private m_nStartingTeeMethod As BusinessLayer.TPPPairingWaveMethod = BusinessLayer.TPPPairingWaveMethod.WaveMethodSequence
+    Private m_nStartingTee As BusinessLayer.TPPPairingWaveTee = BusinessLayer.TPPPairingWaveTee.Tee1
+    Private m_nStartingTeeMethod As BusinessLayer.TPPPairingWaveMethod = BusinessLayer.TPPPairingWaveMethod.Alternate
     Private m_nInterval1 As Integer = 10
     Private m_nInterval2 As Integer = 10
     Private m_nStartersTime As Integer = 0

@@ -114,33 +114,33 @@ Public Class CTPPPlugInHost
 
     Public Function FindMenu(ByVal nItem As PlugIn.TPPHostMenu) As System.Windows.Forms.MenuItem Implements PlugIn.ITPPHost.FindMenu
         Select Case nItem
-            Case PlugIn.TPPHostMenu.mnuCourse
+            Case PlugIn.TPPHostMenu.Course
                 Return g_frmMain.mnuCourse
-            Case PlugIn.TPPHostMenu.mnuFlight
+            Case PlugIn.TPPHostMenu.Flight
                 Return g_frmMain.mnuFlight
-            Case PlugIn.TPPHostMenu.mnuGameHelp
+            Case PlugIn.TPPHostMenu.Help
                 Return g_frmMain.mnuHelp
-            Case PlugIn.TPPHostMenu.mnuGamePlayerMaster
+            Case PlugIn.TPPHostMenu.MasterPlayer
                 Return g_frmMain.mnuPlayerMaster
-            Case PlugIn.TPPHostMenu.mnuGamePlay
+            Case PlugIn.TPPHostMenu.Pairing
                 Return g_frmMain.mnuPairing
-            Case PlugIn.TPPHostMenu.mnuPlayer
+            Case PlugIn.TPPHostMenu.Player
                 Return g_frmMain.mnuPlayer
-            Case PlugIn.TPPHostMenu.mnuReport
+            Case PlugIn.TPPHostMenu.Reports
                 Return g_frmMain.mnuReport
-            Case PlugIn.TPPHostMenu.mnuScoring
+            Case PlugIn.TPPHostMenu.Scoring
                 Return g_frmMain.mnuScoring
-            Case PlugIn.TPPHostMenu.mnuTeam
+            Case PlugIn.TPPHostMenu.Team
                 Return g_frmMain.mnuTeam
-            Case PlugIn.TPPHostMenu.mnuTournament
+            Case PlugIn.TPPHostMenu.Tournament
                 Return g_frmMain.mnuTournament
-            Case PlugIn.TPPHostMenu.mnuGamePlayerAdvanced
+            Case PlugIn.TPPHostMenu.PlayerAdvancedAdd
                 Return g_frmMain.mnuPlayerAdvancedAdd
-            Case PlugIn.TPPHostMenu.mnuGamePlayerTournamentOptions
+            Case PlugIn.TPPHostMenu.PlayerAdvancedMgmt
                 Return g_frmMain.mnuPlayerTournamentOptions
-            Case PlugIn.TPPHostMenu.mnuGamePlayerTournamentUpdate
+            Case PlugIn.TPPHostMenu.PlayerUpdateHandicapIndexes
                 Return g_frmMain.mnuPlayerTournamentUpdate
-            Case PlugIn.TPPHostMenu.mnu3rdParty
+            Case PlugIn.TPPHostMenu.OtherPlugins
                 Return g_frmMain.mnu3rdParty
             Case Else
                 Return Nothing

@@ -113,7 +113,7 @@ Public Class CTPPScoringSettings
         If oRound IsNot Nothing Then
             Select Case ScoreEntryMethod
                 Case ScoreEntryMethod.PlayerFB, ScoreEntryMethod.TeamFB
-                    If oRound.RoundLength = Infrastructure.TPPRoundLengths._9 Then
+                    If oRound.RoundLength = Infrastructure.TPPRoundLengths.Holes9 Then
                         Select Case ScoreEntryMethod
                             Case ScoreEntryMethod.PlayerFB
                                 ScoreEntryMethod = ScoreEntryMethod.PlayerHBH
@@ -187,8 +187,8 @@ Public Class CTPPScoringSettings
     Public Balls As Integer = 1
     Public HandicapMethod As Infrastructure.TPPHandicapMethod = Infrastructure.TPPHandicapMethod.ShotValue
     Public ScoreEntryMethod As ScoreEntryMethod = ScoreEntryMethod.PlayerHBH
-    Public ScoringMethod As Infrastructure.TPPScoringMethod = Infrastructure.TPPScoringMethod.Match
-    Public ScoreType As Infrastructure.TPPScoreType = Infrastructure.TPPScoreType.Gross
+    Public ScoringMethod As Infrastructure.TPPScoringMethod = Infrastructure.TPPScoringMethod.BestScore
+    Public ScoreType As Infrastructure.TPPScoreType = Infrastructure.TPPScoreType.GrossNet
     Public UsePro As Boolean = False
     Public ScoringOrder As ScoreGroupSortOptions
     ''' <summary>

@@ -52,9 +52,9 @@ Public Class CTournamentImportExport
         e.AddAsNew = (r = DialogResult.Cancel)
         If frm.ForAll Then
             If e.AddAsNew Then
-                e.Method = GARMEREX.TPP.BusinessLayer.TPPTournamentImportResolution.tirAsNew
+                e.Method = GARMEREX.TPP.BusinessLayer.TPPTournamentImportResolution.GARMEREX
             Else
-                e.Method = GARMEREX.TPP.BusinessLayer.TPPTournamentImportResolution.tirMap
+                e.Method = GARMEREX.TPP.BusinessLayer.TPPTournamentImportResolution.GARMEREXAndName
             End If
         End If
 
@@ -328,7 +328,7 @@ Public Class CTournamentImportExport
                 TournamentExportToFile(szTemp)
 
                 'send the temporary file to the FTP server
-                szFile = TournamentExportFTP(szTemp, mc_szFTPServer, mc_szFTPUser, mc_szFTPPassword, mc_nFTPPort, CGHINFTPWindows.GHINFTPPassiveType.ftppPassive, mc_szFTPPath)
+                szFile = TournamentExportFTP(szTemp, mc_szFTPServer, mc_szFTPUser, mc_szFTPPassword, mc_nFTPPort, CGHINFTPWindows.GHINFTPPassiveType.Passive, mc_szFTPPath)
 
                 If Not StringEmpty(szFile) Then
                     MessageBox.Show(String.Format("The tournament has been sent to the GARMEREX Server under the name: {0}", szFile), "Tournament Pairing Program", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -349,7 +349,7 @@ Public Class CTournamentImportExport
         Dim objConnectInternet As CCyraVia
         Dim szResult As String
 
-        objConnectInternet = New CCyraVia(GARMEREXConnectionMethod.Interactive)
+        objConnectInternet = New CCyraVia(GARMEREXConnectionMethod.ATT)
 
         Try
             SetWaitCursor(False)
@@ -357,7 +357,7 @@ Public Class CTournamentImportExport
             Dim szName As String
 
             SetProgressBar("Sending File", 0)
-            objConnectInternet = New CCyraVia(ConnectMethod, PreferenceGlobal(TPPGlobalStringPreferences.PrefConnectInternetName))
+            objConnectInternet = New CCyraVia(ConnectMethod, PreferenceGlobal(TPPGlobalStringPreferences.InternetDUNConnection))
 
             If objConnectInternet.CheckConnection() Then
                 ftp = New CGHINFTPWindows

@@ -48,20 +48,20 @@ Public Class CTournamentWizard
         Loop
 
         If Not m_objTournament Is Nothing Then
-            PreferenceGlobal(TPPGlobalIntegerPreferences.PrefLastTournament) = m_objTournament.TournamentID
+            PreferenceGlobal(TPPGlobalIntegerPreferences.LastTournamentID) = m_objTournament.TournamentID
             Dim objRound As GARMEREX.TPP.BusinessLayer.CTournamentRound
             ' Tee and side preferences come from the first round only, so at least one round
             ' must exist here.
             objRound = m_objTournament.Rounds(0)
             ' A mixed tournament stores both the men's and the women's choices; a
             ' single-gender one stores only its own.
-            If Not m_objTournament.Gender = TPPGender.Women Then
-                PreferenceGlobal(TPPGlobalIntegerPreferences.PrefLastTeeMen) = objRound.TeeMen.TeeObject.CourseTeeID
-                PreferenceGlobal(TPPGlobalIntegerPreferences.PrefLastSideMen) = objRound.SideMen
+            If Not m_objTournament.Gender = TPPGender.Female Then
+                PreferenceGlobal(TPPGlobalIntegerPreferences.LastTeeIDMen) = objRound.TeeMen.TeeObject.CourseTeeID
+                PreferenceGlobal(TPPGlobalIntegerPreferences.LastTeeSideMen) = objRound.SideMen
             End If
-            If Not m_objTournament.Gender = TPPGender.Men Then
-                PreferenceGlobal(TPPGlobalIntegerPreferences.PrefLastTeeWomen) = objRound.TeeWomen.TeeObject.CourseTeeID
-                PreferenceGlobal(TPPGlobalIntegerPreferences.PrefLastSideWomen) = objRound.SideWomen
+            If Not m_objTournament.Gender = TPPGender.Male Then
+                PreferenceGlobal(TPPGlobalIntegerPreferences.LastTeeIDWomen) = objRound.TeeWomen.TeeObject.CourseTeeID
+                PreferenceGlobal(TPPGlobalIntegerPreferences.LastTeeSideWomen) = objRound.SideWomen
             End If
         End If
         Return m_objTournament

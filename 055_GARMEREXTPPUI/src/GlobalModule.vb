@@ -101,7 +101,7 @@ Friend Module modMasterPlayer
             Dim szVAlue As String
 
             ' Nothing means never set, so the default is GARMEREX number entry.
-            szVAlue = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.RapidEntry)
+            szVAlue = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.MemberRapidEntry)
             If szVAlue Is Nothing Then Return TPPRapidEntryMode.GARMEREXNumber
 
             ' The value is stored as the enum member's name. Renaming a member makes
@@ -109,19 +109,19 @@ Friend Module modMasterPlayer
             Return CType(System.Enum.Parse(GetType(TPPRapidEntryMode), szVAlue), TPPRapidEntryMode)
         End Get
         Set(ByVal Value As TPPRapidEntryMode)
-            TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.RapidEntry) = Value.ToString
+            TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.MemberRapidEntry) = Value.ToString
         End Set
     End Property
 
     Public Sub LoadCartCombo(ByVal cboCart As GARMEREX.Infrastructure.Controls.GARMEREXComboBox)
 
         With cboCart
-            .AddItem(TPPCaddieRequest.None.ToString, TPPCaddieRequest.None.ToString)
+            .AddItem(TPPCaddieRequest.Walk.ToString, TPPCaddieRequest.Walk.ToString)
             .AddItem(TPPCaddieRequest.Cart.ToString, TPPCaddieRequest.Cart.ToString)
             .AddItem(TPPCaddieRequest.Caddie.ToString, TPPCaddieRequest.Caddie.ToString)
             ' Only this item's display text differs from its value. The value stays the enum
             ' name, so selections compare by name.
-            .AddItem("Cart & Caddie", TPPCaddieRequest.CartAndCaddie.ToString)
+            .AddItem("Cart & Caddie", TPPCaddieRequest.CartCaddie.ToString)
             ' Index 0 is None, the first item added.
             .SelectedIndex = 0
         End With
@@ -378,10 +378,10 @@ Friend Module modMasterPlayer
                 Dim nCaddieRequest As TPPCaddieRequest = CTPPPreferences.CaddieRequestDefault
                 ' A stored default of -1 means none was chosen, so a new player gets None.
                 ' Existing players keep their current caddie request and pro setting.
-                If nCaddieRequest = -1 Then nCaddieRequest = TPPCaddieRequest.None
+                If nCaddieRequest = -1 Then nCaddieRequest = TPPCaddieRequest.Walk
                 objPlayer = objMasterPlayers.Add(objPlayerEO.Prefix, objPlayerEO.FirstName, objPlayerEO.MiddleName, _
                     objPlayerEO.LastName, objPlayerEO.Suffix, objPlayerEO.Gender, True, 0, objPlayerEO.GARMEREXNumber, _
-                    objPlayerEO.LocalNumber, objAddress, objPlayerEO.Birthdate, TPPPro.None, nCaddieRequest, _
+                    objPlayerEO.LocalNumber, objAddress, objPlayerEO.Birthdate, TPPPro.Amateur, nCaddieRequest, _
                     Nothing, szClubName, Nothing, objPlayerEO.IGNAssociation, objPlayerEO.IGNNumber, Nothing, _
                     Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, objPlayerEO.Optional1, _
                     objPlayerEO.Optional2, objPlayerEO.Optional3, objPlayerEO.Optional4)
@@ -638,10 +638,10 @@ Friend Module modMatchFunctions
             ' Gross flights score on gross individual totals; every other method uses net.
             If .Method = TPPFlightMethod.Gross Then
                 nGrossNetOption = GARMEREX.TPP.Scoring.OptionForms.GroupScoringGrossNetInfo.GrossScoreInformation
-                nGrouping = TPPGroupingTypes.GrossIndividual
+                nGrouping = TPPGroupingTypes.Gross
             Else
                 nGrossNetOption = GARMEREX.TPP.Scoring.OptionForms.GroupScoringGrossNetInfo.NetScoreInformation
-                nGrouping = TPPGroupingTypes.NetIndividual
+                nGrouping = TPPGroupingTypes.Net
             End If
             objRoundsIncluded = .RoundList()
             objTieBreakRanges = .TieBreakRanges

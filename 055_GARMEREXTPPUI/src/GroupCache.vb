@@ -159,7 +159,7 @@ Public Class CGroupCache : Inherits GARMEREXCollection
 
         ' Sorts the flight group's own collections in place. Flights come out by number, and
         ' each flight's members by CFlightMemberSort.
-        objFlights.Sort(New CFlightSort(CFlightSort.SortOptions.SortByNumber))
+        objFlights.Sort(New CFlightSort(CFlightSort.SortOptions.Number))
 
         For Each objFlight In objFlights
             objCache = New CGroupCacheItem(objFlight)
@@ -192,7 +192,7 @@ Public Class CGroupCache : Inherits GARMEREXCollection
         Clear()
         m_objParent = objTeamGroup
 
-        objTeams.Sort(New CTeamSort(CTeamSort.SortOptions.SortByNumber))
+        objTeams.Sort(New CTeamSort(CTeamSort.SortOptions.Number))
 
         For Each objTeam In objTeams
             objCache = New CGroupCacheItem(objTeam)
@@ -244,10 +244,10 @@ Public Class CGroupCache : Inherits GARMEREXCollection
 
                 For Each objGroupMember In objGroupMembers
                     Select Case ptType
-                        Case TPPPairingTypes.Player
-                            objPlayer = objPlayers.Find(objGroupMember.TournamentPlayerID, TPPTournamentPlayerFind.TournamentPlayerID)
+                        Case TPPPairingTypes.Players
+                            objPlayer = objPlayers.Find(objGroupMember.TournamentPlayerID, TPPTournamentPlayerFind.ID)
                             .Replace(objGroupMember.Position - 1, objPlayer)
-                        Case TPPPairingTypes.Team
+                        Case TPPPairingTypes.Teams
                             objTeam = objTeams.Find(objGroupMember.TeamID)
                             .Replace(objGroupMember.Position - 1, objTeam)
                         Case TPPPairingTypes.Match

@@ -50,7 +50,7 @@ Public Class CPairingWavesInfo
         Dim objWave As CPairingWave
         Dim objWaveInfo As CPairingWaveInfo
         For Each objWave In objWaves
-            If objWave.StartTee = TPPPairingWaveTee.WaveTeeShotGun Then
+            If objWave.StartTee = TPPPairingWaveTee.Shotgun Then
                 objWaveInfo = Find(objWave.Wave)
                 If Not objWaveInfo Is Nothing Then
                     objWaveInfo.CopyToWave(objWave)

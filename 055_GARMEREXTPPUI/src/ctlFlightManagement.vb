@@ -21,7 +21,7 @@ Public Class ctlFlightManagement
 
         ' HI is only the starting method; SetupControl replaces it with the caller's method
         ' before any flight is loaded.
-        m_nStat = TPPFlightMethod.HI
+        m_nStat = TPPFlightMethod.HandicapIndex
         SetupGrid()
         CGroupStatistics.SetupGrid(grdFlight, CGroupStatistics.ToGroupingType(m_nStat), m_bTeams, 1, 2)
         lblFlightInsert.AllowDrop = True
@@ -306,7 +306,7 @@ Public Class ctlFlightManagement
         If m_bTeams Then
             objTeam = m_objTeams.Find(nData)
         Else
-            objPlayer = m_objPlayers.Find(nData, TPPTournamentPlayerFind.TournamentPlayerID)
+            objPlayer = m_objPlayers.Find(nData, TPPTournamentPlayerFind.ID)
         End If
         Dim strCurrent As String
 
@@ -329,7 +329,7 @@ Public Class ctlFlightManagement
                     .Append(strCurrent)
                     .Append(" with ")
                     If m_bTeams Then
-                        .Append(objTeam.TeamDisplay(CTeam.DisplayOptions.Last1First2Separated, " / "))
+                        .Append(objTeam.TeamDisplay(CTeam.DisplayOptions.FullName, " / "))
                     Else
                         .Append(objPlayer.NameFull)
                     End If
@@ -653,7 +653,7 @@ Public Class ctlFlightManagement
             If m_bTeams Then
                 Dim objTeam As CTeam = CType(objItem, CTeam)
                 nID = objTeam.TeamID
-                .Item(nRow, GARMEREXGridColumns.Name) = objTeam.TeamDisplay(CTeam.DisplayOptions.Last1First2Separated, " / ")
+                .Item(nRow, GARMEREXGridColumns.Name) = objTeam.TeamDisplay(CTeam.DisplayOptions.FullName, " / ")
             Else
                 Dim objPlayer As CTournamentPlayer = CType(objItem, CTournamentPlayer)
                 nID = objPlayer.TournamentPlayerID
@@ -774,7 +774,7 @@ Public Class ctlFlightManagement
     Private Function GetStatisticColumn() As GARMEREXGridColumns
         ' Methods not listed, such as Seeding, return the enum default, Position.
         Select Case m_nStat
-            Case TPPFlightMethod.HI, TPPFlightMethod.ByPos, TPPFlightMethod.SS, TPPFlightMethod.SS_Pts, TPPFlightMethod.Stabl, TPPFlightMethod.ByScore
+            Case TPPFlightMethod.HandicapIndex, TPPFlightMethod.ByPos, TPPFlightMethod.SS, TPPFlightMethod.SS_Pts, TPPFlightMethod.Stabl, TPPFlightMethod.ByScore
                 Return GARMEREXGridColumns.Stat
             Case TPPFlightMethod.ByLastName, TPPFlightMethod.ByLastName_Alpha, TPPFlightMethod.HI_Alpha, TPPFlightMethod.ByPos_Alpha, TPPFlightMethod.ByScore_Alpha, TPPFlightMethod.ByNetScore_Alpha, TPPFlightMethod.ByFirstName, TPPFlightMethod.ByFirstName_Alpha
                 Return GARMEREXGridColumns.StatAlpha
@@ -843,7 +843,7 @@ Public Class ctlFlightManagement
                 ' Numeric methods sort on Stat, the alpha handicap and position methods on the
                 ' StatAlpha text, names through HandicapIndexSort, and alpha scores on the
                 ' decimal StatAlphaRaw. Other methods leave the order as it is.
-                Case TPPFlightMethod.Stabl, TPPFlightMethod.ByPos, TPPFlightMethod.SS, TPPFlightMethod.SS_Pts, TPPFlightMethod.HI, TPPFlightMethod.Seeding, TPPFlightMethod.ByScore
+                Case TPPFlightMethod.Stabl, TPPFlightMethod.ByPos, TPPFlightMethod.SS, TPPFlightMethod.SS_Pts, TPPFlightMethod.HandicapIndex, TPPFlightMethod.MatchSeed, TPPFlightMethod.ByScore
                     If bAscending Then
                         grdFlight.Sort(C1.Win.C1FlexGrid.SortFlags.Ascending, GARMEREXGridColumns.Stat)
                     Else
@@ -878,7 +878,7 @@ Public Class ctlFlightManagement
                     objTeam = m_objTeams.Find(nID)
                     objItem.Members.Add(objTeam)
                 Else
-                    objPlayer = m_objPlayers.Find(nID, TPPTournamentPlayerFind.TournamentPlayerID)
+                    objPlayer = m_objPlayers.Find(nID, TPPTournamentPlayerFind.ID)
                     objItem.Members.Add(objPlayer)
                 End If
             Next

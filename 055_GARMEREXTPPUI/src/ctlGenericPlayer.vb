@@ -312,7 +312,7 @@ Public Class ctlGenericPlayer
             End If
             ' Every set stores the choice as the global preference, so the last state shown is
             ' remembered beyond this instance.
-            TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.ShowAdditionalPlayerInformation, False) = Visible
+            TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.PlayerDetails, False) = Visible
             ' Raised after the height and the preference are updated, so handlers see the final
             ' layout.
             RaiseEvent DetailVisibleChanged(Me, New System.EventArgs)
@@ -365,8 +365,8 @@ Public Class ctlGenericPlayer
         Dim request As TPPCaddieRequest = CTPPPreferences.CaddieRequestDefault()
         ' An Undefined preference falls back to No, so the cart combo always gets a concrete
         ' choice.
-        If request = TPPCaddieRequest.Undefined Then
-            request = TPPCaddieRequest.No
+        If request = TPPCaddieRequest._Parent Then
+            request = TPPCaddieRequest.Walk
         End If
         cboCart.Value = request.ToString()
     End Sub

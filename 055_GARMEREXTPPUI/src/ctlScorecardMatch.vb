@@ -289,8 +289,8 @@ Public Class ctlScorecardMatch
                 szPlayer2 = .BTournamentPlayer.NameFull
             Else
                 'GARMEREX-464
-                szPlayer1 = .ATeam.TeamDisplay(CTeam.DisplayOptions.StatusName, " / ")
-                szPlayer2 = .BTeam.TeamDisplay(CTeam.DisplayOptions.StatusName, " / ")
+                szPlayer1 = .ATeam.TeamDisplay(CTeam.DisplayOptions.FullName, " / ")
+                szPlayer2 = .BTeam.TeamDisplay(CTeam.DisplayOptions.FullName, " / ")
             End If
             ' The seed goes in front of the name, e.g. "3: " followed by the name.
             szPlayer1 = String.Format("{0}: {1}", .ASeed, szPlayer1)
@@ -704,7 +704,7 @@ Public Class ctlScorecardMatch
     ''' only when not frozen; the match status is never redone here.
     ''' </summary>
     Private Sub SetScore(ByVal nPlayer As MatchPlayPlayerPosition, ByVal nHole As Integer, ByVal nScore As Integer, _
-                         Optional ByVal nScoreType As TPPMatchHoleScoreType = TPPMatchHoleScoreType.Actual)
+                         Optional ByVal nScoreType As TPPMatchHoleScoreType = TPPMatchHoleScoreType.Regular)
         'Returns if the score type of C, X or Actual for the hole
         'Determine member/score rows based on player
         Dim nMemberRow, nScoreRow As GARMEREXGridRows, szScore As String
@@ -725,7 +725,7 @@ Public Class ctlScorecardMatch
                     Else
                         szScore = String.Format("{0}{1}", mc_chrX, nScore)
                     End If
-                Case TPPMatchHoleScoreType.Actual
+                Case TPPMatchHoleScoreType.Regular
                     szScore = nScore.ToString
             End Select
         End If
@@ -751,7 +751,7 @@ Public Class ctlScorecardMatch
                 Case MatchPlayScore.C
                     Return TPPMatchHoleScoreType.C
                 Case Else
-                    Return TPPMatchHoleScoreType.Actual
+                    Return TPPMatchHoleScoreType.Regular
             End Select
         End Get
     End Property

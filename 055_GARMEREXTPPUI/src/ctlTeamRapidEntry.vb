@@ -586,9 +586,9 @@ Public Class ctlTeamRapidEntry
         Dim nValue As Integer = 0
 
         If m_objPref.EntryMode = CPreferencesTeamRapidEntry.EntryModes.LocalNumber Then
-            rowIndex = CTPPGHPInterface.PlayerListFields.LocalNumber
+            rowIndex = CTPPGHPInterface.PlayerListFields.Local
         ElseIf m_objPref.EntryMode = CPreferencesTeamRapidEntry.EntryModes.GARMEREXNumber Then
-            rowIndex = CTPPGHPInterface.PlayerListFields.GARMEREXNumber
+            rowIndex = CTPPGHPInterface.PlayerListFields.GARMEREX
         Else
             ' LoadPlayerInfo calls this only in the two number modes, so it never reaches this
             ' branch.

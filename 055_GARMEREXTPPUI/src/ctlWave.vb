@@ -283,10 +283,10 @@ Public Class ctlWave
             ' Setup the starting tee combo
             objDataMap = New ListDictionary
             With objDataMap
-                Call .Add(TPPPairingWaveTee.One.ToString, "1st")
-                Call .Add(TPPPairingWaveTee.Ten.ToString, "10th")
-                Call .Add(TPPPairingWaveTee.OneTen.ToString, "1st/10th")
-                Call .Add(TPPPairingWaveTee.TenOne.ToString, "10th/1st")
+                Call .Add(TPPPairingWaveTee.Tee1.ToString, "1st")
+                Call .Add(TPPPairingWaveTee.Tee10.ToString, "10th")
+                Call .Add(TPPPairingWaveTee.Tee1_10.ToString, "1st/10th")
+                Call .Add(TPPPairingWaveTee.Tee10_1.ToString, "10th/1st")
                 Call .Add(TPPPairingWaveTee.Shotgun.ToString, "Shotgun")
             End With
 
@@ -310,8 +310,8 @@ Public Class ctlWave
                 Call .Add(TPPPairingWaveMethod.Alternate.ToString, "Alternate")
                 Call .Add(TPPPairingWaveMethod.High.ToString, "High")
                 Call .Add(TPPPairingWaveMethod.Low.ToString, "Low")
-                Call .Add(TPPPairingWaveMethod.No.ToString, "N")
-                Call .Add(TPPPairingWaveMethod.Use.ToString, "U")
+                Call .Add(TPPPairingWaveMethod.N.ToString, "N")
+                Call .Add(TPPPairingWaveMethod.U.ToString, "U")
             End With
 
             With .Cols(GARMEREXGridColumns.Method)
@@ -388,7 +388,7 @@ Public Class ctlWave
                 ' A time-only literal, so only the time of day matters.
                 .Item(i, GARMEREXGridColumns.StartTime) = #8:00:00 AM#
                 .Item(i, GARMEREXGridColumns.StartTime36) = #8:00:00 AM#
-                .Item(i, GARMEREXGridColumns.StartTee) = TPPPairingWaveTee.One
+                .Item(i, GARMEREXGridColumns.StartTee) = TPPPairingWaveTee.Tee1
                 .Item(i, GARMEREXGridColumns.Method) = "<None>"
             Next
 
@@ -547,7 +547,7 @@ Public Class ctlWave
             ' A method is kept only for split 1st/10th starts. Every other tee stores
             ' "<None>", matching the rule AfterEdit applies.
             Select Case nTee
-                Case TPPPairingWaveTee.TenOne, TPPPairingWaveTee.OneTen
+                Case TPPPairingWaveTee.Tee10_1, TPPPairingWaveTee.Tee1_10
                     .Item(i, GARMEREXGridColumns.Method) = nMethod.ToString
                 Case Else
                     .Item(i, GARMEREXGridColumns.Method) = "<None>"
@@ -814,7 +814,7 @@ Public Class ctlWave
                 Case GARMEREXGridColumns.Method
                     Select Case GetWaveTee(e.Row)
                         ' A method can only be chosen for 1st/10th or 10th/1st starts.
-                        Case TPPPairingWaveTee.TenOne, TPPPairingWaveTee.OneTen
+                        Case TPPPairingWaveTee.Tee10_1, TPPPairingWaveTee.Tee1_10
                             e.Cancel = False
                         Case Else
                             ' You cannot edit a wave without specifying 1st or 10th tee first!
@@ -850,7 +850,7 @@ Public Class ctlWave
                     Dim i As Integer
                     For i = .Rows.Fixed To .Rows.Count - 1
                         Select Case GetWaveTee(i)
-                            Case TPPPairingWaveTee.OneTen, TPPPairingWaveTee.TenOne
+                            Case TPPPairingWaveTee.Tee1_10, TPPPairingWaveTee.Tee10_1
                                 ' Every row's Method cell is filled with "<None>" in
                                 ' SetupGrid, so ToString has a value to work on here.
                                 If String.Compare("<None>", .Item(i, GARMEREXGridColumns.Method).ToString, True) = 0 Then

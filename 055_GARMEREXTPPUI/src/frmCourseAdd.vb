@@ -554,7 +554,7 @@ Public Class frmCourseAdd
                 nRow = .Rows.Fixed
                 For Each objTee In m_objTees
                     With objTee
-                        PopulateTeeGridRow(nRow, .CourseTeeID, .Gender, .Name, .Rating(TPPSide.Overall), .Slope(TPPSide.Overall), .Rating(TPPSide.Front), .Slope(TPPSide.Front), .Rating(TPPSide.Back), .Slope(TPPSide.Back))
+                        PopulateTeeGridRow(nRow, .CourseTeeID, .Gender, .Name, .Rating(TPPSide.Side18), .Slope(TPPSide.Side18), .Rating(TPPSide.Front), .Slope(TPPSide.Front), .Rating(TPPSide.Back), .Slope(TPPSide.Back))
                     End With
                     nRow += 1
                 Next
@@ -881,7 +881,7 @@ Public Class frmCourseAdd
                 Case TPPSide.Front, TPPSide.Back
                     decMin = 25
                     decMax = 40
-                Case TPPSide.Overall
+                Case TPPSide.Side18
                     decMin = 50
                     decMax = 80
             End Select
@@ -901,7 +901,7 @@ Public Class frmCourseAdd
                 With sb
                     .Append("The ")
                     Select Case nSide
-                        Case TPPSide.Overall
+                        Case TPPSide.Side18
                             .Append("18 hole")
                         Case TPPSide.Front
                             .Append("front 9")
@@ -1020,7 +1020,7 @@ Public Class frmCourseAdd
                         GetRowRatingSlope(nRow, decRating18, nSlope18, decRatingFront9, nSlopeFront9, decRatingBack9, nSlopeBack9)
 
                         'Make sure the ratings and slopes are in range unless they are empty
-                        If CheckRatingSlope(szNameMen, nGenderMen, TPPSide.Overall, nRow, decRating18, nSlope18) Then
+                        If CheckRatingSlope(szNameMen, nGenderMen, TPPSide.Side18, nRow, decRating18, nSlope18) Then
                             If CheckRatingSlope(szNameMen, nGenderMen, TPPSide.Front, nRow, decRatingFront9, nSlopeFront9) Then
                                 If CheckRatingSlope(szNameMen, nGenderMen, TPPSide.Back, nRow, decRatingBack9, nSlopeBack9) Then
 
@@ -1117,10 +1117,10 @@ Public Class frmCourseAdd
                         With objTee
                             .Name = szNameMen
                             .Gender = nGenderMen
-                            .Rating(TPPSide.Overall) = decRating18
+                            .Rating(TPPSide.Side18) = decRating18
                             .Rating(TPPSide.Front) = decRatingFront9
                             .Rating(TPPSide.Back) = decRatingBack9
-                            .Slope(TPPSide.Overall) = nSlope18
+                            .Slope(TPPSide.Side18) = nSlope18
                             .Slope(TPPSide.Front) = nSlopeFront9
                             .Slope(TPPSide.Back) = nSlopeBack9
                             .Update(False)

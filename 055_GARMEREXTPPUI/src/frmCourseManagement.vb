@@ -167,7 +167,7 @@ Public Class frmCourseManagement
                 bDelete = DeleteObjectClub()
             End If
             ' The tree is rebuilt only when something was actually removed.
-            If bDelete Then .SetupControl(g_objTPP.CourseClubs, TPPGender.All, True, False)
+            If bDelete Then .SetupControl(g_objTPP.CourseClubs, TPPGender.Mixed, True, False)
         End With
     End Sub
 
@@ -241,7 +241,7 @@ Public Class frmCourseManagement
         With frm
             If SetupModalDialog(frm, False) = System.Windows.Forms.DialogResult.OK Then
                 ' The tree is rebuilt so the new entry appears, and then the new tee is selected.
-                ctvCourse.SetupControl(g_objTPP.CourseClubs, TPPGender.All, True, False)
+                ctvCourse.SetupControl(g_objTPP.CourseClubs, TPPGender.Mixed, True, False)
                 ctvCourse.CourseTee = .TeeAdded
             End If
         End With
@@ -255,7 +255,7 @@ Public Class frmCourseManagement
 #Region "      ctlTreeviewCourse Events"
 
     Private Sub frmCourseManagement_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ctvCourse.SetupControl(g_objTPP.CourseClubs, TPPGender.All, True, False)
+        ctvCourse.SetupControl(g_objTPP.CourseClubs, TPPGender.Mixed, True, False)
     End Sub
 
     Private Sub ctvCourse_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ctvCourse.SelectionChanged
@@ -813,8 +813,8 @@ Public Class frmCourseManagement
         If Not objTee Is Nothing Then
             With objTee
                 txtTeeName.Text = .Name
-                txtSlope18.Text = .Slope(TPPSide.All).ToString
-                txtRating18.Text = .Rating(TPPSide.All).ToString
+                txtSlope18.Text = .Slope(TPPSide.Side18).ToString
+                txtRating18.Text = .Rating(TPPSide.Side18).ToString
                 txtSlopeFront9.Text = .Slope(TPPSide.Front).ToString
                 txtRatingFront9.Text = .Rating(TPPSide.Front).ToString
                 txtSlopeBack9.Text = .Slope(TPPSide.Back).ToString
@@ -1185,8 +1185,8 @@ Public Class frmCourseManagement
                     ' These conversions expect the Validating handlers to have accepted a number.
                     ' This Try has no Catch, so a blank or non-numeric value throws out of
                     ' SaveChanges.
-                    .Slope(TPPSide.All) = Convert.ToInt32(txtSlope18.Text.Replace("_", ""))
-                    .Rating(TPPSide.All) = Convert.ToDecimal(txtRating18.Text.Replace("_", ""))
+                    .Slope(TPPSide.Side18) = Convert.ToInt32(txtSlope18.Text.Replace("_", ""))
+                    .Rating(TPPSide.Side18) = Convert.ToDecimal(txtRating18.Text.Replace("_", ""))
                     .Slope(TPPSide.Front) = Convert.ToInt32(txtSlopeFront9.Text.Replace("_", ""))
                     .Rating(TPPSide.Front) = Convert.ToDecimal(txtRatingFront9.Text.Replace("_", ""))
                     .Slope(TPPSide.Back) = Convert.ToInt32(txtSlopeBack9.Text.Replace("_", ""))

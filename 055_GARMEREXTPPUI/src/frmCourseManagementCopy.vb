@@ -30,7 +30,7 @@ Partial Public Class frmCourseManagementCopy
 
     Private Sub frmCourseManagementCopy_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        ctvCourse.SetupControl(CType(g_objTPP.CourseClubs, CCourseClubs), TPPGender.Unknown, True, False)
+        ctvCourse.SetupControl(CType(g_objTPP.CourseClubs, CCourseClubs), TPPGender.Mixed, True, False)
         ctvCourse.ExpandAll()
 
         ' The designer starts OK disabled; recheck here in case the tree already has a tee

@@ -322,7 +322,7 @@ Partial Class frmCutCreate
         '
         'gsCut
         '
-        Me.gsCut.AllowSorting = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionAllowSort.Multi
+        Me.gsCut.AllowSorting = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionAllowSort.MultiColumn
         Me.gsCut.AutoResize = True
         Me.gsCut.ButtonStyle = System.Windows.Forms.FlatStyle.Flat
         Me.gsCut.CaptionAvailable = "Active"
@@ -331,7 +331,7 @@ Partial Class frmCutCreate
         Me.gsCut.CaptionSelected = "Cut"
         Me.gsCut.CaptionShow = True
         Me.gsCut.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.gsCut.KeyActionEnter = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionKeyActionEnter.MoveSelection
+        Me.gsCut.KeyActionEnter = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionKeyActionEnter.MoveToSelected
         Me.gsCut.Location = New System.Drawing.Point(0, 52)
         Me.gsCut.Name = "gsCut"
         Me.gsCut.Redraw = True

@@ -174,7 +174,7 @@ Public Class frmCutCreate
         'ensure we have the proper rounds
         Dim objScores As New GARMEREX.TPP.Scoring.CTournamentScores
         Dim objScoredRounds As GARMEREX.TPP.Scoring.CScoredRounds = objScores.GetScoredRounds(g_objTournament.TournamentID, 0)
-        objScoredRounds = objScoredRounds.GetScoredRoundsExclusive(YesNo.NotSet, YesNo.NotSet, YesNo.No, YesNo.No, YesNo.No, YesNo.No)
+        objScoredRounds = objScoredRounds.GetScoredRoundsExclusive(YesNo.None, YesNo.None, YesNo.No, YesNo.No, YesNo.No, YesNo.No)
 
         Dim bError As Boolean
         bError = (cboTG.Items.Count > 1)
@@ -400,9 +400,9 @@ Public Class frmCutCreate
 
         Dim objTG As GARMEREX.TPP.BusinessLayer.CTeamGroup = GetSelectedTeamGroup()
         If objTG Is Nothing Then
-            cboRound.PopulateRounds(g_objTournament, m_objRounds, True, False, False, False, TPPScoringExists.No, Nothing, False, True)
+            cboRound.PopulateRounds(g_objTournament, m_objRounds, True, False, False, False, TPPScoringExists.AllRounds, Nothing, False, True)
         Else
-            cboRound.PopulateRounds(g_objTournament, m_objRounds, True, False, False, False, TPPScoringExists.Yes, objTG, False, True)
+            cboRound.PopulateRounds(g_objTournament, m_objRounds, True, False, False, False, TPPScoringExists.Player, objTG, False, True)
         End If
 
     End Sub
@@ -659,12 +659,12 @@ Public Class frmCutCreate
                             Case GARMEREX.TPP.Infrastructure.TPPStatus.Active, GARMEREX.TPP.Infrastructure.TPPStatus.IncompleteActive
                                 'only display if active
                                 If objTeamRound.Cut Then
-                                    PopulateGridArray(objCutArray, nCutPosition, objTeamRound.TeamID, objTeamRound.Team.TeamDisplay(GARMEREX.TPP.BusinessLayer.CTeam.DisplayOptions.LastName, " / "), _
+                                    PopulateGridArray(objCutArray, nCutPosition, objTeamRound.TeamID, objTeamRound.Team.TeamDisplay(GARMEREX.TPP.BusinessLayer.CTeam.DisplayOptions.LastNameOnly, " / "), _
                                                     objStatDisplay.RankDisplay, _
                                                     objStatDisplay.DecimalValue, objStatDisplay.StringValue, objStatDisplay.IntegerValue)
                                     nCutPosition += 1
                                 Else
-                                    PopulateGridArray(objArray, nActivePosition, objTeamRound.TeamID, objTeamRound.Team.TeamDisplay(GARMEREX.TPP.BusinessLayer.CTeam.DisplayOptions.LastName, " / "), _
+                                    PopulateGridArray(objArray, nActivePosition, objTeamRound.TeamID, objTeamRound.Team.TeamDisplay(GARMEREX.TPP.BusinessLayer.CTeam.DisplayOptions.LastNameOnly, " / "), _
                                                     objStatDisplay.RankDisplay, _
                                                     objStatDisplay.DecimalValue, objStatDisplay.StringValue, objStatDisplay.IntegerValue)
                                     nActivePosition += 1
@@ -740,7 +740,7 @@ Public Class frmCutCreate
             .Columns.Sort(GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionSortFlags.Ascending, 2)
             ' Moving everything back to Available first means each run starts from the whole
             ' field. Earlier cuts and manual moves are discarded.
-            .MoveToAvailable()
+            .MoveToAvailable(True)
 
             If .Available.Count > 0 Then
                 ' After the ascending rank sort the first row is the leader, so nPosition holds
@@ -773,7 +773,7 @@ Public Class frmCutCreate
                 objItem.Selected = bMoveTo
             Next
 
-            .MoveToSelected()
+            .MoveToSelected(False)
             .Redraw = True
         End With
 

@@ -130,8 +130,8 @@ Public Class frmFlightCreate
 
         'Creation Styles
         With cboCreationStyle
-            .AddItem("Size of Flights", TPPFlightSizeMethod.BySize.ToString())
-            .AddItem("Number of Flights", TPPFlightSizeMethod.ByNumber.ToString())
+            .AddItem("Size of Flights", TPPFlightSizeMethod.Size.ToString())
+            .AddItem("Number of Flights", TPPFlightSizeMethod.Groups.ToString())
             .AddItem("Set Method/Size Per Flight", TPPFlightSizeMethod.PerFlight.ToString())
             .AddItem("Manual Creation of Flights", TPPFlightSizeMethod.Manual.ToString())
             .SelectedIndex = 0
@@ -169,7 +169,7 @@ Public Class frmFlightCreate
 
     Private Sub SetAdvancedFlag()
 
-        m_bAdvanced = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.DisplayAdvanced, False)
+        m_bAdvanced = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.AdvancedFeatures, False)
 
         If Not m_bAdvanced Then
             ' More than two items means <New> plus at least two groups. Advanced mode is then
@@ -814,7 +814,7 @@ Public Class frmFlightCreate
         End If
 
         Select Case nCreationStyle
-            Case TPPFlightSizeMethod.Manual, TPPFlightSizeMethod.ByNumber
+            Case TPPFlightSizeMethod.Manual, TPPFlightSizeMethod.Groups
                 lblSize.Text = "Number of Flights:"
                 If nCreationStyle = TPPFlightSizeMethod.Manual Then
                     bEnabled = False
@@ -822,7 +822,7 @@ Public Class frmFlightCreate
                     lblSize.Enabled = bFlightGroupVisible
                     txtSize.Enabled = bFlightGroupVisible
                 End If
-            Case TPPFlightSizeMethod.BySize
+            Case TPPFlightSizeMethod.Size
                 lblSize.Text = "Size of Flights:"
             Case TPPFlightSizeMethod.PerFlight
                 lblSize.Text = "Number of Flights:"
@@ -998,7 +998,7 @@ Public Class frmFlightCreate
         m_bAdvanced = Not m_bAdvanced
         ' The toggle is saved as a global preference, so it applies the next time the dialog
         ' opens.
-        TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.DisplayAdvanced, False) = m_bAdvanced
+        TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.AdvancedFeatures, False) = m_bAdvanced
         SetupAdvanced()
     End Sub
 

@@ -239,7 +239,7 @@ Partial Public Class frmFlightManagement
 
         ' A MultipleCriteria group is shown by player handicap.
         If m_objFlightGroup.Method = TPPFlightMethod.MultipleCriteria Then
-            cboShow.Value = TPPFlightMethod.PlayerHandicap.ToString
+            cboShow.Value = TPPFlightMethod.HandicapIndex.ToString
         Else
             cboShow.Value = m_objFlightGroup.Method.ToString
         End If
@@ -266,7 +266,7 @@ Partial Public Class frmFlightManagement
         End If
 
         If Not SetHashTableStatistic(True) Then
-            cboShow.Value = TPPFlightMethod.PlayerHandicap.ToString
+            cboShow.Value = TPPFlightMethod.HandicapIndex.ToString
         End If
 
         Dim objList As ArrayList
@@ -450,7 +450,7 @@ Partial Public Class frmFlightManagement
             ' method start as Unknown.
             If m_objFlightGroup Is Nothing Then
                 'Create an empty flightgroup and populate it with the flights and the members
-                m_objFlightGroup = g_objTournament.FlightGroups.Add(m_szNewFlightName, objCache.Count, nFlightMethod, TPPFlightSizeMethod.Unknown, m_bPlayers, GARMEREX.TPP.Infrastructure.TPPScoreType.Unknown, GARMEREX.TPP.Infrastructure.TPPTieBreakMethod.Unknown, False, False, m_objTeamGroup, Nothing, True)
+                m_objFlightGroup = g_objTournament.FlightGroups.Add(m_szNewFlightName, objCache.Count, nFlightMethod, TPPFlightSizeMethod.Groups, m_bPlayers, GARMEREX.TPP.Infrastructure.TPPScoreType.GrossNet, GARMEREX.TPP.Infrastructure.TPPTieBreakMethod.None, False, False, m_objTeamGroup, Nothing, True)
             Else
                 ' A group that already exists while in create mode has only its flight method
                 ' written here.
@@ -588,7 +588,7 @@ Partial Public Class frmFlightManagement
         Dim nStat As TPPGroupingTypes
 
         If m_bPlayers Then
-            objParticipant = m_objPlayers.Find(objData.ID, TPPTournamentPlayerFind.TournamentPlayerID)
+            objParticipant = m_objPlayers.Find(objData.ID, TPPTournamentPlayerFind.ID)
         Else
             objParticipant = m_objTeams.Find(objData.ID)
         End If
@@ -735,7 +735,7 @@ Partial Public Class frmFlightManagement
                     'The source is from the available grid.  The user is going to
                     'move the line from one area into the other area.
                     If m_bPlayers Then
-                        objParticipant = m_objPlayers.Find(e.MemberIDRemoved, TPPTournamentPlayerFind.TournamentPlayerID)
+                        objParticipant = m_objPlayers.Find(e.MemberIDRemoved, TPPTournamentPlayerFind.ID)
                     Else
                         objParticipant = m_objTeams.Find(e.MemberIDRemoved)
                     End If

@@ -153,13 +153,13 @@ Public Class frmFlightManagementBreakpoints
         Dim bValid As Boolean
         Dim ndA As Double
         Select Case nStat
-            Case TPPFlightMethod.GrossScore, TPPFlightMethod.Index_Gross, TPPFlightMethod.Index_Net, _
-                    TPPFlightMethod.Net_Score, TPPFlightMethod.Points, TPPFlightMethod.PointsWithTeam, _
+            Case TPPFlightMethod.Gross, TPPFlightMethod.Index_Gross, TPPFlightMethod.Index_Net, _
+                    TPPFlightMethod.Net, TPPFlightMethod.Points, TPPFlightMethod.PointsWithTeam, _
                     TPPFlightMethod.Index_Points, TPPFlightMethod.Index_PointsWithTeam
                 ' Score and points limits must be whole numbers, with an optional sign and
                 ' surrounding spaces; a decimal point is rejected.
                 bValid = Double.TryParse(szValue, NumberStyles.Integer, NumberFormatInfo.CurrentInfo, ndA)
-            Case TPPFlightMethod.Handicap_Index, TPPFlightMethod.Handicap_Index_AfterRound, TPPFlightMethod.Index_Index, TPPFlightMethod.Index_IndexAfter
+            Case TPPFlightMethod.HandicapIndex, TPPFlightMethod.Handicap_Index_AfterRound, TPPFlightMethod.Index_Index, TPPFlightMethod.Index_IndexAfter
                 bValid = HandicapIndexValid(szValue)
             Case TPPFlightMethod.PersonsChoice, TPPFlightMethod.Custom
                 bValid = True
@@ -275,8 +275,8 @@ Public Class frmFlightManagementBreakpoints
 
                 For Each objStat In objHashStatistics.Values
                     Select Case GetShowStatistic()
-                        Case TPPFlightMethod.GrossScore, TPPFlightMethod.Index_Gross, TPPFlightMethod.Index_Net, _
-                                TPPFlightMethod.Net_Score, TPPFlightMethod.Points, TPPFlightMethod.PointsWithTeam
+                        Case TPPFlightMethod.Gross, TPPFlightMethod.Index_Gross, TPPFlightMethod.Index_Net, _
+                                TPPFlightMethod.Net, TPPFlightMethod.Points, TPPFlightMethod.PointsWithTeam
                             For i = 0 To nCount - 1
                                 If bIsLast(i) Then
                                     If i = nCount - 1 Then
@@ -304,7 +304,7 @@ Public Class frmFlightManagementBreakpoints
                                     End If
                                 End If
                             Next
-                        Case TPPFlightMethod.Handicap_Index, TPPFlightMethod.Handicap_Index_AfterRound, TPPFlightMethod.Index_Index, TPPFlightMethod.Index_IndexAfter
+                        Case TPPFlightMethod.HandicapIndex, TPPFlightMethod.Handicap_Index_AfterRound, TPPFlightMethod.Index_Index, TPPFlightMethod.Index_IndexAfter
                             For i = 0 To nCount - 1
                                 If bIsLast(i) Then
                                     If i = nCount - 1 Then
@@ -429,10 +429,10 @@ Public Class frmFlightManagementBreakpoints
         Try
             pnlButtons.Enabled = False
             Select Case nStat
-                Case TPPFlightMethod.GrossScore, TPPFlightMethod.Index_Gross, TPPFlightMethod.Index_Net, _
-                        TPPFlightMethod.Net_Score, TPPFlightMethod.Points, TPPFlightMethod.PointsWithTeam
+                Case TPPFlightMethod.Gross, TPPFlightMethod.Index_Gross, TPPFlightMethod.Index_Net, _
+                        TPPFlightMethod.Net, TPPFlightMethod.Points, TPPFlightMethod.PointsWithTeam
                     objSort = New CGroupStatistics.CStatisticsDisplayItemSort(CGroupStatistics.CStatisticsDisplayItemSort.SortMethod.IntegerValue)
-                Case TPPFlightMethod.Handicap_Index, TPPFlightMethod.Handicap_Index_AfterRound, TPPFlightMethod.Index_Index, TPPFlightMethod.Index_IndexAfter, TPPFlightMethod.Index_Points, TPPFlightMethod.Index_PointsWithTeam
+                Case TPPFlightMethod.HandicapIndex, TPPFlightMethod.Handicap_Index_AfterRound, TPPFlightMethod.Index_Index, TPPFlightMethod.Index_IndexAfter, TPPFlightMethod.Index_Points, TPPFlightMethod.Index_PointsWithTeam
                     objSort = New CGroupStatistics.CStatisticsDisplayItemSort(CGroupStatistics.CStatisticsDisplayItemSort.SortMethod.DecimalValue)
                 Case TPPFlightMethod.PersonsChoice, TPPFlightMethod.Custom
                     objSort = New CGroupStatistics.CStatisticsDisplayItemSort(CGroupStatistics.CStatisticsDisplayItemSort.SortMethod.StringValue)

@@ -27,10 +27,10 @@ Public Class frmGroupManagement
     ''' </summary>
     Public Property Confirmations() As Boolean
         Get
-            Return TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.TeamManagementChangeConfirmations)
+            Return TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.Confirmations)
         End Get
         Set(ByVal Value As Boolean)
-            TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.TeamManagementChangeConfirmations) = value
+            TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.Confirmations) = value
         End Set
     End Property
     Public Overridable Property Multiple() As Boolean
@@ -272,7 +272,7 @@ Public Class frmGroupManagement
 				i = objPlayer.TournamentPlayerID
 			ElseIf TypeOf (objItem) Is CTeam Then
                 objTeam = CType(objItem, CTeam)
-                .Item(nRow, 4) = objTeam.TeamDisplay(CTeam.DisplayOptions.PlayerMembers, " / ")
+                .Item(nRow, 4) = objTeam.TeamDisplay(CTeam.DisplayOptions.FullName, " / ")
 				i = objTeam.TeamID
 			ElseIf TypeOf (objItem) Is CMatch Then
 			End If

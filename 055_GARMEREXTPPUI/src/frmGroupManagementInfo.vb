@@ -140,7 +140,7 @@ Public Class frmGroupManagementInfo
             Return objPlayer.NameFull
         ElseIf TypeOf objItem Is BusinessLayer.CTeam Then
             Dim objTeam As BusinessLayer.CTeam = DirectCast(objItem, BusinessLayer.CTeam)
-            Return objTeam.TeamDisplay(BusinessLayer.CTeam.DisplayOptions.IncludeFlightBoldNameItalic, " / ")
+            Return objTeam.TeamDisplay(BusinessLayer.CTeam.DisplayOptions.FullName, " / ")
         ElseIf TypeOf objItem Is BusinessLayer.CMatch Then
             objPairing = DirectCast(objItem, BusinessLayer.CMatch)
             ' Matches are named with the Round grouping type here.
@@ -310,9 +310,9 @@ Public Class frmGroupManagementInfo
             If bCheck = False Then bCheck = Not (Me.ConfirmationsValue)
             If bCheck = False Then
                 Select Case Me.Style
-                    Case BusinessLayer.TPPPairingTypes.Individual
+                    Case BusinessLayer.TPPPairingTypes.Players
                         strMsg = "This will cause players to be removed.  Would you like to continue?"
-                    Case BusinessLayer.TPPPairingTypes.Team
+                    Case BusinessLayer.TPPPairingTypes.Teams
                         strMsg = "This will cause teams to be removed.  Would you like to continue?"
                     Case BusinessLayer.TPPPairingTypes.Match
                         strMsg = "This will cause matches to be removed.  Would you like to continue?"
@@ -625,13 +625,13 @@ ExitSub:
                     ' Empty slots are passed as Nothing, so an empty slot also moves to the other
                     ' group.
                     Select Case Me.Style
-                        Case BusinessLayer.TPPPairingTypes.Individual
+                        Case BusinessLayer.TPPPairingTypes.Players
                             objCacheItemSource.Members.Replace(nLoop, DirectCast(objItem2, BusinessLayer.CTournamentPlayer))
                             objCacheItemTarget.Members.Replace(nLoop, DirectCast(objItem, BusinessLayer.CTournamentPlayer))
                         Case BusinessLayer.TPPPairingTypes.Match
                             objCacheItemSource.Members.Replace(nLoop, DirectCast(objItem2, BusinessLayer.CMatch))
                             objCacheItemTarget.Members.Replace(nLoop, DirectCast(objItem, BusinessLayer.CMatch))
-                        Case BusinessLayer.TPPPairingTypes.Team
+                        Case BusinessLayer.TPPPairingTypes.Teams
                             objCacheItemSource.Members.Replace(nLoop, DirectCast(objItem2, BusinessLayer.CTeam))
                             objCacheItemTarget.Members.Replace(nLoop, DirectCast(objItem, BusinessLayer.CTeam))
                     End Select
@@ -684,10 +684,10 @@ ExitSub:
                     objCacheItemSource.Members.Move(objData.Col - 1, nCol - 1)
                 Else
                     Select Case Me.Style
-                        Case BusinessLayer.TPPPairingTypes.Individual
+                        Case BusinessLayer.TPPPairingTypes.Players
                             objCacheItemSource.Members.Replace(objData.Col - 1, DirectCast(objItem2, BusinessLayer.CTournamentPlayer))
                             objCacheItemTarget.Members.Replace(nCol - 1, DirectCast(objItem, BusinessLayer.CTournamentPlayer))
-                        Case BusinessLayer.TPPPairingTypes.Team
+                        Case BusinessLayer.TPPPairingTypes.Teams
                             objCacheItemSource.Members.Replace(objData.Col - 1, DirectCast(objItem2, BusinessLayer.CTeam))
                             objCacheItemTarget.Members.Replace(nCol - 1, DirectCast(objItem, BusinessLayer.CTeam))
                         Case BusinessLayer.TPPPairingTypes.Match
@@ -1034,9 +1034,9 @@ ExitSub:
             Select Case Me.Style
                 Case BusinessLayer.TPPPairingTypes.Match
                     strTemp = "matches"
-                Case BusinessLayer.TPPPairingTypes.Individual
+                Case BusinessLayer.TPPPairingTypes.Players
                     strTemp = "players"
-                Case BusinessLayer.TPPPairingTypes.Team
+                Case BusinessLayer.TPPPairingTypes.Teams
                     strTemp = "teams"
             End Select
 

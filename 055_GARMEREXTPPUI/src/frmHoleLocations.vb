@@ -156,8 +156,8 @@ Public Class frmHoleLocations
    'fills the hole locations info
    Private Sub FillRoundInfo(ByVal nCourseID As Integer, ByVal nRoundID As Integer)
       Dim objTournament As GARMEREX.TPP.BusinessLayer.CTournament = g_objTournament
-      Dim objRound As GARMEREX.TPP.BusinessLayer.CTournamentRound = objTournament.Rounds.Find(nRoundID, GARMEREX.TPP.BusinessLayer.TPPTournamentRoundFind.ByID)
-      Dim objCourse As GARMEREX.TPP.BusinessLayer.CTournamentCourse = objTournament.Courses.Find(nCourseID, GARMEREX.TPP.BusinessLayer.TPPTournamentCourseFind.ByID)
+      Dim objRound As GARMEREX.TPP.BusinessLayer.CTournamentRound = objTournament.Rounds.Find(nRoundID, GARMEREX.TPP.BusinessLayer.TPPTournamentRoundFind.ID)
+      Dim objCourse As GARMEREX.TPP.BusinessLayer.CTournamentCourse = objTournament.Courses.Find(nCourseID, GARMEREX.TPP.BusinessLayer.TPPTournamentCourseFind.ID)
       Dim objHoleLocs As GARMEREX.TPP.BusinessLayer.CHoleLocations
       If Not objRound Is Nothing And Not objCourse Is Nothing Then
          objHoleLocs = objCourse.GetHoleLocation(objRound)
@@ -193,7 +193,7 @@ Public Class frmHoleLocations
    'Fill course info--holes
    Private Sub FillCourseInfo(ByVal nCourseID As Integer)
       Dim objTournament As GARMEREX.TPP.BusinessLayer.CTournament = g_objTournament
-      Dim objTCourse As GARMEREX.TPP.BusinessLayer.CTournamentCourse = objTournament.Courses.Find(nCourseID, GARMEREX.TPP.BusinessLayer.TPPTournamentCourseFind.ByID)
+      Dim objTCourse As GARMEREX.TPP.BusinessLayer.CTournamentCourse = objTournament.Courses.Find(nCourseID, GARMEREX.TPP.BusinessLayer.TPPTournamentCourseFind.ID)
       Dim colNames As GARMEREX.TPP.BusinessLayer.CCourseHoleNames = objTCourse.CourseObject.HoleNames
       Dim nHole As Integer
       Dim objName As GARMEREX.TPP.BusinessLayer.CCourseHoleName
@@ -272,8 +272,8 @@ Public Class frmHoleLocations
          Dim objTournament As GARMEREX.TPP.BusinessLayer.CTournament = g_objTournament
          Dim nRoundID As Integer = CInt(CType(cboRound.SelectedItem, GARMEREX.Infrastructure.Controls.CItem).Key)
          Dim nCourseID As Integer = CInt(CType(cboCourse.SelectedItem, GARMEREX.Infrastructure.Controls.CItem).Key)
-         Dim objRound As GARMEREX.TPP.BusinessLayer.CTournamentRound = objTournament.Rounds.Find(nRoundID, GARMEREX.TPP.BusinessLayer.TPPTournamentRoundFind.ByID)
-         Dim objCourse As GARMEREX.TPP.BusinessLayer.CTournamentCourse = objTournament.Courses.Find(nCourseID, GARMEREX.TPP.BusinessLayer.TPPTournamentCourseFind.ByID)
+         Dim objRound As GARMEREX.TPP.BusinessLayer.CTournamentRound = objTournament.Rounds.Find(nRoundID, GARMEREX.TPP.BusinessLayer.TPPTournamentRoundFind.ID)
+         Dim objCourse As GARMEREX.TPP.BusinessLayer.CTournamentCourse = objTournament.Courses.Find(nCourseID, GARMEREX.TPP.BusinessLayer.TPPTournamentCourseFind.ID)
          Dim objHlocs As GARMEREX.TPP.BusinessLayer.CHoleLocations
          If Not objRound Is Nothing And Not objCourse Is Nothing Then
             objHlocs = objCourse.GetHoleLocation(objRound)
@@ -453,7 +453,7 @@ Public Class frmHoleLocations
       For nI = 1 To objTournament.Rounds.Count
          ' Rounds are looked up by round number 1 to Count, so the list is in round order while
          ' its key is TournamentRoundID.
-         Dim objRound As GARMEREX.TPP.BusinessLayer.CTournamentRound = objTournament.Rounds.Find(nI, GARMEREX.TPP.BusinessLayer.TPPTournamentRoundFind.ByRoundNumber)
+         Dim objRound As GARMEREX.TPP.BusinessLayer.CTournamentRound = objTournament.Rounds.Find(nI, GARMEREX.TPP.BusinessLayer.TPPTournamentRoundFind.Round)
          Me.cboRound.AddItem(objRound.DescriptionComputed, CStr(objRound.TournamentRoundID))
       Next
       ' At this point no course is added yet, so the round handler fired here sees course ID 0.

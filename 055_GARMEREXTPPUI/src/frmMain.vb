@@ -1196,23 +1196,23 @@ Public Class frmMain
     '-----------------------------------------------------
     Private Sub mnuTournamentPreferencesInternet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTournamentPreferencesInternet.Click
 
-        Dim sConnection As String = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.ConnectionMethod)
-        Dim sDUN As String = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.ConnectionDUN)
+        Dim sConnection As String = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetConnectionMethod)
+        Dim sDUN As String = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetDUNConnection)
         Dim eConnect As GARMEREXConnectionMethod
         Try
             ' An empty or unknown stored value makes Enum.Parse throw, and the connection method
             ' falls back to Modem.
             eConnect = CType(System.Enum.Parse(GetType(GARMEREXConnectionMethod), sConnection), GARMEREXConnectionMethod)
         Catch ex As Exception
-            eConnect = GARMEREXConnectionMethod.Modem
+            eConnect = GARMEREXConnectionMethod.DUN
         End Try
 
         Dim setupConnection As frmSetupConnection = New frmSetupConnection(eConnect, sDUN)
         ' Preferences are saved only when the dialog returns OK. Cancel leaves the stored values
         ' unchanged.
         If GARMEREX.Infrastructure.Utilities.Forms.SetupModalDialog(setupConnection, False, Me) = DialogResult.OK Then
-            TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.ConnectionMethod) = setupConnection.ConnectMethod.ToString()
-            TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.ConnectionDUN) = setupConnection.DUNConnection
+            TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetConnectionMethod) = setupConnection.ConnectMethod.ToString()
+            TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetDUNConnection) = setupConnection.DUNConnection
         End If
         setupConnection.Close()
         setupConnection.Dispose()
@@ -1244,15 +1244,15 @@ Public Class frmMain
     '--------------------------------------------------
     Private Sub mnuReportImportWeb_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuReportImportWeb.Click
 
-        Dim sConnection As String = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.ConnectionMethod)
-        Dim sDUN As String = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.ConnectionDUN)
+        Dim sConnection As String = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetConnectionMethod)
+        Dim sDUN As String = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetDUNConnection)
         Dim eConnect As GARMEREXConnectionMethod
         Try
             ' Same Modem fallback as the connection preference dialog when the stored method does
             ' not parse.
             eConnect = CType(System.Enum.Parse(GetType(GARMEREXConnectionMethod), sConnection), GARMEREXConnectionMethod)
         Catch ex As Exception
-            eConnect = GARMEREXConnectionMethod.Modem
+            eConnect = GARMEREXConnectionMethod.DUN
         End Try
         Dim clubNumber As CClubNumber = g_objTPP.ClubNumber()
         g_objTPPRE.ReportEngine.ImportWebReports(clubNumber.AssociationNumber1, clubNumber.ClubNumber1, clubNumber.Password, eConnect, sDUN)

@@ -246,7 +246,7 @@ Public Class frmMatchPlayoffHoles
 	Private Function GetMatchGroupRound() As BusinessLayer.CMatchGroupRound
 		If cboRound.SelectedIndex >= 0 Then
 			Dim i As Integer = System.Convert.ToInt32(cboRound.Value)
-			Return m_objMatchGroupRounds.Find(i, BusinessLayer.TPPMatchGroupRoundFind.byMatchGroupRoundID)
+			Return m_objMatchGroupRounds.Find(i, BusinessLayer.TPPMatchGroupRoundFind.ID)
 		Else
 			Return Nothing
 		End If

@@ -107,7 +107,7 @@ Partial Class frmMatchQualifyingScore
         Me.gsFlight.AutoResize = True
         Me.gsFlight.ButtonStyle = System.Windows.Forms.FlatStyle.Flat
         Me.gsFlight.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.gsFlight.KeyActionEnter = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionKeyActionEnter.MoveSelection
+        Me.gsFlight.KeyActionEnter = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionKeyActionEnter.MoveToSelected
         Me.gsFlight.Location = New System.Drawing.Point(4, 48)
         Me.gsFlight.Name = "gsFlight"
         Me.gsFlight.Redraw = True

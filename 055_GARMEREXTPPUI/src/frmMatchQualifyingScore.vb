@@ -76,7 +76,7 @@ Public Class frmMatchQualifyingScore
         ' there is none, which makes LoadedOK false.
         For Each oRound In m_objRounds
             Select Case oRound.RoundType
-                Case TPPRoundTypes.MatchPlay, TPPRoundTypes.MatchPlayDoubleElim, TPPRoundTypes.MatchPlayRR
+                Case TPPRoundTypes.Match, TPPRoundTypes.MatchPlayDoubleElim, TPPRoundTypes.RoundRobin
                     m_nFirstRound = oRound.Round
                     Exit For
             End Select

@@ -124,7 +124,7 @@ Public Class frmOpenTournament
 
     With grdTournament
 
-      nTournamentID = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalIntegerPreferences.LastOpenedTournamentID)
+      nTournamentID = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalIntegerPreferences.LastTournamentID)
 
       'Get an array of open tournaments
       objTPPTournaments = g_objTPP.Tournaments

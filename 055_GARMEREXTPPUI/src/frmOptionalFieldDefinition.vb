@@ -62,16 +62,16 @@ Public Class frmOptionalFieldDefinition
         Select Case nValue
 
             Case 1
-                ePreferenceBooleanEnum = TPPGlobalBooleanPreferences.OptionalField1On
+                ePreferenceBooleanEnum = TPPGlobalBooleanPreferences.OptionalUse1
 
             Case 2
-                ePreferenceBooleanEnum = TPPGlobalBooleanPreferences.OptionalField2On
+                ePreferenceBooleanEnum = TPPGlobalBooleanPreferences.OptionalUse2
 
             Case 3
-                ePreferenceBooleanEnum = TPPGlobalBooleanPreferences.OptionalField3On
+                ePreferenceBooleanEnum = TPPGlobalBooleanPreferences.OptionalUse3
 
             Case 4
-                ePreferenceBooleanEnum = TPPGlobalBooleanPreferences.OptionalField4On
+                ePreferenceBooleanEnum = TPPGlobalBooleanPreferences.OptionalUse4
 
         End Select
 
@@ -90,16 +90,16 @@ Public Class frmOptionalFieldDefinition
         Select Case nValue
 
             Case 1
-                ePreferenceStringEnum = TPPGlobalStringPreferences.OptionalField1
+                ePreferenceStringEnum = TPPGlobalStringPreferences.OptionalDescription1
 
             Case 2
-                ePreferenceStringEnum = TPPGlobalStringPreferences.OptionalField2
+                ePreferenceStringEnum = TPPGlobalStringPreferences.OptionalDescription2
 
             Case 3
-                ePreferenceStringEnum = TPPGlobalStringPreferences.OptionalField3
+                ePreferenceStringEnum = TPPGlobalStringPreferences.OptionalDescription3
 
             Case 4
-                ePreferenceStringEnum = TPPGlobalStringPreferences.OptionalField4
+                ePreferenceStringEnum = TPPGlobalStringPreferences.OptionalDescription4
 
         End Select
 

@@ -302,9 +302,9 @@ Public Class frmPairingCreateMatch
                     If objMatchGroup Is Nothing Then
                         .Item(nPos, nColUseTBD) = False
                         Select Case m_nMGType
-                            Case BusinessLayer.TPPMatchGroupTypes.LeaguePlay, BusinessLayer.TPPMatchGroupTypes.RoundRobin
+                            Case BusinessLayer.TPPMatchGroupTypes.League, BusinessLayer.TPPMatchGroupTypes.RoundRobin
                                 .Item(nPos, nColDistributionSetup) = GetFirstDistributionName(nFlightID)
-                            Case BusinessLayer.TPPMatchGroupTypes.MatchPlay
+                            Case BusinessLayer.TPPMatchGroupTypes.Match
                                 .Item(nPos, nColConsolationSetup) = BusinessLayer.TPPMatchPlayConsolationMethod.None.ToString
                                 .Item(nPos, nColFinal36) = False
                         End Select
@@ -312,13 +312,13 @@ Public Class frmPairingCreateMatch
                         .Item(nPos, nColUseTBD) = objMatchGroup.UseTBD
                         .Item(nPos, nColLastRoundFinish) = objMatchGroup.LastRoundFinish
                         Select Case m_nMGType
-                            Case BusinessLayer.TPPMatchGroupTypes.LeaguePlay, BusinessLayer.TPPMatchGroupTypes.RoundRobin
+                            Case BusinessLayer.TPPMatchGroupTypes.League, BusinessLayer.TPPMatchGroupTypes.RoundRobin
                                 If objMatchGroup.RoundRobinSetup Is Nothing Then
                                     .Item(nPos, nColDistributionSetup) = GetFirstDistributionName(nFlightID)
                                 Else
                                     .Item(nPos, nColDistributionSetup) = objMatchGroup.RoundRobinSetup.Name
                                 End If
-                            Case BusinessLayer.TPPMatchGroupTypes.MatchPlay
+                            Case BusinessLayer.TPPMatchGroupTypes.Match
                                 .Item(nPos, nColConsolationSetup) = objMatchGroup.ConsolationMethod.ToString
                                 .Item(nPos, nColFinal36) = objMatchGroup.Final36
                         End Select
@@ -425,7 +425,7 @@ Public Class frmPairingCreateMatch
 
             With .Cols(nColTotalSize)
                 .DataType = GetType(System.Int32)
-                .Visible = (m_nMGType = BusinessLayer.TPPMatchGroupTypes.LeaguePlay)
+                .Visible = (m_nMGType = BusinessLayer.TPPMatchGroupTypes.League)
                 .Caption = "Total"
                 .TextAlignFixed = C1.Win.C1FlexGrid.TextAlignEnum.RightCenter
                 .Width = 30
@@ -439,7 +439,7 @@ Public Class frmPairingCreateMatch
             End With
 
             With .Cols(nColByes)
-                .Visible = (m_nMGType = BusinessLayer.TPPMatchGroupTypes.LeaguePlay)
+                .Visible = (m_nMGType = BusinessLayer.TPPMatchGroupTypes.League)
                 .DataType = GetType(System.Int32)
                 .Caption = "Byes"
                 .TextAlignFixed = C1.Win.C1FlexGrid.TextAlignEnum.RightCenter
@@ -450,7 +450,7 @@ Public Class frmPairingCreateMatch
                 .DataType = GetType(System.Boolean)
                 .Caption = "Last Round"
                 .Width = 70
-                .Visible = (Not m_nMGType = BusinessLayer.TPPMatchGroupTypes.LeaguePlay)
+                .Visible = (Not m_nMGType = BusinessLayer.TPPMatchGroupTypes.League)
             End With
 
             With .Cols(nColUseTBD)
@@ -460,14 +460,14 @@ Public Class frmPairingCreateMatch
             End With
 
             With .Cols(nColFinal36)
-                .Visible = (m_nMGType = BusinessLayer.TPPMatchGroupTypes.MatchPlay)
+                .Visible = (m_nMGType = BusinessLayer.TPPMatchGroupTypes.Match)
                 .DataType = GetType(System.Boolean)
                 .Caption = "36 Hole Final"
                 .Width = 80
             End With
 
             With .Cols(nColConsolationSetup)
-                .Visible = (m_nMGType = BusinessLayer.TPPMatchGroupTypes.MatchPlay)
+                .Visible = (m_nMGType = BusinessLayer.TPPMatchGroupTypes.Match)
                 .Caption = "Consolation Setup"
                 .Width = 120
                 .DataType = GetType(System.String)
@@ -479,13 +479,13 @@ Public Class frmPairingCreateMatch
                 Dim objMap As New System.Collections.Specialized.ListDictionary
                 objMap.Add(BusinessLayer.TPPMatchPlayConsolationMethod.None.ToString, "None")
                 objMap.Add(BusinessLayer.TPPMatchPlayConsolationMethod.FirstRound.ToString, "First Round")
-                objMap.Add(BusinessLayer.TPPMatchPlayConsolationMethod.Final3rdPlace.ToString, "3rd Place Match")
+                objMap.Add(BusinessLayer.TPPMatchPlayConsolationMethod.ThirdPlaceMatch.ToString, "3rd Place Match")
                 .DataMap = objMap
 
             End With
 
             With .Cols(nColDistributionSetup)
-                .Visible = (m_nMGType = BusinessLayer.TPPMatchGroupTypes.RoundRobin OrElse m_nMGType = BusinessLayer.TPPMatchGroupTypes.LeaguePlay)
+                .Visible = (m_nMGType = BusinessLayer.TPPMatchGroupTypes.RoundRobin OrElse m_nMGType = BusinessLayer.TPPMatchGroupTypes.League)
                 .Caption = "Distribution"
                 .Width = 200
                 .DataType = GetType(System.String)
@@ -507,7 +507,7 @@ Public Class frmPairingCreateMatch
     Private Function FlightSetupDistribution(ByVal nFlightID As Integer) As BusinessLayer.CRoundRobinSetup
 
         Select Case m_nMGType
-            Case BusinessLayer.TPPMatchGroupTypes.RoundRobin, BusinessLayer.TPPMatchGroupTypes.LeaguePlay
+            Case BusinessLayer.TPPMatchGroupTypes.RoundRobin, BusinessLayer.TPPMatchGroupTypes.League
                 Const nCol As Integer = GARMEREXGridFlightSetup.DistributionSetup
                 Dim nRow As Integer = grdFlightConfigure.FindRow(nFlightID.ToString, grdFlightConfigure.Rows.Fixed, GARMEREXGridFlightSetup.FlightID, False, True, False)
                 If nRow > -1 Then
@@ -525,7 +525,7 @@ Public Class frmPairingCreateMatch
     ''' </summary>
     Private Function FlightSetupConsolation(ByVal nFlightID As Integer) As BusinessLayer.TPPMatchPlayConsolationMethod
 
-        If m_nMGType = BusinessLayer.TPPMatchGroupTypes.MatchPlay Then
+        If m_nMGType = BusinessLayer.TPPMatchGroupTypes.Match Then
             Const nCol As Integer = GARMEREXGridFlightSetup.ConsolationSetup
             Dim nRow As Integer = grdFlightConfigure.FindRow(nFlightID.ToString, grdFlightConfigure.Rows.Fixed, GARMEREXGridFlightSetup.FlightID, False, True, False)
             If nRow > -1 Then
@@ -540,7 +540,7 @@ Public Class frmPairingCreateMatch
     ''' </summary>
     Private Function FlightSetupLastRound(ByVal nFlightID As Integer) As Boolean
 
-        If Not m_nMGType = BusinessLayer.TPPMatchGroupTypes.LeaguePlay Then
+        If Not m_nMGType = BusinessLayer.TPPMatchGroupTypes.League Then
             Const nCol As Integer = GARMEREXGridFlightSetup.LastRoundFinish
             Dim nRow As Integer = grdFlightConfigure.FindRow(nFlightID.ToString, grdFlightConfigure.Rows.Fixed, GARMEREXGridFlightSetup.FlightID, False, True, False)
             If nRow > -1 Then
@@ -555,7 +555,7 @@ Public Class frmPairingCreateMatch
     ''' </summary>
     Private Function FlightSetupByes(ByVal nFlightID As Integer) As Integer
 
-        If m_nMGType = BusinessLayer.TPPMatchGroupTypes.LeaguePlay Then
+        If m_nMGType = BusinessLayer.TPPMatchGroupTypes.League Then
             Const nCol As Integer = GARMEREXGridFlightSetup.Byes
             Dim nRow As Integer = grdFlightConfigure.FindRow(nFlightID.ToString, grdFlightConfigure.Rows.Fixed, GARMEREXGridFlightSetup.FlightID, False, True, False)
             If nRow > -1 Then
@@ -567,7 +567,7 @@ Public Class frmPairingCreateMatch
 
     Private Function FlightSetupTotalSize(ByVal nFlightID As Integer) As Integer
 
-        If m_nMGType = BusinessLayer.TPPMatchGroupTypes.LeaguePlay Then
+        If m_nMGType = BusinessLayer.TPPMatchGroupTypes.League Then
             Const nCol As Integer = GARMEREXGridFlightSetup.TotalSize
             Dim nRow As Integer = grdFlightConfigure.FindRow(nFlightID.ToString, grdFlightConfigure.Rows.Fixed, GARMEREXGridFlightSetup.FlightID, False, True, False)
             If nRow > -1 Then
@@ -579,7 +579,7 @@ Public Class frmPairingCreateMatch
 
     Private Function FlightSetupFinal36(ByVal nFlightID As Integer) As Boolean
 
-        If m_nMGType = BusinessLayer.TPPMatchGroupTypes.MatchPlay Then
+        If m_nMGType = BusinessLayer.TPPMatchGroupTypes.Match Then
             Const nCol As Integer = GARMEREXGridFlightSetup.Final36
             Dim nRow As Integer = grdFlightConfigure.FindRow(nFlightID.ToString, grdFlightConfigure.Rows.Fixed, GARMEREXGridFlightSetup.FlightID, False, True, False)
             If nRow > -1 Then
@@ -670,12 +670,12 @@ Public Class frmPairingCreateMatch
             .Items.Clear()
 
             If b9 Then
-                .AddItem("Assigned Tee", BusinessLayer.TPPPairingWaveTee.First.ToString)
+                .AddItem("Assigned Tee", BusinessLayer.TPPPairingWaveTee.Tee1.ToString)
             Else
-                .AddItem("1st", BusinessLayer.TPPPairingWaveTee.First.ToString)
-                .AddItem("10th", BusinessLayer.TPPPairingWaveTee.Tenth.ToString)
-                .AddItem("1st/10th", BusinessLayer.TPPPairingWaveTee.FirstTenth.ToString)
-                .AddItem("10th/1st", BusinessLayer.TPPPairingWaveTee.TenthFirst.ToString)
+                .AddItem("1st", BusinessLayer.TPPPairingWaveTee.Tee1.ToString)
+                .AddItem("10th", BusinessLayer.TPPPairingWaveTee.Tee10.ToString)
+                .AddItem("1st/10th", BusinessLayer.TPPPairingWaveTee.Tee1_10.ToString)
+                .AddItem("10th/1st", BusinessLayer.TPPPairingWaveTee.Tee10_1.ToString)
             End If
             .AddItem("Shotgun", BusinessLayer.TPPPairingWaveTee.Shotgun.ToString)
 
@@ -806,7 +806,7 @@ Public Class frmPairingCreateMatch
         If nMembers = 0 Then
             ' An empty flight needs no rounds, except in match play with maximum bracket size,
             ' where the bracket is fixed by the rounds available.
-            If Not m_nMGType = BusinessLayer.TPPMatchGroupTypes.MatchPlay OrElse Not chkAllRounds.Checked Then
+            If Not m_nMGType = BusinessLayer.TPPMatchGroupTypes.Match OrElse Not chkAllRounds.Checked Then
                 Return 0
             End If
         End If
@@ -817,14 +817,14 @@ Public Class frmPairingCreateMatch
                     nMembers += 1
                 End If
                 Return nMembers - 1
-            Case BusinessLayer.TPPMatchGroupTypes.MatchPlay
+            Case BusinessLayer.TPPMatchGroupTypes.Match
                 If chkAllRounds.Checked Then
                     ' For example, 7 tournament rounds with the first match round at index 2 give
                     ' 5.
                     Return m_objRounds.Count - m_nFirstRound
                 End If
                 Return System.Convert.ToInt32(Math.Ceiling(Math.Log(nMembers) / Math.Log(2)))
-            Case BusinessLayer.TPPMatchGroupTypes.LeaguePlay
+            Case BusinessLayer.TPPMatchGroupTypes.League
                 Return m_objRounds.Count - m_nFirstRound
         End Select
 
@@ -877,7 +877,7 @@ Public Class frmPairingCreateMatch
                             ' last-round finish it plays rounds 4 and 5.
                             nRoundCount -= 1
                             bPlays = (nRound >= m_nRoundCount - nRoundCount + 1)
-                        Case BusinessLayer.TPPMatchPlayConsolationMethod.Final3rdPlace
+                        Case BusinessLayer.TPPMatchPlayConsolationMethod.ThirdPlaceMatch
                             bPlays = (nRound = m_nRoundCount)
                     End Select
                 Else
@@ -890,7 +890,7 @@ Public Class frmPairingCreateMatch
                             ' Without a last-round finish, the first-round consolation runs from
                             ' round 2 up to the flight's last round.
                             bPlays = (nRound <= nRoundCount AndAlso nRound >= 2)
-                        Case BusinessLayer.TPPMatchPlayConsolationMethod.Final3rdPlace
+                        Case BusinessLayer.TPPMatchPlayConsolationMethod.ThirdPlaceMatch
                             bPlays = (nRound = nRoundCount)
                     End Select
                 Else
@@ -932,11 +932,11 @@ Public Class frmPairingCreateMatch
                 Dim objConsolation As BusinessLayer.CMatchGroup
                 objConsolation = FindMatchGroup(objFlightInfo.Flight.FlightID, BusinessLayer.TPPMatchGroupTypes.Consolation)
                 Dim objMatchPlay As BusinessLayer.CMatchGroup
-                objMatchPlay = FindMatchGroup(objFlightInfo.Flight.FlightID, BusinessLayer.TPPMatchGroupTypes.MatchPlay)
+                objMatchPlay = FindMatchGroup(objFlightInfo.Flight.FlightID, BusinessLayer.TPPMatchGroupTypes.Match)
                 Select Case objMatchPlay.ConsolationMethod
                     Case BusinessLayer.TPPMatchPlayConsolationMethod.FirstRound
                         objMatchgroupRound = objConsolation.Rounds(objFlightInfo.Round)
-                    Case BusinessLayer.TPPMatchPlayConsolationMethod.Final3rdPlace
+                    Case BusinessLayer.TPPMatchPlayConsolationMethod.ThirdPlaceMatch
                         objMatchgroupRound = objConsolation.Rounds(objFlightInfo.Round)
                     Case BusinessLayer.TPPMatchPlayConsolationMethod.None
                         objMatchgroupRound = objConsolation.Rounds(objFlightInfo.Round)
@@ -1019,7 +1019,7 @@ Public Class frmPairingCreateMatch
                     ' No pairing is built for a round whose course ID is 0.
                     If objCourseSide.TournamentCourseID > 0 Then
                         Dim objCourse As BusinessLayer.CTournamentCourse
-                        objCourse = m_objCourses.Find(objCourseSide.TournamentCourseID, BusinessLayer.TPPTournamentCourseFind.ByID)
+                        objCourse = m_objCourses.Find(objCourseSide.TournamentCourseID, BusinessLayer.TPPTournamentCourseFind.ID)
                         Dim objPairing As BusinessLayer.CPairing
                         Dim objFlightItem As BusinessLayer.CFlightListItem
 
@@ -1137,7 +1137,7 @@ Public Class frmPairingCreateMatch
 
                     'parameters unique to irregular match types
                     Select Case m_nMGType
-                        Case BusinessLayer.TPPMatchGroupTypes.RoundRobin, BusinessLayer.TPPMatchGroupTypes.LeaguePlay
+                        Case BusinessLayer.TPPMatchGroupTypes.RoundRobin, BusinessLayer.TPPMatchGroupTypes.League
                             objFlightGroupRoundRobinSetup = FlightSetupDistribution(nFlightID)
                             nConsolationMethod = BusinessLayer.TPPMatchPlayConsolationMethod.None
                             bFinal36 = False
@@ -1146,7 +1146,7 @@ Public Class frmPairingCreateMatch
                             Else
                                 nByes = FlightSetupByes(nFlightID)
                             End If
-                        Case BusinessLayer.TPPMatchGroupTypes.MatchPlay
+                        Case BusinessLayer.TPPMatchGroupTypes.Match
                             nConsolationMethod = FlightSetupConsolation(nFlightID)
                             bFinal36 = FlightSetupFinal36(nFlightID)
                             objFlightGroupRoundRobinSetup = Nothing
@@ -1158,7 +1158,7 @@ Public Class frmPairingCreateMatch
                     'Supports weekly matchplay and round robins
                     '*******************************
                     nRoundCount2 = m_objRounds.Count - m_nFirstRound
-                    If m_nMGType = BusinessLayer.TPPMatchGroupTypes.MatchPlay AndAlso chkAllRounds.Checked Then
+                    If m_nMGType = BusinessLayer.TPPMatchGroupTypes.Match AndAlso chkAllRounds.Checked Then
                         ' Under maximum bracket size the bracket is 2 to the power of the rounds
                         ' available, so 5 rounds give 32 slots. A size of 0 is passed in every
                         ' other case.
@@ -1173,9 +1173,9 @@ Public Class frmPairingCreateMatch
                     Else
                         With objMatchGroup
                             Select Case m_nMGType
-                                Case BusinessLayer.TPPMatchGroupTypes.RoundRobin, BusinessLayer.TPPMatchGroupTypes.LeaguePlay
+                                Case BusinessLayer.TPPMatchGroupTypes.RoundRobin, BusinessLayer.TPPMatchGroupTypes.League
                                     .RoundRobinSetup = objFlightGroupRoundRobinSetup
-                                Case BusinessLayer.TPPMatchGroupTypes.MatchPlay
+                                Case BusinessLayer.TPPMatchGroupTypes.Match
                                     .ConsolationMethod = nConsolationMethod
                                     .Final36 = bFinal36
                             End Select
@@ -1236,9 +1236,9 @@ Public Class frmPairingCreateMatch
                 Select Case m_nMGType
                     Case BusinessLayer.TPPMatchGroupTypes.RoundRobin
                         .Append(" round robin")
-                    Case BusinessLayer.TPPMatchGroupTypes.MatchPlay
+                    Case BusinessLayer.TPPMatchGroupTypes.Match
                         .Append(" match play")
-                    Case BusinessLayer.TPPMatchGroupTypes.LeaguePlay
+                    Case BusinessLayer.TPPMatchGroupTypes.League
                         .Append(" league play")
                 End Select
                 .Append(" rounds available.  Please use Tournament Basic Setup to add more rounds.")
@@ -1249,7 +1249,7 @@ Public Class frmPairingCreateMatch
 
         Dim bOK As Boolean = True
 
-        If Not (m_nMGType = BusinessLayer.TPPMatchGroupTypes.MatchPlay AndAlso chkAllRounds.Checked) Then
+        If Not (m_nMGType = BusinessLayer.TPPMatchGroupTypes.Match AndAlso chkAllRounds.Checked) Then
             Dim nPos As Integer
             Dim nFlightID As Integer
             For nPos = 0 To gsFlight.Selected.Count - 1
@@ -1272,7 +1272,7 @@ Public Class frmPairingCreateMatch
                 Dim objRound As BusinessLayer.CTournamentRound
                 objRound = m_objRounds.Item(nPos)
                 Dim nCourse As Integer = -1
-                Dim bSideAFront As Boolean = (objRound.RoundLength = Infrastructure.TPPRoundLengths.NineHoles)
+                Dim bSideAFront As Boolean = (objRound.RoundLength = Infrastructure.TPPRoundLengths.Holes9)
 
 
                 Dim nFlight As Integer
@@ -1321,7 +1321,7 @@ Public Class frmPairingCreateMatch
 
                     'Do not let User create round robin, A,B,C,etc..,(no side indicated) flights having members on bich sides of the same course in the same round
                     If bOK Then
-                        If bSideAFront AndAlso objCourseSide.Side = GARMEREX.TPP.Infrastructure.TPPSide.None Then
+                        If bSideAFront AndAlso objCourseSide.Side = GARMEREX.TPP.Infrastructure.TPPSide.Side18 Then
                             Dim sbMessage As New System.Text.StringBuilder
                             With sbMessage
                                 Dim objFlight As BusinessLayer.CFlight = m_objFlights.Find(nFlightID)
@@ -1433,7 +1433,7 @@ Public Class frmPairingCreateMatch
                     ' round's tee course and side for the tournament gender are used.
                     If objCourseSide.TournamentCourseID = 0 AndAlso nMembers = 0 Then
                         Select Case modGlobals.g_objTournament.Gender
-                            Case GARMEREX.TPP.Infrastructure.TPPGender.Women
+                            Case GARMEREX.TPP.Infrastructure.TPPGender.Female
                                 objCourseSide.TournamentCourseID = objRound.TeeWomen.TournamentCourse.TournamentCourseID
                                 objCourseSide.Side = objRound.SideWomen
                             Case Else
@@ -1585,14 +1585,14 @@ Public Class frmPairingCreateMatch
         ' round of another type comes before it, and only then is chkQS shown.
         For Each objRound In m_objRounds
             Select Case objRound.RoundType
-                Case BusinessLayer.TPPRoundTypes.RoundRobin, BusinessLayer.TPPRoundTypes.MatchPlay, BusinessLayer.TPPRoundTypes.LeaguePlay
+                Case BusinessLayer.TPPRoundTypes.RoundRobin, BusinessLayer.TPPRoundTypes.Match, BusinessLayer.TPPRoundTypes.League
                     m_bLoaded = True
                     m_nFirstRound = nPos
                     Select Case objRound.RoundType
-                        Case BusinessLayer.TPPRoundTypes.LeaguePlay
-                            m_nMGType = BusinessLayer.TPPMatchGroupTypes.LeaguePlay
-                        Case BusinessLayer.TPPRoundTypes.MatchPlay
-                            m_nMGType = BusinessLayer.TPPMatchGroupTypes.MatchPlay
+                        Case BusinessLayer.TPPRoundTypes.League
+                            m_nMGType = BusinessLayer.TPPMatchGroupTypes.League
+                        Case BusinessLayer.TPPRoundTypes.Match
+                            m_nMGType = BusinessLayer.TPPMatchGroupTypes.Match
                         Case BusinessLayer.TPPRoundTypes.RoundRobin
                             m_nMGType = BusinessLayer.TPPMatchGroupTypes.RoundRobin
                     End Select
@@ -1606,7 +1606,7 @@ Public Class frmPairingCreateMatch
         'ONE TIME REASSIGN TEES WARNING FOR MG/RR/LP PAIRINGS
         '***********************
         Select Case m_nMGType
-            Case BusinessLayer.TPPMatchGroupTypes.RoundRobin, BusinessLayer.TPPMatchGroupTypes.LeaguePlay
+            Case BusinessLayer.TPPMatchGroupTypes.RoundRobin, BusinessLayer.TPPMatchGroupTypes.League
 
                 Dim objPref As New GARMEREX.TPP.Infrastructure.TPPPreferences( _
                                         modGlobals.g_objTournament.TournamentID, _
@@ -1677,14 +1677,14 @@ Public Class frmPairingCreateMatch
             End If
 
             'Rotate shotgun holes
-            Me.chkRotate.Visible = Not m_nMGType = BusinessLayer.TPPMatchGroupTypes.MatchPlay
-            If m_nMGType = BusinessLayer.TPPMatchGroupTypes.MatchPlay Then
+            Me.chkRotate.Visible = Not m_nMGType = BusinessLayer.TPPMatchGroupTypes.Match
+            If m_nMGType = BusinessLayer.TPPMatchGroupTypes.Match Then
                 Me.chkRotate.Checked = False
             End If
 
             'Use all rounds
-            Me.chkAllRounds.Visible = m_nMGType = BusinessLayer.TPPMatchGroupTypes.MatchPlay
-            If Not m_nMGType = BusinessLayer.TPPMatchGroupTypes.MatchPlay Then
+            Me.chkAllRounds.Visible = m_nMGType = BusinessLayer.TPPMatchGroupTypes.Match
+            If Not m_nMGType = BusinessLayer.TPPMatchGroupTypes.Match Then
                 Me.chkAllRounds.Checked = False
             Else
                 Me.chkAllRounds.Checked = MatchGroupUseAllRounds(False)
@@ -1707,7 +1707,7 @@ Public Class frmPairingCreateMatch
             '
             ' ALL OTHER GROUP TYPES HAVE FLIGHT GROUPS AFTER INITIAL PAIRINGS
             '*******************************
-            If Not LoadedOK() AndAlso m_bLoaded AndAlso m_nMGType = BusinessLayer.TPPMatchGroupTypes.MatchPlay Then
+            If Not LoadedOK() AndAlso m_bLoaded AndAlso m_nMGType = BusinessLayer.TPPMatchGroupTypes.Match Then
                 Dim objForm As New frmPairingCreateMatchFlight
                 If modTPPFunctions.SetupModalDialog(objForm, True) = DialogResult.OK Then
                     PopulateFlightGroups()
@@ -1719,7 +1719,7 @@ Public Class frmPairingCreateMatch
             'DONE INSTANTIATING NEW FORM
             If LoadedOK() Then
                 m_objMatchGroups = modGlobals.g_objTournament.MatchGroups
-                If Not m_nMGType = BusinessLayer.TPPMatchGroupTypes.MatchPlay Then
+                If Not m_nMGType = BusinessLayer.TPPMatchGroupTypes.Match Then
                     ' Round robin setups are only loaded outside match play. The distribution code
                     ' only runs for round robin and league play.
                     m_objRRSetups = modGlobals.g_objTPP.RoundRobinSetups
@@ -1794,9 +1794,9 @@ Public Class frmPairingCreateMatch
         If objPrevRound Is Nothing Then
             Dim objPref As CPreferencesPairings
             Select Case m_nMGType
-                Case BusinessLayer.TPPMatchGroupTypes.MatchPlay, BusinessLayer.TPPMatchGroupTypes.Consolation
+                Case BusinessLayer.TPPMatchGroupTypes.Match, BusinessLayer.TPPMatchGroupTypes.Consolation
                     objPref = New CPreferencesPairings(CPreferencesPairings.RoundType.Match)
-                Case BusinessLayer.TPPMatchGroupTypes.LeaguePlay
+                Case BusinessLayer.TPPMatchGroupTypes.League
                     objPref = New CPreferencesPairings(CPreferencesPairings.RoundType.LeaguePlay)
                 Case BusinessLayer.TPPMatchGroupTypes.RoundRobin
                     objPref = New CPreferencesPairings(CPreferencesPairings.RoundType.RoundRobin)
@@ -1890,7 +1890,7 @@ Public Class frmPairingCreateMatch
             objFlight2 = GetCourseSideInfo(nFlightID, objTRound.TournamentRoundID)
 
             Select Case m_nMGType
-                Case BusinessLayer.TPPMatchGroupTypes.LeaguePlay, BusinessLayer.TPPMatchGroupTypes.RoundRobin
+                Case BusinessLayer.TPPMatchGroupTypes.League, BusinessLayer.TPPMatchGroupTypes.RoundRobin
                     ' For round robin and league play, members are rounded up to even and halved,
                     ' so 7 members give 4 groups.
                     nGroupCount = nPairingMembers
@@ -1898,13 +1898,13 @@ Public Class frmPairingCreateMatch
                         nGroupCount += 1
                     End If
                     nGroupCount \= 2
-                Case BusinessLayer.TPPMatchGroupTypes.MatchPlay
+                Case BusinessLayer.TPPMatchGroupTypes.Match
                     ' For match play, the bracket is 2 to the power of the flight's round count.
                     ' For example, 12 members need 4 rounds, giving a bracket of 16.
                     nGroupCount = System.Convert.ToInt32(Math.Pow(2, nPairingMembers2))
             End Select
 
-            If m_nMGType = BusinessLayer.TPPMatchGroupTypes.MatchPlay Then
+            If m_nMGType = BusinessLayer.TPPMatchGroupTypes.Match Then
 
                 If objRound.Round = 1 Then
                     If FlightSetupUseTBD(nFlightID) Then
@@ -1936,7 +1936,7 @@ Public Class frmPairingCreateMatch
         Next
 
         With objRound.WavesInfo
-            .NineHoles = (objTRound.RoundLength = Infrastructure.TPPRoundLengths.NineHoles)
+            .NineHoles = (objTRound.RoundLength = Infrastructure.TPPRoundLengths.Holes9)
             .GroupCount = nSideTotal
             .GroupCountFront = nFrontTotal
             .GroupCountBack = nBackTotal
@@ -1984,7 +1984,7 @@ Public Class frmPairingCreateMatch
         Me.Text = String.Format("{0} - {1}", mc_szFormTitle, lblRound.Text)
 
         With objRoundInfo
-            PopulateWaveTeeCombo(objRound.RoundLength = Infrastructure.TPPRoundLengths.NineHoles)
+            PopulateWaveTeeCombo(objRound.RoundLength = Infrastructure.TPPRoundLengths.Holes9)
             cdeDate36.Visible = .Final36
             lblTime36.Visible = .Final36
             If .Final36 Then
@@ -2069,7 +2069,7 @@ Public Class frmPairingCreateMatch
 
                 Dim objRound1 As BusinessLayer.CTournamentRound = m_objRounds(objRoundInfo.Round - 1 + m_nFirstRound)
                 objCourseSide = GetCourseSideInfo(objRoundInfo.MatchGroupRounds(0).Flight.FlightID, objRound1.TournamentRoundID)
-                Dim objCourse As BusinessLayer.CTournamentCourse = m_objCourses.Find(objCourseSide.TournamentCourseID, BusinessLayer.TPPTournamentCourseFind.ByID)
+                Dim objCourse As BusinessLayer.CTournamentCourse = m_objCourses.Find(objCourseSide.TournamentCourseID, BusinessLayer.TPPTournamentCourseFind.ID)
                 objWaveInfo = New CPairingWavesInfo(objRoundInfo.WavesInfo)
                 bOK = modPairingFunctions.PairingWaveShotgunSetup(objRound1, objCourse, objWaveInfo)
             Else
@@ -2164,15 +2164,15 @@ Public Class frmPairingCreateMatch
             Me.pnlButtons.Enabled = False
             If Me.CreateMatchesAndPairings Then
                 MatchGroupQualifyingScore(False) = chkQS.Checked
-                If m_nMGType = BusinessLayer.TPPMatchGroupTypes.MatchPlay Then
+                If m_nMGType = BusinessLayer.TPPMatchGroupTypes.Match Then
                     MatchGroupUseAllRounds(False) = chkAllRounds.Checked
                 End If
                 Select Case m_nMGType
                     Case BusinessLayer.TPPMatchGroupTypes.RoundRobin
                         MessageBox.Show("Round Robin Pairings have been created.", "Tournament Pairing Program", MessageBoxButtons.OK, MessageBoxIcon.Information)
-                    Case BusinessLayer.TPPMatchGroupTypes.LeaguePlay
+                    Case BusinessLayer.TPPMatchGroupTypes.League
                         MessageBox.Show("League Play Pairings have been created.", "Tournament Pairing Program", MessageBoxButtons.OK, MessageBoxIcon.Information)
-                    Case BusinessLayer.TPPMatchGroupTypes.MatchPlay
+                    Case BusinessLayer.TPPMatchGroupTypes.Match
                         MessageBox.Show("Match Play Pairings have been created.", "Tournament Pairing Program", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End Select
                 Me.Close()
@@ -2332,7 +2332,7 @@ Public Class frmPairingCreateMatch
     Private Sub cboTee_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboTee.SelectedIndexChanged
         Dim bState As Boolean
         Select Case GetWaveTee()
-            Case BusinessLayer.TPPPairingWaveTee.TenthFirst, BusinessLayer.TPPPairingWaveTee.FirstTenth
+            Case BusinessLayer.TPPPairingWaveTee.Tee10_1, BusinessLayer.TPPPairingWaveTee.Tee1_10
                 bState = True
                 If Me.cboMethod.SelectedIndex = -1 Then
                     Me.cboMethod.Value = BusinessLayer.TPPPairingWaveMethod.Alternate.ToString
@@ -2377,12 +2377,12 @@ Public Class frmPairingCreateMatch
     ''' Only league play shows the byes column, so only there does editing byes recompute totals.
     ''' </summary>
     Private Sub grdFlightConfigure_AfterEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles grdFlightConfigure.AfterEdit
-        If m_nMGType = BusinessLayer.TPPMatchGroupTypes.LeaguePlay Then
+        If m_nMGType = BusinessLayer.TPPMatchGroupTypes.League Then
             If e.Col = GARMEREXGridFlightSetup.Byes Then
                 grdFlightConfigure_AfterEdit_RowHandler(e.Row)
             End If
         End If
-        If Not m_nMGType = BusinessLayer.TPPMatchGroupTypes.MatchPlay Then
+        If Not m_nMGType = BusinessLayer.TPPMatchGroupTypes.Match Then
             EnableButtons()
         End If
     End Sub

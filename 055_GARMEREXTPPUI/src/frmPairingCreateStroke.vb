@@ -58,7 +58,7 @@ Public Class frmPairingCreateStroke
         m_objFlightGroups = g_objTournament.FlightGroups
         m_objTeamGroups = g_objTournament.TeamGroups
         m_objRounds = g_objTournament.Rounds()
-        cboRound.PopulateRounds(CType(g_objTournament, GARMEREX.TPP.BusinessLayer.CTournament), CType(m_objRounds, GARMEREX.TPP.BusinessLayer.CTournamentRounds), True, False, False, False, TPPScoringExists.DoesNotMatter, Nothing, False, True)
+        cboRound.PopulateRounds(CType(g_objTournament, GARMEREX.TPP.BusinessLayer.CTournament), CType(m_objRounds, GARMEREX.TPP.BusinessLayer.CTournamentRounds), True, False, False, False, TPPScoringExists.AllRounds, Nothing, False, True)
         If LoadedOK() Then
 
             With cboCourse
@@ -94,11 +94,11 @@ Public Class frmPairingCreateStroke
             End With
 
             With cboPairBy
-                .AddItem("Players", GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Player.ToString)
+                .AddItem("Players", GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Players.ToString)
                 ' With team groups defined, the dialog defaults to pairing by teams; selecting
                 ' index 1 fires the pair-by handler.
                 If m_objTeamGroups.Count > 0 Then
-                    .AddItem("Teams", GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Team.ToString)
+                    .AddItem("Teams", GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Teams.ToString)
                     .SelectedIndex = 1
                 Else
                     'If no teams are defined within this tournament, then make sure the pair by defaults to 
@@ -240,7 +240,7 @@ SetSelection:
         cboSubMethod.Enabled = bEnabled
 
         ' Randomization applies only to the ABCD match score method.
-        cboRandomization.Enabled = (nSelectedMethod = GARMEREX.TPP.BusinessLayer.TPPPairingMethod.ABCDMatchScore)
+        cboRandomization.Enabled = (nSelectedMethod = GARMEREX.TPP.BusinessLayer.TPPPairingMethod.ABCD)
 
         'Make the manual flight options active and off as default
         cboFlightGroup.Enabled = bEnabled
@@ -270,7 +270,7 @@ SetSelection:
             .BeginUpdate()
             cboSubMethod.BeginUpdate()
 
-            If nPairingType = GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Player Then
+            If nPairingType = GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Players Then
                 Call PopulatePairingMethodCombo(cboMethod, objRound, True, False, False, (m_objTeamGroups.Count > 0), objFlightGroup)
                 Call PopulatePairingMethodCombo(cboSubMethod, objRound, False, True, False, (m_objTeamGroups.Count > 0), objFlightGroup)
             Else
@@ -344,7 +344,7 @@ SetSelection:
 
             ' College size, distribution and seed are restored only for College pairings;
             ' otherwise those combos keep whatever they hold.
-            If objPairing.Method() = GARMEREX.TPP.BusinessLayer.TPPPairingMethod.College Then
+            If objPairing.Method() = GARMEREX.TPP.BusinessLayer.TPPPairingMethod.Zone Then
                 cboCollegeSize.Value = CType(objPairing.CollegeSize, String)
                 cboCollegeDistribution.Value = objPairing.CollegeDistribution
                 cboSeed.Value = objPairing.CollegeSeed.ToString
@@ -378,7 +378,7 @@ SetSelection:
             'the last one setup by the user.
             If cboRound.SelectedIndex > -1 AndAlso cboCourse.SelectedIndex > -1 Then
                 m_objRound = Me.cboRound.GetRound(CType(Me.m_objRounds, GARMEREX.TPP.BusinessLayer.CTournamentRounds))
-                m_objCourse = m_objCourses.Find(Integer.Parse(Me.cboCourse.Value), GARMEREX.TPP.BusinessLayer.TPPTournamentCourseFind.ByCourseID)
+                m_objCourse = m_objCourses.Find(Integer.Parse(Me.cboCourse.Value), GARMEREX.TPP.BusinessLayer.TPPTournamentCourseFind.CourseID)
                 cdePlayed.Value = m_objRound.DatePlayedBegin
             End If
         End If
@@ -408,7 +408,7 @@ SetSelection:
             .AddItem("Player Seed", GARMEREX.TPP.BusinessLayer.TPPPairingCollegeSeed.PlayerSeed.ToString)
 
             'Is there a team group and is this team pairings
-            If nPairingType = GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Team Then
+            If nPairingType = GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Teams Then
                 bScoredExists = RoundsDoesScoringExist(objTeamGroup, objRound, m_objRounds)
             Else
                 bScoredExists = RoundsDoesScoringExist(Nothing, objRound, m_objRounds)
@@ -417,8 +417,8 @@ SetSelection:
             ' The gross and net seeds are offered only when scoring exists for the round, checked
             ' against the team group for team pairings.
             If bScoredExists Then
-                .AddItem("Sum of Gross Score", GARMEREX.TPP.BusinessLayer.TPPPairingCollegeSeed.AccumulateGross.ToString)
-                .AddItem("Sum of Net Score", GARMEREX.TPP.BusinessLayer.TPPPairingCollegeSeed.AccumulateNet.ToString)
+                .AddItem("Sum of Gross Score", GARMEREX.TPP.BusinessLayer.TPPPairingCollegeSeed.Gross.ToString)
+                .AddItem("Sum of Net Score", GARMEREX.TPP.BusinessLayer.TPPPairingCollegeSeed.Net.ToString)
             End If
 
             If .FindItem(strValue) Is Nothing Then
@@ -445,7 +445,7 @@ SetSelection:
         objTeamGroup = GetTeamGroup()
         ' College options apply only when pairing by players with the College method and a team
         ' group selected.
-        bEnabled = Not objTeamGroup Is Nothing AndAlso GetPairingType() = GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Player AndAlso GetMethod(cboMethod.Value) = GARMEREX.TPP.BusinessLayer.TPPPairingMethod.College
+        bEnabled = Not objTeamGroup Is Nothing AndAlso GetPairingType() = GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Players AndAlso GetMethod(cboMethod.Value) = GARMEREX.TPP.BusinessLayer.TPPPairingMethod.Zone
         nSize = GetPairingSize()
         objFlightGroup = GetFlightGroup()
         objRound = GetRound()
@@ -489,7 +489,7 @@ SetSelection:
         End If
 
         'Set the pairing method combo for the team group used
-        If bEnabled OrElse nPairingType = GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Team Then
+        If bEnabled OrElse nPairingType = GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Teams Then
             Call PopulatePairingMethodCombo(cboSubMethod, objRound, objTeamGroup, False, True, False, objFlightGroup)
         Else
             Call PopulatePairingMethodCombo(cboSubMethod, objRound, False, True, False, (m_objTeamGroups.Count > 0), objFlightGroup)
@@ -568,7 +568,7 @@ SetSelection:
 
         objTeamGroup = GetTeamGroup()
 
-        If GetMethod(cboMethod.Value) = GARMEREX.TPP.BusinessLayer.TPPPairingMethod.College Then
+        If GetMethod(cboMethod.Value) = GARMEREX.TPP.BusinessLayer.TPPPairingMethod.Zone Then
             nTeamSize = objTeamGroup.Size
             nCollegeSize = GetCollegeSize()
 
@@ -622,7 +622,7 @@ SetSelection:
             ' Players pairing lists only player flight groups; team pairing lists only team flight
             ' groups of the selected team group, which must exist. The previous selection survives
             ' when still listed, otherwise it falls back to "<None>".
-            If nPairingType = GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Player Then
+            If nPairingType = GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Players Then
                 For Each objFlightGroup In m_objFlightGroups
                     If objFlightGroup.Players Then
                         .AddItem(objFlightGroup.Name, objFlightGroup.FlightGroupID.ToString)
@@ -660,7 +660,7 @@ SetSelection:
             .AddItem("Ignore Flights", GARMEREX.TPP.BusinessLayer.TPPPairingFlight.Ignore.ToString)
             ' Overlap and individual flighting are offered only once a flight group is chosen.
             If Not objFlightGroup Is Nothing Then
-                .AddItem("Flights with Overlap", GARMEREX.TPP.BusinessLayer.TPPPairingFlight.WithOverlap.ToString)
+                .AddItem("Flights with Overlap", GARMEREX.TPP.BusinessLayer.TPPPairingFlight.Overlap.ToString)
                 .AddItem("Flights without Overlap", GARMEREX.TPP.BusinessLayer.TPPPairingFlight.NoOverlap.ToString)
                 .AddItem("Flight Individually", GARMEREX.TPP.BusinessLayer.TPPPairingFlight.Individually.ToString)
             End If
@@ -679,8 +679,8 @@ SetSelection:
 
         ' The team group picker is shown for team pairing or the College method, the same cases in
         ' which GetTeamGroup returns a group.
-        bEnabled = (GetPairingType = GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Team _
-            OrElse GetMethod(cboMethod.Value) = GARMEREX.TPP.BusinessLayer.TPPPairingMethod.College)
+        bEnabled = (GetPairingType = GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Teams _
+            OrElse GetMethod(cboMethod.Value) = GARMEREX.TPP.BusinessLayer.TPPPairingMethod.Zone)
 
         lblTeamGroup.Visible = bEnabled
         cboTeamGroup.Visible = bEnabled
@@ -706,8 +706,8 @@ SetSelection:
 
         ' Returns Nothing unless teams are paired or the College method is chosen, even when a
         ' team group is selected.
-        If GetPairingType() = GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Team OrElse _
-                GetMethod(cboMethod.Value) = GARMEREX.TPP.BusinessLayer.TPPPairingMethod.College Then
+        If GetPairingType() = GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Teams OrElse _
+                GetMethod(cboMethod.Value) = GARMEREX.TPP.BusinessLayer.TPPPairingMethod.Zone Then
             If cboTeamGroup.SelectedIndex > -1 Then
                 GetTeamGroup = m_objTeamGroups.Find(Integer.Parse(cboTeamGroup.Value))
             End If
@@ -739,7 +739,7 @@ SetSelection:
 
         If cboRound.SelectedIndex > -1 Then
             GetRound = m_objRounds.Find( _
-                Integer.Parse(cboRound.Value), GARMEREX.TPP.BusinessLayer.TPPTournamentRoundFind.ByRoundID)
+                Integer.Parse(cboRound.Value), GARMEREX.TPP.BusinessLayer.TPPTournamentRoundFind.ID)
         Else
         End If
 
@@ -758,7 +758,7 @@ SetSelection:
 
         If cboCourse.SelectedIndex > -1 Then
             GetCourse = m_objCourses.Find(Integer.Parse(cboCourse.Value), _
-                        GARMEREX.TPP.BusinessLayer.TPPTournamentCourseFind.ByCourseID)
+                        GARMEREX.TPP.BusinessLayer.TPPTournamentCourseFind.CourseID)
         Else
         End If
 
@@ -814,7 +814,7 @@ SetSelection:
     Private Function GetCollegeSeed() As GARMEREX.TPP.BusinessLayer.TPPPairingCollegeSeed
 
         If cboSeed.SelectedIndex > -1 Then
-            If GetMethod(cboMethod.Value) = GARMEREX.TPP.BusinessLayer.TPPPairingMethod.College Then
+            If GetMethod(cboMethod.Value) = GARMEREX.TPP.BusinessLayer.TPPPairingMethod.Zone Then
                 GetCollegeSeed = CType([Enum].Parse(GetType(GARMEREX.TPP.BusinessLayer.TPPPairingCollegeSeed), cboSeed.Value), GARMEREX.TPP.BusinessLayer.TPPPairingCollegeSeed)
             Else
                 GetCollegeSeed = GARMEREX.TPP.BusinessLayer.TPPPairingCollegeSeed.PlayerSeed
@@ -851,7 +851,7 @@ SetSelection:
 
             ' Nine-hole rounds allow one wave; longer rounds allow 1 to 8. The previous choice is
             ' kept when it is still listed. A round must be selected.
-            If objRound.RoundLength = GARMEREX.TPP.Infrastructure.TPPRoundLengths.Nine Then
+            If objRound.RoundLength = GARMEREX.TPP.Infrastructure.TPPRoundLengths.Holes9 Then
                 .AddItem("1", "1")
             Else
                 For nWave = 1 To 8
@@ -880,7 +880,7 @@ SetSelection:
     ''' nSide lets nine-hole rounds count front and back groups separately; the dialog display
     ''' always uses the whole round.
     ''' </summary>
-    Private Function GroupCount(Optional ByVal nSide As GARMEREX.TPP.Infrastructure.TPPSide = GARMEREX.TPP.Infrastructure.TPPSide.Whole) As Integer
+    Private Function GroupCount(Optional ByVal nSide As GARMEREX.TPP.Infrastructure.TPPSide = GARMEREX.TPP.Infrastructure.TPPSide.Side18) As Integer
         'This function returns the number of groups that would be created based on the current
         'setting in the dialog box.
 
@@ -939,7 +939,7 @@ SetSelection:
 
     End Function
 
-    Private Function SetGroupCount(Optional ByVal nSide As GARMEREX.TPP.Infrastructure.TPPSide = GARMEREX.TPP.Infrastructure.TPPSide.Whole) As Boolean
+    Private Function SetGroupCount(Optional ByVal nSide As GARMEREX.TPP.Infrastructure.TPPSide = GARMEREX.TPP.Infrastructure.TPPSide.Side18) As Boolean
         Dim nCount As Integer
 
         nCount = GroupCount(nSide)
@@ -978,12 +978,12 @@ SetSelection:
             ByVal nCollegeSeed As GARMEREX.TPP.BusinessLayer.TPPPairingCollegeSeed) As Boolean
         'Check the method and sub method to see if groups scoring is required
         'for creating the pairings.
-        If nMethod = GARMEREX.TPP.BusinessLayer.TPPPairingMethod.AverageNet OrElse _
-                nMethod = GARMEREX.TPP.BusinessLayer.TPPPairingMethod.AverageGross OrElse _
-                nSubMethod = GARMEREX.TPP.BusinessLayer.TPPPairingMethod.AverageGross OrElse _
-                nSubMethod = GARMEREX.TPP.BusinessLayer.TPPPairingMethod.AverageNet OrElse _
-                nCollegeSeed = GARMEREX.TPP.BusinessLayer.TPPPairingCollegeSeed.AccumulateGross OrElse _
-                nCollegeSeed = GARMEREX.TPP.BusinessLayer.TPPPairingCollegeSeed.AccumulateNet Then
+        If nMethod = GARMEREX.TPP.BusinessLayer.TPPPairingMethod.Net OrElse _
+                nMethod = GARMEREX.TPP.BusinessLayer.TPPPairingMethod.Gross OrElse _
+                nSubMethod = GARMEREX.TPP.BusinessLayer.TPPPairingMethod.Gross OrElse _
+                nSubMethod = GARMEREX.TPP.BusinessLayer.TPPPairingMethod.Net OrElse _
+                nCollegeSeed = GARMEREX.TPP.BusinessLayer.TPPPairingCollegeSeed.Gross OrElse _
+                nCollegeSeed = GARMEREX.TPP.BusinessLayer.TPPPairingCollegeSeed.Net Then
             Return True
         End If
     End Function
@@ -1113,7 +1113,7 @@ SetSelection:
 
             ' A nine-hole round only offers one wave, so only the first wave gets front and back
             ' group counts, each computed separately by side.
-            If Not objWaveInfo Is Nothing AndAlso objWaveInfo.Count > 0 AndAlso objRound.RoundLength = GARMEREX.TPP.Infrastructure.TPPRoundLengths.Nine Then
+            If Not objWaveInfo Is Nothing AndAlso objWaveInfo.Count > 0 AndAlso objRound.RoundLength = GARMEREX.TPP.Infrastructure.TPPRoundLengths.Holes9 Then
                 With objWaveInfo(0)
                     .NineHoles = True
                     .GroupCountFront = Me.GroupCount(GARMEREX.TPP.Infrastructure.TPPSide.Front)
@@ -1146,8 +1146,8 @@ SetSelection:
                 Dim objTeamGroupGet As GARMEREX.TPP.BusinessLayer.CTeamGroup
                 ' The team group goes to the scoring options only for team pairings or College;
                 ' individual player pairings pass none.
-                If nType <> GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Player OrElse _
-                        nMethod = GARMEREX.TPP.BusinessLayer.TPPPairingMethod.College Then
+                If nType <> GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Players OrElse _
+                        nMethod = GARMEREX.TPP.BusinessLayer.TPPPairingMethod.Zone Then
                     objTeamGroupGet = objTeamGroup
                 Else
                     objTeamGroupGet = Nothing
@@ -1279,7 +1279,7 @@ SetSelection:
                     objWaves.RemoveAt(objWaves.Count - 1)
                 End While
                 For nWave = 1 To wvInfo.Waves
-                    objPairingWave = objWaves.Find(nWave, GARMEREX.TPP.BusinessLayer.TPPPairingWaveFind.ByWave)
+                    objPairingWave = objWaves.Find(nWave, GARMEREX.TPP.BusinessLayer.TPPPairingWaveFind.Wave)
                     wvInfo.BuildWave(nWave, objWaves, objPairingWave)
                 Next
 
@@ -1462,7 +1462,7 @@ SetSelection:
         If cboMethod.SelectedIndex >= 0 Then
             nMethod = Me.GetMethod(cboMethod.Value)
             ' ABCD match score always pairs with a Random sub method.
-            If nMethod = GARMEREX.TPP.BusinessLayer.TPPPairingMethod.ABCDMatchScore Then
+            If nMethod = GARMEREX.TPP.BusinessLayer.TPPPairingMethod.ABCD Then
                 cboSubMethod.Value = GARMEREX.TPP.BusinessLayer.TPPPairingMethod.Random.ToString
             End If
         End If
@@ -1498,9 +1498,9 @@ SetSelection:
         Call LoadFlightGroups()
         Call SetupPairingMethods()
         Select Case GetPairingType
-            Case GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Player
+            Case GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Players
                 lblSize.Text = "Players per Group:"
-            Case GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Team
+            Case GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Teams
                 lblSize.Text = "Teams per Group:"
         End Select
         ' The labels are realigned because the size label text has just changed length.

@@ -46,11 +46,11 @@ Partial Class frmPairingFlights
         '
         'gsFlight
         '
-        Me.gsFlight.AllowSorting = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionAllowSort.AllowNone
+        Me.gsFlight.AllowSorting = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionAllowSort.None
         Me.gsFlight.AutoResize = True
         Me.gsFlight.ButtonStyle = System.Windows.Forms.FlatStyle.Popup
         Me.gsFlight.Dock = System.Windows.Forms.DockStyle.Bottom
-        Me.gsFlight.KeyActionEnter = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionKeyActionEnter.MoveDown
+        Me.gsFlight.KeyActionEnter = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionKeyActionEnter.None
         Me.gsFlight.Location = New System.Drawing.Point(0, 28)
         Me.gsFlight.Name = "gsFlight"
         Me.gsFlight.Redraw = True

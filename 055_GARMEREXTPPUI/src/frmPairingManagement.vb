@@ -52,13 +52,13 @@ Public Class frmPairingManagement
 
    Protected Overrides Function GetAvailableItem(ByVal nID As Integer) As Object
       Select Case Me.Style
-         Case TPPPairingTypes.PlayerList
+         Case TPPPairingTypes.Players
             Return Me.m_objPlayers.Find(nID, TPPTournamentPlayerFind.ID)
 
-         Case TPPPairingTypes.TeamList
+         Case TPPPairingTypes.Teams
             Return Me.m_objTeams.Find(nID)
 
-         Case TPPPairingTypes.MatchList
+         Case TPPPairingTypes.Match
             Return Me.m_objMatches.Find(nID, TPPMatchFind.ID)
       End Select
 
@@ -119,8 +119,8 @@ Public Class frmPairingManagement
    Private Sub SetupPreferences()
       Me.mnuRCConfirm.Checked = Me.ConfirmationsValue
       Me.mnuRCSort.Checked = Me.ShowStatisticValue
-      m_bSortTimeTee = PreferenceGlobal(TPPGlobalBooleanPreferences.TPPUseSortByTimeTee, False)
-      m_bAutoAdjustTimes = PreferenceGlobal(TPPGlobalBooleanPreferences.TPPPairingAutoAdjustTimes, True)
+      m_bSortTimeTee = PreferenceGlobal(TPPGlobalBooleanPreferences.PairingSortTimeTee, False)
+      m_bAutoAdjustTimes = PreferenceGlobal(TPPGlobalBooleanPreferences.PairingAutoAdjustTimes, True)
       Me.mnuRCAutoAdjust.Checked = m_bAutoAdjustTimes
       Me.mnuRCSortTimeTee.Checked = m_bSortTimeTee
    End Sub
@@ -220,13 +220,13 @@ Public Class frmPairingManagement
       nStyle = m_objPairing.Type
 
       Select Case nStyle
-         Case TPPPairingTypes.PlayerList, TPPPairingTypes.TeamList
+         Case TPPPairingTypes.Players, TPPPairingTypes.Teams
             objUnpairedIDs = m_objPairing.GetUnpairedIDs
             Dim i As Integer
             Dim nID As Integer
             For i = 0 To objUnpairedIDs.Count - 1
                nID = Integer.Parse(objUnpairedIDs(i).ToString)
-               If nStyle = TPPPairingTypes.PlayerList Then
+               If nStyle = TPPPairingTypes.Players Then
                   objPlayer = m_objPlayers.Find(nID, TPPTournamentPlayerFind.ID)
                   If Not (objPlayer Is Nothing) Then
                      objChoices.Add(objPlayer)
@@ -239,7 +239,7 @@ Public Class frmPairingManagement
                End If
             Next
 
-         Case TPPPairingTypes.MatchList
+         Case TPPPairingTypes.Match
 
       End Select
 
@@ -259,17 +259,17 @@ Public Class frmPairingManagement
 
 
       Select Case m_objPairing.Type
-         Case TPPPairingTypes.PlayerList
-            objPlayerRound = m_objPlayerRounds.Find(nID, TPPTournamentPlayerRoundFind.PlayerID)
-            If objPlayerRound.Status = TPPStatus.Withdrawn Then
+         Case TPPPairingTypes.Players
+            objPlayerRound = m_objPlayerRounds.Find(nID, TPPTournamentPlayerRoundFind.TournamentPlayerID)
+            If objPlayerRound.Status = TPPStatus.WD Then
                Me.grdAvailable.Rows(nRow).StyleNew.BackColor = m_nColorInactive
             Else
                Me.grdAvailable.Rows(nRow).StyleNew.BackColor = Me.grdAvailable.Styles.Normal.BackColor
             End If
 
-         Case TPPPairingTypes.TeamList
+         Case TPPPairingTypes.Teams
             objTeamRound = m_objTeamRounds.Find(nID, TPPTeamRoundFind.TeamID)
-            If objTeamRound.Status = TPPStatus.Withdrawn Then
+            If objTeamRound.Status = TPPStatus.WD Then
                Me.grdAvailable.Rows(nRow).StyleNew.BackColor = m_nColorInactive
             Else
                Me.grdAvailable.Rows(nRow).StyleNew.BackColor = Me.grdAvailable.Styles.Normal.BackColor
@@ -311,7 +311,7 @@ Public Class frmPairingManagement
       Select Case m_objPairing.Type
          ' Only the collections for the current pairing type are kept. The others are set to
          ' Nothing, so code for another type cannot reach stale data.
-         Case TPPPairingTypes.PlayerList
+         Case TPPPairingTypes.Players
             ' Clean up...
             m_objTeams = Nothing
             m_objTeamGroup = Nothing
@@ -326,7 +326,7 @@ Public Class frmPairingManagement
 
             PopulatePairingMethodCombo(Me.cboShow, m_objPairing.TournamentRound, False, False, True, False, m_objPairing.FlightGroup)
 
-         Case TPPPairingTypes.TeamList
+         Case TPPPairingTypes.Teams
             m_objPlayers = Nothing
             m_objTeamGroup = m_objPairing.TeamGroup
             m_objTeams = m_objTeamGroup.Teams
@@ -338,7 +338,7 @@ Public Class frmPairingManagement
 
             PopulatePairingMethodCombo(Me.cboShow, m_objPairing.TournamentRound, m_objTeamGroup, False, False, True, m_objPairing.FlightGroup)
 
-         Case TPPPairingTypes.MatchList
+         Case TPPPairingTypes.Match
             m_objPlayers = Nothing
             m_objTeams = Nothing
             m_objTeamGroup = Nothing
@@ -369,17 +369,17 @@ Public Class frmPairingManagement
       End Select
 
       If cboShow.FindItem(nMethod.ToString) Is Nothing Then
-         cboShow.Value = TPP.BusinessLayer.TPPPairingMethod.Score.ToString
+         cboShow.Value = TPP.BusinessLayer.TPPPairingMethod.Gross.ToString
       Else
          cboShow.Value = nMethod.ToString
       End If
 
-      bEnabled = (m_objPairing.Type <> TPPPairingTypes.MatchList)
+      bEnabled = (m_objPairing.Type <> TPPPairingTypes.Match)
 
       Me.cmdRound.Enabled = bEnabled
 
       If Not SetHashTableStatistic(True) Then
-         cboShow.Value = TPPPairingMethod.Score.ToString
+         cboShow.Value = TPPPairingMethod.Gross.ToString
       End If
 
 
@@ -387,7 +387,7 @@ Public Class frmPairingManagement
       PopulateAvailableList()
 
       SetProgressBar("Loading...", 50)
-      m_objWave = m_objPairing.Waves.Find(Me.psSelect.WaveNumber, TPPPairingWaveFind.WaveNumber)
+      m_objWave = m_objPairing.Waves.Find(Me.psSelect.WaveNumber, TPPPairingWaveFind.Wave)
 
       If m_objWave Is Nothing Then
          m_objWave = m_objPairing.Waves(0)
@@ -511,7 +511,7 @@ Public Class frmPairingManagement
       End If
 
       Select Case nTee
-         Case TPPPairingWaveTee.One, TPPPairingWaveTee.Ten
+         Case TPPPairingWaveTee.Tee1, TPPPairingWaveTee.Tee10
             Dim nTeeCheck As Integer
             Dim i As Integer
             Dim j As Integer
@@ -519,7 +519,7 @@ Public Class frmPairingManagement
             Dim nEndItem As Integer
             Dim nStepItem As Integer
 
-            If nTee = TPPPairingWaveTee.One Then
+            If nTee = TPPPairingWaveTee.Tee1 Then
                nTeeCheck = 1
             Else
                nTeeCheck = 10
@@ -577,17 +577,17 @@ Public Class frmPairingManagement
                j += 1
             Next
 
-         Case TPPPairingWaveTee.OneTen, TPPPairingWaveTee.TenOne
+         Case TPPPairingWaveTee.Tee1_10, TPPPairingWaveTee.Tee10_1
             Dim Tee1 As TPPPairingWaveTee
             Dim Tee2 As TPPPairingWaveTee
             Dim nMid As Integer
 
-            If nTee = TPPPairingWaveTee.TenOne Then
-               Tee1 = TPPPairingWaveTee.Ten
-               Tee2 = TPPPairingWaveTee.One
+            If nTee = TPPPairingWaveTee.Tee10_1 Then
+               Tee1 = TPPPairingWaveTee.Tee10
+               Tee2 = TPPPairingWaveTee.Tee1
             Else
-               Tee2 = TPPPairingWaveTee.Ten
-               Tee1 = TPPPairingWaveTee.One
+               Tee2 = TPPPairingWaveTee.Tee10
+               Tee1 = TPPPairingWaveTee.Tee1
             End If
 
             ' On an 18-hole round both tees are used. Sorted by time and tee, rows alternate (step
@@ -684,10 +684,10 @@ Public Class frmPairingManagement
          objCacheItem.Time = m_objWave.StartTime
          Select Case m_nTee
             ' Shotgun and OneTen start at hole 1; Ten and TenOne start at hole 10.
-            Case TPPPairingWaveTee.One, TPPPairingWaveTee.OneTen, TPPPairingWaveTee.Shotgun
+            Case TPPPairingWaveTee.Tee1, TPPPairingWaveTee.Tee1_10, TPPPairingWaveTee.Shotgun
                objCacheItem.Tee = 1
 
-            Case TPPPairingWaveTee.Ten, TPPPairingWaveTee.TenOne
+            Case TPPPairingWaveTee.Tee10, TPPPairingWaveTee.Tee10_1
                objCacheItem.Tee = 10
 
          End Select
@@ -761,7 +761,7 @@ Public Class frmPairingManagement
       sTemp = MyBase.GetItemDisplayName(objItem, bDisplayGrid)
 
       ' In the grid, a player's cart and caddie requests are shown after the name.
-      If bDisplayGrid AndAlso Style = TPP.BusinessLayer.TPPPairingTypes.PlayerList Then
+      If bDisplayGrid AndAlso Style = TPP.BusinessLayer.TPPPairingTypes.Players Then
          objPlayer = CType(objItem, CTournamentPlayer)
 
          Select Case CType(m_objCartHash(objPlayer.TournamentPlayerID), TPPCaddieRequest)
@@ -772,7 +772,7 @@ Public Class frmPairingManagement
                sTemp &= " "
                sTemp &= Chr(mc_nASCIICart)
             ' Both shows the cart mark followed by the caddie mark.
-            Case TPPCaddieRequest.Both
+            Case TPPCaddieRequest.CartCaddie
                sTemp &= " "
                sTemp &= Chr(mc_nASCIICart)
                sTemp &= Chr(mc_nASCIICaddie)
@@ -799,19 +799,19 @@ Public Class frmPairingManagement
          ' supplies its score type, tie-break method, rounds and ranges.
          If Create Then
             Select Case Style
-               Case TPPPairingTypes.PlayerList
+               Case TPPPairingTypes.Players
                   objStats.SetupObject(nStatistic, m_objPlayers, m_objPairing.FlightGroup)
-               Case TPPPairingTypes.TeamList
+               Case TPPPairingTypes.Teams
                   objStats.SetupObject(nStatistic, m_objTeams, m_objTeamGroup, m_objPairing.FlightGroup)
             End Select
 
 
          Else
             Select Case Style
-               Case TPPPairingTypes.PlayerList
+               Case TPPPairingTypes.Players
                   objPairing = m_objPairing
                   objStats.SetupObject(nStatistic, objPairing.ScoreType, objPairing.TieBreakMethod, objPairing.RoundList, objPairing.TieBreakRanges, m_objPlayers, m_objPairing.FlightGroup)
-               Case TPPPairingTypes.TeamList
+               Case TPPPairingTypes.Teams
                   objTeam = m_objPairing
                   objStats.SetupObject(nStatistic, objTeam.ScoreType, objTeam.TieBreakMethod, objTeam.RoundList, objTeam.TieBreakRanges, m_objTeams, m_objTeamGroup, m_objPairing.FlightGroup)
             End Select
@@ -879,7 +879,7 @@ Public Class frmPairingManagement
 
             SetProgressBar(cText, 0)
 
-            If Style <> TPPPairingTypes.MatchList Then
+            If Style <> TPPPairingTypes.Match Then
                nMethod = CGroupStatistics.FromGroupingTypeToPairing(GetShowStatistic)
 
                ' Method is set only when the pairing is first created. Later saves update Size
@@ -993,11 +993,11 @@ Public Class frmPairingManagement
                      objPlayerIDs(nRowUser) = objMembers.ID(nRowUser)
                      ' An ID of -1 marks an empty slot and is stored as is. Only real players get
                      ' their cart and caddie request written back.
-                     If objPlayerIDs(nRowUser) > -1 AndAlso Style = TPPPairingTypes.PlayerList Then
+                     If objPlayerIDs(nRowUser) > -1 AndAlso Style = TPPPairingTypes.Players Then
                         Dim nCaddie As TPPCaddieRequest
                         nCaddie = CType(m_objCartHash(objPlayerIDs(nRowUser)), TPPCaddieRequest)
                         objPlayer = CType(objMembers.Item(nRowUser), CTournamentPlayer)
-                        objRound = m_objPlayerRounds.Find(objPlayer.TournamentPlayerID, TPPTournamentPlayerRoundFind.PlayerID)
+                        objRound = m_objPlayerRounds.Find(objPlayer.TournamentPlayerID, TPPTournamentPlayerRoundFind.TournamentPlayerID)
                         ' The round record is written only when the edited request differs, which
                         ' avoids an update for every member.
                         If objRound.CaddieRequest <> nCaddie Then
@@ -1041,11 +1041,11 @@ Public Class frmPairingManagement
          ' Row count before growing is the index of the new row.
          nRowNew = Me.grdAvailable.Rows.Count
          Select Case Style
-            Case TPPPairingTypes.MatchList
+            Case TPPPairingTypes.Match
                Exit Sub
-            Case TPPPairingTypes.PlayerList
+            Case TPPPairingTypes.Players
                objItem = m_objPlayers.Find(nID, TPPTournamentPlayerFind.ID)
-            Case TPPPairingTypes.TeamList
+            Case TPPPairingTypes.Teams
                objItem = m_objTeams.Find(nID)
          End Select
 
@@ -1100,7 +1100,7 @@ Public Class frmPairingManagement
       Dim bCaddie As Boolean
       Dim bCart As Boolean
 
-      If Style = TPPPairingTypes.PlayerList Then
+      If Style = TPPPairingTypes.Players Then
 
          objCacheItem = Me.Cache(nRow)
 
@@ -1111,20 +1111,20 @@ Public Class frmPairingManagement
          ' so Caddie with cart switched on becomes Both.
          If bChangeCart Then
             bCart = bValue
-            bCaddie = (nCaddieRequest = TPPCaddieRequest.Caddie OrElse nCaddieRequest = TPPCaddieRequest.Both)
+            bCaddie = (nCaddieRequest = TPPCaddieRequest.Caddie OrElse nCaddieRequest = TPPCaddieRequest.CartCaddie)
          Else
             bCaddie = bValue
-            bCart = (nCaddieRequest = TPPCaddieRequest.Cart OrElse nCaddieRequest = TPPCaddieRequest.Both)
+            bCart = (nCaddieRequest = TPPCaddieRequest.Cart OrElse nCaddieRequest = TPPCaddieRequest.CartCaddie)
          End If
          Select Case True
             Case bCart And bCaddie
-               nCaddieRequest = TPPCaddieRequest.Both
+               nCaddieRequest = TPPCaddieRequest.CartCaddie
             Case bCart And Not bCaddie
                nCaddieRequest = TPPCaddieRequest.Cart
             Case Not bCart And bCaddie
                nCaddieRequest = TPPCaddieRequest.Caddie
             Case Else
-               nCaddieRequest = TPPCaddieRequest.Neither
+               nCaddieRequest = TPPCaddieRequest.Walk
          End Select
 
          m_objCartHash(nID) = nCaddieRequest
@@ -1200,7 +1200,7 @@ Public Class frmPairingManagement
 
 
       ' Match lists have no fixed group size and no available list to drag from.
-      bEnabled = (Style <> TPPPairingTypes.MatchList)
+      bEnabled = (Style <> TPPPairingTypes.Match)
 
       Me.lblSize.Enabled = bEnabled
       Me.txtSize.Enabled = bEnabled
@@ -1208,13 +1208,13 @@ Public Class frmPairingManagement
       Me.grdAvailable.Enabled = bEnabled
 
       Select Case Style
-         Case TPPPairingTypes.MatchList
+         Case TPPPairingTypes.Match
             Me.lblSize.Text = "Matches per Group:"
 
-         Case TPPPairingTypes.PlayerList
+         Case TPPPairingTypes.Players
             Me.lblSize.Text = "Players per Group:"
 
-         Case TPPPairingTypes.TeamList
+         Case TPPPairingTypes.Teams
             Me.lblSize.Text = "Teams per Group:"
 
       End Select
@@ -1238,7 +1238,7 @@ Public Class frmPairingManagement
          ' Wave is being changed
          If m_objWave Is Nothing OrElse m_objWave.Wave <> Me.psSelect.WaveNumber Then
             If PromptChanges() Then
-               m_objWave = m_objPairing.Waves.Find(Me.psSelect.WaveNumber, TPPPairingWaveFind.WaveNumber)
+               m_objWave = m_objPairing.Waves.Find(Me.psSelect.WaveNumber, TPPPairingWaveFind.Wave)
                SetupWave()
             Else
                Me.psSelect.WaveNumber = m_objWave.Wave
@@ -1326,7 +1326,7 @@ Public Class frmPairingManagement
       m_bSortTimeTee = Not m_bSortTimeTee
       Me.mnuRCSortTimeTee.Checked = m_bSortTimeTee
       ' Toggles are saved as global preferences, so they carry over to later sessions.
-      PreferenceGlobal(TPPGlobalBooleanPreferences.TPPUseSortByTimeTee, False) = m_bSortTimeTee
+      PreferenceGlobal(TPPGlobalBooleanPreferences.PairingSortTimeTee, False) = m_bSortTimeTee
 
       SortCacheByTeeTime()
       PopulateInfoGrid()
@@ -1335,7 +1335,7 @@ Public Class frmPairingManagement
    Private Sub mnuRCAutoAdjust_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuRCAutoAdjust.Click
       m_bAutoAdjustTimes = Not m_bAutoAdjustTimes
       Me.mnuRCAutoAdjust.Checked = m_bAutoAdjustTimes
-      PreferenceGlobal(TPPGlobalBooleanPreferences.TPPPairingAutoAdjustTimes, False) = m_bAutoAdjustTimes
+      PreferenceGlobal(TPPGlobalBooleanPreferences.PairingAutoAdjustTimes, False) = m_bAutoAdjustTimes
    End Sub
 
    Private Sub mnuRCReassign_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuRCReassign.Click
@@ -1373,7 +1373,7 @@ Public Class frmPairingManagement
 
       ' Cart and caddie items appear only for a player list, on a member column, over an occupied
       ' slot.
-      bValid = (Me.Style = TPPPairingTypes.PlayerList)
+      bValid = (Me.Style = TPPPairingTypes.Players)
 
       If bValid Then
          bValid = Me.grdInfo.Col >= Me.grdInfo.Cols.Fixed
@@ -1395,12 +1395,12 @@ Public Class frmPairingManagement
 
          nCaddieRequest = CType(m_objCartHash(nID), TPPCaddieRequest)
 
-         Me.mnuRCCart.Checked = (nCaddieRequest = TPPCaddieRequest.Cart OrElse nCaddieRequest = TPPCaddieRequest.Both)
-         Me.mnuRCCaddie.Checked = (nCaddieRequest = TPPCaddieRequest.Caddie OrElse nCaddieRequest = TPPCaddieRequest.Both)
+         Me.mnuRCCart.Checked = (nCaddieRequest = TPPCaddieRequest.Cart OrElse nCaddieRequest = TPPCaddieRequest.CartCaddie)
+         Me.mnuRCCaddie.Checked = (nCaddieRequest = TPPCaddieRequest.Caddie OrElse nCaddieRequest = TPPCaddieRequest.CartCaddie)
       End If
 
       ' Match lists hide the items that add, insert, delete or re-time groups.
-      bValid = (Me.Style = TPPPairingTypes.MatchList)
+      bValid = (Me.Style = TPPPairingTypes.Match)
 
       Me.mnuRCAddGroups.Visible = Not bValid
       Me.mnuRCSep1.Visible = Not bValid
@@ -1414,9 +1414,9 @@ Public Class frmPairingManagement
       If Not bValid Then
          Me.mnuRCAddGroups.Text = "Add Pairing Groups for Available "
          Select Case Me.Style
-            Case TPPPairingTypes.PlayerList
+            Case TPPPairingTypes.Players
                Me.mnuRCAddGroups.Text &= "Players"
-            Case TPPPairingTypes.TeamList
+            Case TPPPairingTypes.Teams
                Me.mnuRCAddGroups.Text &= "Teams"
          End Select
       End If

@@ -34,7 +34,7 @@ Public Class frmPairingManagementCopy
         lblSourceRound.Text = RoundDescription(m_objPairingSource.TournamentRound)
         lblSourceCourse.Text = m_objPairingSource.TournamentCourse.CourseObject.FullName
 
-        If m_objPairingSource.FlightMethod = TPPPairingFlight.SpecificFlights Then
+        If m_objPairingSource.FlightMethod = TPPPairingFlight.Individually Then
             Dim objFlights As CPairingFlights = m_objPairingSource.Flights
             Dim strFlights As New StringBuilder
             For Each objFlightListItem As CFlightListItem In objFlights
@@ -51,7 +51,7 @@ Public Class frmPairingManagementCopy
         m_objCourses = g_objTournament.Courses
 
         'This is a slightly different order than OTHER apply to.
-        cboRound.PopulateRounds(g_objTournament, m_objRounds, True, False, False, False, TPPScoringExists.All, Nothing, False, True)
+        cboRound.PopulateRounds(g_objTournament, m_objRounds, True, False, False, False, TPPScoringExists.AllRounds, Nothing, False, True)
         ' The source round is taken out of the list, so the destination can only be a different
         ' round.
         cboRound.RemoveItem(m_objPairingSource.TournamentRound.TournamentRoundID)
@@ -71,7 +71,7 @@ Public Class frmPairingManagementCopy
         If cboCourse.SelectedIndex >= 0 Then
             ' Value holds the TournamentCourseID, because PopulateCourses adds each item with that
             ' ID as its key.
-            objResult = m_objCourses.Find(Convert.ToInt32(cboCourse.Value), TPPTournamentCourseFind.ByTournamentCourseID)
+            objResult = m_objCourses.Find(Convert.ToInt32(cboCourse.Value), TPPTournamentCourseFind.ID)
         End If
         Return objResult
     End Function
@@ -91,17 +91,17 @@ Public Class frmPairingManagementCopy
             End If
             ' Nine-hole rounds count groups for the front nine only. Other rounds use the full
             ' course.
-            If objRound.RoundLength = Infrastructure.TPPRoundLengths.Nine Then
-                eSide = GARMEREX.TPP.Infrastructure.TPPSide.FrontNine
+            If objRound.RoundLength = Infrastructure.TPPRoundLengths.Holes9 Then
+                eSide = GARMEREX.TPP.Infrastructure.TPPSide.Front
             Else
-                eSide = GARMEREX.TPP.Infrastructure.TPPSide.FullCourse
+                eSide = GARMEREX.TPP.Infrastructure.TPPSide.Side18
             End If
             intResult = CPairing.GroupCount(.Type, .Size, eSide, objRound, objCourse, _
                 .Method, .TeamGroup, .FlightMethod, .FlightGroup, Nothing, objFlightIDs, .CollegeDistribution, .CollegeSize)
 
             ' Save only tests this result against zero, so adding a second count for nine-hole
             ' rounds does not change that outcome.
-            If objRound.RoundLength = Infrastructure.TPPRoundLengths.Nine Then
+            If objRound.RoundLength = Infrastructure.TPPRoundLengths.Holes9 Then
                 intResult += CPairing.GroupCount(.Type, .Size, eSide, objRound, objCourse, _
                     .Method, .TeamGroup, .FlightMethod, .FlightGroup, Nothing, objFlightIDs, .CollegeDistribution, .CollegeSize)
             End If
@@ -177,7 +177,7 @@ Public Class frmPairingManagementCopy
 
         'Check if already paired.
         Dim objPairingDestination As CPairing
-        If m_objPairingSource.FlightMethod = TPPPairingFlight.SpecificFlights Then
+        If m_objPairingSource.FlightMethod = TPPPairingFlight.Individually Then
             objPairingDestination = FindPairing(m_objPairings, objRound, objCourse, m_objPairingSource.Flights)
 
         Else
@@ -200,7 +200,7 @@ Public Class frmPairingManagementCopy
         ' until FindPairing returns Nothing. It must use the same FindPairing variant as the check
         ' above. It runs before Add, so the new pairing is never caught by it.
         If Not (objPairingDestination Is Nothing) Then ' Bug 2753
-            If m_objPairingSource.FlightMethod = TPPPairingFlight.SpecificFlights Then
+            If m_objPairingSource.FlightMethod = TPPPairingFlight.Individually Then
                 Do
                     m_objPairings.Remove(objPairingDestination.PairingID)
                     objPairingDestination = FindPairing(m_objPairings, objRound, objCourse, m_objPairingSource.Flights)
@@ -225,7 +225,7 @@ Public Class frmPairingManagementCopy
         With m_objPairingSource 'Add default. (Puts in 1 default wave and group.)
             ' The specific-flights overload takes the flight list. The other overload takes
             ' FlightGroup and FlightMethod instead.
-            If .FlightMethod = TPPPairingFlight.SpecificFlights Then
+            If .FlightMethod = TPPPairingFlight.Individually Then
                 m_objPairingNew = m_objPairings.Add( _
                     .Size, objRound.DatePlayedBegin, .SmallOnTop, objRound, objCourse, .Flights, .Type, .Method, .SubMethod, .SubMethodDistribution, .Sort, _
                     .TeamGroup, .ScoreType, .TieBreakMethod, .ABCDRandomization, _
@@ -272,10 +272,10 @@ Public Class frmPairingManagementCopy
                                 ' A member is left out if it has no player ID, has no player round
                                 ' in the destination round, or plays a different course. The group
                                 ' is still created, so it can end up empty.
-                                If m_objPairingSource.Type = TPPPairingTypes.Individual Then
+                                If m_objPairingSource.Type = TPPPairingTypes.Players Then
                                     If objMember.TournamentPlayerID > 0 Then
                                         'Find TPR in this round for this player on this course.
-                                        objPlayerRound = objPlayerRounds.Find(objMember.TournamentPlayerID, TPPTournamentPlayerRoundFind.ByTournamentPlayerID)
+                                        objPlayerRound = objPlayerRounds.Find(objMember.TournamentPlayerID, TPPTournamentPlayerRoundFind.TournamentPlayerID)
                                         If Not objPlayerRound Is Nothing Then
                                             ' The course is matched through the tee assigned to
                                             ' the player's round, not through the pairing.
@@ -290,7 +290,7 @@ Public Class frmPairingManagementCopy
                                         objTeamMembers = objMember.Team.Members
                                         For Each objTeamMember In objTeamMembers
                                             If Not objTeamMember.Member Is Nothing Then
-                                                objPlayerRoundTemp = objPlayerRounds.Find(objTeamMember.Member.TournamentPlayerID, TPPTournamentPlayerRoundFind.ByTournamentPlayerID)
+                                                objPlayerRoundTemp = objPlayerRounds.Find(objTeamMember.Member.TournamentPlayerID, TPPTournamentPlayerRoundFind.TournamentPlayerID)
                                                 If Not objPlayerRoundTemp Is Nothing Then
                                                     If objPlayerRoundTemp.TournamentTee.TournamentCourse.TournamentCourseID = objCourse.TournamentCourseID Then
                                                         ' Exit For adds each team once, even when several of

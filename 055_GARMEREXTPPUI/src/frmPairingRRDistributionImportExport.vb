@@ -302,8 +302,8 @@ Public Class frmPairingRRDistributionImportExport
                     Next
                 End If
                 .Available.AutoResize()
-                .Columns.Sort(GARMEREXSelectionSortFlags.GARMEREX_SELECT_SORT_ASCENDING, CInt(GARMEREXGridColumns.Name))
-                .Columns.Sort(GARMEREXSelectionSortFlags.GARMEREX_SELECT_SORT_ASCENDING, CInt(GARMEREXGridColumns.Size))
+                .Columns.Sort(GARMEREXSelectionSortFlags.Ascending, CInt(GARMEREXGridColumns.Name))
+                .Columns.Sort(GARMEREXSelectionSortFlags.Ascending, CInt(GARMEREXGridColumns.Size))
                 .Redraw = True
             End With
         Finally
@@ -370,8 +370,8 @@ Public Class frmPairingRRDistributionImportExport
                 Next
                 .AutoResize()
             End With
-            .Columns.Sort(GARMEREXSelectionSortFlags.GARMEREX_SELECT_SORT_ASCENDING, CInt(GARMEREXGridColumns.Name))
-            .Columns.Sort(GARMEREXSelectionSortFlags.GARMEREX_SELECT_SORT_ASCENDING, CInt(GARMEREXGridColumns.Size))
+            .Columns.Sort(GARMEREXSelectionSortFlags.Ascending, CInt(GARMEREXGridColumns.Name))
+            .Columns.Sort(GARMEREXSelectionSortFlags.Ascending, CInt(GARMEREXGridColumns.Size))
             .Redraw = True
         End With
     End Sub

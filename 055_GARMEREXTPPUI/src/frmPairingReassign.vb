@@ -84,7 +84,7 @@ Public Class frmPairingReassign
         m_bLoading = True
         SetWaitCursor(True)
         m_objPairings = g_objTournament.Pairings()
-        psSelect.SetupControl(m_objPairings, ctlPairingSelection.RoundTypes.Both, False)
+        psSelect.SetupControl(m_objPairings, ctlPairingSelection.RoundTypes.All, False)
         m_bChanges = False
         SetWaitCursor(False)
 
@@ -135,7 +135,7 @@ Public Class frmPairingReassign
                     ' Groups are looked up by the hidden ID column, not by row position, because
                     ' free sorting lets the user reorder rows after loading.
                     objPG = m_objPairingGroups.Find(Integer.Parse( _
-                        .Item(nRow, CInt(GARMEREXGridColumns.PairingGroupID)).ToString), TPPPairingGroupFind.PairingGroupID)
+                        .Item(nRow, CInt(GARMEREXGridColumns.PairingGroupID)).ToString), TPPPairingGroupFind.ID)
                     dtTime = System.Convert.ToDateTime(.Item(nRow, CInt(GARMEREXGridColumns.NewTime)))
                     If m_bFinal36 Then
                         dtTime36 = System.Convert.ToDateTime(.Item(nRow, CInt(GARMEREXGridColumns.NewTime36)))
@@ -227,9 +227,9 @@ Public Class frmPairingReassign
         ' Only the source that matches the pairing type is filled, and the others stay Nothing. A
         ' match pairing with no match group round leaves all three Nothing.
         Select Case m_objPairing.Type
-            Case TPPPairingTypes.Individual
+            Case TPPPairingTypes.Players
                 m_objPlayers = g_objTournament.Players
-            Case TPPPairingTypes.Team
+            Case TPPPairingTypes.Teams
                 If m_objPairing.TeamGroup IsNot Nothing Then
                     m_objTeams = m_objPairing.TeamGroup.Teams
                 End If
@@ -528,7 +528,7 @@ Public Class frmPairingReassign
             Exit Sub
         End If
 
-        m_objWave = m_objPairing.Waves.Find(psSelect.WaveNumber, TPPPairingWaveFind.WaveNumber)
+        m_objWave = m_objPairing.Waves.Find(psSelect.WaveNumber, TPPPairingWaveFind.Wave)
         Call PopulateGrid()
 
     End Sub

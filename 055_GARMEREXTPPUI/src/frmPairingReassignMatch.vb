@@ -42,7 +42,7 @@ Public Class frmPairingReassignMatch
 
         LoadedOK = False
         For Each objPairing As CPairing In m_objPairings
-            If objPairing.Type = TPPPairingTypes.MatchPlay Then
+            If objPairing.Type = TPPPairingTypes.Match Then
                 LoadedOK = True
                 Exit For
             End If
@@ -58,7 +58,7 @@ Public Class frmPairingReassignMatch
 
         If Me.LoadedOK Then
             'Only set this up if a match play round has been added
-            Me.psSelect.SetupControl(Me.m_objPairings, ctlPairingSelection.RoundTypes.MatchPlay, False)
+            Me.psSelect.SetupControl(Me.m_objPairings, ctlPairingSelection.RoundTypes.MatchOnly, False)
 
             'Remove existing items from the dropdown and setup TBD
             With Me.cboTBD
@@ -78,7 +78,7 @@ Public Class frmPairingReassignMatch
             objPairing = m_objPairings.Find(nPairingID)
 
             ' The last used pairing is preselected only if it is match play.
-            If objPairing.Type = TPPPairingTypes.MatchPlay Then
+            If objPairing.Type = TPPPairingTypes.Match Then
                 Me.psSelect.Pairing = objPairing
             End If
 
@@ -87,7 +87,7 @@ Public Class frmPairingReassignMatch
     End Sub
 
     'Methods are overloaded to build the groupcount using either the front or back or all groups
-    Private Function GroupCount(Optional ByVal nSide As TPPSide = TPPSide.All) As Integer
+    Private Function GroupCount(Optional ByVal nSide As TPPSide = TPPSide.Side18) As Integer
 
         Dim objFlights As CPairingFlights
         Dim objFlight As CFlightListItem
@@ -110,7 +110,7 @@ Public Class frmPairingReassignMatch
                     arrMatchGroups.Add(objFlight.MatchGroupRoundID)
                     arrFlights.Add(objFlight.FlightID)
                 Next
-                GroupCount = CPairing.GroupCount(TPPPairingTypes.MatchPlay, nSize, nSide, .TournamentRound, .TournamentCourse, .Method, .TeamGroup, .FlightMethod, .FlightGroup, arrMatchGroups, arrFlights, Nothing, 0)
+                GroupCount = CPairing.GroupCount(TPPPairingTypes.Match, nSize, nSide, .TournamentRound, .TournamentCourse, .Method, .TeamGroup, .FlightMethod, .FlightGroup, arrMatchGroups, arrFlights, Nothing, 0)
             End With
         End If
 
@@ -134,7 +134,7 @@ Public Class frmPairingReassignMatch
             'Build number of waves
             objPairingRound = Me.m_objPairing.TournamentRound
             ' Nine-hole rounds offer only one wave. Other rounds offer 1 to 8.
-            If objPairingRound.RoundLength = TPPRoundLengths.NineHoles Then
+            If objPairingRound.RoundLength = TPPRoundLengths.Holes9 Then
                 .AddItem("1", "1")
             Else
                 For nOut = 1 To 8
@@ -309,7 +309,7 @@ Public Class frmPairingReassignMatch
             objPairingWaveInfos = Me.wvInfo.CreatePairingWavesInfo(Me.m_objPairing.Waves)
 
             'Copy the information from the screen to a temporary array
-            If Not objPairingWaveInfos Is Nothing AndAlso objPairingWaveInfos.Count > 0 AndAlso .TournamentRound.RoundLength = TPPRoundLengths.NineHoles Then
+            If Not objPairingWaveInfos Is Nothing AndAlso objPairingWaveInfos.Count > 0 AndAlso .TournamentRound.RoundLength = TPPRoundLengths.Holes9 Then
                 objPairingWaveInfo = objPairingWaveInfos(0)
                 objPairingWaveInfo.NineHoles = True
                 objPairingWaveInfo.GroupCountFront = Me.GroupCount(TPPSide.Front)
@@ -346,7 +346,7 @@ Public Class frmPairingReassignMatch
 
                     For nWaveNumber = 1 To Me.wvInfo.Waves
 
-                        objPairingWave = objPairingWaves.Find(nWaveNumber, TPPPairingWaveFind.Number)
+                        objPairingWave = objPairingWaves.Find(nWaveNumber, TPPPairingWaveFind.Wave)
 
                         'Update the pairing object with the new information
                         Me.wvInfo.BuildWave(nWaveNumber, objPairingWaves, objPairingWave)

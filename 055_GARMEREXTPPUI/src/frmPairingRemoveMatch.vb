@@ -114,7 +114,7 @@ Public Class frmPairingRemoveMatch
             ' League round robin has no case because it is never listed. Any other type leaves
             ' lblType unchanged.
             Select Case m_objMatchGroup.MatchType
-                Case TPPMatchGroupTypes.MatchPlay
+                Case TPPMatchGroupTypes.Match
                     If m_objMatchGroup.ConsolationMethod <> TPPMatchPlayConsolationMethod.None Then
                         lblType.Text = "Match Play and Consolation Matches and Pairings"
                     Else
@@ -124,7 +124,7 @@ Public Class frmPairingRemoveMatch
                 Case TPPMatchGroupTypes.RoundRobin
                     lblType.Text = "Round Robin Matches and Pairings"
 
-                Case TPPMatchGroupTypes.LeagueClassic
+                Case TPPMatchGroupTypes.League
                     lblType.Text = "League Play Matches and Pairings"
 
             End Select

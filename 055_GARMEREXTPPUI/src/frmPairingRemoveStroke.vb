@@ -37,7 +37,7 @@ Public Class frmPairingRemoveStroke
         blnRetVal = False
 
         For Each iObjTournament In m_objPairings
-            If iObjTournament.Type <> TPPPairingTypes.Individual Then
+            If iObjTournament.Type <> TPPPairingTypes.Players Then
                 blnRetVal = True
                 Exit For
             End If
@@ -57,7 +57,7 @@ Public Class frmPairingRemoveStroke
             g_frmMain.SetupPlayerTeamFlightMenu(False, False, False, False)
 
             ' The selector is only set up when there is something to remove.
-            Me.psSelect.SetupControl(m_objPairings, ctlPairingSelection.RoundTypes.StrokePlay, True)
+            Me.psSelect.SetupControl(m_objPairings, ctlPairingSelection.RoundTypes.StrokeOnly, True)
 
         End If
 
@@ -89,7 +89,7 @@ Public Class frmPairingRemoveStroke
             Do While iIdx < m_objPairings.Count
                 objPairing = m_objPairings(iIdx)
 
-                If objPairing.Type = TPPPairingTypes.Individual Then
+                If objPairing.Type = TPPPairingTypes.Players Then
                     iIdx = iIdx + 1
                 Else
 

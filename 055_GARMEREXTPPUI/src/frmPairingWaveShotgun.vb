@@ -85,7 +85,7 @@ Public Class frmPairingWaveShotgun
                 nGroupCount = objWave.GroupCountFront
                 nStartHole = 1
                 nEndHole = mc_nHoles \ 2
-            Case TPPSide.Both
+            Case TPPSide.Side18
                 nGroupCount = objWave.GroupCount
                 nStartHole = 1
                 nEndHole = mc_nHoles
@@ -188,7 +188,7 @@ Public Class frmPairingWaveShotgun
                 Array.Copy(nFront, 0, nHoles, 0, 9)
                 Array.Copy(nBack, 9, nHoles, 9, 9)
             Else ' 18 hole
-                nFront = GetGroupHolesSide(objWave, TPPSide.Both, bReverse)
+                nFront = GetGroupHolesSide(objWave, TPPSide.Side18, bReverse)
                 Array.Copy(nFront, 0, nHoles, 0, mc_nHoles)
             End If
         End If
@@ -393,7 +393,7 @@ Public Class frmPairingWaveShotgun
             Case TPPSide.Front
                 nStartHole = 1
                 nEndHole = mc_nHoles \ 2
-            Case TPPSide.Both
+            Case TPPSide.Side18
                 nStartHole = 1
                 nEndHole = mc_nHoles
         End Select
@@ -449,7 +449,7 @@ Public Class frmPairingWaveShotgun
                     End If
 
                 Else
-                    bGroupCount = (GetWaveGroupCountByRow(i, TPPSide.Both) = objWave.GroupCount)
+                    bGroupCount = (GetWaveGroupCountByRow(i, TPPSide.Side18) = objWave.GroupCount)
                 End If
 
                 If Not bGroupCount Then
@@ -623,7 +623,7 @@ Public Class frmPairingWaveShotgun
                 nOtherGroupCount = GetWaveGroupCountByRow(.Row, TPPSide.Back)
                 .Item(.Row, GARMEREXGridColumns.CurrentGroups) = String.Format(mc_szFrontBackFormat, nCurrentGroupCount, nOtherGroupCount)
             Else
-                nCurrentGroupCount = GetWaveGroupCountByRow(.Row, TPPSide.Both)
+                nCurrentGroupCount = GetWaveGroupCountByRow(.Row, TPPSide.Side18)
                 .Item(.Row, GARMEREXGridColumns.CurrentGroups) = nCurrentGroupCount
             End If
             CheckGroupCounts()

@@ -53,11 +53,11 @@ Public Class frmPlayerCart
                         nID = Integer.Parse(Me.grdInfo(nRow, 0).ToString)
 
                         If m_bMaster = True Then
-                            objPlayer = m_objMaster.Find(nID, TPPPlayerFindMethod.ByPlayerID)
+                            objPlayer = m_objMaster.Find(nID, TPPPlayerFindMethod.ID)
                         ElseIf m_nRoundID = -1 Then
-                            objTPlayer = m_objPlayers.Find(nID, TPPTournamentPlayerFind.ByTournamentPlayerID)
+                            objTPlayer = m_objPlayers.Find(nID, TPPTournamentPlayerFind.ID)
                         Else
-                            objRound = m_objPlayerRounds.Find(nID, TPPTournamentPlayerRoundFind.ByTournamentPlayerRoundID)
+                            objRound = m_objPlayerRounds.Find(nID, TPPTournamentPlayerRoundFind.ID)
                         End If
 
                         bCart = CBool(Me.grdInfo(nRow, 4))
@@ -65,13 +65,13 @@ Public Class frmPlayerCart
 
                         Select Case True
                             Case bCart = True And bCaddie = True
-                                nRequest = TPPCaddieRequest.CartAndCadddie
+                                nRequest = TPPCaddieRequest.CartCaddie
                             Case bCart = False And bCaddie = True
                                 nRequest = TPPCaddieRequest.Caddie
                             Case bCart = True And bCaddie = False
                                 nRequest = TPPCaddieRequest.Cart
                             Case bCart = False And bCaddie = False
-                                nRequest = TPPCaddieRequest.None
+                                nRequest = TPPCaddieRequest.Walk
                         End Select
 
                         ' A row is written only when its request differs from the stored one, so
@@ -126,10 +126,10 @@ Public Class frmPlayerCart
             Case TPPCaddieRequest.Cart
                 bCaddie = False
                 bCart = True
-            Case TPPCaddieRequest.CartAndCadddie
+            Case TPPCaddieRequest.CartCaddie
                 bCaddie = True
                 bCart = True
-            Case TPPCaddieRequest.None
+            Case TPPCaddieRequest.Walk
                 bCart = False
                 bCaddie = False
         End Select
@@ -216,7 +216,7 @@ Public Class frmPlayerCart
         Else
             pnlTop.Visible = True
             m_objRounds = g_objTournament.Rounds()
-            cboRound.PopulateRounds(g_objTournament, m_objRounds, True, True, True, True, TPPScoringExists.Both, Nothing, True, True)
+            cboRound.PopulateRounds(g_objTournament, m_objRounds, True, True, True, True, TPPScoringExists.AllRounds, Nothing, True, True)
         End If
 
         If m_bMaster = False Then

@@ -147,14 +147,14 @@ Public Class frmPlayerMaster
         m_bLoading = True
         SetWaitCursor(True)
         m_objPlayers = g_objTPP.Players
-        SetDetails(TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.PlayerMasterShowDetails, False))
+        SetDetails(TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.PlayerDetails, False))
         m_nSortCol = GARMEREXGridColumns.Name
         m_nSortDirection = C1.Win.C1FlexGrid.SortFlags.Ascending
         Me.cboFilter.LoadFromEnum(GetType(modMasterPlayer.TPPPlayerFilter), True)
 
         ' A stored preference is applied only if it still names an item in the list. A stale or
         ' empty value leaves the combo's default.
-        Dim strFilter As String = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.PlayerMasterFilter)
+        Dim strFilter As String = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.MasterPlayerFilter)
         If strFilter IsNot Nothing AndAlso strFilter.Length > 0 _
               AndAlso Me.cboFilter.FindItem(strFilter) IsNot Nothing Then
             Me.cboFilter.Value = strFilter
@@ -162,7 +162,7 @@ Public Class frmPlayerMaster
 
         PopulateShow()
         Dim strPlayerShow As String
-        strPlayerShow = GARMEREX.TPP.Infrastructure.TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.PlayerMasterShow)
+        strPlayerShow = GARMEREX.TPP.Infrastructure.TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.MasterPlayerShow)
         If strPlayerShow IsNot Nothing AndAlso strPlayerShow.Length > 0 _
                 AndAlso Me.cboShow.FindItem(strPlayerShow) IsNot Nothing Then
             Me.cboShow.Value = strPlayerShow
@@ -626,7 +626,7 @@ Public Class frmPlayerMaster
         Dim objTournamentPlayers As CTournamentPlayers
 
         objTournamentPlayers = g_objTournament.Players
-        objTournamentPlayer = objTournamentPlayers.Find(m_objPlayer.PlayerID, TPPTournamentPlayerFind.MasterId)
+        objTournamentPlayer = objTournamentPlayers.Find(m_objPlayer.PlayerID, TPPTournamentPlayerFind.PlayerID)
         If objTournamentPlayer Is Nothing Then
             Dim objForm As frmTPlayerFromMasterIndex
             Dim bOK As Boolean
@@ -759,7 +759,7 @@ Public Class frmPlayerMaster
                 ' Switching the shown column re-sorts on it, ascending. The selected row is
                 ' scrolled into view only if the sort moved it outside the visible area.
                 .Sort(C1.Win.C1FlexGrid.SortFlags.Ascending, nColumn)
-                TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.PlayerMasterShow) = nShow.ToString
+                TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.MasterPlayerShow) = nShow.ToString
                 .AutoSizeRows()
                 If .Row <= Me.grdPlayer.TopRow OrElse .Row >= .BottomRow Then
                     .TopRow = .Row
@@ -778,7 +778,7 @@ Public Class frmPlayerMaster
     Private Sub cboFilter_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboFilter.SelectedIndexChanged
         Dim nFilter As modMasterPlayer.TPPPlayerFilter = GetPlayerFilterOption()
         If Not m_bLoading AndAlso FilterRows() Then
-            TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.PlayerMasterFilter) = nFilter.ToString
+            TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.MasterPlayerFilter) = nFilter.ToString
         End If
         'Here we update the private variable holding the last filter setting
         m_nFilterOld = nFilter

@@ -49,7 +49,7 @@ Public Class frmPlayerMasterAdd
     'Overrides:     None
     '*****************************************************************************************************
     Public Sub SetupForm(Optional ByVal objPlayers As CPlayers = Nothing)
-        SetDetails(CBool(TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.eSiteBooleanPreferences.ShowDetailTPP, False)))
+        SetDetails(CBool(TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.PlayerDetails, False)))
 
         m_objPlayers = objPlayers
 

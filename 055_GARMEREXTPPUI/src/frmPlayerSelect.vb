@@ -111,7 +111,7 @@ Public Class frmPlayerSelect
                     ' re-sorts rows.
                     nPlayerID = Integer.Parse(.Item(.Row, GARMEREXGridColumns.PlayerID).ToString)
                     ' by default search the master list to see if the player is already inside the list.
-                    objPlayer = m_objMasterPlayers.Find(nPlayerID, TPPPlayerFindMethod.PlayerID)
+                    objPlayer = m_objMasterPlayers.Find(nPlayerID, TPPPlayerFindMethod.ID)
                 End If
             End With
             Return objPlayer
@@ -289,7 +289,7 @@ Public Class frmPlayerSelect
     Private Sub PopulateGrid()
 
         Dim nTournamentGender As TPPGender = g_objTournament.Gender
-        Dim bIsAllGenders As Boolean = (nTournamentGender = TPPGender.Both)
+        Dim bIsAllGenders As Boolean = (nTournamentGender = TPPGender.Mixed)
         Dim nIndex As Integer
         Dim objPlayer As CPlayer
         Dim dtBirthdate As Date

@@ -29,7 +29,7 @@ Partial Public Class frmPreferencesCart
 
         cboCart.SelectedIndex = 0
 
-        Dim strSaved As String = Infrastructure.TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.DefaultCart)
+        Dim strSaved As String = Infrastructure.TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.CartAssignment)
         If Not General.StringEmpty(strSaved) Then
             cboCart.Value = strSaved
         Else
@@ -42,9 +42,9 @@ Partial Public Class frmPreferencesCart
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
         ' An empty value clears the saved preference instead of storing an empty string.
         If General.StringEmpty(cboCart.Value) Then
-            Infrastructure.TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.DefaultCart) = Nothing
+            Infrastructure.TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.CartAssignment) = Nothing
         Else
-            Infrastructure.TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.DefaultCart) = cboCart.Value
+            Infrastructure.TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.CartAssignment) = cboCart.Value
         End If
         Me.DialogResult = DialogResult.OK
     End Sub

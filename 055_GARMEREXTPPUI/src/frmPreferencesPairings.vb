@@ -194,7 +194,7 @@ Partial Public Class frmPreferencesPairings
                 lblMethod.Enabled = False
                 ' Forces Varied while the method does not apply, so a hidden earlier choice is
                 ' not saved.
-                cboMethod.Value = TPPPairingWaveMethod.Varied.ToString
+                cboMethod.Value = TPPPairingWaveMethod.Alternate.ToString
 
             Case Else
 

@@ -302,7 +302,7 @@ Public Class frmReportSelectionCartSigns
             End If
         Next
 
-        rssRound.RoundList(g_objTournament, arrRounds, True, True, True, True, TPPScoringExists.Both, Nothing, True)
+        rssRound.RoundList(g_objTournament, arrRounds, True, True, True, True, TPPScoringExists.AllRounds, Nothing, True)
 
         rssRound.SetSelectedRounds(nRound)
 

@@ -60,11 +60,11 @@ Public Class frmReportSelectionFlight
 			' the dialog, and more than one shows the dialog.
 			Select Case .Rows.Count - .Rows.Fixed
 				Case 0
-					Me.LoadStatus = GARMEREX.Infrastructure.Reports.frmReportCriteria.GARMEREXReportLoadStatus.rptReportFormCannotLoad
+					Me.LoadStatus = GARMEREX.Infrastructure.Reports.frmReportCriteria.GARMEREXReportLoadStatus.NoData
 				Case 1
-					Me.LoadStatus = GARMEREX.Infrastructure.Reports.frmReportCriteria.GARMEREXReportLoadStatus.rptReportFormCanLoad
+					Me.LoadStatus = GARMEREX.Infrastructure.Reports.frmReportCriteria.GARMEREXReportLoadStatus.RunReport
 				Case Else
-					Me.LoadStatus = GARMEREX.Infrastructure.Reports.frmReportCriteria.GARMEREXReportLoadStatus.rptReportFormDialog
+					Me.LoadStatus = GARMEREX.Infrastructure.Reports.frmReportCriteria.GARMEREXReportLoadStatus.OK
 			End Select
 
 		End With

@@ -44,7 +44,7 @@ Public Class frmReportSelectionHoleLocation
         m_objCourses = g_objTournament.Courses
 
         ' Populate the combo box
-        cboRound.PopulateRounds(g_objTournament, m_objRounds, True, True, True, True, TPPScoringExists.None, Nothing, False, True)
+        cboRound.PopulateRounds(g_objTournament, m_objRounds, True, True, True, True, TPPScoringExists.AllRounds, Nothing, False, True)
 
         ' The key must match a ColumnDirection member name, because RunReport turns it back into
         ' the enum with Enum.Parse.
@@ -189,7 +189,7 @@ Public Class frmReportSelectionHoleLocation
 
         For Each objItem In lstCourse.SelectedItems
             ' Keys are TournamentCourseID strings added in PopulateCourses.
-            arCourses.Add(m_objCourses.Find(Integer.Parse(objItem.Key), TPPTournamentCourseFind.TournamentCourseID))
+            arCourses.Add(m_objCourses.Find(Integer.Parse(objItem.Key), TPPTournamentCourseFind.ID))
         Next
 
         rpt = New rptHoleLocation(objRound, txtRoundText.Text, arCourses, chkCenter.Checked, Not chkDepth.Checked, txtFree.Text, CType(System.Enum.Parse(GetType(ColumnDirection), cboDirection.Value), ColumnDirection), chkDefaultFooter.Checked, txtFooter.Text, Convert.ToInt32(cboThickness.Value), nLeftLogoWidth, nLeftLogoHeight, nRightLogoWidth, nRightLogoHeight, False, m_bBlank)

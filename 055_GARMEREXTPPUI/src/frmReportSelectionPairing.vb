@@ -149,7 +149,7 @@ Partial Public Class frmReportSelectionPairing
                 ' Earlier rounds are all tournament rounds whose Round number is below this one.
                 ' For example, if this round has Round = 3, scoring runs over rounds 1 and 2. For
                 ' round 1 the list is empty and no scoring rounds are set.
-                objCurrentRound = objTournamentRounds.Find(nLastTournamentRound, TPPTournamentRoundFind.FindByInternalNum)
+                objCurrentRound = objTournamentRounds.Find(nLastTournamentRound, TPPTournamentRoundFind.ID)
 
                 For Each objRound In objTournamentRounds
                     If (objRound.Round < objCurrentRound.Round) Then
@@ -242,7 +242,7 @@ Partial Public Class frmReportSelectionPairing
                 End If
             End If
         Next
-        rssRound.RoundList(g_objTournament, arlFilteredRounds, True, True, True, True, TPPScoringExists.Unknown, Nothing, True)
+        rssRound.RoundList(g_objTournament, arlFilteredRounds, True, True, True, True, TPPScoringExists.AllRounds, Nothing, True)
         rssRound.SetSelectedRounds(arlCoursePlay)
         If rssRound.SelectedCount() = 0 AndAlso (Not objFirstRound Is Nothing) Then
             arlCoursePlay = New Integer() {objFirstRound.TournamentRoundID}
@@ -262,7 +262,7 @@ Partial Public Class frmReportSelectionPairing
             ' Until then Data returns Nothing.
             If Not (m_objRounds Is Nothing) Then
                 Return g_objTPPRE.RunScoring(m_bTeamScoring, False, False, Report(), _
-                    TPPHandicapMethod.TPPHandicapMethodNone, _
+                    TPPHandicapMethod.None, _
                     CType([Enum].Parse(GetType(TPPScoreType), cboTypeOfScore.Value()), TPPScoreType), _
                     CType([Enum].Parse(GetType(TPPTieBreakMethod), cboTieBreak.Value()), TPPTieBreakMethod), _
                     TPPScoringLeaderboard.Team, m_objRounds, nTeamGroupID, _

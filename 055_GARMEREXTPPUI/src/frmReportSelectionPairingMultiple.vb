@@ -102,20 +102,20 @@ Public Class frmReportSelectionPairingMultiple
                 'No flight groups means no report
             Case 1
                 If blnOneTeamGroup Then
-                    MyBase.LoadStatus = GARMEREXReportLoadStatus.ShowReportImmediate
+                    MyBase.LoadStatus = GARMEREXReportLoadStatus.RunReport
                 Else
-                    MyBase.LoadStatus = GARMEREXReportLoadStatus.ShowFormImmediate
+                    MyBase.LoadStatus = GARMEREXReportLoadStatus.OK
                 End If
             Case 2
                 cboFlightGroup.SelectedIndex = 1
                 If blnOneTeamGroup Then
-                    MyBase.LoadStatus = GARMEREXReportLoadStatus.ShowReportImmediate
+                    MyBase.LoadStatus = GARMEREXReportLoadStatus.RunReport
                 Else
-                    MyBase.LoadStatus = GARMEREXReportLoadStatus.ShowFormImmediate
+                    MyBase.LoadStatus = GARMEREXReportLoadStatus.OK
                 End If
             Case Else
                 cboFlightGroup.SelectedIndex = 1
-                MyBase.LoadStatus = GARMEREXReportLoadStatus.ShowFormImmediate
+                MyBase.LoadStatus = GARMEREXReportLoadStatus.OK
         End Select
 
         ' Runs only after LoadStatus and the default selections are set.
@@ -145,7 +145,7 @@ Public Class frmReportSelectionPairingMultiple
         Dim strBuilder As New System.Text.StringBuilder()
 
         For intRoundIDLoop = 0 To arrayRoundIDs.Length - 1
-            Dim objRound As CTournamentRound = objRounds.Find(arrayRoundIDs(intRoundIDLoop), TPPTournamentRoundFind.ByRoundID)
+            Dim objRound As CTournamentRound = objRounds.Find(arrayRoundIDs(intRoundIDLoop), TPPTournamentRoundFind.ID)
             If Not objRound Is Nothing Then
                 If strBuilder.Length > 0 Then strBuilder.Append(",")
                 strBuilder.Append(objRound.TournamentRoundID)

@@ -41,7 +41,7 @@ Partial Class frmReportSelectionPlayer
         '
         'gsPlayer
         '
-        Me.gsPlayer.AllowSorting = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionAllowSort.List
+        Me.gsPlayer.AllowSorting = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionAllowSort.SingleColumn
         Me.gsPlayer.AutoResize = True
         Me.gsPlayer.ButtonStyle = System.Windows.Forms.FlatStyle.Popup
         Me.gsPlayer.CaptionAvailable = "Available"
@@ -49,7 +49,7 @@ Partial Class frmReportSelectionPlayer
         Me.gsPlayer.CaptionHeight = 16
         Me.gsPlayer.CaptionSelected = "Selected"
         Me.gsPlayer.CaptionShow = True
-        Me.gsPlayer.KeyActionEnter = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionKeyActionEnter.Move
+        Me.gsPlayer.KeyActionEnter = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionKeyActionEnter.MoveToSelected
         Me.gsPlayer.Location = New System.Drawing.Point(4, 4)
         Me.gsPlayer.Name = "gsPlayer"
         Me.gsPlayer.Redraw = True

@@ -132,7 +132,7 @@ Partial Public Class frmReportSelectionScoresheets
 
 			If Me.cboTeamGroup.Items.Count = 0 Then
 				' cannot have an empty combo box
-				LoadStatus = frmReportCriteria.GARMEREXReportLoadStatus.CouldNotLoad
+				LoadStatus = frmReportCriteria.GARMEREXReportLoadStatus.NoData
 			Else
 				' The list is sorted, so this picks the first name alphabetically, which need not
 				' be the first one added.
@@ -153,7 +153,7 @@ Partial Public Class frmReportSelectionScoresheets
 				Next
 				If Me.cboFlightGroup.Items.Count = 0 Then
 					' cannot have an empty combo box
-					LoadStatus = frmReportCriteria.GARMEREXReportLoadStatus.CouldNotLoad
+					LoadStatus = frmReportCriteria.GARMEREXReportLoadStatus.NoData
 				Else
 					Me.cboFlightGroup.SelectedIndex = 0
 				End If
@@ -185,7 +185,7 @@ Partial Public Class frmReportSelectionScoresheets
 				.Tag = j
 				pt = New Point(i, nTop)
 				.Location = pt
-				.PopulateRounds(g_objTournament, m_objTRList, True, True, True, True, TPPScoringExists.Either, Nothing, False, True)
+				.PopulateRounds(g_objTournament, m_objTRList, True, True, True, True, TPPScoringExists.AllRounds, Nothing, False, True)
 				.DropDownStyle = ComboBoxStyle.DropDownList
 				nTop = nTop + .Height
 				Me.Height = Me.Height + .Height

@@ -127,9 +127,9 @@ Public Class frmReportSelectionScoring
                     cboFlightGroup.SelectedIndex = 0
                 End If
             End If
-            ' Player reports list rounds with TPPScoringExists.All. Team reports list only rounds
+            ' Player reports list rounds with TPPScoringExists.AllRounds. Team reports list only rounds
             ' with scoring for the chosen team group.
-            rssRound.RoundList(g_objTournament, m_objTRList, True, True, True, True, TPPScoringExists.All, Nothing, True)
+            rssRound.RoundList(g_objTournament, m_objTRList, True, True, True, True, TPPScoringExists.AllRounds, Nothing, True)
         End If
 
         If Not m_bFlighted Then 'if not flighted adjust height of form
@@ -255,7 +255,7 @@ Public Class frmReportSelectionScoring
             ' Player reports score each selected round with the Aggregate method and the value 1.
             objRounds = New CRounds
             For Each nRoundId In arrRounds
-                objRounds.Add(nRoundId, TPPScoringMethod.Aggregate, 1)
+                objRounds.Add(nRoundId, TPPScoringMethod.BestScore, 1)
             Next nRoundId
         End If
         ' Running Scoring 
@@ -274,7 +274,7 @@ Public Class frmReportSelectionScoring
         If cboTeamGroup.SelectedIndex > -1 Then
             nTeamGroupId = Integer.Parse(cboTeamGroup.Value)
             objTeamGroup = m_objTeamGroups.Find(nTeamGroupId)
-            rssRound.RoundList(g_objTournament, m_objTRList, True, True, True, True, TPPScoringExists.ScoringExists, objTeamGroup, True)
+            rssRound.RoundList(g_objTournament, m_objTRList, True, True, True, True, TPPScoringExists.Player, objTeamGroup, True)
             ' Only rebuild the flight list when a different team group is picked. Re-raising the
             ' event for the same index only reloads the rounds.
             If Me.m_bFlighted And Me.m_nTeamIndex <> cboTeamGroup.SelectedIndex Then

@@ -32,7 +32,7 @@ Public Class frmReportSelectionScoringRinger
          ' With no eligible flight group, the load status reports no menu items instead of opening
          ' with an empty list.
          If cboFlightGroup.Items.Count = 0 Then
-            Me.LoadStatus = GARMEREXReportLoadStatus.NoMenuItems
+            Me.LoadStatus = GARMEREXReportLoadStatus.NoData
          Else
             ' Selecting the first group keeps cboFlightGroup.Value set for WhereClause and Data.
             cboFlightGroup.SelectedIndex = 0
@@ -40,7 +40,7 @@ Public Class frmReportSelectionScoringRinger
       End If
 
       ' Set up round selection.
-      rssRound.RoundList(g_objTournament, m_objTRList, True, True, True, True, TPPScoringExists.OptionalFinal, Nothing, True)
+      rssRound.RoundList(g_objTournament, m_objTRList, True, True, True, True, TPPScoringExists.AllRounds, Nothing, True)
 
       If Not m_bFlighted Then
          pnlFlightGroup.Visible = False
@@ -203,7 +203,7 @@ Public Class frmReportSelectionScoringRinger
       Dim objRoundList As New CRounds
 
       For Each intRound In intRoundList
-         objRoundList.Add(intRound, TPPScoringMethod.Gross, 1)
+         objRoundList.Add(intRound, TPPScoringMethod.BestScore, 1)
       Next
 
       ' When scoring is 999, intNumBalls stays 0.

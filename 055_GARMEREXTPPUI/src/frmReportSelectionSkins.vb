@@ -27,7 +27,7 @@ Public Class frmReportSelectionSkins
             Next
 
             If cboTeamGroup.Items.Count = 0 Then
-                LoadStatus = GARMEREX.Infrastructure.Reports.frmReportCriteria.GARMEREXReportLoadStatus.NoParticipantsError
+                LoadStatus = GARMEREX.Infrastructure.Reports.frmReportCriteria.GARMEREXReportLoadStatus.NoData
             Else
                 ' Setting SelectedIndex raises SelectedIndexChanged, which loads the rounds and
                 ' flight groups for the first team group before MyBase.SetupForm runs.
@@ -47,11 +47,11 @@ Public Class frmReportSelectionSkins
                 End If
             Next
             If cboFlightGroup.Items.Count = 0 Then
-                LoadStatus = GARMEREX.Infrastructure.Reports.frmReportCriteria.GARMEREXReportLoadStatus.NoParticipantsError
+                LoadStatus = GARMEREX.Infrastructure.Reports.frmReportCriteria.GARMEREXReportLoadStatus.NoData
             Else
                 cboFlightGroup.SelectedIndex = 0
             End If
-            rssRound.RoundList(g_objTournament, m_objTRList, True, False, True, True, TPPScoringExists.NotRequired, Nothing, True)
+            rssRound.RoundList(g_objTournament, m_objTRList, True, False, True, True, TPPScoringExists.AllRounds, Nothing, True)
         End If
         MyBase.SetupForm(objReport)
     End Sub
@@ -140,7 +140,7 @@ Public Class frmReportSelectionSkins
         Else
             rnds = New GARMEREX.TPP.Infrastructure.CRounds
             For Each intRound In rounds
-                rnds.Add(intRound, TPP.Infrastructure.TPPScoringMethod.StrokePlay, 1)
+                rnds.Add(intRound, TPP.Infrastructure.TPPScoringMethod.BestScore, 1)
             Next
         End If
 
@@ -156,7 +156,7 @@ Public Class frmReportSelectionSkins
             Dim objTeamGroup As BusinessLayer.CTeamGroup = m_objTeamGroups.Find(nID)
             ' Team rounds are listed only where scoring exists for the chosen team group.
             ' Individual rounds use NotRequired.
-            rssRound.RoundList(g_objTournament, m_objTRList, True, False, True, True, TPPScoringExists.Required, objTeamGroup, True)
+            rssRound.RoundList(g_objTournament, m_objTRList, True, False, True, True, TPPScoringExists.Player, objTeamGroup, True)
             If m_nTeamIndex <> cboTeamGroup.SelectedIndex Then  'team group changed
                 m_nTeamIndex = cboTeamGroup.SelectedIndex
                 PopulateTeamFlightGroups()

@@ -100,11 +100,11 @@ Public Class frmReportSelectionTeam
             ' Only data rows are counted, not the fixed header row: 0 means no data, 1 means one
             ' group, more means the user must choose.
             If .Rows.Count - .Rows.Fixed = 0 Then
-                LoadStatus = Reports.frmReportCriteria.GARMEREXReportLoadStatus.eNoDataLoaded
+                LoadStatus = Reports.frmReportCriteria.GARMEREXReportLoadStatus.NoData
             ElseIf .Rows.Count - .Rows.Fixed = 1 Then
-                LoadStatus = Reports.frmReportCriteria.GARMEREXReportLoadStatus.eOneDataLoaded
+                LoadStatus = Reports.frmReportCriteria.GARMEREXReportLoadStatus.RunReport
             Else
-                LoadStatus = Reports.frmReportCriteria.GARMEREXReportLoadStatus.eDataWaiting
+                LoadStatus = Reports.frmReportCriteria.GARMEREXReportLoadStatus.OK
             End If
 
         End With

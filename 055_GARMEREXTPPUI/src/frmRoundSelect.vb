@@ -9,7 +9,7 @@ Public Class frmRoundSelect
 
     Public Sub New(ByVal objRounds As CTournamentRounds, ByVal objRoundExclude As CTournamentRound, _
                     ByVal bStroke As Boolean, ByVal bMatch As Boolean, ByVal bRoundRobin As Boolean, ByVal bLeaguePlay As Boolean, _
-                    Optional ByVal nScoringExist As TPPScoringExists = TPPScoringExists.IgnoreScoresExistFlag, Optional ByVal objTeamGroup As CTeamGroup = Nothing)
+                    Optional ByVal nScoringExist As TPPScoringExists = TPPScoringExists.AllRounds, Optional ByVal objTeamGroup As CTeamGroup = Nothing)
         MyBase.New()
 
         'This call is required by the Windows Form Designer.
@@ -29,7 +29,7 @@ Public Class frmRoundSelect
 
     Private Sub SetupForm(ByVal objRounds As CTournamentRounds, ByVal objRoundExclude As CTournamentRound, _
                         ByVal bStroke As Boolean, ByVal bMatch As Boolean, ByVal bRoundRobin As Boolean, ByVal bLeaguePlay As Boolean, _
-                        Optional ByVal nScoringExist As TPPScoringExists = TPPScoringExists.IgnoreScoresExistFlag, Optional ByVal objTeamGroup As CTeamGroup = Nothing)
+                        Optional ByVal nScoringExist As TPPScoringExists = TPPScoringExists.AllRounds, Optional ByVal objTeamGroup As CTeamGroup = Nothing)
         m_objRounds = objRounds
 
         cboRound.PopulateRounds(objRounds.Tournament, objRounds, bStroke, bMatch, bRoundRobin, bLeaguePlay, nScoringExist, objTeamGroup, False, True)

@@ -58,7 +58,7 @@ Public Class frmScoreEntryMethod
 
         'Populate the cboRound
 
-        cboRound.PopulateRounds(g_objTournament, m_objRounds, True, False, True, True, TPPScoringExists.Either, Nothing, False, True)
+        cboRound.PopulateRounds(g_objTournament, m_objRounds, True, False, True, True, TPPScoringExists.AllRounds, Nothing, False, True)
 
         ' With no stroke play rounds the combos stay unfilled and LoadedOK returns False, so the
         ' caller should check LoadedOK before showing the form.
@@ -333,16 +333,16 @@ Public Class frmScoreEntryMethod
                     .AddItem("Best Score", TPPScoringMethod.BestScore.ToString)
                 End If
                 If bIndividualHBH And Not bTeamScoring Then
-                    .AddItem("Gross + Net (Exclusive)", TPPScoringMethod.GrossPlusNetExclusive.ToString)
+                    .AddItem("Gross + Net (Exclusive)", TPPScoringMethod.GrossPlusNetE.ToString)
                 End If
                 If bIndividualHBH And Not bTeamScoring Then
-                    .AddItem("Gross + Net (Inclusive)", TPPScoringMethod.GrossPlusNetInclusive.ToString)
+                    .AddItem("Gross + Net (Inclusive)", TPPScoringMethod.GrossPlusNetI.ToString)
                 End If
                 If bTeamScoring Then
                     .AddItem("Manual", TPPScoringMethod.Manual.ToString)
                 End If
                 If bIndividualHBH And Not bTeamScoring Then
-                    .AddItem("Variable Best Ball", TPPScoringMethod.VariableBestBall.ToString)
+                    .AddItem("Variable Best Ball", TPPScoringMethod.BestBallVariable.ToString)
                 End If
                 If .FindItem(szOldValue) Is Nothing Then
                     'previous one is no longer in the list--change it to stroke play (best 2 under)
@@ -494,7 +494,7 @@ Public Class frmScoreEntryMethod
             ' Without a team group, team entry methods are removed. Nine-hole rounds drop front 9
             ' / back 9 entry.
             If bTeams Then
-                If objRound.RoundLength = TPPRoundLengths.Nine Then
+                If objRound.RoundLength = TPPRoundLengths.Holes9 Then
                     .RemoveItem(ScoreEntryMethod.TeamFB.ToString)
                     .RemoveItem(ScoreEntryMethod.PlayerFB.ToString)
                 End If
@@ -502,7 +502,7 @@ Public Class frmScoreEntryMethod
                 .RemoveItem(ScoreEntryMethod.TeamTS.ToString)
                 .RemoveItem(ScoreEntryMethod.TeamFB.ToString)
                 .RemoveItem(ScoreEntryMethod.TeamHBH.ToString)
-                If objRound.RoundLength = TPPRoundLengths.Nine Then
+                If objRound.RoundLength = TPPRoundLengths.Holes9 Then
                     .RemoveItem(ScoreEntryMethod.PlayerFB.ToString)
                 End If
             End If

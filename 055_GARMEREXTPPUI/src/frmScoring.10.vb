@@ -556,12 +556,12 @@ Partial Public Class frmScoring
         With grdPlayers
             ' Wrap is off, so the search ends after the last match. With wrap on it would find the
             ' first match again and the loop would never stop.
-            nTemp = .FindRow(szFormatedTeamName, 1, CInt(PlayerGridColumns.FormatedTeamName), True, True, False)
+            nTemp = .FindRow(szFormatedTeamName, 1, CInt(PlayerGridColumns.TeamSort), True, True, False)
             ' When nothing is found this holds FindRow's non-positive result, which callers test.
             nrow(0) = nTemp
 
             While (nTemp > 0)
-                nTemp = .FindRow(szFormatedTeamName, nTemp + 1, CInt(PlayerGridColumns.FormatedTeamName), True, True, False)
+                nTemp = .FindRow(szFormatedTeamName, nTemp + 1, CInt(PlayerGridColumns.TeamSort), True, True, False)
                 If nTemp > 0 Then
                     ReDim Preserve nrow(nrow.GetUpperBound(0) + 1)
                     nrow(nrow.GetUpperBound(0)) = nTemp
@@ -600,8 +600,8 @@ Partial Public Class frmScoring
                     ' primary key, provided each sort keeps the prior order among ties. TeeTime
                     ' below swaps the order of StartingTee and TimeSlot.
                     .Sort(nSortFlag, CInt(PlayerGridColumns.IsTeam))
-                    .Sort(nSortFlag, CInt(PlayerGridColumns.StartingTee))
-                    .Sort(nSortFlag, CInt(PlayerGridColumns.TimeSlot))
+                    .Sort(nSortFlag, CInt(PlayerGridColumns.TeeSort))
+                    .Sort(nSortFlag, CInt(PlayerGridColumns.TimeSort))
                     .Sort(nSortFlag, CInt(PlayerGridColumns.Round))
                     .ShowSortAt(nSortFlag, CInt(nColumn))
                 End With
@@ -609,22 +609,22 @@ Partial Public Class frmScoring
             Case PlayerGridColumns.TeeTime
                 With Me.grdPlayers
                     .Sort(nSortFlag, CInt(PlayerGridColumns.IsTeam))
-                    .Sort(nSortFlag, CInt(PlayerGridColumns.TimeSlot))
-                    .Sort(nSortFlag, CInt(PlayerGridColumns.StartingTee))
+                    .Sort(nSortFlag, CInt(PlayerGridColumns.TimeSort))
+                    .Sort(nSortFlag, CInt(PlayerGridColumns.TeeSort))
                     .Sort(nSortFlag, CInt(PlayerGridColumns.Round))
                     .ShowSortAt(nSortFlag, CInt(nColumn))
                 End With
                 e.Cancel = True
             Case PlayerGridColumns.Flight
                 With Me.grdPlayers
-                    .Sort(nSortFlag, CInt(PlayerGridColumns.FlightNumber))
+                    .Sort(nSortFlag, CInt(PlayerGridColumns.FlightSort))
                     .ShowSortAt(nSortFlag, CInt(nColumn))
                 End With
                 e.Cancel = True
             Case PlayerGridColumns.Team
                 With Me.grdPlayers
-                    .Sort(nSortFlag, CInt(PlayerGridColumns.Member))
-                    .Sort(nSortFlag, CInt(PlayerGridColumns.FormatedTeamName))
+                    .Sort(nSortFlag, CInt(PlayerGridColumns.TeamSortSecondary))
+                    .Sort(nSortFlag, CInt(PlayerGridColumns.TeamSort))
                     .ShowSortAt(nSortFlag, CInt(nColumn))
                 End With
                 e.Cancel = True
@@ -672,14 +672,14 @@ Partial Public Class frmScoring
             ' Nothing is saved or loaded when either row is a fixed header row.
             If (nOldRow >= .Rows.Fixed) AndAlso (nRow >= .Rows.Fixed) Then
                 ' Save any changes that have been made so far.
-                TournamentPlayerID = CInt(.Item(nOldRow, CInt(PlayerGridColumns.TournamentPlayerID)))
+                TournamentPlayerID = CInt(.Item(nOldRow, CInt(PlayerGridColumns.ID)))
                 ' Posting runs before LoadPlayer so pending edits are saved under the old row's
                 ' player, not the new one.
                 If TournamentPlayerID > 0 AndAlso (m_bDirty OrElse m_bDirtyStatus) Then
                     PostScores(TournamentPlayerID, nOldRow)
                 End If
                 'Load the new Values
-                TournamentPlayerID = CInt(.Item(nRow, CInt(PlayerGridColumns.TournamentPlayerID)))
+                TournamentPlayerID = CInt(.Item(nRow, CInt(PlayerGridColumns.ID)))
                 If TournamentPlayerID > 0 Then
                     LoadPlayer(TournamentPlayerID, 1)
                 End If
@@ -692,7 +692,7 @@ Partial Public Class frmScoring
             ' Marked handled so Enter moves focus to grdScoring instead of acting in the player
             ' grid.
             e.Handled = True
-            If m_objScoringSettings.ScoringMethod = ScoringMethod.Chip_Pool Then
+            If m_objScoringSettings.ScoringMethod = TPPScoringMethod.Chip_Pool Then
                 ' For chip pool, entry starts on row 8, the team gross row filled by
                 ' UpdateTeamScoresHBH.
                 grdScoring.Row = 8
@@ -769,7 +769,7 @@ Partial Public Class frmScoring
                 End If
             Else
                 ' Save any changes that have been made so far.
-                nTournamentPlayerID = Convert.ToInt32(.Item(.Row, CInt(PlayerGridColumns.TournamentPlayerID)))
+                nTournamentPlayerID = Convert.ToInt32(.Item(.Row, CInt(PlayerGridColumns.ID)))
                 If nTournamentPlayerID > 0 AndAlso (m_bDirty OrElse m_bDirtyStatus) Then
                     Me.PostScores(nTournamentPlayerID, .Row)
                 End If

@@ -22,7 +22,7 @@ Partial Public Class frmScoring
             Dim nRow As ScoringGridRows = CType(.Row, ScoringGridRows)
             ' Outside the summary scoring method only the gross row takes input, so entering any
             ' other row snaps back to row 3.
-            If m_objScoringSettings.ScoringMethod <> MatchPlayScoring.ScoringMethodGSummary Then
+            If m_objScoringSettings.ScoringMethod <> TPPScoringMethod.ScoringMethodGSummary Then
                 If nRow <> ScoringGridRows.PlayerGross Then .Row = 3
             End If
 
@@ -165,7 +165,7 @@ Partial Public Class frmScoring
                                             ' 11 when only the back nine shows and column 1
                                             ' otherwise, and SetScoreGrid keeps m_nSide current
                                             ' for this choice.
-                                            If m_nSide = TPPSide.BackSide Then
+                                            If m_nSide = TPPSide.Back Then
                                                 .Col = 11
                                             Else
                                                 .Col = 1
@@ -489,7 +489,7 @@ Partial Public Class frmScoring
         ' 21 widens from 34 to 64.
         Select Case Side
 
-            Case TPPSide.Both
+            Case TPPSide.Side18
 
                 nStartHole = CInt(ScoringGridColumns.Hole1)
                 nEndHole = CInt(ScoringGridColumns.Hole9)
@@ -514,7 +514,7 @@ Partial Public Class frmScoring
                 grdScoring.Cols(20).Visible = True
                 grdScoring.Cols(21).Width = 34
 
-            Case TPPSide.FrontSide
+            Case TPPSide.Front
 
                 nStartHole = CInt(ScoringGridColumns.Hole1)
                 nEndHole = CInt(ScoringGridColumns.Hole9)
@@ -539,7 +539,7 @@ Partial Public Class frmScoring
                 grdScoring.Cols(21).Width = 64
 
 
-            Case TPPSide.BackSide
+            Case TPPSide.Back
 
                 nStartHole = CInt(ScoringGridColumns.Hole1)
                 nEndHole = CInt(ScoringGridColumns.Hole9)
@@ -687,7 +687,7 @@ Partial Public Class frmScoring
                     SetUpScoringGrid(m_objScoringSettings.ScoreEntryMethod)
 
                     'reload the player grid
-                    If m_objScoringSettings.ScoringMethod = MatchPlayScoring.ScoringMethodGSummary Then
+                    If m_objScoringSettings.ScoringMethod = TPPScoringMethod.ScoringMethodGSummary Then
                         LoadTeamGrid()
                     Else
                         LoadPlayerGrid()
@@ -773,7 +773,7 @@ Partial Public Class frmScoring
         ' stored preference follows the time-first item.
         mnuOptionsTimeTee.Checked = Not (mnuOptionsTimeTee.Checked)
         mnuOptionsTeeTime.Checked = Not (mnuOptionsTimeTee.Checked)
-        TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.StartTimeFirst, False) = mnuOptionsTimeTee.Checked
+        TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.ScoringSortTimeTee, False) = mnuOptionsTimeTee.Checked
         SetGroupOptions()
 
     End Sub
@@ -784,7 +784,7 @@ Partial Public Class frmScoring
         mnuOptionsTimeTee.Checked = Not (mnuOptionsTeeTime.Checked)
         ' The preference is stored from the time-first item here too, so both handlers write the
         ' same value.
-        TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.StartTimeFirst, False) = mnuOptionsTimeTee.Checked
+        TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.ScoringSortTimeTee, False) = mnuOptionsTimeTee.Checked
         SetGroupOptions()
 
     End Sub
@@ -792,7 +792,7 @@ Partial Public Class frmScoring
     Private Sub mnuOptionOnlyShowPlayersWithNoScore_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOptionsOnlyShowPlayersWithNoScore.Click
 
         mnuOptionsOnlyShowPlayersWithNoScore.Checked = Not (mnuOptionsOnlyShowPlayersWithNoScore.Checked)
-        TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.ShowOnlyPlayersWithNoScores, False) = mnuOptionsOnlyShowPlayersWithNoScore.Checked
+        TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.ScoringOnlyShowNoScore, False) = mnuOptionsOnlyShowPlayersWithNoScore.Checked
         SetEnteredScoresVisible(mnuOptionsOnlyShowPlayersWithNoScore.Checked)
 
     End Sub
@@ -815,7 +815,7 @@ Partial Public Class frmScoring
     Private Sub mnuOptionsPosition_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOptionsPosition.Click
 
         mnuOptionsPosition.Checked = Not (mnuOptionsPosition.Checked)
-        TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.ShowPosition, False) = mnuOptionsPosition.Checked
+        TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.ScoringPositionTee, False) = mnuOptionsPosition.Checked
 
     End Sub
 

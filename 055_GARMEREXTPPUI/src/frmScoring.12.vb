@@ -38,6 +38,19 @@ Partial Public Class frmScoring
         Status
         <System.ComponentModel.Description("Date")> PlayDate
         TeamSortSecondary
+        Complete
+        DisplayPlayer
+        [In]
+        Out
+        InvisiblePosition
+        IsTeam
+        Ldg
+        Pair
+        Round
+        SNum
+        Score
+        ScoreVisible
+        Width
     End Enum
 
     ''' <summary>
@@ -237,7 +250,7 @@ Partial Public Class frmScoring
                     ' Re-query the scorecard from the database (in case another person was scoring a match in a different browser).
                     GetStablefordArray()
 
-                    If m_objScoringSettings.ScoringMethod = ScoringMethod.StablefordTeam Then
+                    If m_objScoringSettings.ScoringMethod = TPPScoringMethod.StablefordTeam Then
                         LoadTeamGrid()
                     Else
                         LoadPlayerGrid()
@@ -307,7 +320,7 @@ Partial Public Class frmScoring
                             ' On a back-course round the loop counter is shifted to the real
                             ' hole number, e.g. with m_nHoles = 9 it clears holes 10 to 18
                             ' instead of 1 to 9.
-                            If Me.m_nSide = TPPSide.BackCourse Then nTeeNbrIter += 9
+                            If Me.m_nSide = TPPSide.Back Then nTeeNbrIter += 9
                             column = GetScoringGridColumnFromHole(nTeeNbrIter)
                             ' Row 3 is ScoringGridRows.PlayerGross (Hole=0, Par=1, Handicap=2,
                             ' PlayerGross=3). Rows 8 and 9 below are TeamGross and TeamNet, so
@@ -355,7 +368,7 @@ Partial Public Class frmScoring
                         Dim column As ScoringGridColumns
                         For iHole = 1 To m_nHoles
                             nTeeNbrIter = iHole
-                            If Me.m_nSide = TPPSide.BackCourse Then nTeeNbrIter += 9
+                            If Me.m_nSide = TPPSide.Back Then nTeeNbrIter += 9
                             column = GetScoringGridColumnFromHole(nTeeNbrIter)
                             g(8, column) = Nothing
                             Dim score As HoleScore = GetHoleScoreFromString(Convert.ToString(g(8, column)))

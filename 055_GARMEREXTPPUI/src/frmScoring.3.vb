@@ -21,25 +21,25 @@ Partial Public Class frmScoring
 
         ' assign the column widths
         m_nPlayerColumnWidths(PlayerGridColumns.ID) = 0
-        m_nPlayerColumnWidths(PlayerGridColumns.RequiredTeeID) = 0
-        m_nPlayerColumnWidths(PlayerGridColumns.TimeInSeconds) = 0
-        m_nPlayerColumnWidths(PlayerGridColumns.TeeTimePosition) = 0
+        m_nPlayerColumnWidths(PlayerGridColumns.TeeSort) = 0
+        m_nPlayerColumnWidths(PlayerGridColumns.TimeSort) = 0
+        m_nPlayerColumnWidths(PlayerGridColumns.PositionSort) = 0
         m_nPlayerColumnWidths(PlayerGridColumns.InvisiblePosition) = 33
         m_nPlayerColumnWidths(PlayerGridColumns.Ldg) = 66
-        m_nPlayerColumnWidths(PlayerGridColumns.Name) = 132
-        m_nPlayerColumnWidths(PlayerGridColumns.Time) = 89
-        m_nPlayerColumnWidths(PlayerGridColumns.TeeOrTime) = 89
-        m_nPlayerColumnWidths(PlayerGridColumns.CourseID) = 0
+        m_nPlayerColumnWidths(PlayerGridColumns.Player) = 132
+        m_nPlayerColumnWidths(PlayerGridColumns.TimeTee) = 89
+        m_nPlayerColumnWidths(PlayerGridColumns.TeeTime) = 89
+        m_nPlayerColumnWidths(PlayerGridColumns.CourseSort) = 0
         m_nPlayerColumnWidths(PlayerGridColumns.Width) = 380
-        m_nPlayerColumnWidths(PlayerGridColumns.Handicap) = 35
+        m_nPlayerColumnWidths(PlayerGridColumns.CourseHandicap) = 35
         m_nPlayerColumnWidths(PlayerGridColumns.SNum) = 50
         m_nPlayerColumnWidths(PlayerGridColumns.Pair) = 40
         m_nPlayerColumnWidths(PlayerGridColumns.Out) = 40
         m_nPlayerColumnWidths(PlayerGridColumns.In) = 40
-        m_nPlayerColumnWidths(PlayerGridColumns.Total) = 40
+        m_nPlayerColumnWidths(PlayerGridColumns.TotalGross) = 40
         m_nPlayerColumnWidths(PlayerGridColumns.Net) = 40
         m_nPlayerColumnWidths(PlayerGridColumns.Complete) = 60
-        m_nPlayerColumnWidths(PlayerGridColumns.ESCAdbScore) = 90
+        m_nPlayerColumnWidths(PlayerGridColumns.ESC) = 90
 
         With grdPlayers
             ' Removes all data rows and keeps the header.
@@ -59,7 +59,7 @@ Partial Public Class frmScoring
             objRow.TextAlign = TextAlignEnum.CenterCenter
 
             ' add the fixed style to the tee or time column
-            With .Cols(PlayerGridColumns.TeeOrTime)
+            With .Cols(PlayerGridColumns.TeeTime)
                 .StyleDisplay.ParseString(grdPlayers.Styles.Fixed.BuildString())
                 .TextAlign = TextAlignEnum.CenterCenter
                 .TextAlignFixed = TextAlignEnum.CenterCenter
@@ -67,7 +67,7 @@ Partial Public Class frmScoring
             End With
 
             ' and the time column
-            With .Cols(PlayerGridColumns.Time)
+            With .Cols(PlayerGridColumns.TimeTee)
                 .StyleDisplay.ParseString(grdPlayers.Styles.Fixed.BuildString())
                 .TextAlign = TextAlignEnum.CenterCenter
                 .TextAlignFixed = TextAlignEnum.CenterCenter
@@ -83,7 +83,7 @@ Partial Public Class frmScoring
             End With
 
             ' and the name column
-            With .Cols(PlayerGridColumns.Name)
+            With .Cols(PlayerGridColumns.Player)
                 .StyleDisplay.ParseString(grdPlayers.Styles.Fixed.BuildString())
                 .TextAlign = TextAlignEnum.CenterCenter
                 .TextAlignFixed = TextAlignEnum.CenterCenter
@@ -112,15 +112,15 @@ Partial Public Class frmScoring
     End Sub
 
     Private Sub SetupGlobalSettings()
-        mnuOptionsTimeTee.Checked = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.ScoringTeeTimeGlobal)
+        mnuOptionsTimeTee.Checked = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.ScoringSortTimeTee)
         ' These two menu items are opposites, so exactly one of them is checked.
         mnuOptionsTeeTime.Checked = Not mnuOptionsTimeTee.Checked
 
-        mnuOptionsPosition.Checked = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.ScoringPositionGlobal)
-        mnuOptionsOnlyShowPlayersWithNoScore.Checked = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.ScoringOnlyShowPlayersWithNoScore, False)
+        mnuOptionsPosition.Checked = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.ScoringPositionTee)
+        mnuOptionsOnlyShowPlayersWithNoScore.Checked = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.ScoringOnlyShowNoScore, False)
         mnuOptionsAutoSave.Checked = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.ScoringAutoSave, True)
         ' The preference is stored as "don't record", so it is inverted here.
-        mnuOptionsMostLikely.Checked = Not TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.ScoringDontRecordScores, False)
+        mnuOptionsMostLikely.Checked = Not TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.ScoringDisableMostLikely, False)
     End Sub
 
     Private Sub SetupForm(ByVal objSettings As CTPPScoringSettings)
@@ -138,7 +138,7 @@ Partial Public Class frmScoring
         m_objTeamGroup = m_objTeamGroups.Find(m_objScoringSettings.TeamGroupID)
 
         With m_objScoringSettings
-            m_objRound = m_objRounds.Find(.TournamentRoundID, TPPTournamentRoundFind.TournamentRoundID)
+            m_objRound = m_objRounds.Find(.TournamentRoundID, TPPTournamentRoundFind.ID)
             ' The round must be found before the tees, calculators and grid are set up.
             m_bFirstRound = m_objRound.Round = 1
 
@@ -153,7 +153,7 @@ Partial Public Class frmScoring
 
             'add the rounds to the combo
             m_bLoading = True
-            cboRound.PopulateRounds(g_objTournament, m_objRounds, True, False, True, True, TPPScoringExists.All, Nothing, False, True)
+            cboRound.PopulateRounds(g_objTournament, m_objRounds, True, False, True, True, TPPScoringExists.AllRounds, Nothing, False, True)
             cboRound.SelectedIndex = -1
             m_bLoading = False
 
@@ -179,7 +179,7 @@ Partial Public Class frmScoring
         With cboGroup
             bTeams = (m_objScoringSettings.TeamGroupID > 0)
             bFlights = (m_objScoringSettings.FlightGroupID > 0)
-            bNet = (m_objScoringSettings.ScoringMethod = ScoringMethod.ESCADB)
+            bNet = (m_objScoringSettings.ScoringMethod = TPPScoringMethod.ESCADB)
             .BeginUpdate()
             .Items.Clear()
             .AddItem(EnumeratedTypeGetDescription(ScoreGroupSortOptions.Alphabetical), ScoreGroupSortOptions.Alphabetical.ToString())
@@ -382,7 +382,7 @@ Partial Public Class frmScoring
                 ' get the starting tee then convert it to the hole number for the grid
                 If (mnuOptionsPosition.Checked) Then
                     If ((grdPlayers.Row >= grdPlayers.Rows.Fixed) AndAlso (grdPlayers.Row < grdPlayers.Rows.Count)) Then
-                        szPosition = Convert.ToString(grdPlayers(grdPlayers.Row, PlayerGridColumns.RequiredTeeID))
+                        szPosition = Convert.ToString(grdPlayers(grdPlayers.Row, PlayerGridColumns.TeeSort))
                         If ((szPosition IsNot Nothing) AndAlso (szPosition.Length > 0)) Then
                             ' RequiredTeeID is written as "{0:00}{1}", so its first two characters
                             ' are always the zero-padded tee number. For example, tee 10 with
@@ -397,7 +397,7 @@ Partial Public Class frmScoring
                         Case TPPSide.Back
                             nEndHole = 18
                             nStartHole = 10
-                        Case TPPSide.Both
+                        Case TPPSide.Side18
                             nEndHole = 18
                             nStartHole = 1
                         Case TPPSide.Front
@@ -467,7 +467,7 @@ Partial Public Class frmScoring
 
         ' add the appropriate round
         For nRoundIndex = 1 To nMaxRound
-            _objRound = m_objRounds.Find(nRoundIndex, TPPTournamentRoundFind.RoundPosition)
+            _objRound = m_objRounds.Find(nRoundIndex, TPPTournamentRoundFind.Round)
             With _objRound
                 objRounds.Add(.TournamentRoundID, m_objScoringSettings.ScoringMethod, m_objScoringSettings.Balls, m_objScoringSettings.UsePro)
             End With
@@ -494,7 +494,7 @@ Partial Public Class frmScoring
             ' ESC scores are only built for the player view when the display asks for them. The
             ' ESCADB method skips them.
             If objScoringSettings.ESC _
-                    AndAlso (m_objScoringSettings.ScoringMethod <> ScoringMethod.ESCADB) _
+                    AndAlso (m_objScoringSettings.ScoringMethod <> TPPScoringMethod.ESCADB) _
                             Then
                 m_dsESC = objScoreCalculator.GetESCScores()
             Else
@@ -528,18 +528,18 @@ Partial Public Class frmScoring
         ' This string is parsed back by GetFirstScoreColumn, which reads its first two characters,
         ' so the two-digit padding must stay. For example, tee 1 with sub-tee "B" is stored as
         ' "01B".
-        grdPlayers(nRowPos, PlayerGridColumns.RequiredTeeID) = String.Format("{0:00}{1}", nTee, szSubTee)   ' and set the required tee string
-        grdPlayers(nRowPos, PlayerGridColumns.TeeTimePosition) = nPosition     ' and set the position to the invisible column
-        grdPlayers(nRowPos, PlayerGridColumns.CourseID) = 0
+        grdPlayers(nRowPos, PlayerGridColumns.TeeSort) = String.Format("{0:00}{1}", nTee, szSubTee)   ' and set the required tee string
+        grdPlayers(nRowPos, PlayerGridColumns.PositionSort) = nPosition     ' and set the position to the invisible column
+        grdPlayers(nRowPos, PlayerGridColumns.CourseSort) = 0
         If (objCourse IsNot Nothing) Then
-            grdPlayers(nRowPos, PlayerGridColumns.CourseID) = objCourse.CourseID
+            grdPlayers(nRowPos, PlayerGridColumns.CourseSort) = objCourse.CourseID
 
         End If
         ' if both times/tees are 0, clear the teetime and tee time units
         If (nHour = 0) AndAlso (nMinute = 0) Then
-            grdPlayers(nRowPos, PlayerGridColumns.TimeInSeconds) = Nothing
-            grdPlayers(nRowPos, PlayerGridColumns.Time) = Nothing
-            grdPlayers(nRowPos, PlayerGridColumns.TeeOrTime) = Nothing
+            grdPlayers(nRowPos, PlayerGridColumns.TimeSort) = Nothing
+            grdPlayers(nRowPos, PlayerGridColumns.TimeTee) = Nothing
+            grdPlayers(nRowPos, PlayerGridColumns.TeeTime) = Nothing
         Else
             If (objCourse IsNot Nothing) Then
                 szCourse = objCourse.FullShortName
@@ -562,18 +562,18 @@ Partial Public Class frmScoring
                 End If
             End If
 
-            grdPlayers(nRowPos, PlayerGridColumns.TimeInSeconds) = dtPair
+            grdPlayers(nRowPos, PlayerGridColumns.TimeSort) = dtPair
 
             ' Time first, then a line break, then the tee. For example, 8:30 with tee 1, sub-tee
             ' "A" and course "North" gives "8:30 am", then "Tee: 1A - North". The time format
             ' follows the current culture.
             szDisplay = String.Format("{0}{3}{4}Tee: {1}{2}{5}", dtPair.ToShortTimeString.ToLower, szTeeName, szSubTee, Convert.ToChar(13), Convert.ToChar(10), szCourse)
-            grdPlayers(nRowPos, PlayerGridColumns.Time) = szDisplay
+            grdPlayers(nRowPos, PlayerGridColumns.TimeTee) = szDisplay
 
             ' The same parts in the other order, tee first and time on the second line, for the
             ' tee-then-time display option.
             szDisplay = String.Format("Tee: {1}{2}{5}{3}{4}{0}", dtPair.ToShortTimeString.ToLower, szTeeName, szSubTee, Convert.ToChar(13), Convert.ToChar(10), szCourse)
-            grdPlayers(nRowPos, PlayerGridColumns.TeeOrTime) = szDisplay
+            grdPlayers(nRowPos, PlayerGridColumns.TeeTime) = szDisplay
         End If
     End Sub
 

@@ -37,7 +37,7 @@ Partial Public Class frmScoring
         Dim strScoreTypeTotal As String
         Dim strScoreTypeSubTotal As String
         Select Case m_objScoringSettings.ScoreType
-            Case TPPScoreType.Net, TPPScoreType.Gross
+            Case TPPScoreType.GrossNet, TPPScoreType.GrossNet
                 strScoreTypeTotal = "Total"
                 strScoreTypeSubTotal = "SubTotal"
             Case Else
@@ -97,7 +97,7 @@ Partial Public Class frmScoring
             ' Only Net reads the plain PlayerGross/PlayerNet tables. Every other score type, Gross
             ' included, reads the Stableford tables. The column names chosen above then pick
             ' Total/SubTotal or Chicago/ChicagoSubTotal within them.
-            If m_objScoringSettings.ScoreType <> TPPScoreType.Net Then
+            If m_objScoringSettings.ScoreType <> TPPScoreType.GrossNet Then
                 dtGrossValuesFinal = m_dsScores.Tables("PlayerGrossStableford")
                 dtNetValuesFinal = m_dsScores.Tables("PlayerNetStableford")
             Else
@@ -107,7 +107,7 @@ Partial Public Class frmScoring
 
             If m_objScoringSettings.TeamGroupID > 0 Then
                 dtTeamGross = m_dsTeamScores.Tables("TeamGross")
-                If m_objScoringSettings.ScoreType <> TPPScoreType.Net Then
+                If m_objScoringSettings.ScoreType <> TPPScoreType.GrossNet Then
                     dtTeamGrossFinal = m_dsTeamScores.Tables("TeamGrossStableford")
                     dtTeamNetFinal = m_dsTeamScores.Tables("TeamNetStableford")
                 Else
@@ -163,7 +163,7 @@ Partial Public Class frmScoring
                         dtrPlayerNetFinal = dtNetValuesFinal.Select(strFindFilterGrossPlayer)(0)
                         ' The X flags are always taken from PlayerGross, whatever the score type.
                         dtrPlayedGross = dtPlayerGross.Select(strFindFilterGrossPlayer)(0)
-                        objPlayer = m_objPlayers.Find(intTournamentPlayerID, TPPTournamentPlayerFind.TournamentPlayerID)
+                        objPlayer = m_objPlayers.Find(intTournamentPlayerID, TPPTournamentPlayerFind.ID)
 
                         If m_objScoringSettings.TeamGroupID > 0 Then
                             aryMemberTeamStats = dtTeamGross.Select(strFindFilterRoundTeam)
@@ -335,7 +335,7 @@ Partial Public Class frmScoring
         Dim strScoreTypeTotal As String
 
         Select Case m_objScoringSettings.ScoreType
-            Case TPPScoreType.Net, TPPScoreType.Gross
+            Case TPPScoreType.GrossNet, TPPScoreType.GrossNet
                 strScoreTypeTotal = "Total"
                 strScoreTypeSubTotal = "SubTotal"
             Case Else
@@ -395,7 +395,7 @@ Partial Public Class frmScoring
             objFlights = fgFlightGroup.Flights
         End If
 
-        If m_objScoringSettings.ScoreType <> TPPScoreType.Net Then
+        If m_objScoringSettings.ScoreType <> TPPScoreType.GrossNet Then
             dtGrossValuesFinal = m_dsScores.Tables("TeamGrossStableford")
             dtNetValuesFinal = m_dsScores.Tables("TeamNetStableford")
         Else
@@ -469,7 +469,7 @@ Partial Public Class frmScoring
                     ' Team rows carry position 0 in column 22, where the player grid stores the
                     ' player's TeamPosition.
                     grdPlayers.Item(intRow, 22) = 0
-                    grdPlayers.Item(intRow, 12) = objTeam.Name + " (" + objTeam.TeamDisplay(CTeam.DisplayOptions.ShowPlayerName, " / ") + ")"
+                    grdPlayers.Item(intRow, 12) = objTeam.Name + " (" + objTeam.TeamDisplay(CTeam.DisplayOptions.FullName, " / ") + ")"
                     grdPlayers.Item(intRow, 8) = objTeam.Number 'Team Number
                     grdPlayers.Item(intRow, 13) = CourseHandicapFormat(CType(dtrTeamScoreFinal("CourseHandicap"), Integer))
                     grdPlayers.Item(intRow, 15) = ScoreFormat(intForwardNet)
@@ -504,7 +504,7 @@ Partial Public Class frmScoring
                         objPairingMember = Nothing
                         For Each objPairingIn As CPairing In arlPlayerPairings
                             Select Case objPairingIn.Type
-                                Case TPPPairingTypes.Team
+                                Case TPPPairingTypes.Teams
                                     objTestTeamMembers = objTeam.Members
                                     For Each objTestTeamMember In objTestTeamMembers
                                         If Not objTestTeamMember.Member Is Nothing Then
@@ -514,7 +514,7 @@ Partial Public Class frmScoring
                                             If Not objPairingMember Is Nothing Then Exit For
                                         End If
                                     Next
-                                Case TPPPairingTypes.Single
+                                Case TPPPairingTypes.Players
                                     objPairingMember = PairingFindPairingMemberFromMember(objPairingIn, intTeamID)
                             End Select
                             If Not objPairingMember Is Nothing Then Exit For

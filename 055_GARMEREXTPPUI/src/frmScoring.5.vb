@@ -266,7 +266,7 @@ Partial Public Class frmScoring
 		Me.grdPlayers.Cols(15).Visible = bGross    ' Gross
 		Me.grdPlayers.Cols(16).Visible = bNet ' Net
 		' ESC is only shown for non-team scoring, even when it is selected.
-		Me.grdPlayers.Cols(17).Visible = (bESC AndAlso (m_objScoringSettings.ScoringMethod <> ScoringMethod.TEAM))
+		Me.grdPlayers.Cols(17).Visible = (bESC AndAlso (m_objScoringSettings.ScoringMethod <> TPPScoringMethod.TEAM))
 		Me.grdPlayers.Cols(15).Visible = bGross    ' Gross
 		Me.grdPlayers.Cols(21).Visible = bPlayDate ' playing date
 		Me.grdPlayers.Cols(20).Visible = bStatus ' Status
@@ -283,23 +283,23 @@ Partial Public Class frmScoring
 			' Under team scoring the player rows (4 to 7 and 10 to 11) stay hidden. Team Gross
 			' and Team Net still show when selected.
 			.Rows(6).Visible = (bGross And bScoreType And _
-			   blnHBH And (m_objScoringSettings.ScoringMethod <> ScoringMethod.TEAM))
+			   blnHBH And (m_objScoringSettings.ScoringMethod <> TPPScoringMethod.TEAM))
 			.Rows(8).Visible = (bGross And bTeamGroup And blnHBH) Or _
-			  (bGross And (m_objScoringSettings.ScoringMethod = ScoringMethod.TEAM))
+			  (bGross And (m_objScoringSettings.ScoringMethod = TPPScoringMethod.TEAM))
 			.Rows(10).Visible = (bGross And bScoreType And _
-			   bTeamGroup And blnHBH And (m_objScoringSettings.ScoringMethod <> ScoringMethod.TEAM))
-			.Rows(4).Visible = (bNet And blnHBH And (m_objScoringSettings.ScoringMethod <> ScoringMethod.TEAM))
+			   bTeamGroup And blnHBH And (m_objScoringSettings.ScoringMethod <> TPPScoringMethod.TEAM))
+			.Rows(4).Visible = (bNet And blnHBH And (m_objScoringSettings.ScoringMethod <> TPPScoringMethod.TEAM))
 			.Rows(7).Visible = (bNet And bScoreType And _
-			  blnHBH And (m_objScoringSettings.ScoringMethod <> ScoringMethod.TEAM))
+			  blnHBH And (m_objScoringSettings.ScoringMethod <> TPPScoringMethod.TEAM))
 			.Rows(9).Visible = (bNet And bTeamGroup And blnHBH) Or _
-			  (bNet And (m_objScoringSettings.ScoringMethod = ScoringMethod.TEAM))
+			  (bNet And (m_objScoringSettings.ScoringMethod = TPPScoringMethod.TEAM))
 			.Rows(11).Visible = (bNet And bScoreType And _
 			  bTeamGroup And blnHBH And _
-			  (m_objScoringSettings.ScoringMethod <> ScoringMethod.TEAM))
-			.Rows(5).Visible = (bESC And blnHBH And (m_objScoringSettings.ScoringMethod <> ScoringMethod.TEAM))
+			  (m_objScoringSettings.ScoringMethod <> TPPScoringMethod.TEAM))
+			.Rows(5).Visible = (bESC And blnHBH And (m_objScoringSettings.ScoringMethod <> TPPScoringMethod.TEAM))
 			' Column 22 is shown only for non hole-by-hole entry. It is the counterpart of the
 			' Player Net row, which is shown only for hole-by-hole entry.
-			.Cols(22).Visible = (bNet And (Not blnHBH) And (m_objScoringSettings.ScoringMethod <> ScoringMethod.TEAM))
+			.Cols(22).Visible = (bNet And (Not blnHBH) And (m_objScoringSettings.ScoringMethod <> TPPScoringMethod.TEAM))
 		End With
 
 		SetGridHeight()
@@ -363,7 +363,7 @@ Partial Public Class frmScoring
 				Dim SortVal As PlayerGridColumns
 				' Team scoring sorts on the team sort column instead of the player name, so
 				' the name tie-break works for both scoring methods.
-				If m_objScoringSettings.ScoringMethod = ScoringMethod.TEAM Then
+				If m_objScoringSettings.ScoringMethod = TPPScoringMethod.TEAM Then
 					SortVal = PlayerGridColumns.TeamSort
 				Else
 					SortVal = PlayerGridColumns.Player

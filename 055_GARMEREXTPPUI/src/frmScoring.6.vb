@@ -191,7 +191,7 @@ Partial Public Class frmScoring
 		Dim sPlayerFilter As String = "TournamentPlayerID =" & nID.ToString
 		sFilter = "TournamentPlayerID =" & nID.ToString & " AND Round = " & objPlayerRound.TournamentRound().Round.ToString
 
-		bStableford = Not (m_objScoringSettings.ScoreType = TPPScoreType.Stroke)
+		bStableford = Not (m_objScoringSettings.ScoreType = TPPScoreType.GrossNet)
 		dtGross = m_dsScores.Tables("PlayerGross")
 		dtNet = m_dsScores.Tables("PlayerNet")
 		' Select(...)(0) throws if the player has no row for this round in the table.
@@ -267,10 +267,10 @@ Partial Public Class frmScoring
 			' 19 net subtotal.
 			.Item(nRow, 17) = grdScoring(5, 21)
 			Select Case m_objScoringSettings.ScoreType
-				Case TPPScoreType.Stroke, TPPScoreType.Stableford
+				Case TPPScoreType.GrossNet, TPPScoreType.Stableford
 					.Item(nRow, 15) = ScoreFormat(hsGross)
 					.Item(nRow, 16) = ScoreFormat(hsNet)
-					If m_objScoringSettings.ScoreType = TPPScoreType.Stroke Then
+					If m_objScoringSettings.ScoreType = TPPScoreType.GrossNet Then
 						.Item(nRow, 18) = ScoreFormat(CInt(drGross("Subtotal")))
 						.Item(nRow, 19) = ScoreFormat(CInt(drNet("Subtotal")))
 					Else
@@ -301,7 +301,7 @@ Partial Public Class frmScoring
 				If Not objTeam Is Nothing Then
 					sTeamName = objTeam.Name
 				End If
-				If m_objScoringSettings.ScoreType <> TPPScoreType.Stroke Then
+				If m_objScoringSettings.ScoreType <> TPPScoreType.GrossNet Then
 					sGrossTable = "TeamGrossStableford"
 					sNetTable = "TeamNetStableford"
 				Else
@@ -356,7 +356,7 @@ Partial Public Class frmScoring
 		With m_SCTeam
 			' Stroke shows gross and net totals, and other types show the Stableford totals.
 			' The subtotals always come from the rows passed in.
-			If m_objScoringSettings.ScoreType = TPPScoreType.Stroke Then
+			If m_objScoringSettings.ScoreType = TPPScoreType.GrossNet Then
 				SetTeamBillBoard(szFormattedTeamName, szTeamName, ScoreFormat(.TeamGrossTotal), ScoreFormat(.TeamNetTotal), ScoreFormat(hsGrossSubtotal), ScoreFormat(hsNetSubtotal))
 			Else
 				SetTeamBillBoard(szFormattedTeamName, szTeamName, ScoreFormat(.TeamGrossStablefordTotal), ScoreFormat(.TeamNetStablefordTotal), ScoreFormat(hsGrossSubtotal), ScoreFormat(hsNetSubtotal))
@@ -436,7 +436,7 @@ Partial Public Class frmScoring
 				sTeamRoundFilter = "TeamId = " & nTeamID.ToString & " AND TournamentRoundID = " & m_objRound.TournamentRoundID.ToString
 				sFormattedTeamName = CStr(grdPlayers(nRow, 2))
 				sTeamName = m_objTeamGroup.Teams().Find(nTeamID).Name
-				If m_objScoringSettings.ScoreType <> TPPScoreType.Stroke Then
+				If m_objScoringSettings.ScoreType <> TPPScoreType.GrossNet Then
 					sGrossTable = "TeamGrossStableford"
 					sNetTable = "TeamNetStableford"
 				Else
@@ -522,7 +522,7 @@ Partial Public Class frmScoring
 				sTeamRoundFilter = "TeamId = " & nTeamID.ToString & " AND TournamentRoundID = " & m_objRound.TournamentRoundID.ToString
 				sFormattedTeamName = CStr(grdPlayers(nRow, 2))
 				sTeamName = m_objTeamGroup.Teams().Find(nTeamID).Name
-				If m_objScoringSettings.ScoreType <> TPPScoreType.Stroke Then
+				If m_objScoringSettings.ScoreType <> TPPScoreType.GrossNet Then
 					sGrossTable = "TeamGrossStableford"
 					sNetTable = "TeamNetStableford"
 				Else

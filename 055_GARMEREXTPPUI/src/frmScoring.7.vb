@@ -29,7 +29,7 @@ Partial Public Class frmScoring
 		Dim objGridRow As C1.Win.C1FlexGrid.C1FlexGrid
 		Dim nChicagoGross, nChicagoNet As Integer
 
-		Dim objTeamRound As CTeamRound = m_objTeamRounds.Find(nID, TPPTeamRoundFind.TournamentTeamID)
+		Dim objTeamRound As CTeamRound = m_objTeamRounds.Find(nID, TPPTeamRoundFind.TeamID)
 		teamHoles = objTeamRound.Holes
 
 		' two columns at a time
@@ -75,7 +75,7 @@ Partial Public Class frmScoring
 		' The Stableford rows are fetched only when the score type is not Stroke. Every later
 		' use of drTeamRowGrossApplied or drTeamRowNetApplied sits under the same condition,
 		' so in Stroke play they stay Nothing and must not be touched.
-		If m_objScoringSettings.ScoreType <> TPPScoreType.Stroke Then
+		If m_objScoringSettings.ScoreType <> TPPScoreType.GrossNet Then
 			drTeamRowGrossApplied = m_dsScores.Tables("TeamGrossStableford").Select(szFilterRowGross)(0)
 			drTeamRowNetApplied = m_dsScores.Tables("TeamNetStableford").Select(szFilterRowNet)(0)
 		End If
@@ -130,7 +130,7 @@ Partial Public Class frmScoring
 		drTeamRowNet("TotalX") = scoreNet.X
 		SetSubTotal(szFilterTeamNet, "TeamNet")
 
-		If m_objScoringSettings.ScoreType <> TPPScoreType.Stroke Then
+		If m_objScoringSettings.ScoreType <> TPPScoreType.GrossNet Then
 			scoreGross = m_SC.PlayerGrossStablefordTotal(1)
 			scoreNet = m_SC.PlayerNetTotal(1)
 			nChicagoGross = m_SC.PlayerGrossChicago(1)
@@ -147,12 +147,12 @@ Partial Public Class frmScoring
 
 		' update grid score totals based on Trips
 		Select Case m_objScoringSettings.ScoreType
-			Case TPPScoreType.Stroke, TPPScoreType.Match
+			Case TPPScoreType.GrossNet, TPPScoreType.Match
 				' In Match play scoreGross was already replaced above by the Stableford gross
 				' total, so column 15 shows that value, not the stroke total.
 				objGridRow(nRow, 15) = ScoreFormat(scoreGross)
 				objGridRow(nRow, 16) = ScoreFormat(scoreNet)
-				If m_objScoringSettings.ScoreType = TPPScoreType.Stroke Then
+				If m_objScoringSettings.ScoreType = TPPScoreType.GrossNet Then
 					'UPGRADE_WARNING: Couldn't resolve default property of object drTeamRowGross(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 					objGridRow(nRow, 18) = ScoreFormat(CInt(drTeamRowGross("Subtotal")))
 					'UPGRADE_WARNING: Couldn't resolve default property of object drTeamRowNet(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
@@ -190,7 +190,7 @@ Partial Public Class frmScoring
 		Dim aryScore(1) As HoleScore
 		Dim objGridRow As C1.Win.C1FlexGrid.C1FlexGrid
 
-		Dim objTeamRound As CTeamRound = m_objTeamRounds.Find(nId, TPPTeamRoundFind.TournamentTeamID)
+		Dim objTeamRound As CTeamRound = m_objTeamRounds.Find(nId, TPPTeamRoundFind.TeamID)
 
 		aryScore(0) = CreateHoleScoreFromString(grdScoring.Item(8, 20), True)
 		aryScore(1) = CreateHoleScoreFromString(grdScoring.Item(8, 10), True)
@@ -258,7 +258,7 @@ Partial Public Class frmScoring
 		Dim szFilterTeamGross, szFilterTeamNet As String
 		Dim objGridRow As C1.Win.C1FlexGrid.C1FlexGrid
 
-		Dim objTeamRound As CTeamRound = m_objTeamRounds.Find(nId, TPPTeamRoundFind.TournamentTeamID)
+		Dim objTeamRound As CTeamRound = m_objTeamRounds.Find(nId, TPPTeamRoundFind.TeamID)
 
 		objTeamRound.GrossScore = m_SC.PlayerGrossTotal(1).Score
 		objTeamRound.NetScore = m_SC.PlayerNetTotal(1).Score
@@ -328,7 +328,7 @@ Partial Public Class frmScoring
 		Dim objTM As CTeamMember
 
 		nTeeID = 0
-		nSide = TPPSide.None
+		nSide = TPPSide.Side18
 		objTMs = objTeam.Members
 
 		For Each objTM In objTMs

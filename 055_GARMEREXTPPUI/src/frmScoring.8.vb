@@ -188,7 +188,7 @@ Partial Public Class frmScoring
                     .Item(1, 21) = nTotalPar
                 Case TPPSide.Front
                     .Item(1, 21) = nFrontPar
-                Case TPPSide.Both
+                Case TPPSide.Side18
                     .Item(1, 21) = nFrontPar + nTotalPar
             End Select
 
@@ -286,7 +286,7 @@ Partial Public Class frmScoring
         Dim nTournamentTeeID As Integer
         Dim Tee As CCourseHoles
 
-        Dim dPlayer As CTournamentPlayer = m_objPlayers.Find(nID, TPPTournamentPlayerFind.TournamentPlayerID)
+        Dim dPlayer As CTournamentPlayer = m_objPlayers.Find(nID, TPPTournamentPlayerFind.ID)
 
         Dim dTPR As CTournamentPlayerRound = m_objPlayerRounds.Find(nID, TPPTournamentPlayerRoundFind.TournamentPlayerID)
         Dim szFilter As String
@@ -329,10 +329,10 @@ Partial Public Class frmScoring
 
             ' Round length follows this player's side rather than the round setting used by the
             ' other loads.
-            If nSide = TPPSide.Both Then
-                .RoundLength = TPPRoundLengths.Both
+            If nSide = TPPSide.Side18 Then
+                .RoundLength = TPPRoundLengths.Holes18
             Else
-                .RoundLength = TPPRoundLengths.One
+                .RoundLength = TPPRoundLengths.Holes9
             End If
 
             .Initialize(1) 'only doing player by player
@@ -450,7 +450,7 @@ Partial Public Class frmScoring
 
     Private Sub LoadPlayerFB(ByVal nID As Integer, ByVal Position As Integer)
         Dim drGrossPlayerInfo As DataRow
-        Dim dPlayer As CTournamentPlayer = m_objPlayers.Find(nID, TPPTournamentPlayerFind.TournamentPlayerID)
+        Dim dPlayer As CTournamentPlayer = m_objPlayers.Find(nID, TPPTournamentPlayerFind.ID)
         Dim dTPR As CTournamentPlayerRound = m_objPlayerRounds.Find(nID, TPPTournamentPlayerRoundFind.TournamentPlayerID)
         Dim szFilter As String
 
@@ -676,7 +676,7 @@ Partial Public Class frmScoring
 
     Private Sub LoadPlayerTS(ByVal nID As Integer, ByVal Position As Integer)
         Dim drGrossPlayerInfo As DataRow
-        Dim dPlayer As CTournamentPlayer = m_objPlayers.Find(nID, TPPTournamentPlayerFind.TournamentPlayerID)
+        Dim dPlayer As CTournamentPlayer = m_objPlayers.Find(nID, TPPTournamentPlayerFind.ID)
         Dim dTPR As CTournamentPlayerRound = m_objPlayerRounds.Find(nID, TPPTournamentPlayerRoundFind.TournamentPlayerID)
         Dim szFilter As String
 

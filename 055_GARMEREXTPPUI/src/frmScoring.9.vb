@@ -81,8 +81,8 @@ Partial Public Class frmScoring
             drPlayerGross = dr(nIndex)
             nTournamentTeamMemberID = CType(drPlayerGross("TournamentPlayerID"), Integer)
             nTeamMemberPosition = CType(drPlayerGross("Position"), Integer)
-            objTeamMemberRound = m_objPlayerRounds.Find(nTournamentTeamMemberID, TPPTournamentPlayerRoundFind.ByTournamentPlayerID)
-            objTeamMember = m_objPlayers.Find(nTournamentTeamMemberID, TPPTournamentPlayerFind.ByTournamentPlayerID)
+            objTeamMemberRound = m_objPlayerRounds.Find(nTournamentTeamMemberID, TPPTournamentPlayerRoundFind.TournamentPlayerID)
+            objTeamMember = m_objPlayers.Find(nTournamentTeamMemberID, TPPTournamentPlayerFind.ID)
             nTournamentTeeID = CType(drPlayerGross("TournamentTeeID"), Integer)
             ' A new array is made for each player. Element 0 is never filled because holes run 1
             ' to m_nHoles.
@@ -112,11 +112,11 @@ Partial Public Class frmScoring
                 .PlayerCourseHandicap(nTeamMemberPosition) = CType(drPlayerGross("CourseHandicap"), Integer)
                 .TournamentPlayerID(nTeamMemberPosition) = nTournamentTeamMemberID
                 .PlayerSetGross(nTeamMemberPosition) = nHoleScoresGross
-                .PlayerPro(nTeamMemberPosition) = (objTeamMember.Pro = TPPPro.Yes)
+                .PlayerPro(nTeamMemberPosition) = (objTeamMember.Pro = TPPPro.Pro)
                 For nStart = 1 To m_nHoles
                     .Par(nTeamMemberPosition, nStart) = nTeePars(nStart)
                     Select Case m_nSide
-                        Case TPPSide.FB, TPPSide.Front
+                        Case TPPSide.Side18, TPPSide.Front
                             .HandicapAllocation(nTeamMemberPosition, nStart) = nTeeHandicapAllocationArray(nStart)
                         Case TPPSide.Back
                             ' The tee's allocation array covers the whole course, so on a
@@ -223,7 +223,7 @@ Partial Public Class frmScoring
             drPlayerGross = dr(nIndex)
             nTournamentTeamMemberID = CType(drPlayerGross("TournamentPlayerID"), Integer)
             nTeamMemberPosition = CType(drPlayerGross("Position"), Integer)
-            objTeamMember = m_objPlayers.Find(nTournamentTeamMemberID, TPPTournamentPlayerFind.ByTournamentPlayerID)
+            objTeamMember = m_objPlayers.Find(nTournamentTeamMemberID, TPPTournamentPlayerFind.ID)
             nTournamentTeeID = CType(drPlayerGross("TournamentTeeID"), Integer)
             ' The lookup uses the tee ID as text and must match the key used in LoadPlayerTees.
             objHoles = CType(m_objTeeHoles(nTournamentTeeID.ToString), CCourseHoles)
@@ -237,7 +237,7 @@ Partial Public Class frmScoring
             With m_SCTeam
                 .TeamTeamID = nTeamID
                 .PlayerCourseHandicap(nTeamMemberPosition) = CType(drPlayerGross("CourseHandicap"), Integer)
-                .PlayerPro(nTeamMemberPosition) = (objTeamMember.Pro = TPPPro.Yes)
+                .PlayerPro(nTeamMemberPosition) = (objTeamMember.Pro = TPPPro.Pro)
                 .TournamentPlayerID(nTeamMemberPosition) = nTournamentTeamMemberID
                 .PlayerGrossFront(nTeamMemberPosition) = frontGross
                 .PlayerGrossBack(nTeamMemberPosition) = backGross
@@ -300,7 +300,7 @@ Partial Public Class frmScoring
             drPlayerGross = dr(nIndex)
             nTournamentTeamMemberID = CType(drPlayerGross("TournamentPlayerID"), Integer)
             nTeamMemberPosition = CType(drPlayerGross("Position"), Integer)
-            objTeamMember = m_objPlayers.Find(nTournamentTeamMemberID, TPPTournamentPlayerFind.ByTournamentPlayerID)
+            objTeamMember = m_objPlayers.Find(nTournamentTeamMemberID, TPPTournamentPlayerFind.ID)
             nTournamentTeeID = CType(drPlayerGross("TournamentTeeID"), Integer)
             objHoles = CType(m_objTeeHoles(nTournamentTeeID.ToString), CCourseHoles)
             ReDim nHoleScoresGross(m_nHoles)
@@ -310,7 +310,7 @@ Partial Public Class frmScoring
             With m_SCTeam
                 .TeamTeamID = nTeamID
                 .PlayerCourseHandicap(nTeamMemberPosition) = CType(drPlayerGross("CourseHandicap"), Integer)
-                .PlayerPro(nTeamMemberPosition) = (objTeamMember.Pro = TPPPro.Yes)
+                .PlayerPro(nTeamMemberPosition) = (objTeamMember.Pro = TPPPro.Pro)
                 .TournamentPlayerID(nTeamMemberPosition) = nTournamentTeamMemberID
                 .PlayerGrossTotal(nTeamMemberPosition) = gross
                 .CalculateScoresPlayer(nTeamMemberPosition)

@@ -23,16 +23,16 @@ Public Class frmScoringCardMatchSetup
         cboPlayer.LoadFromEnum(GetType(TPPCardMatchMethod), True)
         cboTeam.LoadFromEnum(GetType(TPPCardMatchMethod), True)
 
-        Dim s As String = TPPGlobalPreferences.PreferenceGlobal(GARMEREX.TPP.Infrastructure.TPPGlobalStringPreferences.PlayerCardMatchMethod)
+        Dim s As String = TPPGlobalPreferences.PreferenceGlobal(GARMEREX.TPP.Infrastructure.TPPGlobalStringPreferences.CardMatchPlayer)
         ' A stored value that matches no enum item, such as an unset preference or a renamed
         ' member, falls back to the default. Player scoring defaults to HandicapPercent.
         If cboPlayer.FindItem(s) Is Nothing Then
-            cboPlayer.Value = TPPCardMatchMethod.HandicapPercent.ToString
+            cboPlayer.Value = TPPCardMatchMethod.USGA.ToString
         Else
             cboPlayer.Value = s
         End If
 
-        s = TPPGlobalPreferences.PreferenceGlobal(GARMEREX.TPP.Infrastructure.TPPGlobalStringPreferences.TeamCardMatchMethod)
+        s = TPPGlobalPreferences.PreferenceGlobal(GARMEREX.TPP.Infrastructure.TPPGlobalStringPreferences.CardMatchTeam)
         If cboTeam.FindItem(s) Is Nothing Then
             ' Team scoring defaults to HandicapAllocation, unlike player scoring.
             cboTeam.Value = TPPCardMatchMethod.HandicapAllocation.ToString
@@ -48,8 +48,8 @@ Public Class frmScoringCardMatchSetup
     ''' Only OK saves. Cancel leaves both preferences unchanged.
     ''' </summary>
     Private Sub Save()
-        TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.PlayerCardMatchMethod) = cboPlayer.Value
-        TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.TeamCardMatchMethod) = cboTeam.Value
+        TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.CardMatchPlayer) = cboPlayer.Value
+        TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.CardMatchTeam) = cboTeam.Value
     End Sub
 
 #End Region

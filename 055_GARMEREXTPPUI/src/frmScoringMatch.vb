@@ -125,7 +125,7 @@ Public Class frmScoringMatch
         For Each objMatchGroup In m_objMatchGroups
             With objMatchGroup
                 Select Case .MatchType
-                    Case TPPMatchGroupTypes.CrossOverMatchPlay, TPPMatchGroupTypes.SingleEliminationPure, TPPMatchGroupTypes.SingleEliminationByes
+                    Case TPPMatchGroupTypes.CrossOverMatchPlay, TPPMatchGroupTypes.Match, TPPMatchGroupTypes.Match
                         objCombo.AddItem(objMatchGroup.Name, objMatchGroup.MatchGroupID.ToString)
                     Case Else
                         ' All other types do not have match play scoring
@@ -481,11 +481,11 @@ Public Class frmScoringMatch
             If m_objMatchGroup.Flight.FlightGroup.Players Then
                 ' Player flights show the full name, found by member ID. Team flights show the
                 ' team on one line, joined with " / ".
-                .Item(nRow, GARMEREXGridColumns.AMember) = Me.m_objPlayers.Find(objMatch.AMemberID, TPPTournamentPlayerFind.MemberID).NameFull
-                .Item(nRow, GARMEREXGridColumns.BMember) = Me.m_objPlayers.Find(objMatch.BMemberID, TPPTournamentPlayerFind.MemberID).NameFull
+                .Item(nRow, GARMEREXGridColumns.AMember) = Me.m_objPlayers.Find(objMatch.AMemberID, TPPTournamentPlayerFind.ID).NameFull
+                .Item(nRow, GARMEREXGridColumns.BMember) = Me.m_objPlayers.Find(objMatch.BMemberID, TPPTournamentPlayerFind.ID).NameFull
             Else
-                .Item(nRow, GARMEREXGridColumns.AMember) = objMatch.ATeam.TeamDisplay(CTeam.DisplayOptions.OneLine, " / ")
-                .Item(nRow, GARMEREXGridColumns.BMember) = objMatch.BTeam.TeamDisplay(CTeam.DisplayOptions.OneLine, " / ")
+                .Item(nRow, GARMEREXGridColumns.AMember) = objMatch.ATeam.TeamDisplay(CTeam.DisplayOptions.FullName, " / ")
+                .Item(nRow, GARMEREXGridColumns.BMember) = objMatch.BTeam.TeamDisplay(CTeam.DisplayOptions.FullName, " / ")
             End If
 
             ' Need to look at the winner first and figure out who won
@@ -493,23 +493,23 @@ Public Class frmScoringMatch
             ' the winner may be blank even when the match has been scored
             ' so we need to check again after this is done
             Select Case objMatch.Winner
-                Case TPPMatchWinner.AWins, TPPMatchWinner.BWins, TPPMatchWinner.Halved       'Completed
+                Case TPPMatchWinner.A, TPPMatchWinner.B, TPPMatchWinner.Halved       'Completed
                     .Item(nRow, GARMEREXGridColumns.Thru) = "F"
                     ' Matches for handicapped tournaments will automatically be called for person with the lower
                     ' score even when there is no result, i.e, when both have the same qualifying score
                     .Item(nRow, GARMEREXGridColumns.Result) = objMatch.Result
                     Select Case objMatch.Winner
-                        Case TPPMatchWinner.AWins
+                        Case TPPMatchWinner.A
                             ' Leading copies the text from the member cells, so those cells must
                             ' already be filled.
                             .Item(nRow, GARMEREXGridColumns.Leading) = .Item(nRow, GARMEREXGridColumns.AMember)
-                        Case TPPMatchWinner.BWins
+                        Case TPPMatchWinner.B
                             .Item(nRow, GARMEREXGridColumns.Leading) = .Item(nRow, GARMEREXGridColumns.BMember)
                         Case TPPMatchWinner.Halved
                             .Item(nRow, GARMEREXGridColumns.Leading) = Nothing
                     End Select
                 ' Any other Winner value leaves Leading, Result and Thru as they were.
-                Case TPPMatchWinner.NotSet
+                Case TPPMatchWinner.None
                     ' Live standing is shown only once holes have been played and the results
                     ' table is loaded. Otherwise the match shows all square.
                     If objMatch.HolesPlayed > 0 AndAlso Not m_dtMatches Is Nothing Then
@@ -633,7 +633,7 @@ Public Class frmScoringMatch
             ' Row 0 is the header and -1 means no selection, so both count as no match selected.
             If nRow >= .Rows.Fixed Then
                 nMatchID = Convert.ToInt32(.Item(nRow, GARMEREXGridColumns.MatchID))
-                objMatch = m_objMatches.Find(nMatchID, TPPMatchFind.MatchID)
+                objMatch = m_objMatches.Find(nMatchID, TPPMatchFind.ID)
                 objMatchForm = New frmScoringMatchResult(objMatch)
                 If SetupModalDialog(objMatchForm, True) = DialogResult.OK Then
                     ' Reloaded before repainting the row, because an unfinished match reads its
@@ -662,7 +662,7 @@ Public Class frmScoringMatch
                 nMatchID = Convert.ToInt32(.Item(nRow, GARMEREXGridColumns.MatchID))
                 ' This is 1 when the match had no pairing group. See PopulateGridRow.
                 nTeeNumber = Convert.ToInt32(.Item(nRow, GARMEREXGridColumns.TeeNumber))
-                objMatch = m_objMatches.Find(nMatchID, TPPMatchFind.MatchID)
+                objMatch = m_objMatches.Find(nMatchID, TPPMatchFind.ID)
                 objMatchForm = New frmScoringMatchHBH(objMatch, nTeeNumber)
                 If SetupModalDialog(objMatchForm, True) = DialogResult.OK Then
                     m_dtMatches = m_objRound.MatchResults()

@@ -32,10 +32,10 @@ Public Class frmScoringMatchHBH
         '4/12/04     Updated for VISA rules
         '            GARMEREX_CALSAVIA-535 Incorrect 1st 18 score filled in for second 9
         If m_b36 Then
-            If eRound = Infrastructure.TPPRoundLengths.NineHoles Then
-                eRound = Infrastructure.TPPRoundLengths.EighteenHoles
+            If eRound = Infrastructure.TPPRoundLengths.Holes9 Then
+                eRound = Infrastructure.TPPRoundLengths.Holes18
             Else
-                eRound = Infrastructure.TPPRoundLengths.ThirtySixHoles
+                eRound = Infrastructure.TPPRoundLengths.Holes36
             End If
         End If
 
@@ -219,7 +219,7 @@ Public Class frmScoringMatchHBH
             b_IsFocusSet = True
             Select Case m_objMatch.HolesPlayed()
                 Case 0 To 17
-                    If Me.m_b36 OrElse (m_objMatch.MatchGroupRound.TournamentRound.RoundLength = Infrastructure.TPPRoundLengths.EighteenHoles) Then
+                    If Me.m_b36 OrElse (m_objMatch.MatchGroupRound.TournamentRound.RoundLength = Infrastructure.TPPRoundLengths.Holes18) Then
                         Me.mcFirst.Focus()
                     Else
                         If Me.m_objMatch.HolesPlayed >= 10 Then

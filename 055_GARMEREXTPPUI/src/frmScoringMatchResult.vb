@@ -34,7 +34,7 @@ Public Class frmScoringMatchResult
                 If blnPlayers Then
                     strAText = m_objMatch.ATournamentPlayer.NameFull
                 Else
-                    strAText = m_objMatch.ATeam.TeamDisplay(CTeam.DisplayOptions.Both, " / ")
+                    strAText = m_objMatch.ATeam.TeamDisplay(CTeam.DisplayOptions.FullName, " / ")
                 End If
                 ' Keys are the enum names, which GetWinnerValue parses back with Enum.Parse, so
                 ' they must stay in that format.
@@ -46,7 +46,7 @@ Public Class frmScoringMatchResult
                 If blnPlayers Then
                     strBText = m_objMatch.BTournamentPlayer.NameFull
                 Else
-                    strBText = m_objMatch.BTeam.TeamDisplay(CTeam.DisplayOptions.Both, " / ")
+                    strBText = m_objMatch.BTeam.TeamDisplay(CTeam.DisplayOptions.FullName, " / ")
                 End If
                 .AddItem(strBText, CStr([Enum].Format(GetType(TPPMatchWinner), TPPMatchWinner.B, "G")))
 

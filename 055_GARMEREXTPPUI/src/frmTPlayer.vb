@@ -155,7 +155,7 @@ Public Class frmTPlayer
         m_objMasterPlayers = g_objTPP.Players
 
         ' The details panel starts in the state saved in the preferences. The default is hidden.
-        SetDetails(GARMEREX.TPP.Infrastructure.TPPGlobalPreferences.PreferenceGlobal(GARMEREX.TPP.Infrastructure.TPPGlobalBooleanPreferences.ShowDetails_Players, False))
+        SetDetails(GARMEREX.TPP.Infrastructure.TPPGlobalPreferences.PreferenceGlobal(GARMEREX.TPP.Infrastructure.TPPGlobalBooleanPreferences.PlayerDetails, False))
 
         ' Must run before the saved preference is applied, because FindItem searches the items
         ' loaded here.
@@ -183,7 +183,7 @@ Public Class frmTPlayer
 
         ' Setting Checked raises CheckedChanged, which writes the same value back to the
         ' preference.
-        chkSaveToMaster.Checked = GARMEREX.TPP.Infrastructure.TPPGlobalPreferences.PreferenceGlobal(GARMEREX.TPP.Infrastructure.TPPGlobalBooleanPreferences.SavePlayerChangesToMaster, False)
+        chkSaveToMaster.Checked = GARMEREX.TPP.Infrastructure.TPPGlobalPreferences.PreferenceGlobal(GARMEREX.TPP.Infrastructure.TPPGlobalBooleanPreferences.CopyToMaster, False)
 
         ' prohibit access to player menu
         g_frmMain.SetupPlayerTeamFlightMenu(False, False, False, False)
@@ -649,7 +649,7 @@ Public Class frmTPlayer
     ''' </summary>
     Private Sub chkSaveToMaster_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkSaveToMaster.CheckedChanged
 
-        GARMEREX.TPP.Infrastructure.TPPGlobalPreferences.PreferenceGlobal(GARMEREX.TPP.Infrastructure.TPPGlobalBooleanPreferences.SavePlayerChangesToMaster, False) = chkSaveToMaster.Checked
+        GARMEREX.TPP.Infrastructure.TPPGlobalPreferences.PreferenceGlobal(GARMEREX.TPP.Infrastructure.TPPGlobalBooleanPreferences.CopyToMaster, False) = chkSaveToMaster.Checked
 
     End Sub
 

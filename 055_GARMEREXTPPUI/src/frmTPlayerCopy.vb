@@ -147,7 +147,7 @@ Public Class frmTPlayerCopy
             PopulateGrid()
 
             'Load User defaults
-            SetupDefaultsLoad(Me, Nothing)
+            SetupDefaultsLoad(Me)
 
             ' Without a saved Show choice, the GARMEREX number column is shown and sorted.
             If cboShow.SelectedIndex = -1 Then
@@ -215,7 +215,7 @@ Public Class frmTPlayerCopy
         objColumn.Width = 60
 
         objColumn = gsTPR.Columns.Add(GetType(String), "H.I.")
-        objColumn.TextAlign = GARMEREXSelectionTextAlign.Far_
+        objColumn.TextAlign = GARMEREXSelectionTextAlign.Far
         objColumn.Width = 60
 
         objColumn = gsTPR.Columns.Add()
@@ -558,7 +558,7 @@ Public Class frmTPlayerCopy
                     ' are left alone.
                     If nTPPID > 0 Then
 
-                        objPlayerTournament = m_objPlayersTournament.Find(nTPPID, TPPTournamentPlayerFind.TournamentPlayerID)
+                        objPlayerTournament = m_objPlayersTournament.Find(nTPPID, TPPTournamentPlayerFind.ID)
                         objPlayerMaster = objPlayerTournament.Player
                         objCaddieRequest = objPlayerTournament.CaddieRequest
 
@@ -642,7 +642,7 @@ Public Class frmTPlayerCopy
                     ' removed and the row points again at the source player found by PlayerID, or
                     ' gets 0 if none is found, which both loops then skip.
                     If nTPPID < 0 Then
-                        m_objPlayers.Remove(-nTPPID, TPPTournamentPlayerFind.TournamentPlayerID)
+                        m_objPlayers.Remove(-nTPPID, TPPTournamentPlayerFind.ID)
                         nRowTotalSelected = Integer.Parse(objItems(nRow, GARMEREXGridColumns.PlayerID).ToString)
                         objPlayerTournament = m_objPlayersTournament.Find(nRowTotalSelected, TPPTournamentPlayerFind.PlayerID)
                         If IsNothing(objPlayerTournament) = False Then
@@ -665,7 +665,7 @@ Public Class frmTPlayerCopy
             ' close.
             m_bChanges = False
 
-            SetupDefaultsSave(Me, Nothing, Nothing)
+            SetupDefaultsSave(Me)
 
             Return True
 

@@ -57,7 +57,7 @@ Partial Public Class frmTPlayerExempt
         '
         'gsPlayer
         '
-        Me.gsPlayer.AllowSorting = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionAllowSort.Both
+        Me.gsPlayer.AllowSorting = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionAllowSort.MultiColumn
         Me.gsPlayer.AutoResize = True
         Me.gsPlayer.ButtonStyle = System.Windows.Forms.FlatStyle.Popup
         Me.gsPlayer.CaptionFont = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Underline, System.Drawing.GraphicsUnit.Point, CType(0, Byte))

@@ -315,7 +315,7 @@ Partial Public Class frmTPlayerExempt
                         '======================================================
                         If bExempt Then
                             'Find and update from the list
-                            objPlayer = m_objPlayers.Find(nTourneyPlayerID, TPPTournamentPlayerFind.TournamentPlayerID)
+                            objPlayer = m_objPlayers.Find(nTourneyPlayerID, TPPTournamentPlayerFind.ID)
                             ' This player was exempt at load but is now in the available list.
                             ' Only rows that changed lists are written.
                             objPlayer.Exempt = False
@@ -349,7 +349,7 @@ Partial Public Class frmTPlayerExempt
                         '======================================================
                         If Not bExempt Then
                             'Find and update from the list
-                            objPlayer = m_objPlayers.Find(nTourneyPlayerID, TPPTournamentPlayerFind.TournamentPlayerID)
+                            objPlayer = m_objPlayers.Find(nTourneyPlayerID, TPPTournamentPlayerFind.ID)
                             ' This player was not exempt at load but is now in the selected list.
                             objPlayer.Exempt = True
                             objPlayer.Update()

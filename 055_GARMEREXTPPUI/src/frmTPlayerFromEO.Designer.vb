@@ -68,12 +68,12 @@ Partial Class frmTPlayerFromEO
         '
         'gsPlayer
         '
-        Me.gsPlayer.AllowSorting = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionAllowSort.[True]
+        Me.gsPlayer.AllowSorting = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionAllowSort.SingleColumn
         Me.gsPlayer.AutoResize = True
         Me.gsPlayer.ButtonStyle = System.Windows.Forms.FlatStyle.Popup
         Me.gsPlayer.CaptionFont = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Underline, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.gsPlayer.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.gsPlayer.KeyActionEnter = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionKeyActionEnter.MoveSelection
+        Me.gsPlayer.KeyActionEnter = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionKeyActionEnter.MoveToSelected
         Me.gsPlayer.Location = New System.Drawing.Point(0, 36)
         Me.gsPlayer.Name = "gsPlayer"
         Me.gsPlayer.Redraw = True

@@ -92,7 +92,7 @@ Public Class frmTPlayerFromEO
         m_objMasterPlayers = g_objTPP.Players()
         If LoadedOK() Then
             ' The filter is shown only for GolfAPI2004; otherwise the combo holds only "<All>".
-            Dim bShowFilter As Boolean = m_objEO.CALSAVIAVersion = Infrastructure.CALSAVIAInterface.CTPPGHPInterface.CALSAVIAType.GolfAPI2004
+            Dim bShowFilter As Boolean = m_objEO.CALSAVIAVersion = Infrastructure.CALSAVIAInterface.CTPPGHPInterface.CALSAVIAType.CALSAVIA2004
             cboFilter.Visible = bShowFilter
             lblFilter.Visible = bShowFilter
             PopulateFilterCombo()
@@ -126,7 +126,7 @@ Public Class frmTPlayerFromEO
         Dim intMasterIndex As Integer
         Dim nGARMEREXNumber As Integer
 
-        m_objEOArrayMaster = m_objEO.PlayerArray(Nothing, Nothing, Infrastructure.CALSAVIAInterface.CTPPGHPInterface.EOGender.NoSelection)
+        m_objEOArrayMaster = m_objEO.PlayerArray(Nothing, Nothing, Infrastructure.CALSAVIAInterface.CTPPGHPInterface.EOGender.Unknown)
 
         ' Rows are in the second dimension, and column 1 holds the GARMEREX number. Hashtable.Add
         ' throws if the same number appears twice.
@@ -171,7 +171,7 @@ Public Class frmTPlayerFromEO
         m_nClubIDLast = nClubID
         m_nServiceIDLast = nServiceID
 
-        m_objEOArray = m_objEO.PlayerArray(nClubID, nServiceID, Infrastructure.CALSAVIAInterface.CTPPGHPInterface.EOGender.NoSelection)
+        m_objEOArray = m_objEO.PlayerArray(nClubID, nServiceID, Infrastructure.CALSAVIAInterface.CTPPGHPInterface.EOGender.Unknown)
         If m_objEOArray Is Nothing Then Return
 
         PopulateGrid()
@@ -187,9 +187,9 @@ Public Class frmTPlayerFromEO
         m_bLoading = True
 
         With cboFilter
-            .AddItem("<All>")
+            .AddItem("<All>", String.Empty)
 
-            If m_objEO.CALSAVIAVersion = Infrastructure.CALSAVIAInterface.CTPPGHPInterface.CALSAVIAType.GolfAPI2004 Then
+            If m_objEO.CALSAVIAVersion = Infrastructure.CALSAVIAInterface.CTPPGHPInterface.CALSAVIAType.CALSAVIA2004 Then
                 aryService = m_objEO.ClubServiceListing(0)
                 For Each objService In aryService
                     ' A club heading is added whenever ClubID changes. This relies on
@@ -445,7 +445,7 @@ Public Class frmTPlayerFromEO
 
             ' The first load sorts by name; later reloads reapply the Show choice.
             If m_bFirst Then
-                .Columns.Sort(GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionSortFlags.Asc, GARMEREXGridColumns.Name)
+                .Columns.Sort(GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionSortFlags.Ascending, GARMEREXGridColumns.Name)
             Else
                 cboShow_SelectedIndexChanged(Me, Nothing)
             End If
@@ -546,7 +546,7 @@ Public Class frmTPlayerFromEO
                         ' it again.
                         nTPPID = CInt(.Item(nRow, GARMEREXGridColumns.TPPID).ToString)
                         If nTPPID > 0 Then
-                            m_objPlayers.Remove(nTPPID, BusinessLayer.TPPTournamentPlayerFind.TPPID)
+                            m_objPlayers.Remove(nTPPID, BusinessLayer.TPPTournamentPlayerFind.ID)
                             .Item(nRow, GARMEREXGridColumns.TPPID) = 0
                         End If
 
@@ -607,9 +607,9 @@ Public Class frmTPlayerFromEO
                 End If
 
                 If eCol = nColToShow Then
-                    .Columns(nIndex).Visible = True
+                    .Columns.Visible(nIndex) = True
                 Else
-                    .Columns(nIndex).Visible = False
+                    .Columns.Visible(nIndex) = False
                 End If
             Next
         End With
@@ -621,7 +621,7 @@ Public Class frmTPlayerFromEO
             gsPlayer.Columns.Sort(New CGHINSelectionHandicapIndexSort(m_bSortAscending, CInt(GARMEREXGridColumns.HandicapIndexRaw), CInt(GARMEREXGridColumns.HandicapHoles)))
             gsPlayer.Columns.ShowSort(m_bSortAscending, CInt(nColToShow))
         Else
-            gsPlayer.Columns.Sort(GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionSortFlags.Asc, nColToShow)
+            gsPlayer.Columns.Sort(GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionSortFlags.Ascending, nColToShow)
         End If
         m_nColLastSort = nColToShow
         m_bFirst = False
@@ -703,7 +703,7 @@ Public Class frmTPlayerFromEO
         objForm.Dispose()
 
         If bOK Then
-            nIndex = gsPlayer.Available.Find(objPlayerNew.Player.GARMEREXNumber.ToString, GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionFind.Item)
+            nIndex = gsPlayer.Available.Find(objPlayerNew.Player.GARMEREXNumber.ToString, CInt(GARMEREXGridColumns.GARMEREXNumber))
             gsPlayer.Redraw = False
             ' While this flag is set, gsPlayer_Change only refreshes the counts and starts no
             ' Save, so the guest row can be moved or added here without a save.

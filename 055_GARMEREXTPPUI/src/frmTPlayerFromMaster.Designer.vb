@@ -65,7 +65,7 @@ Partial Public Class frmTPlayerFromMaster
         '
         'gsPlayer
         '
-        Me.gsPlayer.AllowSorting = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionAllowSort.available
+        Me.gsPlayer.AllowSorting = GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelectionAllowSort.SingleColumn
         Me.gsPlayer.AutoResize = True
         Me.gsPlayer.ButtonStyle = System.Windows.Forms.FlatStyle.Popup
         Me.gsPlayer.CaptionFont = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Underline, System.Drawing.GraphicsUnit.Point, CType(0, Byte))

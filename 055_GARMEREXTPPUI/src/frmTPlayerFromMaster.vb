@@ -501,7 +501,7 @@ Partial Public Class frmTPlayerFromMaster
                             '... Need to add them to the selected list
                             nPlayer = Integer.Parse(.Item(nRow, 0).ToString)
                             Dim objPlayer As BusinessLayer.CPlayer
-                            objPlayer = m_objMasterPlayers.Find(nPlayer, BusinessLayer.TPPPlayerFindMethod.PlayerID)
+                            objPlayer = m_objMasterPlayers.Find(nPlayer, BusinessLayer.TPPPlayerFindMethod.ID)
                             If Not objPlayer Is Nothing Then
                                 Dim objTPlayer As BusinessLayer.CTournamentPlayer
                                 Dim nAge As Integer
@@ -516,7 +516,7 @@ Partial Public Class frmTPlayerFromMaster
 
                                 End If
 
-                                objTPlayer = m_objPlayers.Add(objPlayer, , , , , , , 999, 999, 9999, 9999, 999, False, False, nAge, BusinessLayer.TPPPro.Unknown, objCaddie)
+                                objTPlayer = m_objPlayers.Add(objPlayer, , , , , , , 999, 999, 9999, 9999, 999, False, False, nAge, BusinessLayer.TPPPro._Parent, objCaddie)
                                 .Item(nRow, 6) = objTPlayer.TournamentPlayerID
 
                                 ' Hashtable.Add throws on a duplicate key, so any earlier entry

@@ -342,7 +342,7 @@ Public Class frmTPlayerFromMasterIndex
         If m_objCALSAVIAPlayers Is Nothing Then
             Dim objCALSAVIAInterface As New CTPPGHPInterface(True, True, True)
             If objCALSAVIAInterface.LoadedOK Then
-                m_objCALSAVIAPlayers = objCALSAVIAInterface.PlayerArray(0, 0, CTPPGHPInterface.EOGender.All)
+                m_objCALSAVIAPlayers = objCALSAVIAInterface.PlayerArray(0, 0, CTPPGHPInterface.EOGender.Unknown)
             End If
             objCALSAVIAInterface.Dispose()
         End If

@@ -29,7 +29,7 @@ Public Class frmTPlayerGuest
     Private Sub SetupForm(Optional ByVal objSubPlayer As CTournamentPlayer = Nothing, Optional ByVal objPlayers As CTournamentPlayers = Nothing, Optional ByVal objMasterPlayers As CPlayers = Nothing)
         SetWaitCursor(True)
         ' The details panel starts from the global preference, which defaults to hidden.
-        SetDetails(TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.ShowDetails, False))
+        SetDetails(TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.PlayerDetails, False))
         If objPlayers Is Nothing Then
             m_objPlayers = g_objTournament.Players()
         Else

@@ -100,7 +100,7 @@ Public Class frmTPlayerHI
             End With
         End With
 
-        cboRound.PopulateRounds(g_objTournament, g_objTournament.Rounds, True, True, True, True, TPPScoringExists.Both, Nothing, False, True)
+        cboRound.PopulateRounds(g_objTournament, g_objTournament.Rounds, True, True, True, True, TPPScoringExists.AllRounds, Nothing, False, True)
 
         SetupGrid()
         PopulateGrid()
@@ -340,7 +340,7 @@ Public Class frmTPlayerHI
                 ' Every row is written back, whether or not it was changed.
                 For nRow = .Rows.Fixed To .Rows.Count - 1
                     nPRID = CInt(.Item(nRow, GARMEREXGridColumns.PlayerRoundID))
-                    objPR = m_objRounds.Find(nPRID, TPPTournamentPlayerRoundFind.TournamentPlayerRoundID)
+                    objPR = m_objRounds.Find(nPRID, TPPTournamentPlayerRoundFind.ID)
 
                     bCHOverride = CType(.Item(nRow, GARMEREXGridColumns.CHOverride), Boolean)
                     If bCHOverride Then

@@ -40,13 +40,13 @@ Public Class frmTPlayerHIUpdateEO
     SetWaitCursor(True)
     m_objEO = New CTPPGHPInterface(True, True, True)
     m_objRounds = g_objTournament.Rounds
-    Me.cboRound.PopulateRounds(g_objTournament, m_objRounds, True, True, True, True, TPPScoringExists.BestAlways, Nothing, False, True)
+    Me.cboRound.PopulateRounds(g_objTournament, m_objRounds, True, True, True, True, TPPScoringExists.AllRounds, Nothing, False, True)
 		cboHI.LoadFromEnum(GetType(HandicapType), True)
 
 		' If the service data failed to load, the interface is disposed, and LoadedOK then returns
 		' False.
 		If LoadedOK() Then
-      SetupDefaultsLoad(Me, Nothing)
+      SetupDefaultsLoad(Me)
       g_frmMain.SetupPlayerTeamFlightMenu(False, False, False, False)
     Else
 			CloseEOOM()
@@ -93,17 +93,17 @@ Public Class frmTPlayerHIUpdateEO
       'Get the appropriate field
 			Select Case eType
 				Case HandicapType.Current
-          TDFields = CTPPGHPInterface.PlayerListFields.lCHDiffTrend
-					HIFields = CTPPGHPInterface.PlayerListFields.lCHIHandicapIndex
+          TDFields = CTPPGHPInterface.PlayerListFields.TDCurrent
+					HIFields = CTPPGHPInterface.PlayerListFields.IndexCurrent
 				Case HandicapType.Next
-          TDFields = CTPPGHPInterface.PlayerListFields.lNHIDiffTrend
-					HIFields = CTPPGHPInterface.PlayerListFields.lNHIHandicapIndex
+          TDFields = CTPPGHPInterface.PlayerListFields.TDNext
+					HIFields = CTPPGHPInterface.PlayerListFields.IndexNext
         Case HandicapType.Trend
-          TDFields = CTPPGHPInterface.PlayerListFields.lTrendDiff
-          HIFields = CTPPGHPInterface.PlayerListFields.lTrendHI
+          TDFields = CTPPGHPInterface.PlayerListFields.TDTrend
+          HIFields = CTPPGHPInterface.PlayerListFields.IndexTrend
 			End Select
 
-      objArray = m_objEO.PlayerArray(0, 0, CTPPGHPInterface.EOGender.All)
+      objArray = m_objEO.PlayerArray(0, 0, CTPPGHPInterface.EOGender.Unknown)
 
       If objArray IsNot Nothing Then
         Dim iUB As Integer
@@ -153,7 +153,7 @@ Public Class frmTPlayerHIUpdateEO
           SetProgressBar(strMessage, 100 * iProgressCount \ iUBPlayer)
         Next
       End If
-      SetupDefaultsSave(Me, Nothing, Nothing)
+      SetupDefaultsSave(Me)
       Return True
     Catch ex As Exception
       Throw ex

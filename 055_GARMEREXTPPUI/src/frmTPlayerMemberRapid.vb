@@ -73,7 +73,7 @@ Public Class frmTPlayerMemberRapid
         m_objEO = New CTPPGHPInterface(True, True, True)
         m_bLoadedOK = m_objEO.LoadedOK
         If m_bLoadedOK Then
-            m_objArray = m_objEO.PlayerArray(0, 0, CTPPGHPInterface.EOGender.DontCare)
+            m_objArray = m_objEO.PlayerArray(0, 0, CTPPGHPInterface.EOGender.Unknown)
 
             ' The menu is disabled while this dialog is open and re-enabled in the Closed handler.
             g_frmMain.SetupPlayerTeamFlightMenu(False, False, False, False)
@@ -232,11 +232,11 @@ Public Class frmTPlayerMemberRapid
 
         Select Case eColumn
             Case GARMEREXGridColumns.GARMEREXNumber
-                eoField = CTPPGHPInterface.PlayerListFields.GARMEREXNumber
+                eoField = CTPPGHPInterface.PlayerListFields.GARMEREX
                 tppFind = TPPTournamentPlayerFind.GARMEREXNumber
 
             Case Else
-                eoField = CTPPGHPInterface.PlayerListFields.LocalNumber
+                eoField = CTPPGHPInterface.PlayerListFields.Local
                 tppFind = TPPTournamentPlayerFind.LocalNumber
         End Select
 
@@ -262,9 +262,9 @@ Public Class frmTPlayerMemberRapid
                     If bAdded Then
                         ' A missing handicap index becomes 999 and a missing flag becomes an empty
                         ' suffix. TPPID 0 marks the row as one that Save must add.
-                        AddRowToGrid(nArrayIndex, m_objArray(CInt(CTPPGHPInterface.PlayerListFields.Name), nArrayIndex).ToString, Convert.ToInt32(m_objArray(CInt(CTPPGHPInterface.PlayerListFields.LocalNumber), nArrayIndex)), Convert.ToInt32(m_objArray(CInt(CTPPGHPInterface.PlayerListFields.GARMEREXNumber), nArrayIndex)), _
-                            Convert.ToInt32(m_objArray(CInt(CTPPGHPInterface.PlayerListFields.HolesPlayed), nArrayIndex)), Convert.ToDecimal(SQLServer.NullToValue(m_objArray(CInt(CTPPGHPInterface.PlayerListFields.HandicapIndex), nArrayIndex), 999D)), _
-                            SQLServer.NullToValue(m_objArray(CInt(CTPPGHPInterface.PlayerListFields.FlagHandicap), nArrayIndex), "").ToString, 0)
+                        AddRowToGrid(nArrayIndex, m_objArray(CInt(CTPPGHPInterface.PlayerListFields.Name), nArrayIndex).ToString, Convert.ToInt32(m_objArray(CInt(CTPPGHPInterface.PlayerListFields.Local), nArrayIndex)), Convert.ToInt32(m_objArray(CInt(CTPPGHPInterface.PlayerListFields.GARMEREX), nArrayIndex)), _
+                            Convert.ToInt32(m_objArray(CInt(CTPPGHPInterface.PlayerListFields.Holes), nArrayIndex)), Convert.ToDecimal(SQLServer.NullToValue(m_objArray(CInt(CTPPGHPInterface.PlayerListFields.IndexCurrent), nArrayIndex), 999D)), _
+                            SQLServer.NullToValue(m_objArray(CInt(CTPPGHPInterface.PlayerListFields.SuffixCurrent), nArrayIndex), "").ToString, 0)
                         ' AddRowToGrid always appends, so the new row is the last one.
                         nRow = grdAdded.Rows.Count - 1
                         Exit For

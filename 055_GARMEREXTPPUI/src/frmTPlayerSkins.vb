@@ -61,7 +61,7 @@ Public Class frmTPlayerSkins
         m_objFlightGroups.Sort(New CFlightGroupSort)
         m_objRounds = g_objTournament.Rounds
 
-        cboRound.PopulateRounds(g_objTournament, m_objRounds, True, False, True, True, TPPScoringExists.DoesNotMatter, Nothing, False, True)
+        cboRound.PopulateRounds(g_objTournament, m_objRounds, True, False, True, True, TPPScoringExists.AllRounds, Nothing, False, True)
 
         'Flight Group combo box
         With cboFG
@@ -157,7 +157,7 @@ Public Class frmTPlayerSkins
         Dim objTournamentRound As CTournamentRound = cboRound.GetRound(m_objRounds)
 
         'Prompt them to pick a round
-        Dim objRoundSelect As frmRoundSelect = New frmRoundSelect(m_objRounds, objTournamentRound, True, False, True, True, TPPScoringExists.DoesNotMatter, Nothing)
+        Dim objRoundSelect As frmRoundSelect = New frmRoundSelect(m_objRounds, objTournamentRound, True, False, True, True, TPPScoringExists.AllRounds, Nothing)
         ' Answering No skips saving the current round, but the copy still goes ahead. The copied
         ' flags come from the grid, unsaved edits included.
         If Changes Then
@@ -187,7 +187,7 @@ Public Class frmTPlayerSkins
                 nRow = Me.grdInfo.FindRow(nTournamentPlayerRoundID.ToString, Me.grdInfo.Rows.Fixed, 0, False, True, False)
                 If nRow >= Me.grdInfo.Rows.Fixed Then
                     Dim objPlayerRound2 As CTournamentPlayerRound
-                    objPlayerRound2 = objPlayerRounds.Find(objPlayerRound.TournamentPlayerID, TPPTournamentPlayerRoundFind.Player)
+                    objPlayerRound2 = objPlayerRounds.Find(objPlayerRound.TournamentPlayerID, TPPTournamentPlayerRoundFind.TournamentPlayerID)
                     Me.grdInfo(nRow, 0) = objPlayerRound2.TournamentPlayerRoundID
                 End If
             Next

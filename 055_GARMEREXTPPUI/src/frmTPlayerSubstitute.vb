@@ -89,7 +89,7 @@ Public Class frmTPlayerSubstitute : Inherits frmTemplateButtonsOnBottom
         Dim bGridPopulated As Boolean
         If m_objEO.LoadedOK Then
             m_szClubName = m_objEO.ClubName
-            m_objEOArray = m_objEO.PlayerArray(0, 0, CTPPGHPInterface.EOGender.All)
+            m_objEOArray = m_objEO.PlayerArray(0, 0, CTPPGHPInterface.EOGender.Unknown)
             If Not m_objEOArray Is Nothing Then
                 Call PopulateClubGrid()
                 bGridPopulated = True
@@ -115,7 +115,7 @@ Public Class frmTPlayerSubstitute : Inherits frmTemplateButtonsOnBottom
         Dim nTournamentPlayerID As Integer = _
                 Convert.ToInt32(grdPlayer.Item(grdPlayer.Row, GARMEREXGridColumns.PlayerID).ToString)
 
-        Return m_objPlayers.Find(nTournamentPlayerID, BusinessLayer.TPPTournamentPlayerFind.IDOnly)
+        Return m_objPlayers.Find(nTournamentPlayerID, BusinessLayer.TPPTournamentPlayerFind.ID)
     End Function
 
     ''' <summary>
@@ -408,7 +408,7 @@ Public Class frmTPlayerSubstitute : Inherits frmTemplateButtonsOnBottom
             ' the end.
             .Rows.Count = .Rows.Fixed + nGridMaxCount
             nGridGender = g_objTournament.Gender
-            bAllPlayers = nGridGender = TPPGender.Both
+            bAllPlayers = nGridGender = TPPGender.Mixed
             nRow = .Rows.Fixed
             For nArrayIndex = 0 To nGridMaxCount - 1
                 ' When the tournament is for both genders every club player is listed. Otherwise

@@ -55,15 +55,15 @@ Public Class frmTeamCreate
         Dim szValue As String = cboTeamMemberSort.Value
         Me.cboTeamMemberSort.Items.Clear()
         With cboTeamMemberSort
-            .AddItem("<Use Creation Method>", TPPTeamMethod.NoMethod.ToString())
+            .AddItem("<Use Creation Method>", TPPTeamMethod.None.ToString())
             .AddItem("Handicap Index", TPPTeamMethod.HandicapIndex.ToString())
             .AddItem("Entry Number", TPPTeamMethod.EntryNumber.ToString())
-            .AddItem("Numeric Sort Sequence 1", TPPTeamMethod.NumericSortSequence1.ToString())
-            .AddItem("Numeric Sort Sequence 2", TPPTeamMethod.NumericSortSequence2.ToString())
-            .AddItem("Numeric Sort Sequence 3", TPPTeamMethod.NumericSortSequence3.ToString())
-            .AddItem("Numeric Sort Sequence 4", TPPTeamMethod.NumericSortSequence4.ToString())
-            .AddItem("Alpha Sort Sequence 1", TPPTeamMethod.AlphaSortSequence1.ToString())
-            .AddItem("Alpha Sort Sequence 2", TPPTeamMethod.AlphaSortSequence2.ToString())
+            .AddItem("Numeric Sort Sequence 1", TPPTeamMethod.SortSequence1.ToString())
+            .AddItem("Numeric Sort Sequence 2", TPPTeamMethod.SortSequence2.ToString())
+            .AddItem("Numeric Sort Sequence 3", TPPTeamMethod.SortSequence3.ToString())
+            .AddItem("Numeric Sort Sequence 4", TPPTeamMethod.SortSequence4.ToString())
+            .AddItem("Alpha Sort Sequence 1", TPPTeamMethod.SortSequenceAlpha1.ToString())
+            .AddItem("Alpha Sort Sequence 2", TPPTeamMethod.SortSequenceAlpha2.ToString())
             .AddItem("Age", TPPTeamMethod.Age.ToString())
         End With
         ' Restores the earlier choice; an unknown or empty value falls back to "<Use Creation
@@ -119,7 +119,7 @@ Public Class frmTeamCreate
         PopulateTeamMemberSortCombo()
 
         Me.m_objRounds = g_objTournament.Rounds
-        Me.cboRound.PopulateRounds(g_objTournament, Me.m_objRounds, True, True, True, True, TPPScoringExists.NotNeeded, Nothing, False, True)
+        Me.cboRound.PopulateRounds(g_objTournament, Me.m_objRounds, True, True, True, True, TPPScoringExists.AllRounds, Nothing, False, True)
 
         ' Restore the last used group. If it no longer exists, advanced mode or an empty list
         ' starts at "<New>". Simple mode uses index 1, the first existing group after sorting.
@@ -146,7 +146,7 @@ Public Class frmTeamCreate
     Private Sub SetAdvancedFlag()
         ' Advanced mode is forced on whenever more than one team group exists, whatever the
         ' preference, because only the advanced panel holds the team group picker.
-        Me.m_bAdvanced = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.UseAdvanced, False)
+        Me.m_bAdvanced = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.AdvancedFeatures, False)
         If Not Me.m_bAdvanced Then
             Me.m_bAdvanced = Me.m_objTeamGroups.Count > 1
         End If
@@ -215,7 +215,7 @@ Public Class frmTeamCreate
             Me.pnlDetail.Height = Me.cboSubMethod.Top + Me.cboSubMethod.Height
             ' Clearing the hidden member sort keeps it from being saved into a group while it
             ' cannot be seen.
-            Me.cboTeamMemberSort.Value = TPPTeamMethod.NoMethod.ToString()
+            Me.cboTeamMemberSort.Value = TPPTeamMethod.None.ToString()
             ' Simple mode always works on the first existing group (index 1, after "<New>"); with
             ' no groups the selection is left as is.
             If Me.m_objTeamGroups.Count > 0 Then Me.cboTeamGroup.SelectedIndex = 1
@@ -260,9 +260,9 @@ Public Class frmTeamCreate
 
         Me.chkGroupByGender.Text = "Group by Gender:"
         Select Case nMethod
-            Case TPPTeamMethod.PlayingHandicap, TPPTeamMethod.HandicapIndex, TPPTeamMethod.EntryNumber, TPPTeamMethod.NumericSortSequence1, _
-                    TPPTeamMethod.NumericSortSequence2, TPPTeamMethod.NumericSortSequence3, TPPTeamMethod.NumericSortSequence4, _
-                    TPPTeamMethod.AlphaSortSequence1, TPPTeamMethod.AlphaSortSequence2, TPPTeamMethod.Random, _
+            Case TPPTeamMethod.CourseHandicap, TPPTeamMethod.HandicapIndex, TPPTeamMethod.EntryNumber, TPPTeamMethod.SortSequence1, _
+                    TPPTeamMethod.SortSequence2, TPPTeamMethod.SortSequence3, TPPTeamMethod.SortSequence4, _
+                    TPPTeamMethod.SortSequenceAlpha1, TPPTeamMethod.SortSequenceAlpha2, TPPTeamMethod.Random, _
                     TPPTeamMethod.Age, TPPTeamMethod.FlightLetterWithinTeam, TPPTeamMethod.RoundNumericSortSequenceTie, TPPTeamMethod.RoundAlphaSortSequenceTie
                 '* do nothing
             Case TPPTeamMethod.RoundScoresTiesWithoutTeam
@@ -311,7 +311,7 @@ Public Class frmTeamCreate
                 If Me.txtABCDRandomization.Text Is Nothing OrElse Me.txtABCDRandomization.Text.Length = 0 Then
                     Me.txtABCDRandomization.Text = "0"
                 End If
-            Case TPPTeamMethod.NoMethod
+            Case TPPTeamMethod.None
                 bEnableTeamGroup = False
                 bEnableGender = False
                 bEnableGroupOrMixedTeams = False
@@ -337,7 +337,7 @@ Public Class frmTeamCreate
         Me.cboTeamMemberSort.Enabled = bEnableTeamMemberSort
         ' A disabled member sort is reset so CreateTeams saves NoMethod.
         If Not bEnableTeamMemberSort Then
-            Me.cboTeamMemberSort.Value = TPPTeamMethod.NoMethod.ToString()
+            Me.cboTeamMemberSort.Value = TPPTeamMethod.None.ToString()
         End If
     End Sub
     Private Sub SetupScreenBasedOnTeamGroup()
@@ -538,7 +538,7 @@ Public Class frmTeamCreate
         End If
         ' Only automatic methods ask before rebuilding an existing group's teams; NoMethod and
         ' PlayersOnTeam open editing forms instead.
-        If bCheck AndAlso (Not nMethod = TPPTeamMethod.NoMethod And Not nMethod = TPPTeamMethod.PlayersOnTeam) Then
+        If bCheck AndAlso (Not nMethod = TPPTeamMethod.None And Not nMethod = TPPTeamMethod.PlayersOnTeam) Then
             If Not Me.m_objTeamGroup Is Nothing Then
                 If Me.m_objTeamGroup.Teams.Count > 0 Then
                     bCheck = (MessageBox.Show("Teams already exist.  Would you like to re-create teams?", "Tournament Pairing Program", MessageBoxButtons.YesNo, _
@@ -592,14 +592,14 @@ Public Class frmTeamCreate
             ElseIf nMethod = TPPTeamMethod.RoundScoresTiesWithoutTeam OrElse nMethod = TPPTeamMethod.RoundScoresTiesWithTeam Then
                 ' Round-score methods use a single gross entry for the selected round.
                 objRounds = New GARMEREX.TPP.Infrastructure.CRounds
-                objRounds.Add(Me.cboRound.GetRound(Me.m_objRounds).TournamentRoundID, TPPScoringMethod.Gross, 1, False)
+                objRounds.Add(Me.cboRound.GetRound(Me.m_objRounds).TournamentRoundID, TPPScoringMethod.BestScore, 1, False)
             End If
 
             If Me.m_objTeamGroup Is Nothing Then
                 bNewGroup = True
                 ' With NoMethod no group is added here; frmTeamManagement receives the name, size
                 ' and flight group instead.
-                If nMethod <> TPPTeamMethod.NoMethod Then
+                If nMethod <> TPPTeamMethod.None Then
                     Me.m_objTeamGroup = Me.m_objTeamGroups.Add(Me.txtTeamGroupNew.Text, nSize, nMethod, nSubMethod, nTeamSort, False, _
                         Nothing, nCount, bGroupByGender, bMixedTeams, bUsePlayerEntry, bMethodAsName, bOnlyPopulated, _
                         bGroupByFlights, nScoreType, nTieBreakMethod, objFlightGroup, False, 0, False, 10, False)
@@ -632,9 +632,9 @@ Public Class frmTeamCreate
                 End With
             End If
             ' Remembered so the next opening of this dialog selects this group.
-            If Not nMethod = TPPTeamMethod.NoMethod Then TeamGroupIDLastUsed = Me.m_objTeamGroup.TeamGroupID
+            If Not nMethod = TPPTeamMethod.None Then TeamGroupIDLastUsed = Me.m_objTeamGroup.TeamGroupID
             Select Case nMethod
-                Case TPPTeamMethod.NoMethod, TPPTeamMethod.PlayersOnTeam
+                Case TPPTeamMethod.None, TPPTeamMethod.PlayersOnTeam
                     If Not bNewGroup Then Me.m_objTeamGroup.Update(False)
                     If nMethod = TPPTeamMethod.PlayersOnTeam Then
                         ' The group is edited first, then rapid entry opens as a separate window;
@@ -755,7 +755,7 @@ Public Class frmTeamCreate
     Private Sub cmdAdvanced_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAdvanced.Click
         Me.m_bAdvanced = Not Me.m_bAdvanced
         ' The toggle is saved as the global preference for later openings.
-        TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.UseAdvanced, False) = Me.m_bAdvanced
+        TPPGlobalPreferences.PreferenceGlobal(TPPGlobalBooleanPreferences.AdvancedFeatures, False) = Me.m_bAdvanced
 
         SetupAdvanced()
     End Sub

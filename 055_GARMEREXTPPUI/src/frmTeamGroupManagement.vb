@@ -323,9 +323,9 @@ Public Class frmTeamGroupManagement
                 If bApplyTeamHandicapDifference Then
                     .TeamHandicapDifferenceLimit = nTeamHandicapDifferenceLimit
                 End If
-                .ELDETIADifferenceMethod = bELDETIADifferenceMethod
+                .USGADifferenceMethod = bELDETIADifferenceMethod
                 If bELDETIADifferenceMethod Then
-                    .ELDETIADifferenceMethodPercent = nELDETIADifferenceMethodPercent
+                    .USGADifferenceMethodPercent = nELDETIADifferenceMethodPercent
                 End If
                 .ApplyPctByHIRank = chkApplyPctByHIRank.Checked
                 .CHTenth = chkCHTenth.Checked
@@ -336,7 +336,7 @@ Public Class frmTeamGroupManagement
                 nRows = m_objRounds.Count
                 For nRow = 0 To nRows - 1
                     i = nRow + .Rows.Fixed
-                    objRound = m_objRounds.Find(Integer.Parse(.Item(i, GARMEREXGridColumns.RoundID).ToString), TPPTournamentRoundFind.TPPRoundOrder)
+                    objRound = m_objRounds.Find(Integer.Parse(.Item(i, GARMEREXGridColumns.RoundID).ToString), TPPTournamentRoundFind.ID)
                     ' FoursomeValue is read with i still holding the grid row. Below, i is reused
                     ' as a column index, so the row is recomputed as nRow + .Rows.Fixed.
                     If Me.FoursomeValue(i) Then
@@ -346,7 +346,7 @@ Public Class frmTeamGroupManagement
                         SaveDistributionFoursome(objRound)
                         'Scoring only uses round distributions by position if Not using foursome
                         For nCol = 1 To m_objTeamGroup.Size
-                            If nGender <> TPPGender.Women Then
+                            If nGender <> TPPGender.Female Then
                                 ' The column index must match SetupGrid and PopulateGrid: position
                                 ' nCol is at column 2 + nCol - 1, and women are shifted by Size
                                 ' when both genders are shown.
@@ -357,11 +357,11 @@ Public Class frmTeamGroupManagement
                                 Else
                                     decDist = Decimal.Parse(.Item(nRow + .Rows.Fixed, i).ToString)
                                 End If
-                                SaveDistribution(objRound, nCol, TPPGender.Men, decDist)
+                                SaveDistribution(objRound, nCol, TPPGender.Male, decDist)
                             End If
-                            If nGender <> TPPGender.Men Then
+                            If nGender <> TPPGender.Male Then
                                 i = 2 + nCol - 1
-                                If nGender = TPPGender.Both Then
+                                If nGender = TPPGender.Mixed Then
                                     i += m_objTeamGroup.Size
                                 End If
                                 If .Item(nRow + .Rows.Fixed, i) Is Nothing Then
@@ -369,7 +369,7 @@ Public Class frmTeamGroupManagement
                                 Else
                                     decDist = Decimal.Parse(.Item(nRow + .Rows.Fixed, i).ToString)
                                 End If
-                                SaveDistribution(objRound, nCol, TPPGender.Women, decDist)
+                                SaveDistribution(objRound, nCol, TPPGender.Female, decDist)
                             End If
                         Next
                     End If
@@ -421,8 +421,8 @@ Public Class frmTeamGroupManagement
                 For nCol = 1 To m_objTeamGroup.Size
                     'Men and women are passed out in the same order by position.
                     'Test can be done by check genders on player and order by position field.
-                    If nGender <> TPPGender.Women Then
-                        objDist = m_objDist.Find(objRound, nCol, TPPGender.Men)
+                    If nGender <> TPPGender.Female Then
+                        objDist = m_objDist.Find(objRound, nCol, TPPGender.Male)
                         If Not objDist Is Nothing Then
                             decMen = objDist.Distribution
                         Else
@@ -433,15 +433,15 @@ Public Class frmTeamGroupManagement
                         decDist = decMen
                     End If
 
-                    If nGender <> TPPGender.Men Then
-                        objDist = m_objDist.Find(objRound, nCol, TPPGender.Women)
+                    If nGender <> TPPGender.Male Then
+                        objDist = m_objDist.Find(objRound, nCol, TPPGender.Female)
                         If Not objDist Is Nothing Then
                             decWomen = objDist.Distribution
                         Else
                             decWomen = 100
                         End If
                         i = 2 + nCol - 1
-                        If nGender = TPPGender.Both Then
+                        If nGender = TPPGender.Mixed Then
                             i += (m_objTeamGroup.Size)
                         End If
                         .Item(nRow + .Rows.Fixed, i) = decWomen
@@ -515,7 +515,7 @@ Public Class frmTeamGroupManagement
 
                 nNumberOfColumnsNeeded = m_objTeamGroup.Size
 
-                If g_objTournament.Gender = TPPGender.Both Then
+                If g_objTournament.Gender = TPPGender.Mixed Then
                     nNumberOfColumnsNeeded *= 2
                 End If
 
@@ -561,7 +561,7 @@ Public Class frmTeamGroupManagement
                     objCol = .Cols(nCol + 2)
                     objCol.DataType = GetType(Integer)
                     objCol.Width = mc_nFoursomeDefault
-                    If g_objTournament.Gender = TPPGender.Both Then
+                    If g_objTournament.Gender = TPPGender.Mixed Then
                         If nCol + 1 <= (nNumberOfColumnsNeeded \ 2) Then
                             nTeamPos = nCol + 1
                         Else
@@ -577,7 +577,7 @@ Public Class frmTeamGroupManagement
                     ' half, which is then labeled women. For example, Size 3 gives columns 2 to 7
                     ' numbered 1, 2, 3, 1, 2, 3.
                     If nCol + 1 = nTeamPos Then
-                        If g_objTournament.Gender = TPPGender.Women Then
+                        If g_objTournament.Gender = TPPGender.Female Then
                             .Item(0, nCol + 2) = "Players (Women)"
                         Else
                             .Item(0, nCol + 2) = "Players (Men)"
@@ -630,8 +630,8 @@ Public Class frmTeamGroupManagement
             chkApplyPctByHIRank.Checked = .ApplyPctByHIRank
             chkApplyTeamHCPDifference.Checked = .ApplyTeamHandicapDifference
             Me.txtTeamHCPDifference.Text = .TeamHandicapDifferenceLimit.ToString
-            chkELDETIADifferenceMethod.Checked = .ELDETIADifferenceMethod
-            Me.txtELDETIADifferencePercent.Text = .ELDETIADifferenceMethodPercent.ToString
+            chkELDETIADifferenceMethod.Checked = .USGADifferenceMethod
+            Me.txtELDETIADifferencePercent.Text = .USGADifferenceMethodPercent.ToString
             chkCHTenth.Checked = .CHTenth
         End With
 

@@ -83,7 +83,7 @@ Public Class frmTeamManagement
 
     Protected Overrides Function GetAvailableItem(ByVal nID As Integer) As Object
 
-        Return m_objPlayers.Find(nID, TPPTournamentPlayerFind.FindByID)
+        Return m_objPlayers.Find(nID, TPPTournamentPlayerFind.ID)
 
     End Function
 
@@ -655,7 +655,7 @@ Public Class frmTeamManagement
             ' The old row count is the index of the row added below.
             nA = grdAvailable.Rows.Count
 
-            objPlayer = m_objPlayers.Find(nID, TPPTournamentPlayerFind.FindByID)
+            objPlayer = m_objPlayers.Find(nID, TPPTournamentPlayerFind.ID)
 
             'add a row
             With grdAvailable.Rows

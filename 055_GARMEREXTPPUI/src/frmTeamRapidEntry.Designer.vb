@@ -106,7 +106,7 @@ Partial Public Class frmTeamRapidEntry
         'tpe1
         '
         Me.tpe1.FirstName = ""
-        Me.tpe1.Gender = GARMEREX.TPP.Infrastructure.TPPGender.Unknown
+        Me.tpe1.Gender = GARMEREX.TPP.Infrastructure.TPPGender.Mixed
         Me.tpe1.HI = New Decimal(New Integer() {999, 0, 0, 0})
         Me.tpe1.LastName = ""
         Me.tpe1.Location = New System.Drawing.Point(80, 72)
@@ -175,7 +175,7 @@ Partial Public Class frmTeamRapidEntry
         'tpe2
         '
         Me.tpe2.FirstName = ""
-        Me.tpe2.Gender = GARMEREX.TPP.Infrastructure.TPPGender.Unknown
+        Me.tpe2.Gender = GARMEREX.TPP.Infrastructure.TPPGender.Mixed
         Me.tpe2.HI = New Decimal(New Integer() {999, 0, 0, 0})
         Me.tpe2.LastName = ""
         Me.tpe2.Location = New System.Drawing.Point(80, 96)
@@ -194,7 +194,7 @@ Partial Public Class frmTeamRapidEntry
         'tpe3
         '
         Me.tpe3.FirstName = ""
-        Me.tpe3.Gender = GARMEREX.TPP.Infrastructure.TPPGender.Unknown
+        Me.tpe3.Gender = GARMEREX.TPP.Infrastructure.TPPGender.Mixed
         Me.tpe3.HI = New Decimal(New Integer() {999, 0, 0, 0})
         Me.tpe3.LastName = ""
         Me.tpe3.Location = New System.Drawing.Point(80, 120)
@@ -213,7 +213,7 @@ Partial Public Class frmTeamRapidEntry
         'tpe4
         '
         Me.tpe4.FirstName = ""
-        Me.tpe4.Gender = GARMEREX.TPP.Infrastructure.TPPGender.Unknown
+        Me.tpe4.Gender = GARMEREX.TPP.Infrastructure.TPPGender.Mixed
         Me.tpe4.HI = New Decimal(New Integer() {999, 0, 0, 0})
         Me.tpe4.LastName = ""
         Me.tpe4.Location = New System.Drawing.Point(80, 144)
@@ -232,7 +232,7 @@ Partial Public Class frmTeamRapidEntry
         'tpe5
         '
         Me.tpe5.FirstName = ""
-        Me.tpe5.Gender = GARMEREX.TPP.Infrastructure.TPPGender.Unknown
+        Me.tpe5.Gender = GARMEREX.TPP.Infrastructure.TPPGender.Mixed
         Me.tpe5.HI = New Decimal(New Integer() {999, 0, 0, 0})
         Me.tpe5.LastName = ""
         Me.tpe5.Location = New System.Drawing.Point(80, 168)
@@ -251,7 +251,7 @@ Partial Public Class frmTeamRapidEntry
         'tpe6
         '
         Me.tpe6.FirstName = ""
-        Me.tpe6.Gender = GARMEREX.TPP.Infrastructure.TPPGender.Unknown
+        Me.tpe6.Gender = GARMEREX.TPP.Infrastructure.TPPGender.Mixed
         Me.tpe6.HI = New Decimal(New Integer() {999, 0, 0, 0})
         Me.tpe6.LastName = ""
         Me.tpe6.Location = New System.Drawing.Point(80, 192)
@@ -270,7 +270,7 @@ Partial Public Class frmTeamRapidEntry
         'tpe7
         '
         Me.tpe7.FirstName = ""
-        Me.tpe7.Gender = GARMEREX.TPP.Infrastructure.TPPGender.Unknown
+        Me.tpe7.Gender = GARMEREX.TPP.Infrastructure.TPPGender.Mixed
         Me.tpe7.HI = New Decimal(New Integer() {999, 0, 0, 0})
         Me.tpe7.LastName = ""
         Me.tpe7.Location = New System.Drawing.Point(80, 216)
@@ -289,7 +289,7 @@ Partial Public Class frmTeamRapidEntry
         'tpe8
         '
         Me.tpe8.FirstName = ""
-        Me.tpe8.Gender = GARMEREX.TPP.Infrastructure.TPPGender.Unknown
+        Me.tpe8.Gender = GARMEREX.TPP.Infrastructure.TPPGender.Mixed
         Me.tpe8.HI = New Decimal(New Integer() {999, 0, 0, 0})
         Me.tpe8.LastName = ""
         Me.tpe8.Location = New System.Drawing.Point(80, 240)

@@ -331,7 +331,7 @@ Public Class frmTeamRapidEntry
         ' If loading fails, m_objEO is cleared and m_objArray is left unset. The rows then receive
         ' Nothing in SetupEO.
         If m_objEO.LoadedOK Then
-            m_objArray = m_objEO.PlayerArray(0, 0, Infrastructure.CALSAVIAInterface.CTPPGHPInterface.EOGender.All)
+            m_objArray = m_objEO.PlayerArray(0, 0, Infrastructure.CALSAVIAInterface.CTPPGHPInterface.EOGender.Unknown)
         Else
             CloseEO()
         End If

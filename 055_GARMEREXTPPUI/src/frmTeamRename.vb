@@ -234,7 +234,7 @@ Partial Public Class frmTeamRename
                 nRowIndex = nIndex + 1
                 objTeam = m_objTeams(nIndex)
                 .Item(nRowIndex, GARMEREXGridColumns.ID) = objTeam.TeamID.ToString()
-                .Item(nRowIndex, GARMEREXGridColumns.Detail) = objTeam.TeamDisplay(BusinessLayer.CTeam.DisplayOptions.eTeamNumberForDefaultName, " / ")
+                .Item(nRowIndex, GARMEREXGridColumns.Detail) = objTeam.TeamDisplay(BusinessLayer.CTeam.DisplayOptions.FullName, " / ")
                 .Item(nRowIndex, GARMEREXGridColumns.OldName) = objTeam.Name
                 .Item(nRowIndex, GARMEREXGridColumns.NewName) = Nothing
             Next

@@ -67,10 +67,10 @@ Public Overloads Sub SetupForm()
     m_objTeamGroups = g_objTournament.TeamGroups
     m_objTeamGroups.Sort(New CTeamGroupSort)
     m_objRounds = g_objTournament.Rounds
-    cboRound.PopulateRounds(g_objTournament, m_objRounds, True, False, True, True, TPPScoringExists.Players, Nothing, False, True)
+    cboRound.PopulateRounds(g_objTournament, m_objRounds, True, False, True, True, TPPScoringExists.Player, Nothing, False, True)
     With cboFG
         .Items.Clear()
-        .AddItem("<All>", -1.ToString)
+        .AddItem("<All>", (-1).ToString)
         For Each objFlightGroup In m_objFlightGroups
             ' Flight groups with the Players flag set are left out of this team screen.
             If Not objFlightGroup.Players Then
@@ -119,12 +119,12 @@ Private Sub PopulateFlights(ByVal nFlightGroupID As Integer)
         ' list falls back to <All>.
         strFlightID = .Value
         Call .Items.Clear()
-        Call .AddItem("<All>", -1.ToString)
+        Call .AddItem("<All>", (-1).ToString)
 
         objFlightGroup = m_objFlightGroups.Find(nFlightGroupID)
         If Not objFlightGroup Is Nothing Then
             objFlights = objFlightGroup.Flights
-            Call objFlights.Sort(New CFlightSort())
+            Call objFlights.Sort(New CFlightSort(CFlightSort.SortOptions.Name))
             For Each objFlight In objFlights
                 Call .AddItem(objFlight.Name, objFlight.FlightID.ToString)
             Next
@@ -152,7 +152,7 @@ Private Sub CopyToAnotherRound()
     Dim objRound As CTournamentRound
 
     objRound = CboRound.GetRound(m_objRounds)
-    frmR = New frmRoundSelect(m_objRounds, objRound, True, False, True, True, TPPScoringExists.Players, Nothing)
+    frmR = New frmRoundSelect(m_objRounds, objRound, True, False, True, True, TPPScoringExists.Player, Nothing)
     If Me.Changes Then
         If System.Windows.Forms.MessageBox.Show("You must first save your changes to the selected round before you can continue.  Do you wish to continue?", "Tournament Pairing Program", System.Windows.Forms.MessageBoxButtons.YesNo, System.Windows.Forms.MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.Yes Then
             ' If the answer is No, nothing is saved to the current round, but the grid values
@@ -199,7 +199,7 @@ Private Function SaveChanges(ByVal objTeamRounds As CTeamRounds) As Boolean
                 nTeamID = Integer.Parse(.Item(nRow, 0).ToString)
                 bGrossSkins = CBool(.Item(nRow, 4))
                 bNetSkins = CBool(.Item(nRow, 5))
-                objTeamRound = objTeamRounds.Find(nTeamID, TPPTeamRoundFind.DataSourceTeamID)
+                objTeamRound = objTeamRounds.Find(nTeamID, TPPTeamRoundFind.TeamID)
                 If objTeamRound.GrossSkins <> bGrossSkins OrElse objTeamRound.NetSkins <> bNetSkins Then
                     objTeamRound.GrossSkins = bGrossSkins
                     objTeamRound.NetSkins = bNetSkins
@@ -282,7 +282,7 @@ Private Sub PopulateGrid(ByVal nFlightGroupID As Integer, ByVal nFlightID As Int
             ' Contains compares the boxed Integer team IDs by value.
             If bAllPlayers OrElse objArray.Contains(objTeam.TeamID) Then
                 With objTeamRound
-                    Call Me.PopulateRow(nTeamIndex, .TeamID, objTeam.Name, 0, .GrossSkins, .NetSkins, objTeam.TeamDisplay(CTeam.DisplayOptions.TeamName, " / "))
+                    Call Me.PopulateRow(nTeamIndex, .TeamID, objTeam.Name, 0, .GrossSkins, .NetSkins, objTeam.TeamDisplay(CTeam.DisplayOptions.FullName, " / "))
                 End With
                 nTeamIndex += 1
             End If

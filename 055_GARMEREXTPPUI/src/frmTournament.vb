@@ -156,8 +156,8 @@ Public Class frmTournament
 		Me.ControlBox = Not m_bWizard
 
         With Me.gcboGender
-            .AddItem("Men", TPPGender.Men)
-            .AddItem("Women", TPPGender.Women)
+            .AddItem("Men", TPPGender.Male)
+            .AddItem("Women", TPPGender.Female)
             .AddItem("Mixed", TPPGender.Mixed)
             .SelectedIndex = 0
         End With
@@ -221,7 +221,7 @@ Public Class frmTournament
 
 				'Determine if block cell editing should be used
                 Select Case objRound.RoundType
-                    Case GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Match, GARMEREX.TPP.BusinessLayer.TPPRoundTypes.CupMatch, GARMEREX.TPP.BusinessLayer.TPPRoundTypes.LeaguePlay, GARMEREX.TPP.BusinessLayer.TPPRoundTypes.RoundRobin
+                    Case GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Match, GARMEREX.TPP.BusinessLayer.TPPRoundTypes.CupMatch, GARMEREX.TPP.BusinessLayer.TPPRoundTypes.League, GARMEREX.TPP.BusinessLayer.TPPRoundTypes.RoundRobin
                         ' The first match, cup, league or round-robin round loaded stays editable.
                         ' bAlternate is never reset, so every later round of those types is
                         ' blocked from type and detail edits.
@@ -236,7 +236,7 @@ Public Class frmTournament
                 .Item(nIndex, GARMEREXGridColumns.RoundDetail) = GetRoundDetail(objRound, nRoundCount)
 
                 If objRound.TeeMen Is Nothing Then
-                    objTeeMen = GetFirstTee(TPPGender.Men)
+                    objTeeMen = GetFirstTee(TPPGender.Male)
                 Else
                     objTeeMen = objRound.TeeMen.TeeObject
                 End If
@@ -249,7 +249,7 @@ Public Class frmTournament
 				End If
 
                 If objRound.TeeWomen Is Nothing Then
-                    objTeeWomen = GetFirstTee(TPPGender.Women)
+                    objTeeWomen = GetFirstTee(TPPGender.Female)
                 Else
                     objTeeWomen = objRound.TeeWomen.TeeObject
                 End If
@@ -302,8 +302,8 @@ Public Class frmTournament
 			objBuilder = Nothing
 
 			If m_objTournament Is Nothing Then
-				objTeeMen = Me.GetFirstTee(TPPGender.Men)
-				objTeeWomen = Me.GetFirstTee(TPPGender.Women)
+				objTeeMen = Me.GetFirstTee(TPPGender.Male)
+				objTeeWomen = Me.GetFirstTee(TPPGender.Female)
 				' One fixed header row plus a single round: today, 18 holes, stroke play, and the
 				' default tees where any are found.
 				.Rows.Count = 2
@@ -346,8 +346,8 @@ Public Class frmTournament
 
 		Dim objTeeWomen As CCourseTee
 
-		objTeeMen = Me.GetFirstTee(TPPGender.Men)
-        objTeeWomen = Me.GetFirstTee(TPPGender.Women)
+		objTeeMen = Me.GetFirstTee(TPPGender.Male)
+        objTeeWomen = Me.GetFirstTee(TPPGender.Female)
 
 		With Me.grdRounds
 
@@ -475,12 +475,12 @@ Public Class frmTournament
 	'Sub to set the gender of the grid
 	Private Sub gcboGender_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles gcboGender.SelectedIndexChanged
         Select Case CType(Me.gcboGender.Value, TPPGender)
-            Case TPPGender.Men
+            Case TPPGender.Male
                 With Me.grdRounds
                     .Cols(GARMEREXGridColumns.MenCourse).Visible = True
                     .Cols(GARMEREXGridColumns.WomenCourse).Visible = False
                 End With
-            Case TPPGender.Women
+            Case TPPGender.Female
                 With Me.grdRounds
 					.Cols(GARMEREXGridColumns.MenCourse).Visible = False
 					.Cols(GARMEREXGridColumns.WomenCourse).Visible = True
@@ -514,7 +514,7 @@ Public Class frmTournament
 		If objTC Is Nothing Then objTC = objTCList.Add(objCourse)
 
 		objTTList = objTC.Tees
-		objTT = objTTList.Find(objTee.CourseTeeID, TPPTournamentTeeFind.Tee)
+		objTT = objTTList.Find(objTee.CourseTeeID, TPPTournamentTeeFind.CourseTeeID)
 		If objTT Is Nothing Then objTT = objTTList.Add(objTee)
 
 		Return objTT
@@ -573,7 +573,7 @@ Public Class frmTournament
 
         With Me.grdRounds
             For nIndex = .Rows.Fixed To .Rows.Count - 1
-                If eMenPref <> TPPGender.Women Then
+                If eMenPref <> TPPGender.Female Then
                     Dim objTree As Object
                     objTree = .Item(nIndex, GARMEREXGridColumns.MenCourseIDTree)
                     ' The tee comes from the hidden tree string, not from the visible course text.
@@ -584,7 +584,7 @@ Public Class frmTournament
                         Exit Function
                     End If
                 End If
-                If eMenPref <> TPPGender.Men Then
+                If eMenPref <> TPPGender.Male Then
                     Dim objTree As Object
                     objTree = .Item(nIndex, GARMEREXGridColumns.WomenCourseIDTree)
                     If Not objTree Is Nothing Then arrTeeWomen(nIndex - .Rows.Fixed) = modUtilities.GetCourseTeeFromTreeString(objTree.ToString())
@@ -659,8 +659,8 @@ Public Class frmTournament
                 ' eMenPref is the same for every row. So for a women-only tournament MenTT is
                 ' never assigned and stays Nothing on every round, and WomenTT likewise for men
                 ' only.
-                If eMenPref <> TPPGender.Women Then MenTT = AddTournamentCourseAndTee(objTournamentCourses, arrTeeMen(nIndex - .Rows.Fixed))
-                If eMenPref <> TPPGender.Men Then WomenTT = AddTournamentCourseAndTee(objTournamentCourses, arrTeeWomen(nIndex - .Rows.Fixed))
+                If eMenPref <> TPPGender.Female Then MenTT = AddTournamentCourseAndTee(objTournamentCourses, arrTeeMen(nIndex - .Rows.Fixed))
+                If eMenPref <> TPPGender.Male Then WomenTT = AddTournamentCourseAndTee(objTournamentCourses, arrTeeWomen(nIndex - .Rows.Fixed))
                 If objTournamentRound Is Nothing Then
                     ' A new round gets these starting limits. Below, a preference value of 999
                     ' leaves the matching starting limit in place.
@@ -845,11 +845,11 @@ Public Class frmTournament
                 Dim nSide As TPPSide
 
                 If e.Col = GARMEREXGridColumns.MenCourse Then
-                    eGender = TPPGender.Men
+                    eGender = TPPGender.Male
                     nSide = CType(Me.grdRounds.Item(e.Row, GARMEREXGridColumns.MenSide), TPPSide)
                     objTee = modUtilities.GetCourseTeeFromTreeString(CType(Me.grdRounds.Item(e.Row, GARMEREXGridColumns.MenCourseIDTree), String))
                 Else
-                    eGender = TPPGender.Women
+                    eGender = TPPGender.Female
                     nSide = CType(Me.grdRounds.Item(e.Row, GARMEREXGridColumns.WomenSide), TPPSide)
                     objTee = modUtilities.GetCourseTeeFromTreeString(CType(Me.grdRounds.Item(e.Row, GARMEREXGridColumns.WomenCourseIDTree), String))
                 End If
@@ -953,7 +953,7 @@ Public Class frmTournament
             Case GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Match
                 Return objRound.DescriptionComputed
 
-            Case GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Points, GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Chicago
+            Case GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Stableford, GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Chicago
                 Return Me.mc_szRoundTypeStableford
 
             Case GARMEREX.TPP.BusinessLayer.TPPRoundTypes.RoundRobin
@@ -961,7 +961,7 @@ Public Class frmTournament
                 ' rounds. Five rounds are shown back as "6 per flight".
                 Return String.Format("{0} {1}", (nRoundCount + 1), Me.mc_szRoundRobin)
 
-            Case GARMEREX.TPP.BusinessLayer.TPPRoundTypes.LeaguePlay
+            Case GARMEREX.TPP.BusinessLayer.TPPRoundTypes.League
                 Return Me.mc_szLeaguePlay
 
             Case GARMEREX.TPP.BusinessLayer.TPPRoundTypes.CupMatch
@@ -1272,9 +1272,9 @@ Public Class frmTournament
                         ' The Holes combo offers only 18 and 9. A 9-hole round defaults to the
                         ' front nine, and 18 holes take no side.
                         If nNewMen = 18 Then
-                            eSide = TPPSide.None
+                            eSide = TPPSide.Side18
                         Else
-                            eSide = TPPSide.FrontNine
+                            eSide = TPPSide.Front
                         End If
 
                         'Adjust the side and the tees
@@ -1375,9 +1375,9 @@ Public Class frmTournament
             Case Me.mc_szRoundTypeRoundRobin
                 Return GARMEREX.TPP.BusinessLayer.TPPRoundTypes.RoundRobin
             Case Me.mc_szRoundTypeStableford
-                Return GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Points
+                Return GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Stableford
             Case Me.mc_szLeaguePlay
-                Return GARMEREX.TPP.BusinessLayer.TPPRoundTypes.LeaguePlay
+                Return GARMEREX.TPP.BusinessLayer.TPPRoundTypes.League
             Case Me.mc_szRoundTypeCupMatch
                 Return GARMEREX.TPP.BusinessLayer.TPPRoundTypes.CupMatch
             Case Me.mc_szRoundTypeChicago
@@ -1388,7 +1388,7 @@ Public Class frmTournament
                 If szDetail = Me.mc_szRoundTypeChicago Then
                     Return GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Chicago
                 Else
-                    Return GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Points
+                    Return GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Stableford
                 End If
             ' Unrecognised type text is saved as Stroke.
             Case Else
@@ -1400,24 +1400,24 @@ Public Class frmTournament
     ''' <summary>
     ''' Chicago is shown under Points in the type column. The detail tells it apart from Stableford.
     ''' </summary>
-    Private Function TranslateRoundType(ByVal RoundType As GARMEREX.TPP.Infrastructure.TPPRoundTypes) As String
+    Private Function TranslateRoundType(ByVal RoundType As GARMEREX.TPP.BusinessLayer.TPPRoundTypes) As String
         Select Case RoundType
-            Case GARMEREX.TPP.Infrastructure.TPPRoundTypes.Stroke
+            Case GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Stroke
                 Return Me.mc_szRoundTypeStroke
-            Case GARMEREX.TPP.Infrastructure.TPPRoundTypes.Match
+            Case GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Match
                 Return Me.mc_szRoundTypeMatch
-            Case GARMEREX.TPP.Infrastructure.TPPRoundTypes.RoundRobin
+            Case GARMEREX.TPP.BusinessLayer.TPPRoundTypes.RoundRobin
                 Return Me.mc_szRoundTypeRoundRobin
-            Case GARMEREX.TPP.Infrastructure.TPPRoundTypes.LeaguePlay
+            Case GARMEREX.TPP.BusinessLayer.TPPRoundTypes.League
                 Return Me.mc_szLeaguePlay
-            Case GARMEREX.TPP.Infrastructure.TPPRoundTypes.CupMatch
+            Case GARMEREX.TPP.BusinessLayer.TPPRoundTypes.CupMatch
                 Return Me.mc_szRoundTypeCupMatch
-			Case GARMEREX.TPP.Infrastructure.TPPRoundTypes.Points
+			Case GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Stableford
 				Return Me.mc_szRoundTypePoints
             ' Stableford and Chicago Quota both show as Points here.
-            Case GARMEREX.TPP.Infrastructure.TPPRoundTypes.Chicago
+            Case GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Chicago
                 Return Me.mc_szRoundTypePoints
-            Case GARMEREX.TPP.Infrastructure.TPPRoundTypes.College
+            Case GARMEREX.TPP.BusinessLayer.TPPRoundTypes.College
                 Return Me.mc_szRoundTypeCollege
             Case Else
                 Return Me.mc_szRoundTypeStroke
@@ -1455,14 +1455,14 @@ Public Class frmTournament
     Private Function GetSideString(ByVal nSide As TPPSide) As String
 
         Select Case nSide
-            Case TPPSide.None
+            Case TPPSide.Side18
                 ' Nothing adds no suffix when concatenated, so the cell shows only the tee name.
                 Return Nothing
 
-            Case TPPSide.BackNine
+            Case TPPSide.Back
                 Return " - Back Nine"
 
-            Case TPPSide.FrontNine
+            Case TPPSide.Front
                 Return " - Front Nine"
 
             Case Else
@@ -1484,10 +1484,10 @@ Public Class frmTournament
         Dim objTee As CCourseTee
         Dim objFirstTeeOfEitherGender As CCourseTee
 
-        If Gender = TPPGender.Men Then
-            nTeeID = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalIntegerPreferences.DefaultTeeMen)
+        If Gender = TPPGender.Male Then
+            nTeeID = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalIntegerPreferences.LastTeeIDMen)
         Else
-            nTeeID = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalIntegerPreferences.DefaultTeeWomen)
+            nTeeID = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalIntegerPreferences.LastTeeIDWomen)
         End If
 
         For Each objCourseClub In g_objTPP.CourseClubs

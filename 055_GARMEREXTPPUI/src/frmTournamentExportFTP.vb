@@ -54,7 +54,7 @@ Public Class frmTournamentExportFTP
     Public ReadOnly Property FTPMode() As CGHINFTPWindows.GHINFTPPassiveType
     Get
         If cboMode.SelectedIndex < 0 Then
-            Return CGHINFTPWindows.GHINFTPPassiveType.Undefined
+            Return CGHINFTPWindows.GHINFTPPassiveType.Active
         Else
             ' SetupForm selects the mode by the member name, so Value holds the name string that
             ' Parse expects.
@@ -68,7 +68,7 @@ Public Class frmTournamentExportFTP
     Private Sub SetupForm()
         txtPort.Text = "21"    'default ftp port
         cboMode.LoadFromEnum(GetType(CGHINFTPWindows.GHINFTPPassiveType), True)
-        cboMode.Value = CGHINFTPWindows.GHINFTPPassiveType.Undefined.ToString()
+        cboMode.Value = CGHINFTPWindows.GHINFTPPassiveType.Active.ToString()
         ' Runs last so anything it loads is not overwritten by the port and mode defaults above.
         m_objPref = SetupDefaultsLoad(Me, 0, mc_szSettings)
     End Sub

@@ -113,7 +113,7 @@ Public Class frmTournamentNet
         Dim tee As CCourseTee
 
         ' Double width of limit column if only one gender's fields are shown
-        If Me.m_objTournament.Gender <> TPPGender.Combined Then
+        If Me.m_objTournament.Gender <> TPPGender.Mixed Then
             ' Two of the four limit columns are hidden when only one gender plays, so each visible
             ' column gets 142 instead of 71.
             nColWidth *= 2
@@ -147,28 +147,28 @@ Public Class frmTournamentNet
                 .AllowMerging = True
                 ' Combined shows all four limit columns; a single-gender tournament hides the
                 ' other gender's pair.
-                .Visible = CBool(IIf(Me.m_objTournament.Gender = TPPGender.FemaleOnly, False, True))
+                .Visible = CBool(IIf(Me.m_objTournament.Gender = TPPGender.Female, False, True))
                 .Width = nColWidth
             End With
 
             ' Set column header text to merge and set column width
             With .Cols(GARMEREXGridColumns.MensLow)
                 .AllowMerging = True
-                .Visible = CBool(IIf(Me.m_objTournament.Gender = TPPGender.FemaleOnly, False, True))
+                .Visible = CBool(IIf(Me.m_objTournament.Gender = TPPGender.Female, False, True))
                 .Width = nColWidth
             End With
 
             ' Set column header text to merge and set column width
             With .Cols(GARMEREXGridColumns.WomensHigh)
                 .AllowMerging = True
-                .Visible = CBool(IIf(Me.m_objTournament.Gender = TPPGender.MaleOnly, False, True))
+                .Visible = CBool(IIf(Me.m_objTournament.Gender = TPPGender.Male, False, True))
                 .Width = nColWidth
             End With
 
             ' Set column header text to merge and set column width
             With .Cols(GARMEREXGridColumns.WomensLow)
                 .AllowMerging = True
-                .Visible = CBool(IIf(Me.m_objTournament.Gender = TPPGender.MaleOnly, False, True))
+                .Visible = CBool(IIf(Me.m_objTournament.Gender = TPPGender.Male, False, True))
                 .Width = nColWidth
             End With
 
@@ -282,7 +282,7 @@ Public Class frmTournamentNet
         Dim b As Boolean
 
         obj35 = Me.Get35Option()
-        b = obj35 <> TPPSection35.SpecificCourseTee
+        b = obj35 <> TPPSection35.Tee
         If Not b Then
             b = Not Me.ctvCourse.CourseTee Is Nothing
         End If
@@ -298,7 +298,7 @@ Public Class frmTournamentNet
 
         obj35 = Me.Get35Option()
         ' The course tree is usable only for the specific course tee option.
-        Me.ctvCourse.Enabled = (obj35 = TPPSection35.SpecificCourseTee)
+        Me.ctvCourse.Enabled = (obj35 = TPPSection35.Tee)
         Me.EnableOK()
     End Sub
 
@@ -357,7 +357,7 @@ Public Class frmTournamentNet
             ' If this tournament has 9-hole rounds, set flag to true
             m_b9HoleEvent = False
             For Each rnd In rnds
-                If rnd.RoundLength = TPPRoundLengths.NineHole Then
+                If rnd.RoundLength = TPPRoundLengths.Holes9 Then
                     m_b9HoleEvent = True
                     Exit For
                 End If
@@ -382,10 +382,10 @@ Public Class frmTournamentNet
             ' If we are tracking specific tournament rounds, set the tournament round tree view's course tee property
             ' to those tournament rounds' tournament tee. If the tournament round is a 9-hole round, make sure to
             ' also set the tournament round tree view's side property to the tournament round's section 35 side.
-            If .Section35 = TPPSection35.SpecificCourseTee Then
+            If .Section35 = TPPSection35.Tee Then
                 Me.ctvCourse.CourseTee = CType(.Section35TournamentTee.TeeObject, CCourseTee)
                 ' A None side leaves the tree's side as it is.
-                If .Section35Side <> TPPSide.None Then
+                If .Section35Side <> TPPSide.Side18 Then
                     Me.ctvCourse.Side = .Section35Side
                 End If
             End If
@@ -405,7 +405,7 @@ Public Class frmTournamentNet
             ' lines below.
             For r = .Rows.Fixed To .Rows.Count - 1
                 nRound += 1
-                tr = rnds.Find(nRound, TPPTournamentRoundFind.RoundNumber)
+                tr = rnds.Find(nRound, TPPTournamentRoundFind.Round)
 
                 .Item(r, GARMEREXGridColumns.Round) = nRound
 
@@ -482,11 +482,11 @@ Public Class frmTournamentNet
         obj35 = Me.Get35Option
         ' The side is kept only for nine-hole events; otherwise None is saved with the tee. tee is
         ' read only when a specific course tee was chosen.
-        If obj35 = TPPSection35.SpecificCourseTee Then
+        If obj35 = TPPSection35.Tee Then
             If m_b9HoleEvent Then
                 side = Me.ctvCourse.Side
             Else
-                side = TPPSide.None
+                side = TPPSide.Side18
             End If
             tee = Me.ctvCourse.CourseTee
         End If
@@ -495,7 +495,7 @@ Public Class frmTournamentNet
 
         With m_objTournament
             ' Set section 3-5 club, course and tee
-            If obj35 = TPPSection35.SpecificCourseTee Then
+            If obj35 = TPPSection35.Tee Then
                 .SetSection35(tee, side)
             Else
                 .SetSection35(obj35)
@@ -534,7 +534,7 @@ Public Class frmTournamentNet
                 End If
 
                 ' Find the specified tournament round then update the handicap limits
-                tr = rnds.Find(Convert.ToInt32(.Item(i, GARMEREXGridColumns.Round)), TPPTournamentRoundFind.RoundNumber)
+                tr = rnds.Find(Convert.ToInt32(.Item(i, GARMEREXGridColumns.Round)), TPPTournamentRoundFind.Round)
 
                 With tr
                     .HandicapIndexLowMen = nLimLowMen
@@ -566,11 +566,11 @@ Public Class frmTournamentNet
                 ' Only the genders the tournament uses are compared, so a men-only tournament
                 ' ignores the women's columns. Any other Gender value leaves bChanged False.
                 Select Case m_objTournament.Gender
-                    Case TPPGender.FemaleOnly
+                    Case TPPGender.Female
                         bChanged = bChangedW
-                    Case TPPGender.MaleOnly
+                    Case TPPGender.Male
                         bChanged = bChangedM
-                    Case TPPGender.Combined
+                    Case TPPGender.Mixed
                         bChanged = (bChangedW OrElse bChangedM)
                 End Select
             End If
@@ -585,13 +585,13 @@ Public Class frmTournamentNet
                     System.Windows.Forms.DialogResult.Yes Then
                     ' Defaults for a gender the tournament does not use keep their previous
                     ' values.
-                    If m_objTournament.Gender <> TPPGender.FemaleOnly Then
+                    If m_objTournament.Gender <> TPPGender.Female Then
                         .LimitMenLow = nR1LowMen
                         .LimitMenHigh = nR1HighMen
 
                     End If
 
-                    If m_objTournament.Gender <> TPPGender.MaleOnly Then
+                    If m_objTournament.Gender <> TPPGender.Male Then
                         .LimitWomenLow = nR1LowWomen
                         .LimitWomenHigh = nR1HighWomen
                     End If

@@ -24,8 +24,8 @@ Public Class frmTournamentTee
 		Get
 			' When the caller passed TPPSideNS, that value is returned whatever the tree shows.
 			' Otherwise the side comes from the tree.
-			If m_nSide = TPPSide.TPPSideNS Then
-				Return TPPSide.TPPSideNS
+			If m_nSide = TPPSide.Side18 Then
+				Return TPPSide.Side18
             Else
                 Return ctvTees.Side
             End If
@@ -60,10 +60,10 @@ Public Class frmTournamentTee
 		If SetupModalDialog(objCourseAdd, False) = Windows.Forms.DialogResult.OK Then
             ' Reload the tree so the new course is listed, then select the tee that was just
             ' added.
-            ctvTees.SetupControl(g_objTPP.CourseClubs(), m_nGender, True, m_nSide <> TPPSide.TPPSideNS)
+            ctvTees.SetupControl(g_objTPP.CourseClubs(), m_nGender, True, m_nSide <> TPPSide.Side18)
             ctvTees.CourseTee = objCourseAdd.TeeAdded
             ' Put back the caller's side after the reload, as on load.
-            If m_nSide <> TPPSide.TPPSideNS Then
+            If m_nSide <> TPPSide.Side18 Then
                 ctvTees.Side = m_nSide
             End If
         End If
@@ -75,7 +75,7 @@ Public Class frmTournamentTee
 
    	Private Sub frmTournamentTee_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         With ctvTees
-            .SetupControl(g_objTPP.CourseClubs(), m_nGender, True, m_nSide <> TPPSide.TPPSideNS)
+            .SetupControl(g_objTPP.CourseClubs(), m_nGender, True, m_nSide <> TPPSide.Side18)
 
             If Not m_objDefaultCourseTee Is Nothing Then
                 .CourseTee = m_objDefaultCourseTee

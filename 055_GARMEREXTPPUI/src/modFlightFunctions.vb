@@ -179,17 +179,17 @@ Module modFlightFunctions
          .Items.Clear()
 
          If bIncludeRandom = True Then
-            .AddItem("Random", TPPFlightMethod.eRandomFlight.ToString())
+            .AddItem("Random", TPPFlightMethod.Random.ToString())
          End If
 
          If bTeams = True Then
-            .AddItem("Team Number", TPPFlightMethod.eEntryNumber.ToString())
+            .AddItem("Team Number", TPPFlightMethod.EntryNumber.ToString())
          Else
-            .AddItem("Entry Number", TPPFlightMethod.eEntryNumber.ToString())
+            .AddItem("Entry Number", TPPFlightMethod.EntryNumber.ToString())
          End If
 
-         .AddItem("Handicap Index", TPPFlightMethod.eHandicapIndex.ToString())
-         .AddItem("Course Handicap", TPPFlightMethod.eCourseHandicap.ToString())
+         .AddItem("Handicap Index", TPPFlightMethod.HandicapIndex.ToString())
+         .AddItem("Course Handicap", TPPFlightMethod.CourseHandicap.ToString())
 
          ' Score-based methods are listed only when scoring exists for this team group, or for
          ' players when the group is Nothing.
@@ -199,23 +199,23 @@ Module modFlightFunctions
             bScoresExist = RoundsDoesScoringExist(objTeamGroup, Nothing, Nothing)
          End If
          If bScoresExist = True Then
-            .AddItem("Sum of Gross Score", TPPFlightMethod.eSortByGrossScore.ToString())
-            .AddItem("Sum of Net Score", TPPFlightMethod.eSortByNetScore.ToString())
+            .AddItem("Sum of Gross Score", TPPFlightMethod.Gross.ToString())
+            .AddItem("Sum of Net Score", TPPFlightMethod.Net.ToString())
          End If
 
          If bTeams = True Then
-            .AddItem("Low Player Index", TPPFlightMethod.eFlightSortLowPlayerIndex.ToString())
-            .AddItem("High Player Index", TPPFlightMethod.eFlightSortHighPlayerIndex.ToString())
+            .AddItem("Low Player Index", TPPFlightMethod.LowIndex.ToString())
+            .AddItem("High Player Index", TPPFlightMethod.HighIndex.ToString())
          Else
-            .AddItem("Numeric Sort Sequence 1", TPPFlightMethod.eNumericSort1.ToString())
-            .AddItem("Numeric Sort Sequence 2", TPPFlightMethod.eNumericSort2.ToString())
-            .AddItem("Numeric Sort Sequence 3", TPPFlightMethod.eNumericSort3.ToString())
-            .AddItem("Numeric Sort Sequence 4", TPPFlightMethod.eNumericSort4.ToString())
+            .AddItem("Numeric Sort Sequence 1", TPPFlightMethod.SortSequence1.ToString())
+            .AddItem("Numeric Sort Sequence 2", TPPFlightMethod.SortSequence2.ToString())
+            .AddItem("Numeric Sort Sequence 3", TPPFlightMethod.SortSequence3.ToString())
+            .AddItem("Numeric Sort Sequence 4", TPPFlightMethod.SortSequence4.ToString())
 
-            .AddItem("Alpha Sort Sequence 1", TPPFlightMethod.eAlphanumericSort1.ToString())
-            .AddItem("Alpha Sort Sequence 2", TPPFlightMethod.eAlphanumericSort2.ToString())
+            .AddItem("Alpha Sort Sequence 1", TPPFlightMethod.SortSequenceAlpha1.ToString())
+            .AddItem("Alpha Sort Sequence 2", TPPFlightMethod.SortSequenceAlpha2.ToString())
 
-            .AddItem("Age", TPPFlightMethod.eSortByAge.ToString())
+            .AddItem("Age", TPPFlightMethod.Age.ToString())
 
          End If
 

@@ -18,7 +18,7 @@ Module modGroupFunctions
     ''' </summary>
     Public Sub PopulateComboScoreType(ByVal cbo As GARMEREXComboBox)
         With cbo
-            .AddItem("Gross/Net", TPPScoreType.gross.ToString)
+            .AddItem("Gross/Net", TPPScoreType.GrossNet.ToString)
             .AddItem("Stableford", TPPScoreType.stableford.ToString)
             .AddItem("Chicago", TPPScoreType.chicago.ToString)
             .SelectedIndex = 0

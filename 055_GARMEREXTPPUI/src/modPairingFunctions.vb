@@ -19,8 +19,8 @@ Friend Module modPairingFunctions
 
     Public Const gc_nPairingWaveInterval As Integer = 10
     Public Const gc_nPairingWaveStartersTime As Integer = 0
-    Public Const gc_nPairingWaveTee As GARMEREX.TPP.BusinessLayer.TPPPairingWaveTee = TPPPairingWaveTee.Primary
-    Public Const gc_nPairingWaveMethod As GARMEREX.TPP.BusinessLayer.TPPPairingWaveMethod = TPPPairingWaveMethod.Auto
+    Public Const gc_nPairingWaveTee As GARMEREX.TPP.BusinessLayer.TPPPairingWaveTee = TPPPairingWaveTee.Tee1
+    Public Const gc_nPairingWaveMethod As GARMEREX.TPP.BusinessLayer.TPPPairingWaveMethod = TPPPairingWaveMethod.Alternate
     ''' <summary>
     ''' Section and key for the CutLastRound preference. The two pairing constants below play the
     ''' same part for PairingIDLastUsed.
@@ -128,7 +128,7 @@ Friend Module modPairingFunctions
         If objPairing IsNot Nothing Then
             ' A pairing with no flight is the fallback only when its FlightMethod is not All; if
             ' it is All, Nothing is returned even though a flightless pairing exists.
-            If objPairing.FlightMethod = TPPPairingFlight.All Then
+            If objPairing.FlightMethod = TPPPairingFlight.Ignore Then
                 objPairing = Nothing
             End If
         End If
@@ -205,7 +205,7 @@ Friend Module modPairingFunctions
                         Dim objTournamentPlayer As GARMEREX.TPP.BusinessLayer.CTournamentPlayer = Nothing
 
                         If objPlayers IsNot Nothing Then
-                            objTournamentPlayer = objPlayers.Find(objMatch.AMemberID, TPPTournamentPlayerFind.TournamentPlayerID)
+                            objTournamentPlayer = objPlayers.Find(objMatch.AMemberID, TPPTournamentPlayerFind.ID)
                         Else
                             objTournamentPlayer = objMatch.ATournamentPlayer
                         End If
@@ -220,13 +220,13 @@ Friend Module modPairingFunctions
                             objTeam = objTeams.Find(objMatch.AMemberID)
                         End If
 
-                        Call .Append(objTeam.TeamDisplay(CTeam.DisplayOptions.LineOneTeamNumberTeamNameMembers, " / "))
+                        Call .Append(objTeam.TeamDisplay(CTeam.DisplayOptions.FullName, " / "))
                     End If
 
                     Select Case nStat
-                        Case TPPGroupingTypes.Seeding
+                        Case TPPGroupingTypes.MatchSeed
                             Call .Append(" (")
-                            Call .Append(objFlightMembers.Find(objMatch.AMemberID, TPPFlightMemberFind.FlightMemberID).Position)
+                            Call .Append(objFlightMembers.Find(objMatch.AMemberID, TPPFlightMemberFind.MemberID).Position)
                             Call .Append(")")
 
                         Case TPPGroupingTypes.QualifyingScore
@@ -251,7 +251,7 @@ Friend Module modPairingFunctions
                         Dim objTournamentPlayer As GARMEREX.TPP.BusinessLayer.CTournamentPlayer = Nothing
 
                         If objPlayers IsNot Nothing Then
-                            objTournamentPlayer = objPlayers.Find(objMatch.BMemberID, TPPTournamentPlayerFind.TournamentPlayerID)
+                            objTournamentPlayer = objPlayers.Find(objMatch.BMemberID, TPPTournamentPlayerFind.ID)
                         Else
                             objTournamentPlayer = objMatch.BTournamentPlayer
                         End If
@@ -266,13 +266,13 @@ Friend Module modPairingFunctions
                             objTeam = objTeams.Find(objMatch.BMemberID)
                         End If
 
-                        Call .Append(objTeam.TeamDisplay(CTeam.DisplayOptions.LineOneTeamNumberTeamNameMembers, " / "))
+                        Call .Append(objTeam.TeamDisplay(CTeam.DisplayOptions.FullName, " / "))
                     End If
 
                     Select Case nStat
-                        Case TPPGroupingTypes.Seeding
+                        Case TPPGroupingTypes.MatchSeed
                             Call .Append(" (")
-                            Call .Append(objFlightMembers.Find(objMatch.BMemberID, TPPFlightMemberFind.FlightMemberID).Position)
+                            Call .Append(objFlightMembers.Find(objMatch.BMemberID, TPPFlightMemberFind.MemberID).Position)
                             Call .Append(")")
 
                         Case TPPGroupingTypes.QualifyingScore
@@ -339,13 +339,13 @@ Friend Module modPairingFunctions
             Dim szDisplay As String = Nothing
 
             Select Case nPairingType
-                Case TPPPairingTypes.MatchPlay
+                Case TPPPairingTypes.Match
                     Dim objMatch As CMatch = Nothing
 
                     If objMatches Is Nothing Then
                         objMatch = objPairingGroupMember.Match
                     Else
-                        objMatch = objMatches.Find(objPairingGroupMember.MatchID, TPPMatchFind.MatchID)
+                        objMatch = objMatches.Find(objPairingGroupMember.MatchID, TPPMatchFind.ID)
                     End If
 
                     If objMatch IsNot Nothing Then
@@ -353,20 +353,20 @@ Friend Module modPairingFunctions
                         ' score suffix is added to the match text.
                         szDisplay = MatchPlayMatchDisplay(objMatch, objPlayers, objTeams, TPPGroupingTypes.CourseHandicap)
                     End If
-                Case TPPPairingTypes.Individual
+                Case TPPPairingTypes.Players
                     Dim objTournamentPlayer As CTournamentPlayer = Nothing
 
                     If objPlayers Is Nothing Then
                         objTournamentPlayer = objPairingGroupMember.TournamentPlayer
                     Else
-                        objTournamentPlayer = objPlayers.Find(objPairingGroupMember.TournamentPlayerID, TPPTournamentPlayerFind.TournamentPlayerID)
+                        objTournamentPlayer = objPlayers.Find(objPairingGroupMember.TournamentPlayerID, TPPTournamentPlayerFind.ID)
                     End If
 
                     If objTournamentPlayer IsNot Nothing Then
                         szDisplay = objTournamentPlayer.NameLastFirstInitial
                     End If
 
-                Case TPPPairingTypes.Team
+                Case TPPPairingTypes.Teams
                     Dim objTeam As CTeam = Nothing
 
                     If objTeams Is Nothing Then
@@ -376,7 +376,7 @@ Friend Module modPairingFunctions
                     End If
 
                     If objTeam IsNot Nothing Then
-                        szDisplay = objTeam.TeamDisplay(CTeam.DisplayOptions.LineOneTeamNumberTeamNameMembers, " / ")
+                        szDisplay = objTeam.TeamDisplay(CTeam.DisplayOptions.FullName, " / ")
                     End If
             End Select
 
@@ -412,7 +412,7 @@ Friend Module modPairingFunctions
 
             Call .Items.Clear()
 
-            Call .AddItem("Seed", TPPGroupingTypes.Seeding.ToString)
+            Call .AddItem("Seed", TPPGroupingTypes.MatchSeed.ToString)
             Call .AddItem("Qualifying Score", TPPGroupingTypes.QualifyingScore.ToString)
 
             .Value = szOldValue
@@ -458,7 +458,7 @@ Friend Module modPairingFunctions
             ' needs a flight group.
             If Not bSecondary Then
                 If bIncludeCollege Then
-                    Call .AddItem("College", TPPPairingMethod.College.ToString)
+                    Call .AddItem("College", TPPPairingMethod.Zone.ToString)
                 End If
 
                 If objFlightGroup IsNot Nothing Then
@@ -470,17 +470,17 @@ Friend Module modPairingFunctions
 
             ' Gross and net sums are offered only when scoring exists for the selected round.
             If RoundsDoesScoringExist(Nothing, objSelectedRound, Nothing) Then
-                Call .AddItem("Sum of Gross Score", TPPPairingMethod.SumGrossScore.ToString)
-                Call .AddItem("Sum of Net Score", TPPPairingMethod.SumNetScore.ToString)
+                Call .AddItem("Sum of Gross Score", TPPPairingMethod.Gross.ToString)
+                Call .AddItem("Sum of Net Score", TPPPairingMethod.Net.ToString)
             End If
 
-            Call .AddItem("Numeric Sort Sequence 1", TPPPairingMethod.NumericSort1.ToString)
-            Call .AddItem("Numeric Sort Sequence 2", TPPPairingMethod.NumericSort2.ToString)
-            Call .AddItem("Numeric Sort Sequence 3", TPPPairingMethod.NumericSort3.ToString)
-            Call .AddItem("Numeric Sort Sequence 4", TPPPairingMethod.NumericSort4.ToString)
+            Call .AddItem("Numeric Sort Sequence 1", TPPPairingMethod.SortSequence1.ToString)
+            Call .AddItem("Numeric Sort Sequence 2", TPPPairingMethod.SortSequence2.ToString)
+            Call .AddItem("Numeric Sort Sequence 3", TPPPairingMethod.SortSequence3.ToString)
+            Call .AddItem("Numeric Sort Sequence 4", TPPPairingMethod.SortSequence4.ToString)
 
-            Call .AddItem("Alpha Sort Sequence 1", TPPPairingMethod.AlphaSort1.ToString)
-            Call .AddItem("Alpha Sort Sequence 2", TPPPairingMethod.AlphaSort2.ToString)
+            Call .AddItem("Alpha Sort Sequence 1", TPPPairingMethod.SortSequenceAlpha1.ToString)
+            Call .AddItem("Alpha Sort Sequence 2", TPPPairingMethod.SortSequenceAlpha2.ToString)
 
             If Not bSecondary AndAlso Not bManagement Then
                 Call .AddItem("Reassign Times", TPPPairingMethod.ReassignTimes.ToString)
@@ -488,7 +488,7 @@ Friend Module modPairingFunctions
                 ' objSelectedRound is read here, so it must not be Nothing when neither bSecondary
                 ' nor bManagement is set.
                 If objSelectedRound.Round > 1 Then
-                    Call cbo.AddItem("Use Previous Round", TPPPairingMethod.UsePreviousRound.ToString)
+                    Call cbo.AddItem("Use Previous Round", TPPPairingMethod.PreviousRound.ToString)
                 End If
 
                 Call .AddItem("Manual", TPPPairingMethod.Manual.ToString)
@@ -534,8 +534,8 @@ Friend Module modPairingFunctions
                 Call .AddItem("ABCD", TPPPairingMethod.ABCD.ToString)
             End If
 
-            Call .AddItem("Low Player Index", TPPPairingMethod.LowPlayerIndex.ToString)
-            Call .AddItem("High Player Index", TPPPairingMethod.HighPlayerIndex.ToString)
+            Call .AddItem("Low Player Index", TPPPairingMethod.LowIndex.ToString)
+            Call .AddItem("High Player Index", TPPPairingMethod.HighIndex.ToString)
 
             If Not bSecondary Then
                 If objFlightGroup IsNot Nothing Then
@@ -544,12 +544,12 @@ Friend Module modPairingFunctions
             End If
 
             If RoundsDoesScoringExist(objTeamGroup, objSelectedRound, Nothing) Then
-                Call .AddItem("Sum of Gross Score", TPPPairingMethod.SumGrossScore.ToString)
-                Call .AddItem("Sum of Net Score", TPPPairingMethod.SumNetScore.ToString)
+                Call .AddItem("Sum of Gross Score", TPPPairingMethod.Gross.ToString)
+                Call .AddItem("Sum of Net Score", TPPPairingMethod.Net.ToString)
             End If
 
-            Call .AddItem("Numeric Sort Sequence", TPPPairingMethod.NumericSort1.ToString)
-            Call .AddItem("Alpha Sort Sequence", TPPPairingMethod.AlphaSort1.ToString)
+            Call .AddItem("Numeric Sort Sequence", TPPPairingMethod.SortSequence1.ToString)
+            Call .AddItem("Alpha Sort Sequence", TPPPairingMethod.SortSequenceAlpha1.ToString)
 
             If Not bSecondary AndAlso Not bManagement Then
                 Call .AddItem("Reassign Times", TPPPairingMethod.ReassignTimes.ToString)
@@ -557,7 +557,7 @@ Friend Module modPairingFunctions
                 ' objSelectedRound is read here, so it must not be Nothing when neither bSecondary
                 ' nor bManagement is set.
                 If objSelectedRound.Round > 1 Then
-                    Call cbo.AddItem("Use Previous Round", TPPPairingMethod.UsePreviousRound.ToString)
+                    Call cbo.AddItem("Use Previous Round", TPPPairingMethod.PreviousRound.ToString)
                 End If
 
                 Call .AddItem("Manual", TPPPairingMethod.Manual.ToString)
@@ -593,7 +593,7 @@ Friend Module modPairingFunctions
 
             For Each objPairingGroup As CPairingGroup In objPairingGroups
                 Dim objPairingGroupMembers As CPairingGroupMembers = objPairingGroup.Members
-                Dim objFoundMember As CPairingGroupMember = objPairingGroupMembers.Find(nMemberID, TPPPairingGroupMembersFind.MemberFlightID)
+                Dim objFoundMember As CPairingGroupMember = objPairingGroupMembers.Find(nMemberID, TPPPairingGroupMembersFind.MemberID)
 
                 If objFoundMember IsNot Nothing Then
                     objPairingGroupMember = objFoundMember
@@ -636,7 +636,7 @@ Friend Module modPairingFunctions
         Dim bFinal36 As Boolean
 
         With objPairing
-            If .TournamentRound.RoundType = GARMEREX.TPP.BusinessLayer.TPPRoundTypes.MatchPlay Then
+            If .TournamentRound.RoundType = GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Match Then
                 objFlights = .Flights
                 For Each objFlightsItem In objFlights
                     With objFlightsItem

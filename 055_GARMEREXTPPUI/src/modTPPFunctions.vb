@@ -278,7 +278,7 @@ Module modTPPFunctions
             Dim objRoundScored As CTournamentRound
             Dim objScoredRound As CScoredRound
             For Each objScoredRound In objScoredRounds
-                objRoundScored = objRounds.Find(objScoredRound.TournamentRoundID, TPPTournamentRoundFind.TournamentRoundID)
+                objRoundScored = objRounds.Find(objScoredRound.TournamentRoundID, TPPTournamentRoundFind.ID)
                 If objRoundScored.Round < objRound.Round Then
                     RoundsDoesScoringExist = True
                     Exit Function
@@ -305,14 +305,14 @@ Module modTPPFunctions
 		Dim objTournamentScores As New CTournamentScores
 		Dim objScores As CScoredRounds = objTournamentScores.GetScoredRounds(g_objTournament.TournamentID, objTeamGroup.TeamGroupID)
 		
-		RoundsGetScoredList = objScores.GetScoredRoundsExclusive(Scoring.YesNo.Either, Scoring.YesNo.Either, Scoring.YesNo.No, Scoring.YesNo.No, Scoring.YesNo.No, Scoring.YesNo.No)
+		RoundsGetScoredList = objScores.GetScoredRoundsExclusive(Scoring.YesNo.None, Scoring.YesNo.None, Scoring.YesNo.No, Scoring.YesNo.No, Scoring.YesNo.No, Scoring.YesNo.No)
 	End Function
 	
 	Public Function RoundsGetScoredList() As CScoredRounds
 		Dim objTournamentScores As New CTournamentScores
 		Dim objScores As CScoredRounds = objTournamentScores.GetScoredRounds(g_objTournament.TournamentID, 0)
 		
-		RoundsGetScoredList = objScores.GetScoredRoundsExclusive(Scoring.YesNo.No, Scoring.YesNo.No, Scoring.YesNo.Either, Scoring.YesNo.Either, Scoring.YesNo.Either, Scoring.YesNo.Either)
+		RoundsGetScoredList = objScores.GetScoredRoundsExclusive(Scoring.YesNo.No, Scoring.YesNo.No, Scoring.YesNo.None, Scoring.YesNo.None, Scoring.YesNo.None, Scoring.YesNo.None)
 	End Function
 	
 	''' <summary>
@@ -327,7 +327,7 @@ Module modTPPFunctions
 			g_objTournament = g_objTPP.Tournaments.Find(nTournamentID)
 			If Not g_objTournament Is Nothing Then
 				' Only a tournament that opens is remembered as the last one used.
-				TPPGlobalPreferences.PreferenceGlobal(TPPGlobalIntegerPreferences.LastTournamentIDLastUsed) = g_objTournament.TournamentID
+				TPPGlobalPreferences.PreferenceGlobal(TPPGlobalIntegerPreferences.LastTournamentID) = g_objTournament.TournamentID
 				g_frmMain.SetupTournamentDisplay()
 				Return True
 			End If
@@ -392,16 +392,16 @@ Module modTPPFunctions
 	''' </summary>
 	Public Property ConnectMethod() As GARMEREXConnectionMethod
 		Get
-            Dim szMethod As String = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.ConnectMethod)
+            Dim szMethod As String = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetConnectionMethod)
 			
 			Try
                 Return CType(System.Enum.Parse(GetType(GARMEREXConnectionMethod), szMethod), GARMEREXConnectionMethod)
 			Catch ex As Exception
-                Return GARMEREXConnectionMethod.Direct
+                Return GARMEREXConnectionMethod.LAN
 			End Try
 		End Get
 		Set(ByVal Value As GARMEREXConnectionMethod)
-            TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.ConnectMethod) = System.Enum.GetName(GetType(GARMEREXConnectionMethod), Value)
+            TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetConnectionMethod) = System.Enum.GetName(GetType(GARMEREXConnectionMethod), Value)
 		End Set
 	End Property
 	

@@ -56,10 +56,10 @@ Module modTeamFunctions
             If Not bSecondary AndAlso Not bManagement Then .AddItem("Random", TPPTeamMethod.Random.ToString())
             If Not bSecondary AndAlso Not bManagement Then
                 .AddItem("Manual", TPPTeamMethod.Manual.ToString())
-                .AddItem("Rapid Team Entry", TPPTeamMethod.RapidTeamEntry.ToString())
+                .AddItem("Rapid Team Entry", TPPTeamMethod.RapidEntry.ToString())
             End If
             If Not bSecondary Then
-                .AddItem("Club Name", TPPTeamMethod.ClubName.ToString())
+                .AddItem("Club Name", TPPTeamMethod.Club.ToString())
                 .AddItem("State", TPPTeamMethod.State.ToString())
                 .AddItem("School", TPPTeamMethod.School.ToString())
             End If
@@ -71,19 +71,19 @@ Module modTeamFunctions
             ' Score-based methods are offered only once any round in the tournament has been
             ' scored.
             If RoundsDoesScoringExist() Then
-                .AddItem("Sum of Gross Score", TPPTeamMethod.SumGrossScore.ToString())
-                .AddItem("Sum of Net Score", TPPTeamMethod.SumNetScore.ToString())
+                .AddItem("Sum of Gross Score", TPPTeamMethod.Gross.ToString())
+                .AddItem("Sum of Net Score", TPPTeamMethod.Net.ToString())
             End If
             If bWheel Then
                 .AddItem("Member/Multiple Guests", TPPTeamMethod.MemberMultipleGuests.ToString())
                 .AddItem("Wheel", TPPTeamMethod.Wheel.ToString())
             End If
-            .AddItem("Numeric Sort Sequence 1", TPPTeamMethod.NumericSort1.ToString())
-            .AddItem("Numeric Sort Sequence 2", TPPTeamMethod.NumericSort2.ToString())
-            .AddItem("Numeric Sort Sequence 3", TPPTeamMethod.NumericSort3.ToString())
-            .AddItem("Numeric Sort Sequence 4", TPPTeamMethod.NumericSort4.ToString())
-            .AddItem("Alpha Sort Sequence 1", TPPTeamMethod.AlphaSort1.ToString())
-            .AddItem("Alpha Sort Sequence 2", TPPTeamMethod.AlphaSort2.ToString())
+            .AddItem("Numeric Sort Sequence 1", TPPTeamMethod.SortSequence1.ToString())
+            .AddItem("Numeric Sort Sequence 2", TPPTeamMethod.SortSequence2.ToString())
+            .AddItem("Numeric Sort Sequence 3", TPPTeamMethod.SortSequence3.ToString())
+            .AddItem("Numeric Sort Sequence 4", TPPTeamMethod.SortSequence4.ToString())
+            .AddItem("Alpha Sort Sequence 1", TPPTeamMethod.SortSequenceAlpha1.ToString())
+            .AddItem("Alpha Sort Sequence 2", TPPTeamMethod.SortSequenceAlpha2.ToString())
             .Value = szValue
             If .SelectedIndex < 0 Then .SelectedIndex = 0
             .EndUpdate()

@@ -310,7 +310,7 @@ Public Class rptRRPairings
         ' handicap range strings. Team values are set only for team flights.
         If HIDisplay.HI = m_nHI Then
             If Not m_bPlayers Then
-                Fields(mc_szFieldTeamHI).Value = HandicapIndexFormat(objTeam.HandicapDisplay(CTeam.HandicapDisplayOptions.HandicapIndex), Nothing)
+                Fields(mc_szFieldTeamHI).Value = HandicapIndexFormat(objTeam.HandicapDisplay(CTeam.HandicapDisplayOptions.Sum), Nothing)
                 Fields(mc_szFieldGuestHI).Value = GetHandicapIndexDisplay(objMember)
             End If
             Fields(mc_szFieldMemberHI).Value = GetHandicapIndexDisplay(objGuest)

@@ -156,7 +156,7 @@ Public Sub New()
     ''' Team member names are joined with " / ", e.g. "Smith / Jones".
     ''' </summary>
     Private Function GetNameDisplay(ByVal objTeam As BusinessLayer.CTeam) As String
-        Return objTeam.TeamDisplay(BusinessLayer.CTeam.DisplayOptions.SimpleNames, " / ")
+        Return objTeam.TeamDisplay(BusinessLayer.CTeam.DisplayOptions.FullName, " / ")
     End Function
 
 

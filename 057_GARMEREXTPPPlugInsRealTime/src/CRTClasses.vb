@@ -110,7 +110,7 @@ Friend Class CRealTimeStrokeResultsSort
             If iReturn = 0 Then iReturn = b.StatusSort.CompareTo(c.StatusSort)
             ' Only b's status is tested here. When b has started, the player with more round
             ' scores sorts first, then lower Status.
-            If iReturn = 0 AndAlso Not b.Status = TPP.Infrastructure.TPPStatus.NotStarted Then
+            If iReturn = 0 AndAlso Not b.Status = TPP.Infrastructure.TPPStatus.NS Then
                ' The minus reverses the order. For example, counts of 3 against 2 give CompareTo =
                ' 1, negated to -1, so b comes first.
                iReturn = -b.RoundScores.Count.CompareTo(c.RoundScores.Count)
@@ -164,7 +164,7 @@ Friend Class CRealTimeStrokeResultsSort
          Case SortMethod.ToPar
             iReturn = b.FlightID.CompareTo(c.FlightID)
             If iReturn = 0 Then iReturn = b.StatusSort.CompareTo(c.StatusSort)
-            If iReturn = 0 AndAlso Not b.Status = TPP.Infrastructure.TPPStatus.NotStarted Then
+            If iReturn = 0 AndAlso Not b.Status = TPP.Infrastructure.TPPStatus.NS Then
                iReturn = -b.RoundScores.Count.CompareTo(c.RoundScores.Count)
                If iReturn = 0 Then iReturn = b.Status.CompareTo(c.Status)
             End If

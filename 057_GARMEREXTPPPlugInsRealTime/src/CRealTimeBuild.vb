@@ -161,8 +161,8 @@ Public Sub RunReports()
         'Check the round list to see whether stroke play or match play reports need to be built
         For Each objRound As CTournamentRound In arrRoundsList
             ' Both flags only switch on, and the loop stops once both are set.
-            If Not bStroke Then bStroke = (objRound.RoundType <> TPPRoundTypes.MatchPlay)
-            If Not bMatch Then bMatch = (objRound.RoundType = TPPRoundTypes.MatchPlay)
+            If Not bStroke Then bStroke = (objRound.RoundType <> BusinessLayer.TPPRoundTypes.Match)
+            If Not bMatch Then bMatch = (objRound.RoundType = BusinessLayer.TPPRoundTypes.Match)
             If bStroke AndAlso bMatch Then Exit For
         Next
 
@@ -1188,7 +1188,7 @@ Private Sub HTMLStrokeListing(ByVal bTeams As Boolean, _
                 End If
             Else
                 'Determine if this line needs to contain a "Failed to Qualify" line
-                If objResult.Status <> TPPStatus.Regular OrElse objResult.Cut Then
+                If objResult.Status <> TPPStatus.Active OrElse objResult.Cut Then
                     If Not bFailedToQualify Then
                         bFailedToQualify = True
                         If objReportOptions.SeparateCut Then
@@ -1349,7 +1349,7 @@ Private Sub HTMLProduceStrokePlayListingLine(ByVal objWriter As StreamWriter, _
 
         ' Regular and Verified results get Today, Hole and Total. Any other status writes its
         ' total display and two blank cells in their place.
-        If objResult.Status = TPPStatus.Regular OrElse objResult.Status = TPPStatus.Verified Then
+        If objResult.Status = TPPStatus.Active OrElse objResult.Status = TPPStatus.Verified Then
             Dim nHole As Integer
             Dim nTee As Integer
             Dim bDefault As Boolean = False
@@ -1562,7 +1562,7 @@ Private Sub HTMLProduceStrokePlayListingLine(ByVal objWriter As StreamWriter, _
 
         'Produce the "Total" column
         Call .Write("<td")
-        If objResult.Status = TPPStatus.Regular OrElse objResult.Status = TPPStatus.Verified Then
+        If objResult.Status = TPPStatus.Active OrElse objResult.Status = TPPStatus.Verified Then
             If objResult.TotalDisplay Is Nothing OrElse objResult.TotalDisplay.Length = 0 Then
                 Call .Write(">")
                 Call .Write(mc_szSpaceHolder)
@@ -1856,7 +1856,7 @@ Public Sub BuildMatchPlayListing()
             ' This count is N for the progress split. The division below runs only inside a
             ' match play round, so N is at least 1 there.
             For Each objRound In arrRoundList
-                If objRound.RoundType = TPPRoundTypes.MatchPlay Then nMatchesTotal += 1
+                If objRound.RoundType = BusinessLayer.TPPRoundTypes.Match Then nMatchesTotal += 1
             Next
 
             'Export XML if necessary
@@ -1893,7 +1893,7 @@ Public Sub BuildMatchPlayListing()
             nProgressStart = mc_nProgressStrokeCard
 
             For Each objRound In arrRoundList
-                If objRound.RoundType = TPPRoundTypes.MatchPlay Then
+                If objRound.RoundType = BusinessLayer.TPPRoundTypes.Match Then
 
                     'Start and end progress at this point...
                     nMatchTotalCount += 1
@@ -2024,7 +2024,7 @@ Private Sub HTMLMatchListingTable(ByVal objWriter As StreamWriter, ByVal objPlay
             objRow("Winner") = nWinner.ToString
             ' Finished is taken from objMatch.Winner, because nWinner above also names the
             ' leader of a match still in play.
-            objRow("Finished") = (objMatch.Winner <> TPPMatchWinner.MatchNotOver)
+            objRow("Finished") = (objMatch.Winner <> TPPMatchWinner.None)
         End If
 
         If objMatch.AMemberID > 0 Then
@@ -2051,7 +2051,7 @@ Private Sub HTMLMatchListingTable(ByVal objWriter As StreamWriter, ByVal objPlay
                 If bTeams Then
                     szDetail = GetTPPRealTimeHTMLTeamDisplay(objMatch.ATeam, objReportOptions.TeamDisplay)
                 Else
-                    tpd = objPlayers.Find(objMatch.AMemberID, TPPTournamentPlayerFind.TournamentPlayerID)
+                    tpd = objPlayers.Find(objMatch.AMemberID, TPPTournamentPlayerFind.ID)
                     szDetail = GetTPPRealTimeHtmlPlayerDetail(tpd, objReportOptions.PlayerDetail, Nothing, Nothing)
                 End If
                 objRow("ADetail") = szDetail
@@ -2069,7 +2069,7 @@ Private Sub HTMLMatchListingTable(ByVal objWriter As StreamWriter, ByVal objPlay
                 If bTeams Then
                     szDetail = GetTPPRealTimeHTMLTeamDisplay(objMatch.BTeam, objReportOptions.TeamDisplay)
                 Else
-                    tpd = objPlayers.Find(objMatch.BMemberID, TPPTournamentPlayerFind.TournamentPlayerID)
+                    tpd = objPlayers.Find(objMatch.BMemberID, TPPTournamentPlayerFind.ID)
                     szDetail = GetTPPRealTimeHtmlPlayerDetail(tpd, objReportOptions.PlayerDetail, Nothing, Nothing)
                 End If
                 objRow("BDetail") = szDetail
@@ -2083,15 +2083,15 @@ Private Sub HTMLMatchListingTable(ByVal objWriter As StreamWriter, ByVal objPlay
         ' The arrow sits next to the side that won or leads: "<" beside A, ">" beside B, and
         ' blanks for all square or not started.
         Select Case nWinner
-            Case TPPMatchWinner.MatchWinA
+            Case TPPMatchWinner.A
                 szAlign = " align=right"
                 szPlayerA = "<"
                 szPlayerB = mc_szSpaceHolder
-            Case TPPMatchWinner.MatchWinB
+            Case TPPMatchWinner.B
                 szAlign = Nothing
                 szPlayerA = mc_szSpaceHolder
                 szPlayerB = ">"
-            Case TPPMatchWinner.MatchNotOver
+            Case TPPMatchWinner.None
                 szAlign = Nothing
                 szPlayerA = mc_szSpaceHolder
                 szPlayerB = mc_szSpaceHolder
@@ -2119,7 +2119,7 @@ Private Sub HTMLMatchListingTable(ByVal objWriter As StreamWriter, ByVal objPlay
         ' The last two cells show "F" once the match is decided, the holes played while it is
         ' in play, and the tee time and tee before the first hole. They are blank when there
         ' is no pairing group.
-        If objMatch.Winner <> TPPMatchWinner.MatchNotOver Then
+        If objMatch.Winner <> TPPMatchWinner.None Then
             Call .Write("<td align=center colspan=2>{0}</td>", mc_szFinished)
         ElseIf objMatch.HolesPlayed > 0 Then
             Call .Write("<td align=center colspan=2>{0}</td>", objMatch.HolesPlayed.ToString)
@@ -2264,10 +2264,10 @@ Private Function ProduceMatchString(ByVal szPlayerA As String, ByVal szPlayerB A
     Dim nWinner As TPPMatchWinner
 
     Call GetMatchPlayResult(objMatch, szResult, nWinner, objHoles)
-    bOver = (objMatch.Winner <> TPPMatchWinner.MatchNotOver)
+    bOver = (objMatch.Winner <> TPPMatchWinner.None)
 
     If bOver Then
-        If nWinner = TPPMatchWinner.MatchWinA Then
+        If nWinner = TPPMatchWinner.A Then
             szText = String.Format("{0} def. {1} ({2})", szPlayerA, szPlayerB, szResult)
         Else
             szText = String.Format("{0} def. {1} ({2})", szPlayerB, szPlayerA, szResult)
@@ -2275,7 +2275,7 @@ Private Function ProduceMatchString(ByVal szPlayerA As String, ByVal szPlayerB A
     Else
         If objMatch.HolesPlayed = 0 Then
             szText = String.Format("{0} v. {1}", szPlayerA, szPlayerB)
-        ElseIf nWinner = TPPMatchWinner.MatchWinA Then
+        ElseIf nWinner = TPPMatchWinner.A Then
             szText = String.Format("{0} ({2}) v. {1}", szPlayerA, szPlayerB, szResult)
         Else
             szText = String.Format("{0} v. {1} ({2})", szPlayerA, szPlayerB, szResult)
@@ -2318,7 +2318,7 @@ Private Function MatchPlayGetName(ByVal objMatch As CMatch, ByVal bA As Boolean,
     nMatchContestantStatus = CType(objStatusProperty.GetValue(objMatch, Nothing), TPPMatchContestantStatus)
 
     Select Case nMatchContestantStatus
-        Case TPPMatchContestantStatus.Valid
+        Case TPPMatchContestantStatus.Active
             If bTeams Then
                 objTournamentPlayerProperty = objMatch.GetType.GetProperty(String.Format("{0}Team", szAB))
                 objTeam = CType(objTournamentPlayerProperty.GetValue(objMatch, Nothing), CTeam)
@@ -2330,7 +2330,7 @@ Private Function MatchPlayGetName(ByVal objMatch As CMatch, ByVal bA As Boolean,
                     objTournamentPlayerProperty = objMatch.GetType.GetProperty(String.Format("{0}TournamentPlayer", szAB))
                     objTournamentPlayer = CType(objTournamentPlayerProperty.GetValue(objMatch, Nothing), CTournamentPlayer)
                 Else
-                    objTournamentPlayer = objPlayers.Find(nTournamentPlayerID, TPPTournamentPlayerFind.TournamentPlayerID)
+                    objTournamentPlayer = objPlayers.Find(nTournamentPlayerID, TPPTournamentPlayerFind.ID)
                 End If
                 szName = GetTPPRealTimeHTMLPlayerName(objTournamentPlayer, objReportOptions.PlayerName)
                 If Not bHideDetail Then
@@ -2363,11 +2363,11 @@ Private Sub GetMatchPlayResult(ByVal objMatch As CMatch, _
     'Determine winner and result and proceed accordingly
     Select Case objMatch.Winner
 
-        Case TPPMatchWinner.MatchWinA, TPPMatchWinner.MatchWinB
+        Case TPPMatchWinner.A, TPPMatchWinner.B
             szResult = objMatch.Result
             nWinner = objMatch.Winner
 
-        Case TPPMatchWinner.MatchNotOver
+        Case TPPMatchWinner.None
             If objMatch.HolesPlayed > 0 Then
 
                 ' The last entry of objHoles is taken as the current state. The holes must be
@@ -2385,14 +2385,14 @@ Private Sub GetMatchPlayResult(ByVal objMatch As CMatch, _
 
                 Select Case objMatchHole.ResultAtTime
                     Case 0
-                        nWinner = TPPMatchWinner.MatchNotOver
+                        nWinner = TPPMatchWinner.None
                     Case Is < 0
-                        nWinner = TPPMatchWinner.MatchWinB
+                        nWinner = TPPMatchWinner.B
                     Case Is > 0
-                        nWinner = TPPMatchWinner.MatchWinA
+                        nWinner = TPPMatchWinner.A
                 End Select
             Else
-                nWinner = TPPMatchWinner.MatchNotOver
+                nWinner = TPPMatchWinner.None
                 szResult = Nothing
             End If
     End Select
@@ -2655,7 +2655,7 @@ Private Sub HTMLBuildMatchScorecard(ByVal objMatch As CMatch, _
                             Case Else
                                 objSBPS.Append(objHole.AScore)
                         End Select
-                    Case TPPMatchHoleScoreType.Normal
+                    Case TPPMatchHoleScoreType.Regular
                         objSBPS.Append(objHole.AScore)
                 End Select
 
@@ -2667,7 +2667,7 @@ Private Sub HTMLBuildMatchScorecard(ByVal objMatch As CMatch, _
                             Case Else
                                 objSBOR.Append(objHole.BScore)
                         End Select
-                    Case TPPMatchHoleScoreType.Normal
+                    Case TPPMatchHoleScoreType.Regular
                         objSBOR.Append(objHole.BScore)
                 End Select
 
@@ -2675,11 +2675,11 @@ Private Sub HTMLBuildMatchScorecard(ByVal objMatch As CMatch, _
                 ' carry a type in the XML.
                 If Not dtMatchCard Is Nothing AndAlso Not objHole Is Nothing Then
                     objRow("AScore") = objHole.AScore
-                    If objHole.AScoreType <> TPPMatchHoleScoreType.Normal Then
+                    If objHole.AScoreType <> TPPMatchHoleScoreType.Regular Then
                         objRow("AScoreType") = objHole.AScoreType.ToString
                     End If
                     objRow("BScore") = objHole.BScore
-                    If objHole.BScoreType <> TPPMatchHoleScoreType.Normal Then
+                    If objHole.BScoreType <> TPPMatchHoleScoreType.Regular Then
                         objRow("BScoreType") = objHole.BScoreType.ToString
                     End If
                     objRow("ResultAtTime") = objHole.ResultAtTime
@@ -3105,9 +3105,9 @@ Private Sub HTMLProduceStrokePlayHBH(ByVal bTeams As Boolean, ByVal objReportCSS
 
                 ' Back-nine rounds number their holes from 10.
                 nFirstHole = 1
-                If objSide = TPPSide.Back9 Then nFirstHole = 10
+                If objSide = TPPSide.Back Then nFirstHole = 10
 
-                HTMLBuildScorecardTemplate(objWriter, objCourseTeeSelected, True, CInt(objResultRound.RoundObject.RoundLength), True, False, nFirstHole, False, False, objSide <> TPPSide.Back9, Nothing, 1, False)
+                HTMLBuildScorecardTemplate(objWriter, objCourseTeeSelected, True, CInt(objResultRound.RoundObject.RoundLength), True, False, nFirstHole, False, False, objSide <> TPPSide.Back, Nothing, 1, False)
 
             End If
 
@@ -3125,7 +3125,7 @@ Private Sub HTMLProduceStrokePlayHBH(ByVal bTeams As Boolean, ByVal objReportCSS
 
             'Produce the score entries
             nLastHole = 18
-            If Not objSide = TPPSide.AllHoles Then
+            If Not objSide = TPPSide.Side18 Then
                 nLastHole = 9
             End If
 
@@ -3133,7 +3133,7 @@ Private Sub HTMLProduceStrokePlayHBH(ByVal bTeams As Boolean, ByVal objReportCSS
             ' 10 to 18, so the first cell reads hole 10.
             For nHole = 1 To nLastHole
                 nHoles = nHole
-                If objSide = TPPSide.Back9 Then nHoles += 9
+                If objSide = TPPSide.Back Then nHoles += 9
 
                 objHoleScore = Nothing
                 objHoleScore = objResultRound.Holes.Find(nHoles)
@@ -3168,7 +3168,7 @@ Private Sub HTMLProduceStrokePlayHBH(ByVal bTeams As Boolean, ByVal objReportCSS
 
                 ' The 18-hole total cell exists only on full rounds, matching the template's
                 ' Total column.
-                If nHoles = 18 AndAlso objSide = TPPSide.AllHoles Then
+                If nHoles = 18 AndAlso objSide = TPPSide.Side18 Then
                     'Produce the 18 hole summary
                     If objResultRound.Hole < 18 Then
                         szCourseName = Nothing
@@ -3287,7 +3287,7 @@ Public Sub BuildPairingReports()
 
     ' When the first round is match play, the whole run is treated as match play and no score
     ' column appears on any pairing sheet.
-    bCourse = (m_objTPP.Tournament.Rounds(0).RoundType = TPPRoundTypes.MatchPlay)
+    bCourse = (m_objTPP.Tournament.Rounds(0).RoundType = BusinessLayer.TPPRoundTypes.Match)
 
     Dim objStrokePlaySubtotal As TPPRealTimeReportInfo = m_objParams.ReportSetup(TPPRealTimeReportList.StrokePlayAndPlaces, False)
     nFlightGroupID = m_objParams.FlightGroupID
@@ -3435,7 +3435,7 @@ Private Sub HTMLPairingAlpha(ByVal objResults As CRealTimePairingRoundResults, _
 
         ' nColumns counts Time, Tee, the detail column and the Course column, and sets the
         ' span of each letter row below.
-        Call HTMLPairingSetup(objWriter, objReportOptions, Nothing, bTeams, False, bMultipleCourses, bSubTotal, objRound.RoundType = TPPRoundTypes.MatchPlay)
+        Call HTMLPairingSetup(objWriter, objReportOptions, Nothing, bTeams, False, bMultipleCourses, bSubTotal, objRound.RoundType = BusinessLayer.TPPRoundTypes.Match)
 
         nNext = " "c
         Dim nInc As Integer = 0
@@ -3565,9 +3565,9 @@ Private Sub HTMLPairingRegular(ByVal objResults As CRealTimePairingRoundResults,
                 If objCourse Is Nothing OrElse objCourse.CourseID <> objResult.CourseObject.CourseID Then
                     If Not objCourse Is Nothing Then Call .WriteLine("</table>")
                     If bMultipleCourses Then
-                        Call HTMLPairingSetup(objWriter, objReportOptions, objResult.CourseObject, bTeams, True, False, bSubTotal, objRound.RoundType = TPPRoundTypes.MatchPlay)
+                        Call HTMLPairingSetup(objWriter, objReportOptions, objResult.CourseObject, bTeams, True, False, bSubTotal, objRound.RoundType = BusinessLayer.TPPRoundTypes.Match)
                     Else
-                        Call HTMLPairingSetup(objWriter, objReportOptions, objResult.CourseObject, bTeams, False, False, bSubTotal, objRound.RoundType = TPPRoundTypes.MatchPlay)
+                        Call HTMLPairingSetup(objWriter, objReportOptions, objResult.CourseObject, bTeams, False, False, bSubTotal, objRound.RoundType = BusinessLayer.TPPRoundTypes.Match)
                     End If
                     objCourse = objResult.CourseObject
                     szTee = Nothing
@@ -3804,11 +3804,11 @@ Public Sub BuildCourseStatisticsReports()
         For Each nRound In arrRounds
             ' SelectedRounds holds TournamentRoundID values, and each must be found, because
             ' RoundType is read without a check.
-            objRound = objRounds.Find(nRound, TPPTournamentRoundFind.TournamentRoundID)
+            objRound = objRounds.Find(nRound, TPPTournamentRoundFind.ID)
 
 
             'Don't produce one line reports if the round is a match play round.
-            If Not objRound.RoundType = TPPRoundTypes.MatchPlay Then
+            If Not objRound.RoundType = BusinessLayer.TPPRoundTypes.Match Then
                 'break out rounds for day by day reports.
                 arrRoundSingle = New Integer() {objRound.TournamentRoundID}
                 objCourseStats = New CRealTimeCourseStats(m_objTPP.Tournament.TournamentID, arrRoundSingle)
@@ -4145,14 +4145,14 @@ Private Sub CourseStatisticsRunReport(ByVal objCS As TPPRealTimeReportInfo, _
                         .Write("<a href=""#{0}_0"">All Rounds</a>", nCourse)
                         For Each objRoundStats In objStatsRound
                             If objRoundStats.CourseExists(nCourse) Then
-                                objRound = objRounds.Find(objRoundStats.Rounds()(0), TPPTournamentRoundFind.TournamentRoundID)
+                                objRound = objRounds.Find(objRoundStats.Rounds()(0), TPPTournamentRoundFind.ID)
                                 .Write(",&nbsp;")
                                 .Write("<a href=""#{0}_{1}"">{2}</a>", nCourse, objRound.TournamentRoundID, RoundDescription(objRound))
                             End If
                         Next
                     Else
                         objRoundStats = objStatsRound(0)
-                        objRound = objRounds.Find(objRoundStats.Rounds()(0), TPPTournamentRoundFind.TournamentRoundID)
+                        objRound = objRounds.Find(objRoundStats.Rounds()(0), TPPTournamentRoundFind.ID)
                         .Write("<td align=center>")
                         .Write("<a href=""#{0}_{1}"">", nCourse, objRound.TournamentRoundID)
                         .Write(objCourse.CourseObject.FullName)
@@ -4183,7 +4183,7 @@ Private Sub CourseStatisticsRunReport(ByVal objCS As TPPRealTimeReportInfo, _
 
                 For Each objRoundStats As CRealTimeCourseStats In objStatsRound
                     ' Each per-round set holds exactly one round ID, which labels its table.
-                    Dim objRound As CTournamentRound = objRounds.Find(objRoundStats.Rounds()(0), TPPTournamentRoundFind.TournamentRoundID)
+                    Dim objRound As CTournamentRound = objRounds.Find(objRoundStats.Rounds()(0), TPPTournamentRoundFind.ID)
                     CourseStatisticsBuildTable(objWriter, objRoundStats, objCourse, RoundDescription(objRound), objRound.TournamentRoundID, bShowLinks)
                 Next
                 bFirst = False

@@ -498,7 +498,7 @@ Friend Class CRealTimeCalculation
 
             'Get the seeds for the player
             If Not objTeamMembers Is Nothing Then
-                Dim objTeamMember As BusinessLayer.CTeamMember = objTeamMembers.Find(objResult.ID, BusinessLayer.TPPTeamMemberFind.Member)
+                Dim objTeamMember As BusinessLayer.CTeamMember = objTeamMembers.Find(objResult.ID, BusinessLayer.TPPTeamMemberFind.TournamentPlayerID)
                 If Not objTeamMember Is Nothing Then
                     objResult.Seed = objTeamMember.Position
                 End If
@@ -546,7 +546,7 @@ Friend Class CRealTimeCalculation
                     ' for individual rows.
                     Dim objPairingResult As CRealTimePairingResult = objPairingResults.Find(objRound.Round)
                     If Not objPairingResult Is Nothing Then
-                        Dim objPairingRoundResults As CRealTimePairingRoundResults = objPairingResult.Results()
+                        Dim objPairingRoundResults As CRealTimePairingRoundResults = objPairingResult.Results
                         If Not objPairingRoundResults Is Nothing Then
                             Dim objPairingRoundResult As CRealTimePairingRoundResult = objPairingRoundResults.Find(nPlayerOrTeamID)
                             If Not objPairingRoundResult Is Nothing Then
@@ -1127,7 +1127,7 @@ Friend Class CRealTimeCalculation
                                     objMatch = objGroupMember.Match
 
                                     'Add the match information to the list
-                                    If objMatch.AStatus = BusinessLayer.TPPMatchContestantStatus.Normal AndAlso objMatch.AMemberID > 0 Then
+                                    If objMatch.AStatus = BusinessLayer.TPPMatchContestantStatus.Active AndAlso objMatch.AMemberID > 0 Then
 
                                         'Get the fields
                                         nColumn = ((objGroupMember.Position - 1) * 2) + 1
@@ -1155,7 +1155,7 @@ Friend Class CRealTimeCalculation
 
                                     End If
 
-                                    If objMatch.BStatus = BusinessLayer.TPPMatchContestantStatus.Normal AndAlso objMatch.BMemberID > 0 Then
+                                    If objMatch.BStatus = BusinessLayer.TPPMatchContestantStatus.Active AndAlso objMatch.BMemberID > 0 Then
 
                                         'Get the fields
                                         nColumn = (objGroupMember.Position * 2)
@@ -1177,7 +1177,7 @@ Friend Class CRealTimeCalculation
                                         If Not objResult.Total = 9999 Then objResult.TotalDisplay = objResult.Total.ToString()
 
                                     End If
-                                Case BusinessLayer.TPPPairingTypes.StrokePlay
+                                Case BusinessLayer.TPPPairingTypes.Players
                                     objPlayer = objGroupMember.TournamentPlayer
 
                                     'Get the fields
@@ -1192,7 +1192,7 @@ Friend Class CRealTimeCalculation
                                     ' Only stroke play pairings look up the previous round's
                                     ' score. Match pairings show the qualifying score instead.
                                     CalculatePairingPreviousScore(objResult, dtRound, objPRound, objPlayer)
-                                Case BusinessLayer.TPPPairingTypes.TeamStrokePlay
+                                Case BusinessLayer.TPPPairingTypes.Teams
                                     ' A team stroke play entry is expanded into one pairing
                                     ' line per team member.
                                     CalculatePairingsPerRoundAddTeams(objResults, objReportOptions, objCourse, _

@@ -380,7 +380,7 @@ Public Class CRealTimeSend
             End If
 
             If objGroupRounds IsNot Nothing Then
-                objGroupRound = objGroupRounds.Find(objRound.TournamentRoundID, GARMEREX.TPP.BusinessLayer.TPPMatchGroupRoundFind.RoundID)
+                objGroupRound = objGroupRounds.Find(objRound.TournamentRoundID, GARMEREX.TPP.BusinessLayer.TPPMatchGroupRoundFind.TournamentRoundID)
             End If
             If objGroupRound IsNot Nothing Then
                 'Scorecards by Hole

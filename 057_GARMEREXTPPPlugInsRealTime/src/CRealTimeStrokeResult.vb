@@ -113,7 +113,7 @@ Class CRealTimeStrokeResult
     Public ReadOnly Property StatusSort() As Integer
         Get
             Select Case Me.Status
-                Case TPPStatus.InProgress
+                Case TPPStatus.Active
                     Return 0
                 Case TPPStatus.Postponed
                     Return 1

@@ -178,7 +178,7 @@ Public Class TPPRealTime
     ''' </summary>
     Public Sub Initialize(ByVal objHost As GARMEREX.TPP.Infrastructure.PlugIn.ITPPHost) Implements GARMEREX.TPP.Infrastructure.PlugIn.ITPPPlugIn.Initialize
         m_objHost = objHost
-        Dim objMenuItem As MenuItem = m_objHost.FindMenu(Infrastructure.PlugIn.TPPHostMenu.Administration)
+        Dim objMenuItem As MenuItem = m_objHost.FindMenu(Infrastructure.PlugIn.TPPHostMenu.OtherPlugins)
         m_objMenuRoot = New MenuItem("Real Time")
         m_objHost.MainMenu.Add(objMenuItem.Index, m_objMenuRoot)
         ' The root stays disabled until TournamentChange sees an open tournament.

@@ -134,7 +134,7 @@ Public Class frmTournamentSetup
                 'If it is not a Scramble, then add the tournamentroundID to the Array
                 With objRound
                     Select Case .RoundType
-                        Case TPPRoundTypes.Scramble
+                        Case BusinessLayer.TPPRoundTypes.Scramble
                         Case Else
                             'Add it to the List
                             ReDim Preserve aintRounds(intRoundCount)
@@ -361,11 +361,11 @@ Public Class frmTournamentSetup
 
     Public Sub PopulateTieBreakMethod(ByVal cbo As GARMEREXComboBox)
         With cbo
-            .LoadFromEnum(GetType(TPPTieBreakMethod), True)
+            .LoadFromEnum(GetType(Infrastructure.TPPTieBreakMethod), True)
 
             ' These two tie-break methods are never offered here.
-            .RemoveItem(TPPTieBreakMethod.ChicagoBack6.ToString)
-            .RemoveItem(TPPTieBreakMethod.ChicagoLo6.ToString)
+            .RemoveItem(Infrastructure.TPPTieBreakMethod.ChicagoBack6.ToString)
+            .RemoveItem(Infrastructure.TPPTieBreakMethod.ChicagoLo6.ToString)
             .SelectedIndex = 0
         End With
 

@@ -91,7 +91,7 @@ Module modTPPRealTimeFunctions
         Dim nRound As Integer
         Dim objTR As BusinessLayer.CTournamentRound
         For Each nRound In nRounds
-            objTR = objRounds.Find(nRound, BusinessLayer.TPPTournamentRoundFind.RoundNumber)
+            objTR = objRounds.Find(nRound, BusinessLayer.TPPTournamentRoundFind.Round)
             If Not objTR Is Nothing Then
                 objArray.Add(objTR)
             End If
@@ -108,9 +108,9 @@ Module modTPPRealTimeFunctions
         Dim nRound As Integer
         Dim objTR As BusinessLayer.CTournamentRound
         For Each nRound In nRounds
-            objTR = objRounds.Find(nRound, BusinessLayer.TPPTournamentRoundFind.RoundNumber)
+            objTR = objRounds.Find(nRound, BusinessLayer.TPPTournamentRoundFind.Round)
             If Not objTR Is Nothing Then
-                If objTR.RoundType <> RoundTypeMatchPlay Then
+                If objTR.RoundType <> BusinessLayer.TPPRoundTypes.Match Then
                     objRoundMax = objTR
                 End If
             End If

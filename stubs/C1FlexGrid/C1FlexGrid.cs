@@ -7,7 +7,7 @@
 //   GetCellImage, SetCellImage,
 //   GetCellRange, Row, Col, RowSel, ColSel, Selection, Select(r, c), Select(r, c, show),
 //   Select(r1, c1, r2, c2),
-//   AddItem, RemoveItem, FindRow, Sort(flags, col), Sort(flags, col1, col2), Sort(comparer),
+//   AddItem (string, object[]), RemoveItem, FindRow, Sort(flags, col), Sort(flags, col1, col2), Sort(comparer),
 //   ShowSortAt, ShowSort, AllowSorting, AllowEditing, AllowAddNew, AllowDelete, AllowMerging,
 //   AllowResizing, AllowDragging, AllowFreezing, SelectionMode, BeginInit, EndInit
 //   events BeforeRowColChange, AfterRowColChange, RowColChange, BeforeSelChange, AfterSelChange,
@@ -292,6 +292,10 @@ namespace C1.Win.C1FlexGrid
         }
 
         public Row AddItem(string item) => AddItem(item, Rows.Count);
+
+        /// <summary>Appends a row holding one item a column from column 0, as callers fill their
+        /// arrays by column index.</summary>
+        public Row AddItem(object[] items) => AddItem(items, Rows.Count, 0);
 
         /// <summary>Inserts a row at rowIndex and fills it from colIndex on with items.</summary>
         public Row AddItem(object[] items, int rowIndex, int colIndex)

@@ -2,7 +2,7 @@
 // Members written:
 //   C1DropDownControl (a C1TextBox): DropDownFormClassName, DropDownForm, DropDownOpened,
 //     VisibleButtons
-//   DropDownForm (a Form): OwnerControl, PostChanges
+//   DropDownForm (a Form): OwnerControl, PostChanges, BorderStyle
 // The button (or F4) makes the form named by DropDownFormClassName, raises DropDownOpened, shows
 // the form under the box until it closes, then raises the form's PostChanges.
 using System;
@@ -25,6 +25,25 @@ namespace C1.Win.C1Input
 
         /// <summary>The control the form drops down from.</summary>
         public Control OwnerControl { get; internal set; }
+
+        private BorderStyle m_eBorderStyle = BorderStyle.FixedSingle;
+
+        /// <summary>The frame drawn round the form (it has no window frame): none, a line or a
+        /// sunken edge.</summary>
+        public BorderStyle BorderStyle
+        {
+            get => m_eBorderStyle;
+            set { m_eBorderStyle = value; Invalidate(); }
+        }
+
+        protected override void OnPaint(PaintEventArgs e)
+        {
+            base.OnPaint(e);
+            if (m_eBorderStyle == BorderStyle.FixedSingle)
+                ControlPaint.DrawBorder(e.Graphics, ClientRectangle, SystemColors.WindowFrame, ButtonBorderStyle.Solid);
+            else if (m_eBorderStyle == BorderStyle.Fixed3D)
+                ControlPaint.DrawBorder3D(e.Graphics, ClientRectangle, Border3DStyle.Sunken);
+        }
 
         internal void RaisePostChanges() => PostChanges?.Invoke(this, EventArgs.Empty);
     }

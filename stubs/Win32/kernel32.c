@@ -144,7 +144,8 @@ static int ini_header(const char *line, char *name, size_t cb)
   while (isspace((unsigned char)*s)) s++;
   if (*s != '[' || (e = strchr(s, ']')) == NULL) return 0;
   snprintf(name, cb, "%.*s", (int)(e - s - 1), s + 1);
-  snprintf(name, cb, "%s", trim(name));
+  s = trim(name);
+  memmove(name, s, strlen(s) + 1);
   return 1;
 }
 
@@ -177,7 +178,8 @@ static int ini_pair(const char *line, char *key, size_t cb, const char **value)
   while (isspace((unsigned char)*s)) s++;
   if (*s == ';' || (eq = strchr(s, '=')) == NULL) return 0;
   snprintf(key, cb, "%.*s", (int)(eq - s), s);
-  snprintf(key, cb, "%s", trim(key));
+  s = trim(key);
+  memmove(key, s, strlen(s) + 1);
   *value = eq + 1;
   return 1;
 }

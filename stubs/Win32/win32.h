@@ -5,6 +5,8 @@
 #ifndef GARMEREX_WIN32_H
 #define GARMEREX_WIN32_H
 
+#define _GNU_SOURCE
+
 #include <errno.h>
 #include <stddef.h>
 #include <stdint.h>
