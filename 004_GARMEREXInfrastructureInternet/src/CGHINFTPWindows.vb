@@ -57,8 +57,8 @@ Public Class CGHINFTPWindows : Implements IDisposable
 #Region " API Declarations "
 
     Private Declare Auto Function InternetOpen Lib "wininet" (ByVal lpszAgent As String, _
-        ByVal dwAccess As Integer, ByVal lpszProxyName As String, _
-        ByVal lpszProxyBypass As String, ByVal dwFlags As Integer) As IntPtr
+        ByVal dwAccess As Integer, <MarshalAs(UnmanagedType.LPTStr)> ByVal lpszProxyName As String, _
+        <MarshalAs(UnmanagedType.LPTStr)> ByVal lpszProxyBypass As String, ByVal dwFlags As Integer) As IntPtr
 
     Private Declare Auto Function FtpFindFirstFile Lib "wininet" (ByVal hConnect As IntPtr, _
         ByVal lpszSearchFile As String, ByRef lpFindFileData As WIN32_FIND_DATA, _

@@ -128,8 +128,8 @@ Public Class CDUNConnection
        ByVal dwNotifierType As Integer, ByVal x As Integer, _
        ByRef lphRasConn As Integer) As Integer
     Private Declare Auto Function RasEnumEntries Lib "rasapi32.dll" _
-    (<MarshalAs(UnmanagedType.VBByRefStr)> ByRef reserved As String, _
-     <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpszPhonebook As String, _
+    (<MarshalAs(UnmanagedType.LPTStr)> ByVal reserved As String, _
+     <MarshalAs(UnmanagedType.LPTStr)> ByVal lpszPhonebook As String, _
      ByVal lprasentryname As IntPtr, ByRef lpcb As Integer, _
      ByRef lpcEntries As Integer) As Integer
     Private Declare Auto Function RasGetEntryDialParams Lib "rasapi32.dll" _

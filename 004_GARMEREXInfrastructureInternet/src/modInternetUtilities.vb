@@ -73,7 +73,7 @@ Module modInternetUtilities
     ''' The "A" entry points take ANSI strings, so the agent name and URLs are marshalled as
     ''' ANSI.
     ''' </summary>
-    Public Declare Function InternetOpen Lib "wininet.dll" Alias "InternetOpenA" (ByVal szAgent As String, ByVal nAccessType As Integer, ByVal szProxyName As String, ByVal szProxyBypass As String, ByVal nFlags As Integer) As Integer
+    Public Declare Function InternetOpen Lib "wininet.dll" Alias "InternetOpenA" (ByVal szAgent As String, ByVal nAccessType As Integer, <MarshalAs(UnmanagedType.LPStr)> ByVal szProxyName As String, <MarshalAs(UnmanagedType.LPStr)> ByVal szProxyBypass As String, ByVal nFlags As Integer) As Integer
 
     ''' <summary>
     ''' lBufferLength is the size of nValue in bytes, which is 4 for an Integer.
@@ -83,7 +83,7 @@ Module modInternetUtilities
 
     End Function
 
-    Public Declare Function InternetOpenUrl Lib "wininet.dll" Alias "InternetOpenUrlA" (ByVal hInternetSession As Integer, ByVal lpszUrl As String, ByVal lpszHeaders As String, ByVal dwHeadersLength As Integer, ByVal dwFlags As Integer, ByVal dwContext As Integer) As Integer
+    Public Declare Function InternetOpenUrl Lib "wininet.dll" Alias "InternetOpenUrlA" (ByVal hInternetSession As Integer, ByVal lpszUrl As String, <MarshalAs(UnmanagedType.LPStr)> ByVal lpszHeaders As String, ByVal dwHeadersLength As Integer, ByVal dwFlags As Integer, ByVal dwContext As Integer) As Integer
 
     Public Declare Function InternetSetOption Lib "wininet.dll" Alias "InternetSetOptionA" (ByVal hInternet As Integer, ByVal dwOption As Integer, ByRef lpBuffer As Integer, ByVal dwBufferLength As Integer) As Boolean
 

@@ -47,7 +47,7 @@ Public Class TPPScorecards
     Private Sub MenuItem_ImportWeb(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim bResult As Boolean
 
-        bResult = ShowImportExport(ImportExportModes.ImportWeb)
+        bResult = ShowImportExport(ImportExportModes.ImportFromWeb)
         If bResult = True AndAlso Not m_frmCard Is Nothing Then
             m_frmCard.PopulateCards()
         End If

@@ -128,13 +128,13 @@ Public Class ctlMerchandiseDistribution
 
         ' The completed value is shown only when the type carries a value and the bonus is in use.
         ' Otherwise the box shows "0".
-        If nType <> TPPPrizeTypes.AllMerchandise AndAlso bCutValueUse <> False Then
+        If nType <> TPPPrizeTypes.Merchandise AndAlso bCutValueUse <> False Then
             txtCut.Text = CPrizeDistributionDetail.ValueFormatted(cCutValue, 0, nDecimalPlaces)
         Else
             txtCut.Text = "0"
         End If
 
-        If nType <> TPPPrizeTypes.AllMerchandise AndAlso bRoundValueUse <> False Then
+        If nType <> TPPPrizeTypes.Merchandise AndAlso bRoundValueUse <> False Then
             txtRound.Text = CPrizeDistributionDetail.ValueFormatted(cRoundValue, 0, nDecimalPlaces)
         Else
             txtRound.Text = "0"
@@ -187,7 +187,7 @@ Public Class ctlMerchandiseDistribution
                     rowCollection.Item(nRow).Item(0) = nRow - rowCollection.Fixed + 1
 
                     'Set default amounts
-                    If nType <> TPPPrizeTypes.AllMerchandise Then
+                    If nType <> TPPPrizeTypes.Merchandise Then
                         strValue = Convert.ToString(rowCollection.Item(nRow).Item(1))
                         ' Money and points cells left empty are filled with 0. IsOK still rejects
                         ' that 0 until a positive value is entered.
@@ -202,38 +202,38 @@ Public Class ctlMerchandiseDistribution
                 .Item(0, 1) = Utilities.General.EnumeratedTypeGetDescription(nType)
                 .Item(0, 2) = .Item(0, 1)
 
-                .Cols(1).Visible = (nType <> TPPPrizeTypes.AllMerchandise)
-                .Cols(2).Visible = (nType = TPPPrizeTypes.AllMerchandise)
+                .Cols(1).Visible = (nType <> TPPPrizeTypes.Merchandise)
+                .Cols(2).Visible = (nType = TPPPrizeTypes.Merchandise)
 
-                If nType <> TPPPrizeTypes.AllMerchandise Then
+                If nType <> TPPPrizeTypes.Merchandise Then
                     nDecimalPlaces = GetDecimalPlaces()
                 End If
 
-                If nType = TPPPrizeTypes.Money Then
+                If nType = TPPPrizeTypes.Dollars Then
                     .Cols(1).Format = "C"
                 ElseIf nType = TPPPrizeTypes.Points Then
                     .Cols(1).Format = CPrizeDistributionDetail.ValueFormatted(0, TPPPrizeTypes.Points, nDecimalPlaces)
                 End If
 
                 'Disable cut if AllMerchandise
-                lblCut.Enabled = (Not nType = TPPPrizeTypes.AllMerchandise AndAlso chkUseCutValue.Checked)
-                txtCut.Enabled = (Not nType = TPPPrizeTypes.AllMerchandise AndAlso chkUseCutValue.Checked)
-                lblRound.Enabled = (Not nType = TPPPrizeTypes.AllMerchandise AndAlso chkUseRoundValue.Checked)
-                txtRound.Enabled = (Not nType = TPPPrizeTypes.AllMerchandise AndAlso chkUseRoundValue.Checked)
+                lblCut.Enabled = (Not nType = TPPPrizeTypes.Merchandise AndAlso chkUseCutValue.Checked)
+                txtCut.Enabled = (Not nType = TPPPrizeTypes.Merchandise AndAlso chkUseCutValue.Checked)
+                lblRound.Enabled = (Not nType = TPPPrizeTypes.Merchandise AndAlso chkUseRoundValue.Checked)
+                txtRound.Enabled = (Not nType = TPPPrizeTypes.Merchandise AndAlso chkUseRoundValue.Checked)
 
                 lblDecimal.Enabled = nType = TPPPrizeTypes.Points
                 txtDecimal.Enabled = nType = TPPPrizeTypes.Points
 
                 'Set values
-                If nType <> TPPPrizeTypes.AllMerchandise Then
+                If nType <> TPPPrizeTypes.Merchandise Then
                     cCutValue = GetCutValue()
                 End If
-                If nType <> TPPPrizeTypes.AllMerchandise Then
+                If nType <> TPPPrizeTypes.Merchandise Then
                     cRoundValue = GetRoundValue()
                 End If
 
                 'Set labels
-                If nType = TPPPrizeTypes.Money Then
+                If nType = TPPPrizeTypes.Dollars Then
                     lblCut.Text = "Completed ($):"
                     lblRound.Text = "Low Round ($):"
                 ElseIf nType = TPPPrizeTypes.Points Then
@@ -241,7 +241,7 @@ Public Class ctlMerchandiseDistribution
                     lblRound.Text = "Low Round (Points):"
                 End If
 
-                If nType <> TPPPrizeTypes.AllMerchandise Then
+                If nType <> TPPPrizeTypes.Merchandise Then
                     txtCut.Text = CPrizeDistributionDetail.ValueFormatted(cCutValue, 0, nDecimalPlaces)
                     txtRound.Text = CPrizeDistributionDetail.ValueFormatted(cRoundValue, 0, nDecimalPlaces)
                 End If
@@ -288,9 +288,9 @@ Public Class ctlMerchandiseDistribution
         Dim nValue As Double
         Dim nDecimalPlaces As Integer
         Select Case GetTypeEnum()
-            Case TPPPrizeTypes.Money
+            Case TPPPrizeTypes.Dollars
                 Return 2
-            Case TPPPrizeTypes.AllMerchandise
+            Case TPPPrizeTypes.Merchandise
                 Return 0
             Case TPPPrizeTypes.Points
                 If Double.TryParse(txtDecimal.Text, System.Globalization.NumberStyles.Integer, System.Globalization.CultureInfo.CurrentCulture, nValue) Then
@@ -381,12 +381,12 @@ Public Class ctlMerchandiseDistribution
         Dim nType As TPPPrizeTypes
         nType = GetTypeEnum()
         Select Case nType
-            Case TPPPrizeTypes.Money
+            Case TPPPrizeTypes.Dollars
                 nDecimalPlaces = 2
             Case TPPPrizeTypes.Points
                 nDecimalPlaces = GetDecimalPlaces()
         End Select
-        If nType <> TPPPrizeTypes.AllMerchandise Then
+        If nType <> TPPPrizeTypes.Merchandise Then
             txt.Text = CPrizeDistributionDetail.ValueFormatted(nValue, 0, nDecimalPlaces)
         End If
     End Sub
@@ -421,7 +421,7 @@ Public Class ctlMerchandiseDistribution
             Dim objDist As CPrizeDistribution
 
             nType = GetTypeEnum()
-            If nType = TPPPrizeTypes.AllMerchandise Then
+            If nType = TPPPrizeTypes.Merchandise Then
                 nColumn = GARMEREXGridColumns.StringValue
             Else
                 nColumn = GARMEREXGridColumns.DecimalValue
@@ -500,10 +500,10 @@ Public Class ctlMerchandiseDistribution
         With grdPlace
             For nPlace = .Rows.Fixed To .Rows.Count - 1
                 Select Case nType
-                    Case TPPPrizeTypes.Money, TPPPrizeTypes.Points
+                    Case TPPPrizeTypes.Dollars, TPPPrizeTypes.Points
                         strValue = Convert.ToString(.Item(nPlace, 1))
                         objDist.Add(Convert.ToDecimal(strValue))
-                    Case TPPPrizeTypes.AllMerchandise
+                    Case TPPPrizeTypes.Merchandise
                         strMerchandise = Convert.ToString(.Item(nPlace, 2))
                         objDist.Add(strMerchandise)
                 End Select
@@ -527,7 +527,7 @@ Public Class ctlMerchandiseDistribution
             Dim nTypeSelected As TPPPrizeTypes
 
             nTypeSelected = GetTypeEnum()
-            If nTypeSelected = TPPPrizeTypes.AllMerchandise Then
+            If nTypeSelected = TPPPrizeTypes.Merchandise Then
                 nColumn = GARMEREXGridColumns.StringValue
             Else
                 nColumn = GARMEREXGridColumns.DecimalValue
@@ -645,7 +645,7 @@ Public Class ctlMerchandiseDistribution
         nType = GetTypeEnum()
 
         Select Case nType
-            Case TPPPrizeTypes.Money, TPPPrizeTypes.Points
+            Case TPPPrizeTypes.Dollars, TPPPrizeTypes.Points
                 e.Cancel = Not Double.TryParse(txtCut.Text, System.Globalization.NumberStyles.Number, System.Globalization.CultureInfo.CurrentCulture, nValue)
         End Select
     End Sub
@@ -657,7 +657,7 @@ Public Class ctlMerchandiseDistribution
         Dim nValue As Double
 
         Select Case GetTypeEnum()
-            Case TPPPrizeTypes.Money, TPPPrizeTypes.Points
+            Case TPPPrizeTypes.Dollars, TPPPrizeTypes.Points
                 e.Cancel = Not Double.TryParse(txtRound.Text, System.Globalization.NumberStyles.Number, System.Globalization.CultureInfo.CurrentCulture, nValue)
         End Select
     End Sub

@@ -98,7 +98,7 @@ Public Class frmDistributionMultiple
         For Each objDist As CPrizeDistribution In m_objDistList
             ' Prize fund distributions are offered only for the overall report. cboOverall
             ' lists every distribution after a <None> entry keyed -1.
-            If objDist.Type <> TPPPrizeTypes.PrizeFund Then Me.cboDist.AddItem(objDist.Name, objDist.PrizeDistributionID.ToString)
+            If objDist.Type <> TPPPrizeTypes.Dollars Then Me.cboDist.AddItem(objDist.Name, objDist.PrizeDistributionID.ToString)
             Me.cboOverall.AddItem(objDist.Name, objDist.PrizeDistributionID.ToString)
 
         Next objDist
@@ -144,12 +144,12 @@ Public Class frmDistributionMultiple
     End Sub
     Private Sub PopulateComboScoreType()
         With Me.cboTypeOfScore
-            .AddItem("Gross", String.Format(mc_szGroupScoringFormat, TPPScoreType.GrossNet.ToString, GroupScoringGrossNetInfo.Gross.ToString))
-            .AddItem("Net", String.Format(mc_szGroupScoringFormat, TPPScoreType.GrossNet.ToString, GroupScoringGrossNetInfo.Net.ToString))
-            .AddItem("Stableford - Gross", String.Format(mc_szGroupScoringFormat, TPPScoreType.Stableford.ToString, GroupScoringGrossNetInfo.Gross.ToString))
-            .AddItem("Stableford - Net", String.Format(mc_szGroupScoringFormat, TPPScoreType.Stableford.ToString, GroupScoringGrossNetInfo.Net.ToString))
-            .AddItem("Chicago - Gross", String.Format(mc_szGroupScoringFormat, TPPScoreType.Chicago.ToString, GroupScoringGrossNetInfo.Gross.ToString))
-            .AddItem("Chicago - Net", String.Format(mc_szGroupScoringFormat, TPPScoreType.Chicago.ToString, GroupScoringGrossNetInfo.Net.ToString))
+            .AddItem("Gross", String.Format(mc_szGroupScoringFormat, TPPScoreType.GrossNet.ToString, GroupScoringGrossNetInfo.GrossOnly.ToString))
+            .AddItem("Net", String.Format(mc_szGroupScoringFormat, TPPScoreType.GrossNet.ToString, GroupScoringGrossNetInfo.NetOnly.ToString))
+            .AddItem("Stableford - Gross", String.Format(mc_szGroupScoringFormat, TPPScoreType.Stableford.ToString, GroupScoringGrossNetInfo.GrossOnly.ToString))
+            .AddItem("Stableford - Net", String.Format(mc_szGroupScoringFormat, TPPScoreType.Stableford.ToString, GroupScoringGrossNetInfo.NetOnly.ToString))
+            .AddItem("Chicago - Gross", String.Format(mc_szGroupScoringFormat, TPPScoreType.Chicago.ToString, GroupScoringGrossNetInfo.GrossOnly.ToString))
+            .AddItem("Chicago - Net", String.Format(mc_szGroupScoringFormat, TPPScoreType.Chicago.ToString, GroupScoringGrossNetInfo.NetOnly.ToString))
             .SelectedIndex = 0
         End With
 
@@ -161,9 +161,9 @@ Public Class frmDistributionMultiple
         Dim nGN As GroupScoringGrossNetInfo
 
         If bGross Then
-            nGN = GroupScoringGrossNetInfo.Gross
+            nGN = GroupScoringGrossNetInfo.GrossOnly
         Else
-            nGN = GroupScoringGrossNetInfo.Net
+            nGN = GroupScoringGrossNetInfo.NetOnly
         End If
 
         Return GroupScoringValue(nScoreType, nGN)
@@ -558,7 +558,7 @@ Public Class frmDistributionMultiple
             .Item(nRow, GARMEREXGridColumns.ManualRankDistribution) = bManual
 
             nGridScore = GetScoreType()
-            bGrid = (GetGrossAndNet() = GroupScoringGrossNetInfo.Gross)
+            bGrid = (GetGrossAndNet() = GroupScoringGrossNetInfo.GrossOnly)
 
             ' A row value equal to the current default is stored as <None>, so a later change
             ' to the default combo also changes this row. Distribution and tie break follow
@@ -599,7 +599,7 @@ Public Class frmDistributionMultiple
             objRows.Count += 1
             ' New rows start with the default options, manual off, default rounds and no
             ' flight.
-            PopulateGridRow(nRow, objTournament, GetDistribution(), False, GetScoreType(), GetGrossAndNet() = GroupScoringGrossNetInfo.Gross, GetTieBreakMethod(), Nothing, Nothing)
+            PopulateGridRow(nRow, objTournament, GetDistribution(), False, GetScoreType(), GetGrossAndNet() = GroupScoringGrossNetInfo.GrossOnly, GetTieBreakMethod(), Nothing, Nothing)
             .Row = nRow
             .Redraw = bRedraw
         End With
@@ -794,11 +794,11 @@ Public Class frmDistributionMultiple
                 If objFlight Is Nothing Then
                     ' Without a flight the whole field is distributed. With a flight, a
                     ' one-flight list limits the distribution to that flight.
-                    objTournamentPoints = objDist.GetDistribution(False, objGross = GroupScoringGrossNetInfo.Gross, objScoring)
+                    objTournamentPoints = objDist.GetDistribution(False, objGross = GroupScoringGrossNetInfo.GrossOnly, objScoring)
                 Else
                     objFlightList = New CFlightList(objFlight.FlightGroup)
                     objFlightList.Add(objFlight)
-                    objTournamentPoints = objDist.GetDistribution(objFlightList, objGross = GroupScoringGrossNetInfo.Gross, objScoring)
+                    objTournamentPoints = objDist.GetDistribution(objFlightList, objGross = GroupScoringGrossNetInfo.GrossOnly, objScoring)
                 End If
 
                 ' The combined result switches to points if any tournament uses a points
@@ -817,7 +817,7 @@ Public Class frmDistributionMultiple
 
                     ' The row's distribution goes into the gross or the net slot according to
                     ' its score type, and the other slot stays Nothing.
-                    If objGross = GroupScoringGrossNetInfo.Gross Then
+                    If objGross = GroupScoringGrossNetInfo.GrossOnly Then
                         objDistGross = objDist
                         objDistNet = Nothing
                     Else
@@ -1123,12 +1123,12 @@ Public Class frmDistributionMultiple
                 Return False
             Else
                 ' A new setup takes the current default options and bonus format.
-                m_objSetup = m_objSetups.Add(szName, GetScoreType, (GetGrossAndNet = GroupScoringGrossNetInfo.Gross), GetTieBreakMethod, GetHandicapMethod, GetDistribution, m_nBonusPrizeType, m_nBonusDecimalPlaces, True)
+                m_objSetup = m_objSetups.Add(szName, GetScoreType, (GetGrossAndNet = GroupScoringGrossNetInfo.GrossOnly), GetTieBreakMethod, GetHandicapMethod, GetDistribution, m_nBonusPrizeType, m_nBonusDecimalPlaces, True)
             End If
         Else
             With m_objSetup
                 .Distribution = GetDistribution()
-                .Gross = (GetGrossAndNet() = GroupScoringGrossNetInfo.Gross)
+                .Gross = (GetGrossAndNet() = GroupScoringGrossNetInfo.GrossOnly)
                 .HandicapMethod = GetHandicapMethod()
                 .ScoreType = GetScoreType()
                 .TieBreakMethod = GetTieBreakMethod()
@@ -1147,7 +1147,7 @@ Public Class frmDistributionMultiple
                 ' tournament holds concrete values, not a link to the default. On reload,
                 ' values equal to the setup's defaults collapse back to <None>. The list is
                 ' cleared first and rebuilt in grid order.
-                objTournaments.Add(GetGridTournament(nRow), GetGridScoreType(nRow), GetGridGrossAndNet(nRow) = GroupScoringGrossNetInfo.Gross, GetGridTieBreakMethod(nRow), GetGridManual(nRow), GetGridDistribution(nRow), GetGridRoundList(nRow), GetGridFlight(nRow))
+                objTournaments.Add(GetGridTournament(nRow), GetGridScoreType(nRow), GetGridGrossAndNet(nRow) = GroupScoringGrossNetInfo.GrossOnly, GetGridTieBreakMethod(nRow), GetGridManual(nRow), GetGridDistribution(nRow), GetGridRoundList(nRow), GetGridFlight(nRow))
             Next nRow
             objTournaments.Update()
         End With

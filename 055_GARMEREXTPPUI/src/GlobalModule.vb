@@ -630,17 +630,17 @@ Friend Module modMatchFunctions
         Dim objTeams As CTeamGroup
         Dim objTieBreakRanges As BusinessLayer.CTieBreakRanges
 
-        nGrossNetOption = GARMEREX.TPP.Scoring.OptionForms.GroupScoringGrossNetInfo.NetScoreInformation
+        nGrossNetOption = GARMEREX.TPP.Scoring.OptionForms.GroupScoringGrossNetInfo.NetOnly
         With objFG
             objTeams = .TeamGroup
             nScoreType = .ScoreType
             nTieBreak = .TieBreakMethod
             ' Gross flights score on gross individual totals; every other method uses net.
             If .Method = TPPFlightMethod.Gross Then
-                nGrossNetOption = GARMEREX.TPP.Scoring.OptionForms.GroupScoringGrossNetInfo.GrossScoreInformation
+                nGrossNetOption = GARMEREX.TPP.Scoring.OptionForms.GroupScoringGrossNetInfo.GrossOnly
                 nGrouping = TPPGroupingTypes.Gross
             Else
-                nGrossNetOption = GARMEREX.TPP.Scoring.OptionForms.GroupScoringGrossNetInfo.NetScoreInformation
+                nGrossNetOption = GARMEREX.TPP.Scoring.OptionForms.GroupScoringGrossNetInfo.NetOnly
                 nGrouping = TPPGroupingTypes.Net
             End If
             objRoundsIncluded = .RoundList()

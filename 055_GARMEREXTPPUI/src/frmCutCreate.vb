@@ -518,7 +518,7 @@ Public Class frmCutCreate
         Dim byScoreType As GARMEREX.TPP.Infrastructure.TPPScoreType = 0
         Dim bySortType As GARMEREX.TPP.Infrastructure.TPPTieBreakMethod = 0
 
-        Dim objGroupInfo As GARMEREX.TPP.Scoring.OptionForms.GroupScoringGrossNetInfo = GARMEREX.TPP.Scoring.OptionForms.GroupScoringGrossNetInfo.NetScores
+        Dim objGroupInfo As GARMEREX.TPP.Scoring.OptionForms.GroupScoringGrossNetInfo = GARMEREX.TPP.Scoring.OptionForms.GroupScoringGrossNetInfo.NetOnly
         Dim objRound As GARMEREX.TPP.BusinessLayer.CTournamentRound
         Dim bSuccess As Boolean = True
 
@@ -559,7 +559,7 @@ Public Class frmCutCreate
                     Dim byType As GARMEREX.TPP.BusinessLayer.TPPGroupingTypes
 
                     ' Anything other than NetScores is treated as gross.
-                    If objGroupInfo = GARMEREX.TPP.Scoring.OptionForms.GroupScoringGrossNetInfo.NetScores Then
+                    If objGroupInfo = GARMEREX.TPP.Scoring.OptionForms.GroupScoringGrossNetInfo.NetOnly Then
                         byType = GARMEREX.TPP.BusinessLayer.TPPGroupingTypes.Net
                     Else
                         byType = GARMEREX.TPP.BusinessLayer.TPPGroupingTypes.Gross

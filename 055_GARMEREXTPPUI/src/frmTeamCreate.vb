@@ -584,7 +584,7 @@ Public Class frmTeamCreate
                 Dim objTeamGroupUsing As CTeamGroup = Nothing
                 Dim objFlightGroupUsing As CFlightGroup = Nothing
                 Dim objRoundUsing As CTournamentRound = Nothing
-                Dim nScoringInfoDefault As GARMEREX.TPP.Scoring.OptionForms.GroupScoringGrossNetInfo = GARMEREX.TPP.Scoring.OptionForms.GroupScoringGrossNetInfo.Gross
+                Dim nScoringInfoDefault As GARMEREX.TPP.Scoring.OptionForms.GroupScoringGrossNetInfo = GARMEREX.TPP.Scoring.OptionForms.GroupScoringGrossNetInfo.GrossOnly
                 ' Cancelling the scoring choices returns False and the dialog stays open.
                 If Not GroupGetScoringItems(nScoreType, nTieBreakMethod, objRounds, objTeamGroupUsing, objFlightGroupUsing, objTieBreakRanges, objRoundUsing, nScoringInfoDefault, Nothing) Then
                     Return False

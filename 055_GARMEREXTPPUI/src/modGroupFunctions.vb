@@ -80,7 +80,7 @@ Module modGroupFunctions
                                          ByRef objFlightGroup As BusinessLayer.CFlightGroup, _
                                          ByRef objTieBreakRanges As Scoring.CTieBreakRanges, _
                                          Optional ByRef objMaxRound As BusinessLayer.CTournamentRound = Nothing, _
-                                         Optional ByRef nGrossAndNet As GroupScoringGrossNetInfo = GroupScoringGrossNetInfo.UseDefaults, _
+                                         Optional ByRef nGrossAndNet As GroupScoringGrossNetInfo = GroupScoringGrossNetInfo.GrossAndNet, _
                                          Optional ByVal szFormTitle As String = Nothing) As Boolean
         ' The ByRef arguments are written back only on OK. On any other result the function
         ' returns False and leaves them as passed. objTeamGroup, objFlightGroup and objMaxRound
