@@ -111,7 +111,7 @@ Public Class TPPMerchandise
     ''' needs a constructor taking (TPPMerchandise, Boolean). True is passed here, while the menu
     ''' passes False.
     ''' </summary>
-    Public Function ReportForm(ByVal szFormName As String) As System.Windows.Forms.Form Implements GARMEREX.TPP.Infrastructure.ITPPReport.ReportForm
+    Public Function ReportForm(ByVal szFormName As String) As System.Windows.Forms.Form Implements ITPPPlugInReport.ReportForm
         szFormName = String.Format("{0}.{1}", Me.GetType.Namespace, szFormName)
         Dim objType As Type = GetType(String).GetType(szFormName)
 
@@ -123,7 +123,7 @@ Public Class TPPMerchandise
     ''' <summary>
     ''' Reports are grouped by this plug-in's namespace, the same prefix that ReportForm uses.
     ''' </summary>
-    Public ReadOnly Property ReportGroupCriteria() As String Implements GARMEREX.TPP.Infrastructure.ITPPReport.ReportGroupCriteria
+    Public ReadOnly Property ReportGroupCriteria() As String Implements ITPPPlugInReport.ReportGroupCriteria
         Get
             Return Me.GetType.Namespace
         End Get

@@ -70,7 +70,7 @@ Public Class frmDistributionMultiple
         InitializeComponent()
         SetupForm(objTPP, bReport)
     End Sub
-    Private Sub SetupForm(ByVal objTPP As TPPMerchandise, ByVal bReport As Boolean)
+    Private Overloads Sub SetupForm(ByVal objTPP As TPPMerchandise, ByVal bReport As Boolean)
 
         Dim objSetup As CSeasonPointsSetup
         SetWaitCursor(True)
@@ -341,11 +341,11 @@ Public Class frmDistributionMultiple
         GroupScoringEnums(szValue, objType, objGN)
         Return objType
     End Function
-    Private Function GetGridTieBreakMethod(ByVal nRow As Integer) As TPPTieBreakMethod
+    Private Function GetGridTieBreakMethod(ByVal nRow As Integer) As GARMEREX.TPP.Scoring.PostProcess.TPPTieBreakMethod
         Dim szValue As String = GetGridEnum(nRow, GARMEREXGridColumns.TieBreakMethod, GetTieBreakMethod.ToString)
         ' For an out-of-range row szValue is Nothing, and the function returns the enum's zero
         ' value.
-        If Not szValue Is Nothing Then Return CType(System.Enum.Parse(GetType(TPPTieBreakMethod), szValue), TPPTieBreakMethod)
+        If Not szValue Is Nothing Then Return CType(System.Enum.Parse(GetType(GARMEREX.TPP.Scoring.PostProcess.TPPTieBreakMethod), szValue), GARMEREX.TPP.Scoring.PostProcess.TPPTieBreakMethod)
     End Function
     Private Function GetGridGrossAndNet(ByVal nRow As Integer) As GroupScoringGrossNetInfo
         Dim nScoreType As TPPScoreType
@@ -365,7 +365,7 @@ Public Class frmDistributionMultiple
         objRounds = objTournament.Rounds
         objRoundList = New CRounds
         For Each objRound As CTournamentRound In objRounds
-            If objRound.RoundType <> TPPRoundTypes.Final Then objRoundList.Add(objRound.TournamentRoundID)
+            If objRound.RoundType <> BusinessLayer.TPPRoundTypes.Final Then objRoundList.Add(objRound.TournamentRoundID)
         Next
         Return objRoundList
     End Function
@@ -433,7 +433,7 @@ Public Class frmDistributionMultiple
         Dim objRounds As CRounds
         Dim bContinue As Boolean
         Dim nScoreType As TPPScoreType
-        Dim nTieBreakMethod As TPPTieBreakMethod
+        Dim nTieBreakMethod As GARMEREX.TPP.Scoring.PostProcess.TPPTieBreakMethod
 
         objTournament = GetGridTournament(Me.grdTournament.Row)
 
@@ -536,10 +536,10 @@ Public Class frmDistributionMultiple
         End If
 
     End Sub
-    Private Sub PopulateGridRow(ByVal nRow As Integer, ByVal objTournament As CTournament, ByVal objDistribution As CPrizeDistribution, ByVal bManual As Boolean, ByVal nScoreType As TPPScoreType, ByVal bGross As Boolean, ByVal nTieBreakMethod As TPPTieBreakMethod, ByVal objRounds As CRounds, ByVal objFlight As CFlight)
+    Private Sub PopulateGridRow(ByVal nRow As Integer, ByVal objTournament As CTournament, ByVal objDistribution As CPrizeDistribution, ByVal bManual As Boolean, ByVal nScoreType As TPPScoreType, ByVal bGross As Boolean, ByVal nTieBreakMethod As GARMEREX.TPP.Scoring.PostProcess.TPPTieBreakMethod, ByVal objRounds As CRounds, ByVal objFlight As CFlight)
         Dim bGrid As Boolean
         Dim nGridScore As TPPScoreType
-        Dim nGridTieBreakMethod As TPPTieBreakMethod
+        Dim nGridTieBreakMethod As GARMEREX.TPP.Scoring.PostProcess.TPPTieBreakMethod
         Dim objDist As CPrizeDistribution
         With Me.grdTournament
             .Item(nRow, GARMEREXGridColumns.ID) = objTournament.TournamentID
@@ -677,8 +677,8 @@ Public Class frmDistributionMultiple
         GroupScoringEnums(Me.cboTypeOfScore.Value, nScoreType, nGrossNet)
         Return nGrossNet
     End Function
-    Private Function GetTieBreakMethod() As TPPTieBreakMethod
-        Return CType(System.Enum.Parse(GetType(TPPTieBreakMethod), Me.cboTieBreak.Value), TPPTieBreakMethod)
+    Private Function GetTieBreakMethod() As GARMEREX.TPP.Scoring.PostProcess.TPPTieBreakMethod
+        Return CType(System.Enum.Parse(GetType(GARMEREX.TPP.Scoring.PostProcess.TPPTieBreakMethod), Me.cboTieBreak.Value), GARMEREX.TPP.Scoring.PostProcess.TPPTieBreakMethod)
     End Function
     Private Function GetFlightDisplay(ByVal objFlight As CFlight) As String
         If objFlight Is Nothing Then
@@ -760,7 +760,7 @@ Public Class frmDistributionMultiple
             For nRow As Integer = Me.grdTournament.Rows.Fixed To Me.grdTournament.Rows.Count - 1
                 Dim objTournament As CTournament
                 Dim objScoreType As TPPScoreType
-                Dim objTieBreakMethod As TPPTieBreakMethod
+                Dim objTieBreakMethod As GARMEREX.TPP.Scoring.PostProcess.TPPTieBreakMethod
                 Dim objGross As GroupScoringGrossNetInfo
                 Dim objRounds As CRounds
                 Dim objFlight As CFlight

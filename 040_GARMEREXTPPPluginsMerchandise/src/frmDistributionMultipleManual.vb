@@ -6,7 +6,7 @@ Imports GARMEREX.Infrastructure.Utilities
 Imports GARMEREX.Infrastructure.Utilities.Forms
 Imports GARMEREX.Infrastructure.FlexGrid
 
-Partial Public Class frmDistributionMultipleManual : Inherits Infrastructure.Utilities.frmTemplateButtonsOnBottom
+Partial Public Class frmDistributionMultipleManual : Inherits GARMEREX.Infrastructure.Utilities.frmTemplateButtonsOnBottom
   Public Sub New(ByVal objTPP As TPPMerchandise, ByVal dtBonus As DataTable, ByVal nPrizeType As TPPPrizeTypes, ByVal nDecimalPlaces As Integer)
     MyBase.New()
     'This call is required by the Windows Form Designer.

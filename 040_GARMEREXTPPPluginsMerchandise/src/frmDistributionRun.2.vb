@@ -12,7 +12,7 @@ Imports GARMEREX.TPP.Scoring
 Imports GARMEREX.TPP.Scoring.PostProcess
 Imports GARMEREX.TPP.UI
 
-Public Class frmDistributionRun
+Partial Public Class frmDistributionRun
     Inherits GARMEREX.Infrastructure.Reports.frmReportCriteria
 
 #Region "Member Variables"
@@ -293,7 +293,7 @@ Public Class frmDistributionRun
 
 #End Region
 
-    Private Sub SetupForm(ByVal objTPP As TPPMerchandise, ByVal bReport As Boolean)
+    Private Overloads Sub SetupForm(ByVal objTPP As TPPMerchandise, ByVal bReport As Boolean)
 
         Dim objDist As CPrizeDistribution
 
@@ -623,8 +623,8 @@ Public Class frmDistributionRun
         Return CType(System.Enum.Parse(GetType(TPPHandicapMethod), cboHCP.Value), TPPHandicapMethod)
     End Function
 
-    Private Function GetTieBreakMethod() As TPPTieBreakMethod
-        Return CType(System.Enum.Parse(GetType(TPPTieBreakMethod), cboTieBreak.Value), TPPTieBreakMethod)
+    Private Function GetTieBreakMethod() As GARMEREX.TPP.Scoring.PostProcess.TPPTieBreakMethod
+        Return CType(System.Enum.Parse(GetType(GARMEREX.TPP.Scoring.PostProcess.TPPTieBreakMethod), cboTieBreak.Value), GARMEREX.TPP.Scoring.PostProcess.TPPTieBreakMethod)
     End Function
 
     Private Function GetSignificance() As TPPMerchandiseSignificance
@@ -656,7 +656,7 @@ Public Class frmDistributionRun
         Dim bCreate As Boolean
         Dim objTG As CTeamGroup
         Dim objFG As CFlightGroup
-        Dim objTT As TPPTieBreakMethod
+        Dim objTT As GARMEREX.TPP.Scoring.PostProcess.TPPTieBreakMethod
         Dim objSignificance As TPPMerchandiseSignificance
         Dim objHCP As TPPHandicapMethod
         Dim objScoreType As TPPScoreType

@@ -80,9 +80,9 @@ Module modTPPMerchandise
     ''' </summary>
     Public Sub PopulateTieBreakMethod(ByVal cbo As GARMEREX.Infrastructure.Controls.GARMEREXComboBox)
         With cbo
-            .LoadFromEnum(GetType(TPPTieBreakMethod), True)
-            .RemoveItem(TPPTieBreakMethod._NextPlayoffRound.ToString)
-            .RemoveItem(TPPTieBreakMethod._EnterManually.ToString)
+            .LoadFromEnum(GetType(GARMEREX.TPP.Scoring.PostProcess.TPPTieBreakMethod), True)
+            .RemoveItem(GARMEREX.TPP.Scoring.PostProcess.TPPTieBreakMethod._NextPlayoffRound.ToString)
+            .RemoveItem(GARMEREX.TPP.Scoring.PostProcess.TPPTieBreakMethod._EnterManually.ToString)
             .SelectedIndex = 0
 
         End With

@@ -32,6 +32,10 @@ Public Enum TPPTieBreakMethod As System.Int32
     ''' </summary>
     <System.ComponentModel.Description("Custom")> Ranges = 4
     <System.ComponentModel.Description("Pairing Position")> Pairing = 6
+    <System.ComponentModel.Description("Decision Back (first place)")> DecisionBackOnFirst = 8
+    <System.ComponentModel.Description("Best Base 18")> bestBase18 = 9
+    total18 = 10
+    c1 = 20
 
 End Enum
 
@@ -43,6 +47,9 @@ Public Enum TPPScoringLeaderboard As System.Int32
     None = 0
     Gross = 1
     Net = 2
+    OverallRank = 3
+    Team = 4
+    ShowAll = 5
 
 End Enum
 

@@ -225,7 +225,7 @@ Public Class CTPPReportEngine
     ''' Runs ringer scoring for the tournament. The progress events are hooked only for the duration
     ''' of the call.
     ''' </summary>
-    Public Function RunScoringRinger(ByVal objReport As CReport, ByVal bFlighted As Boolean, ByVal nScoring As TPPRingerValues, ByVal nBalls As Integer, ByVal nTieBreak As TPPTieBreakMethod, ByVal nSide As TPPSide, ByVal nLeaderboard As TPPScoringLeaderboard, ByVal objRounds As CRounds, Optional ByVal nLeaderboardValue As Integer = 0, Optional ByVal nFlightGroupID As Integer = 0) As DataSet
+    Public Function RunScoringRinger(ByVal objReport As CReport, ByVal bFlighted As Boolean, ByVal nScoring As TPPRingerValues, ByVal nBalls As Integer, ByVal nTieBreak As Scoring.PostProcess.TPPTieBreakMethod, ByVal nSide As TPPSide, ByVal nLeaderboard As TPPScoringLeaderboard, ByVal objRounds As CRounds, Optional ByVal nLeaderboardValue As Integer = 0, Optional ByVal nFlightGroupID As Integer = 0) As DataSet
         Dim objScoringPostProcess As New CScoringPostProcess
         Dim objDataSet As DataSet
         Dim eCrit As TPPReportEngineRGConstants
@@ -245,7 +245,7 @@ Public Class CTPPReportEngine
 
         Return objDataSet
     End Function
-    Public Function RunScoring(ByVal bTeam As Boolean, ByVal bFlighted As Boolean, ByVal bMultiple As Boolean, ByVal objReport As CReport, ByVal nHandicapMethod As TPPHandicapMethod, ByVal nScoreType As TPPScoreType, ByVal nTieBreak As TPPTieBreakMethod, ByVal nLeaderboard As TPPScoringLeaderboard, ByVal objRounds As CRounds, Optional ByVal nTeamGroupID As Integer = 0, Optional ByVal nLeaderboardValue As Integer = 0, Optional ByVal nFlightGroupID As Integer = 0, Optional ByVal bPairing As Boolean = False, Optional ByVal bIncludeStatusedPlayers As Boolean = False) As DataSet
+    Public Function RunScoring(ByVal bTeam As Boolean, ByVal bFlighted As Boolean, ByVal bMultiple As Boolean, ByVal objReport As CReport, ByVal nHandicapMethod As TPPHandicapMethod, ByVal nScoreType As TPPScoreType, ByVal nTieBreak As Scoring.PostProcess.TPPTieBreakMethod, ByVal nLeaderboard As TPPScoringLeaderboard, ByVal objRounds As CRounds, Optional ByVal nTeamGroupID As Integer = 0, Optional ByVal nLeaderboardValue As Integer = 0, Optional ByVal nFlightGroupID As Integer = 0, Optional ByVal bPairing As Boolean = False, Optional ByVal bIncludeStatusedPlayers As Boolean = False) As DataSet
         Dim objScoringPostProcess As New CScoringPostProcess
         Dim objDataSet As DataSet
 

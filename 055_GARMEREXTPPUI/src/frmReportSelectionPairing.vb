@@ -264,7 +264,7 @@ Partial Public Class frmReportSelectionPairing
                 Return g_objTPPRE.RunScoring(m_bTeamScoring, False, False, Report(), _
                     TPPHandicapMethod.None, _
                     CType([Enum].Parse(GetType(TPPScoreType), cboTypeOfScore.Value()), TPPScoreType), _
-                    CType([Enum].Parse(GetType(TPPTieBreakMethod), cboTieBreak.Value()), TPPTieBreakMethod), _
+                    CType([Enum].Parse(GetType(Scoring.PostProcess.TPPTieBreakMethod), cboTieBreak.Value()), Scoring.PostProcess.TPPTieBreakMethod), _
                     TPPScoringLeaderboard.Team, m_objRounds, nTeamGroupID, _
                     0, 0, True, False)
             End If

@@ -259,7 +259,7 @@ Public Class frmReportSelectionScoring
             Next nRoundId
         End If
         ' Running Scoring 
-        dsRet = g_objTPPRE.RunScoring(m_bTeam, m_bFlighted, m_bMultiple, Report, CType([Enum].Parse(GetType(TPPHandicapMethod), cboHCP.Value), TPPHandicapMethod), CType([Enum].Parse(GetType(TPPScoreType), cboTypeOfScore.Value), TPPScoreType), CType([Enum].Parse(GetType(TPPTieBreakMethod), cboTieBreak.Value), TPPTieBreakMethod), CType([Enum].Parse(GetType(TPPScoringLeaderboard), cboLeaderboard.Value), TPPScoringLeaderboard), objRounds, nTeamGroupId, nLeaderboardSize, nFlightGroupId, False, chkIncludeStatus.Checked)
+        dsRet = g_objTPPRE.RunScoring(m_bTeam, m_bFlighted, m_bMultiple, Report, CType([Enum].Parse(GetType(TPPHandicapMethod), cboHCP.Value), TPPHandicapMethod), CType([Enum].Parse(GetType(TPPScoreType), cboTypeOfScore.Value), TPPScoreType), CType([Enum].Parse(GetType(Scoring.PostProcess.TPPTieBreakMethod), cboTieBreak.Value), Scoring.PostProcess.TPPTieBreakMethod), CType([Enum].Parse(GetType(TPPScoringLeaderboard), cboLeaderboard.Value), TPPScoringLeaderboard), objRounds, nTeamGroupId, nLeaderboardSize, nFlightGroupId, False, chkIncludeStatus.Checked)
         Return dsRet
     End Function
 

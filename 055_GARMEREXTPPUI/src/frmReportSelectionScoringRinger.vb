@@ -53,13 +53,13 @@ Public Class frmReportSelectionScoringRinger
       cboScoring.LoadFromEnum(GetType(TPPRingerValues), True)
 
       Call PopulateTieBreakMethod()
-      cboTieBreak.RemoveItem(TPPTieBreakMethod.Matchup.ToString())
-      cboTieBreak.RemoveItem(TPPTieBreakMethod.BestBall.ToString())
+      cboTieBreak.RemoveItem(Infrastructure.TPPTieBreakMethod.Matchup.ToString())
+      cboTieBreak.RemoveItem(Infrastructure.TPPTieBreakMethod.BestBall.ToString())
       Call PopulateLeaderboard(cboLeaderboard)
 
       txtBalls.Text = "1"
 
-      cboScoring.Value = TPPRingerValues.Ringers.ToString()
+      cboScoring.Value = TPPRingerValues.BestScore.ToString()
       cboSide.Value = TPPSide.Team.ToString()
 
       MyBase.SetupForm(objReport)
@@ -79,13 +79,13 @@ Public Class frmReportSelectionScoringRinger
 
    Private Sub PopulateTieBreakMethod()
       With Me.cboTieBreak
-         .LoadFromEnum(GetType(TPPTieBreakMethod), True)
+         .LoadFromEnum(GetType(Infrastructure.TPPTieBreakMethod), True)
 
          .BeginUpdate()
-         .RemoveItem(TPPTieBreakMethod.Aces.ToString())
-         .RemoveItem(TPPTieBreakMethod.HalveMatching.ToString())
-         .RemoveItem(TPPTieBreakMethod.BestBall.ToString())
-         .RemoveItem(TPPTieBreakMethod.Matchup.ToString())
+         .RemoveItem(Infrastructure.TPPTieBreakMethod.Aces.ToString())
+         .RemoveItem(Infrastructure.TPPTieBreakMethod.HalveMatching.ToString())
+         .RemoveItem(Infrastructure.TPPTieBreakMethod.BestBall.ToString())
+         .RemoveItem(Infrastructure.TPPTieBreakMethod.Matchup.ToString())
 
          ' Set initial values.
          .SelectedIndex = 0
@@ -102,7 +102,7 @@ Public Class frmReportSelectionScoringRinger
       cboTieBreak.Enabled = bEnable
       ' With best ball, the tie break is forced to None so that Data parses None rather than a
       ' stale choice.
-      If Not bEnable Then cboTieBreak.Value = TPPTieBreakMethod.None.ToString()
+      If Not bEnable Then cboTieBreak.Value = Infrastructure.TPPTieBreakMethod.None.ToString()
 
       ' The same 999 test appears in ValidateForm and Data, and all three must agree on when the
       ' ball count is used.
@@ -113,9 +113,9 @@ Public Class frmReportSelectionScoringRinger
    End Sub
 
    Private Function GetScoring() As TPPRingerValues
-      ' With no selection, this falls back to Ringers, the same default SetupForm selects.
+      ' With no selection, this falls back to BestScore, the same default SetupForm selects.
       If cboScoring.SelectedIndex = -1 Then
-         Return TPPRingerValues.Ringers
+         Return TPPRingerValues.BestScore
       Else
          Return CType([Enum].Parse(GetType(TPPRingerValues), cboScoring.Value), TPPRingerValues)
       End If
@@ -211,7 +211,7 @@ Public Class frmReportSelectionScoringRinger
          intNumBalls = Convert.ToInt32(txtBalls.Text)
       End If
 
-      Return g_objTPPRE.RunScoringRinger(Report, m_bFlighted, GetScoring(), intNumBalls, DirectCast([Enum].Parse(GetType(TPPTieBreakMethod), cboTieBreak.Value), TPPTieBreakMethod), _
+      Return g_objTPPRE.RunScoringRinger(Report, m_bFlighted, GetScoring(), intNumBalls, DirectCast([Enum].Parse(GetType(Infrastructure.TPPTieBreakMethod), cboTieBreak.Value), Infrastructure.TPPTieBreakMethod), _
                   GetSide(), DirectCast([Enum].Parse(GetType(TPPScoringLeaderboard), cboLeaderboard.Value), TPPScoringLeaderboard), objRoundList, intNumTop, intFlightID)
    End Function
 

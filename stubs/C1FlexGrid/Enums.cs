@@ -51,12 +51,12 @@ namespace C1.Win.C1FlexGrid
 
     public enum SelectionModeEnum { Default, Cell, CellRange, Row, Column, ListBox }
 
-    public enum ShowButtonsEnum { WhenEditing, Always }
+    public enum ShowButtonsEnum { WhenEditing, Always, WithFocus, Never }
 
     /// <summary>Powers of two, the same values as GARMEREXSelectionSortFlags, which is passed in
     /// by value.</summary>
     [Flags]
     public enum SortFlags { None = 0, Ascending = 1, Descending = 2, AsDisplayed = 4, IgnoreCase = 8 }
 
-    public enum TextAlignEnum { GeneralCenter, LeftCenter, CenterCenter, RightCenter }
+    public enum TextAlignEnum { GeneralCenter, LeftCenter, CenterCenter, RightCenter, LeftTop }
 }

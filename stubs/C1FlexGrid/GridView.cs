@@ -530,7 +530,7 @@ namespace C1.Win.C1FlexGrid
                             eAlign = row >= Rows.Fixed && IsNumber(GetData(row, col)) ? TextAlignEnum.RightCenter : TextAlignEnum.LeftCenter;
                         sf.Alignment = eAlign == TextAlignEnum.RightCenter ? StringAlignment.Far
                             : eAlign == TextAlignEnum.CenterCenter ? StringAlignment.Center : StringAlignment.Near;
-                        sf.LineAlignment = StringAlignment.Center;
+                        sf.LineAlignment = eAlign == TextAlignEnum.LeftTop ? StringAlignment.Near : StringAlignment.Center;
                         if (!s.WordWrap) sf.FormatFlags |= StringFormatFlags.NoWrap;
                         sf.Trimming = StringTrimming.EllipsisCharacter;
                         g.DrawString(text, s.Font, b, rcText, sf);

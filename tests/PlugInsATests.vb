@@ -1,0 +1,58 @@
+Imports System.Reflection
+Imports NUnit.Framework
+Imports GARMEREX.TPP.Infrastructure
+Imports GARMEREX.TPP.Infrastructure.PlugIn
+
+''' <summary>
+''' Plug-ins 003-023: FindPlugins finds them beside the program, and the rules of their own modules
+''' that need no screen or database (round robin points text of 023, gender codes of 012).
+''' </summary>
+<TestFixture>
+Public Class PlugInsATests
+
+  ''' <summary>
+  ''' The plug-ins' modules are Friend, so their functions are called through reflection.
+  ''' </summary>
+  Private Shared Function CallModule(ByVal tpPlugIn As Type, ByVal szModule As String, ByVal szFunction As String, ByVal ParamArray objArgs() As Object) As Object
+    Dim tpModule As Type = tpPlugIn.Assembly.GetType(tpPlugIn.Namespace & "." & szModule, True)
+    Return tpModule.GetMethod(szFunction, BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic).Invoke(Nothing, objArgs)
+  End Function
+
+  <Test>
+  Public Sub FindPluginsListsThePlugInsBesideTheProgram()
+    Dim szPath As String = IO.Path.GetDirectoryName(GetType(GARMEREX.TPP.Plugins.Scoring.LeagueRR.TPPLeagueRRScoring).Assembly.Location)
+    Dim objNames As New List(Of String)
+    For Each objPlugIn As TPPPlugInServices.AvailablePlugin In TPPPlugInServices.FindPlugins(szPath)
+      objNames.Add(objPlugIn.ClassName)
+    Next
+    For Each szClass As String In New String() {"GARMEREX.TPP.PlugIns.CourseMigration.TppCourseImport", _
+        "GARMEREX.TPP.PlugIns.ESInterface.TPPInterfaceES", "GARMEREX.TPP.Plugins.PairingSlick.TPPPairingSlick", _
+        "GARMEREX.TPP.Plugins.Flights.Junior.TPPFlightJunior", "GARMEREX.TPP.Plugins.Players.WaitingList.TPPWaitingList", _
+        "GARMEREX.TPP.Plugins.Scoring.LeagueRR.TPPLeagueRRScoring"}
+      Assert.Contains(szClass, objNames)
+    Next
+  End Sub
+
+  <Test>
+  Public Sub PointsTextDropsTrailingZerosAndABarePoint()
+    Dim tp As Type = GetType(GARMEREX.TPP.Plugins.Scoring.LeagueRR.TPPLeagueRRScoring)
+    Assert.AreEqual("4", CallModule(tp, "modFunctions", "StripTrailing0", "4.000"))
+    Assert.AreEqual("2.5", CallModule(tp, "modFunctions", "StripTrailing0", "2.500"))
+  End Sub
+
+  <Test>
+  Public Sub PointsTextKeepsZerosThatAreNotTrailingDecimals()
+    Dim tp As Type = GetType(GARMEREX.TPP.Plugins.Scoring.LeagueRR.TPPLeagueRRScoring)
+    Assert.AreEqual("2.05", CallModule(tp, "modFunctions", "StripTrailing0", "2.05"))
+    Assert.AreEqual("100", CallModule(tp, "modFunctions", "StripTrailing0", "100"))
+  End Sub
+
+  <Test>
+  Public Sub GenderCodeIsReadInAnyCase()
+    Dim tp As Type = GetType(GARMEREX.TPP.PlugIns.ESInterface.TPPInterfaceES)
+    Assert.AreEqual(TPPGender.Female, CallModule(tp, "modInterfaceES", "ConvertGender", "f"))
+    Assert.AreEqual(TPPGender.Male, CallModule(tp, "modInterfaceES", "ConvertGender", "M"))
+    Assert.AreEqual(TPPGender.Mixed, CallModule(tp, "modInterfaceES", "ConvertGender", "x"))
+  End Sub
+
+End Class
