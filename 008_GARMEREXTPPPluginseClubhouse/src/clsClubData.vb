@@ -115,7 +115,7 @@ Public Class CeClubhouseSettings
           szValue = objValue.ToString
         End If
       End If
-      m_objTPPPref.Add(0, 0, mc_szFormName, fi.Name, , , szValue, nValue, decValue)
+      m_objTPPPref.Add(0, 0, mc_szFormName, fi.Name, Nothing, Nothing, szValue, nValue, decValue)
     Next
     m_objTPPPref.Update()
 
@@ -239,7 +239,7 @@ Public Class CClubDataViaWeb
     If connMethod = GARMEREXConnectionMethod.ATT Then
       MessageBox.Show("This function requires an existing LAN or dial-up networking connection.  AT&T Dialer is not supported for this feature.", objHost.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
     Else
-      szISPName = TPPGlobalPreferences.PreferenceGlobal(PreferenceGlobalInternetServerProvider)
+      szISPName = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetDUNConnection)
       ghData = New CClubDataViaWeb()
       m_delIndicator = delProgress
 
@@ -249,7 +249,7 @@ Public Class CClubDataViaWeb
           delProgress("Downloading Club Info", 0)
 
           garmerexWeb = New CGHINWeb
-          garmerexWeb.URL = mc_szURL
+          garmerexWeb.URL = ServiceURL("ClubDataURL", mc_szURL)
 
           garmerexWeb.PostMethod = GARMEREXWebPostMethod.Post
           gcliClub = objHost.TPPEngine.ClubNumber

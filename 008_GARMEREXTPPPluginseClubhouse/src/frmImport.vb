@@ -208,7 +208,7 @@ Public Class frmImport
                 If nTournamentID > 0 Then
                     Try
                         SetWaitCursor(True)
-                        Dim szURL As String = String.Format(mc_szURL, m_objTPP.eClubhouseSettings.UsernameEncode(), m_objTPP.eClubhouseSettings.PasswordEncode(), nTournamentID)
+                        Dim szURL As String = String.Format(ServiceURL("PlayersURL", mc_szURL), m_objTPP.eClubhouseSettings.UsernameEncode(), m_objTPP.eClubhouseSettings.PasswordEncode(), nTournamentID)
 
                         dsEvent = RetrieveDataset(m_objTPP.Host, szURL)
                     Finally

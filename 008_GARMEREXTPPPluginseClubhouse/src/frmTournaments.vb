@@ -75,7 +75,7 @@ Public Class frmTournaments
 
         If objTPP.eClubhouseSettings.ShowLogon Then
             'get url for XML retrieval and then retrieve it
-            szURL = String.Format(mc_szURL, objTPP.eClubhouseSettings.UsernameEncode, objTPP.eClubhouseSettings.PasswordEncode)
+            szURL = String.Format(ServiceURL("TournamentsURL", mc_szURL), objTPP.eClubhouseSettings.UsernameEncode, objTPP.eClubhouseSettings.PasswordEncode)
             objDataSet = RetrieveDataset(objTPP.Host, szURL)
             m_bLoadedOK = False
 
@@ -111,7 +111,7 @@ Public Class frmTournaments
                 'Set default tournament
                 Dim nTournament As Integer
                 nTournament = objTPP.eClubhouseSettings.TournamentID
-                Dim objItem As GARMEREX.Infrastructure.Controls.GARMEREXListbox.GHINLBItem
+                Dim objItem As GARMEREX.Infrastructure.Controls.CItem
                 objItem = lstTournaments.FindItem(nTournament.ToString)
                 If objItem Is Nothing Then
                     'Tournament not found.  Select first item

@@ -146,8 +146,18 @@ Friend Module modTPPeClubhouse
         End If
     End Sub
 
+    ''' <summary>
+    ''' Address of an eClubhouse service: an AppSettings entry GARMEREX.TPP.Plugins.eClubhouse.szName
+    ''' overrides szDefault, so the program can be pointed at another server.
+    ''' </summary>
+    Public Function ServiceURL(ByVal szName As String, ByVal szDefault As String) As String
+        Dim szURL As String = System.Configuration.ConfigurationSettings.AppSettings("GARMEREX.TPP.Plugins.eClubhouse." & szName)
+        If General.StringEmpty(szURL) Then szURL = szDefault
+        Return szURL
+    End Function
+
     Public Function RetrieveDataset(ByVal objHost As ITPPHost, ByVal szURL As String) As System.Data.DataSet
-        Dim stDataset As IO.MemoryStream
+        Dim stDataset As System.IO.MemoryStream
         Dim objWeb As GARMEREX.Infrastructure.Internet.CGHINWeb
         Dim objDataSet As DataSet
 

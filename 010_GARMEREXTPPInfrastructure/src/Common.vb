@@ -28,16 +28,3 @@ Public Enum TPPRoundLengths
     <Description("36")> Holes36 = 36
     <Description("Other")> HolesOther = 0
 End Enum
-''' <summary>
-''' Values follow declaration order, so inserting a member shifts every later value.
-''' </summary>
-Public Enum TPPRoundTypes
-    Stroke
-    Match
-    <Description("Round Robin")> RoundRobin
-    Stableford
-    Chicago
-    College
-    <Description("League Play")> League
-    <Description("Cup Matches")> CupMatch
-End Enum

@@ -411,7 +411,7 @@ Public Class frmDistributionMultiple
             objFlight = GetGridFlight(Me.grdTournament.Row)
 
             objSelector = New frmDistributionSelectFlight(objTournament, objFlight)
-            bOK = SetupModalDialog(objSelector, False, Me) = Windows.Forms.DialogResult.OK
+            bOK = SetupModalDialog(objSelector, False, Me) = System.Windows.Forms.DialogResult.OK
 
             If bOK Then
                 objFlight = objSelector.Flight
@@ -444,7 +444,7 @@ Public Class frmDistributionMultiple
             objRounds = GetGridRoundList(Me.grdTournament.Row)
 
             objScreen = New frmScoringOptions(objTournament, m_objTPP.Host.ApplicationName, Nothing, Nothing, objRounds, nScoreType, nTieBreakMethod, Nothing, nGrossAndNet)
-            bContinue = SetupModalDialog(objScreen, False, Me) = Windows.Forms.DialogResult.OK
+            bContinue = SetupModalDialog(objScreen, False, Me) = System.Windows.Forms.DialogResult.OK
             Application.DoEvents()
             If bContinue Then
                 nScoreType = objScreen.ScoreType
@@ -487,7 +487,7 @@ Public Class frmDistributionMultiple
 
         objSelector = New frmDistributionSelectTournaments(m_objTournaments, nTournamentIDs)
         bOK = False
-        bOK = SetupModalDialog(objSelector, False, Me) = Windows.Forms.DialogResult.OK
+        bOK = SetupModalDialog(objSelector, False, Me) = System.Windows.Forms.DialogResult.OK
 
         If bOK Then nTournamentIDs = objSelector.SelectedTournamentIDs
 
@@ -828,7 +828,7 @@ Public Class frmDistributionMultiple
                     dsDistribution.Tables.Add(objTournamentPoints)
                     objReport = New frmDistributionRunManual(m_objTPP, objTournament, Nothing, objFlightList, objDistGross, objDistNet, TPPMerchandiseSignificance.PointsToMerit, objScoreType, objScoring, dsDistribution, False)
 
-                    bContinue = SetupModalDialog(objReport, True, Me) = Windows.Forms.DialogResult.OK
+                    bContinue = SetupModalDialog(objReport, True, Me) = System.Windows.Forms.DialogResult.OK
                     Application.DoEvents()
                     ' A DataTable can belong to only one DataSet, so it is detached here
                     ' before being added to objReturn below.
@@ -1103,7 +1103,7 @@ Public Class frmDistributionMultiple
         Dim objScreen As frmSettingsName
         Dim szName As String
         objScreen = New frmSettingsName(m_objSetups, Nothing)
-        If SetupModalDialog(objScreen, False, Me) = Windows.Forms.DialogResult.OK Then
+        If SetupModalDialog(objScreen, False, Me) = System.Windows.Forms.DialogResult.OK Then
             szName = objScreen.SettingsName
         End If
         objScreen.Close()
@@ -1179,7 +1179,7 @@ Public Class frmDistributionMultiple
         Dim bResult As Boolean
 
         objManual = New frmDistributionMultipleManual(m_objTPP, m_dtBonus, m_nBonusPrizeType, m_nBonusDecimalPlaces)
-        bResult = SetupModalDialog(objManual, False, Me) = Windows.Forms.DialogResult.OK
+        bResult = SetupModalDialog(objManual, False, Me) = System.Windows.Forms.DialogResult.OK
         Application.DoEvents()
         ' The bonus table and its format change only when the dialog returns OK.
         If bResult Then

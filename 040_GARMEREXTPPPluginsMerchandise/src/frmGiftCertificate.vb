@@ -86,9 +86,9 @@ Public Class frmGiftCertificate
         chkFormat.Checked = True
         txtNumber.Text = mc_nDefaultDigits.ToString
         If bReport Then
-            Me.FormBorderStyle = Windows.Forms.FormBorderStyle.FixedDialog
+            Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Else
-            Me.FormBorderStyle = Windows.Forms.FormBorderStyle.Sizable
+            Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.Sizable
         End If
         modTPPMerchandise.SetWaitCursor(False)
     End Sub
@@ -163,8 +163,8 @@ Public Class frmGiftCertificate
         objGrid.HighLight = C1.Win.C1FlexGrid.HighLightEnum.Always
         objGrid.AutoResize = True
         objCellStyle = objGrid.Styles.Focus
-        objCellStyle.BackColor = System.Drawing.Color.FromKnownColor(Drawing.KnownColor.Highlight)
-        objCellStyle.ForeColor = System.Drawing.Color.FromKnownColor(Drawing.KnownColor.HighlightText)
+        objCellStyle.BackColor = System.Drawing.Color.FromKnownColor(System.Drawing.KnownColor.Highlight)
+        objCellStyle.ForeColor = System.Drawing.Color.FromKnownColor(System.Drawing.KnownColor.HighlightText)
         objCellStyle = Nothing
         objGrid.Rows.Fixed = 1
         objGrid.Rows.Count = 1

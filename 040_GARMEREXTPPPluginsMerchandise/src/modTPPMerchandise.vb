@@ -32,6 +32,24 @@ Module modTPPMerchandise
         Return CType(nID, ReportConstants)
     End Function
     ''' <summary>
+    ''' The values of column nCol in the grid's selected rows, top to bottom, comma-joined for a SQL
+    ''' IN clause, as "1,2,3"; with bNumeric False each is quoted, as 'a','b'. No selection gives "".
+    ''' </summary>
+    Public Function InClause(ByVal grd As C1FlexGrid, ByVal nCol As Integer, ByVal bNumeric As Boolean) As String
+        Dim sb As New System.Text.StringBuilder
+        Dim szValue As String
+        For Each objRow As Row In grd.Rows.Selected
+            If sb.Length > 0 Then sb.Append(",")
+            szValue = Convert.ToString(grd(objRow.Index, nCol))
+            If bNumeric Then
+                sb.Append(szValue)
+            Else
+                sb.Append("'").Append(szValue.Replace("'", "''")).Append("'")
+            End If
+        Next
+        Return sb.ToString
+    End Function
+    ''' <summary>
     ''' Calls nest, so each True needs a matching False. For example, True, True, False keeps the
     ''' wait cursor. The default cursor returns only at zero, and extra False calls clamp the count
     ''' at zero.

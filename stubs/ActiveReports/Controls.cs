@@ -228,14 +228,16 @@ namespace DataDynamics.ActiveReports
             FillBack(pg, r);
             if (Image != null)
             {
-                float w = Image.Width / Math.Max(1f, Image.HorizontalResolution), h = Image.Height / Math.Max(1f, Image.VerticalResolution);
+                // A bitmap made in memory under Mono reports a resolution of 0: take it as 96 dpi.
+                float dpiX = Image.HorizontalResolution > 0 ? Image.HorizontalResolution : 96f, dpiY = Image.VerticalResolution > 0 ? Image.VerticalResolution : 96f;
+                float w = Image.Width / dpiX, h = Image.Height / dpiY;
                 Image img = Image;
                 if (SizeMode == SizeModes.Stretch) { w = r.Width; h = r.Height; }
                 else if (SizeMode == SizeModes.Zoom) { float k = Math.Min(r.Width / w, r.Height / h); w *= k; h *= k; }
                 else if (w > r.Width || h > r.Height)
                 {   // Clip: keep the natural size and cut what lies outside the control
                     w = Math.Min(w, r.Width); h = Math.Min(h, r.Height);
-                    Rectangle src = new Rectangle(0, 0, Math.Max(1, (int)(w * Image.HorizontalResolution)), Math.Max(1, (int)(h * Image.VerticalResolution)));
+                    Rectangle src = new Rectangle(0, 0, Math.Max(1, (int)(w * dpiX)), Math.Max(1, (int)(h * dpiY)));
                     Bitmap bmp = new Bitmap(src.Width, src.Height);
                     using (Graphics g = Graphics.FromImage(bmp)) g.DrawImage(Image, new Rectangle(0, 0, src.Width, src.Height), src, GraphicsUnit.Pixel);
                     img = bmp;
