@@ -676,8 +676,9 @@ SELECT (row_number() OVER (ORDER BY tr.Round))::integer, tr.TournamentRoundID
    AND g.MatchGroupID = nMatchGroupID
 $$;
 
--- Bracket places in order for a bracket of nSize (a power of two): 1, 8, 4, 5, 2, 7, 3, 6 for 8.
-CREATE FUNCTION MatchPlayBracketOrder(nSize integer) RETURNS integer[] LANGUAGE plpgsql IMMUTABLE AS $$
+-- The seeds at the places of a bracket of nSize (a power of two), in order: 1, 8, 4, 5, 2, 7,
+-- 3, 6 for 8.
+CREATE FUNCTION MatchPlayBracketOrder(nSize integer) RETURNS SETOF integer LANGUAGE plpgsql IMMUTABLE AS $$
 DECLARE
   nOrder integer[] := ARRAY[1];
   nLen integer := 1;
@@ -687,7 +688,7 @@ BEGIN
     nOrder := ARRAY(SELECT v FROM unnest(nOrder) WITH ORDINALITY AS a(s, i)
                              CROSS JOIN LATERAL (VALUES (1, s), (2, nLen + 1 - s)) AS b(k, v) ORDER BY i, k);
   END LOOP;
-  RETURN nOrder;
+  RETURN QUERY SELECT s FROM unnest(nOrder) WITH ORDINALITY AS a(s, i) ORDER BY i;
 END $$;
 
 -- Match play and consolation brackets. bReseedOnly puts the flight's current seeds into the
@@ -727,7 +728,7 @@ BEGIN
     nSize := CASE WHEN g.MatchGroupSize > 0 THEN g.MatchGroupSize ELSE 1 << ceil(log(2, greatest(nEntrants, 2)))::integer END;
   END IF;
   nRounds := round(log(2, nSize))::integer;
-  nOrder := MatchPlayBracketOrder(nSize);
+  nOrder := ARRAY(SELECT o.s FROM MatchPlayBracketOrder(nSize) WITH ORDINALITY AS o(s, i) ORDER BY o.i);
   IF coalesce(bReseedOnly, false) THEN
     FOR k IN 1 .. nSize / 2 LOOP
       SELECT m.MatchID INTO nMatch FROM Match m JOIN MatchGroupRounds r ON r.MatchGroupRoundID = m.MatchGroupRoundID

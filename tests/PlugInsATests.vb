@@ -4,7 +4,7 @@ Imports GARMEREX.TPP.Infrastructure
 Imports GARMEREX.TPP.Infrastructure.PlugIn
 
 ''' <summary>
-''' Plug-ins 003-023: FindPlugins finds them beside the program, and the rules of their own modules
+''' Plug-ins 003 to 023: FindPlugins finds them beside the program, and the rules of their own modules
 ''' that need no screen or database (round robin points text of 023, gender codes of 012).
 ''' </summary>
 <TestFixture>
@@ -28,7 +28,7 @@ Public Class PlugInsATests
     For Each szClass As String In New String() {"GARMEREX.TPP.PlugIns.CourseMigration.TppCourseImport", _
         "GARMEREX.TPP.PlugIns.ESInterface.TPPInterfaceES", "GARMEREX.TPP.Plugins.PairingSlick.TPPPairingSlick", _
         "GARMEREX.TPP.Plugins.Flights.Junior.TPPFlightJunior", "GARMEREX.TPP.Plugins.Players.WaitingList.TPPWaitingList", _
-        "GARMEREX.TPP.Plugins.Scoring.LeagueRR.TPPLeagueRRScoring"}
+        "GARMEREX.TPP.PlugIns.Scorecards.TPPScorecards", "GARMEREX.TPP.Plugins.Scoring.LeagueRR.TPPLeagueRRScoring"}
       Assert.Contains(szClass, objNames)
     Next
   End Sub

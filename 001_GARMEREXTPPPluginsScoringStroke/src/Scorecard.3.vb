@@ -120,12 +120,12 @@ Partial Public Class Scorecard
   ''' nIndexEnd, the nine total and, when lbl18 is given, the eighteen total. The panel width
   ''' becomes the summed width, e.g. a 40 caption, nine 25 holes and one 35 total give 300.
   ''' </summary>
-  Private Sub ResizeControls(ByVal pnl As Windows.Forms.Panel, ByVal lblLabel As Windows.Forms.Label, ByVal ctlHoles() As Windows.Forms.Control, ByVal lbl9 As Windows.Forms.Label, ByVal lbl18 As Windows.Forms.Label, ByVal nIndexStart As Integer, ByVal nIndexEnd As Integer, ByVal objSizeLabel As Size, ByVal objSizeHole As Size, ByVal objSizeTotal As Size, Optional ByVal bHideLabel As Boolean = False)
+  Private Sub ResizeControls(ByVal pnl As System.Windows.Forms.Panel, ByVal lblLabel As System.Windows.Forms.Label, ByVal ctlHoles() As System.Windows.Forms.Control, ByVal lbl9 As System.Windows.Forms.Label, ByVal lbl18 As System.Windows.Forms.Label, ByVal nIndexStart As Integer, ByVal nIndexEnd As Integer, ByVal objSizeLabel As Size, ByVal objSizeHole As Size, ByVal objSizeTotal As Size, Optional ByVal bHideLabel As Boolean = False)
 
     'Sets and positions the controls that will be set once only 
     'Each hole control will be the same size and positioned next to one another
     Dim nTotalWidth As Integer
-    Dim ctlHole As Windows.Forms.Control
+    Dim ctlHole As System.Windows.Forms.Control
 
     lblLabel.Visible = Not bHideLabel
     lblLabel.Size = objSizeLabel
@@ -161,8 +161,8 @@ Partial Public Class Scorecard
   ''' <summary>
   ''' Recurses so that nested children of panels also get the font.
   ''' </summary>
-  Private Sub SetFont(ByVal objFont As Font, ByVal ctlColl As Windows.Forms.Control.ControlCollection)
-    Dim ctlChild As Windows.Forms.Control
+  Private Sub SetFont(ByVal objFont As Font, ByVal ctlColl As System.Windows.Forms.Control.ControlCollection)
+    Dim ctlChild As System.Windows.Forms.Control
     For Each ctlChild In ctlColl
       ctlChild.Font = objFont
       Call SetFont(objFont, ctlChild.Controls)
@@ -420,11 +420,11 @@ Partial Public Class Scorecard
   ''' Forwards mouse events from child controls, wired in SetupControl, to the card's own handlers.
   ''' The arguments are passed on unchanged.
   ''' </summary>
-  Private Sub MouseDownHandler(ByVal sender As Object, ByVal e As Windows.Forms.MouseEventArgs) Handles lblHole1.MouseDown
+  Private Sub MouseDownHandler(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lblHole1.MouseDown
     MyBase.OnMouseDown(e)
   End Sub
 
-  Private Sub MouseMoveHandler(ByVal sender As Object, ByVal e As Windows.Forms.MouseEventArgs) Handles lblHole1.MouseMove
+  Private Sub MouseMoveHandler(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lblHole1.MouseMove
     MyBase.OnMouseMove(e)
   End Sub
 
@@ -493,7 +493,7 @@ Partial Public Class Scorecard
               Me.ParentForm.SelectNextControl(Me, True, True, True, True)
             End If
           Else
-            Me.SelectNextControl(CType(sender, Windows.Forms.Control), True, True, True, True)
+            Me.SelectNextControl(CType(sender, System.Windows.Forms.Control), True, True, True, True)
           End If
         End If
 
@@ -508,7 +508,7 @@ Partial Public Class Scorecard
 
         Else
 
-          Me.SelectNextControl(CType(sender, Windows.Forms.Control), False, True, True, True)
+          Me.SelectNextControl(CType(sender, System.Windows.Forms.Control), False, True, True, True)
 
         End If
 
@@ -619,7 +619,7 @@ Partial Public Class Scorecard
     Dim szTextPar As String
     Dim nPar As Integer
     Dim dPar As Double
-    Dim lblPar As Windows.Forms.Label
+    Dim lblPar As System.Windows.Forms.Label
 
     lblPar = m_lblPar(nHole - 1)
     ' Par 4 is assumed when the hole's par label is blank or not a number.
@@ -774,7 +774,7 @@ Partial Public Class Scorecard
   ''' "X" blanks its nine's subtotal and the total, and a sum of zero also shows blank. E.g. an X on
   ''' hole 4 leaves the front and the total blank while the back still shows.
   ''' </summary>
-  Private Sub SumControls(ByVal objCtrl() As Windows.Forms.Control, ByVal lblFront As Windows.Forms.Label, ByVal lblBack As Windows.Forms.Label, ByVal lblTotal As Windows.Forms.Label)
+  Private Sub SumControls(ByVal objCtrl() As System.Windows.Forms.Control, ByVal lblFront As System.Windows.Forms.Label, ByVal lblBack As System.Windows.Forms.Label, ByVal lblTotal As System.Windows.Forms.Label)
     Dim nSumFront As Integer
     Dim nSumBack As Integer
     Dim nSumTotal As Integer
@@ -843,14 +843,14 @@ Partial Public Class Scorecard
   ''' Index 0 of each array is hole 1, and other code converts hole numbers by subtracting one.
   ''' </summary>
   Private Sub SetupControl()
-    m_lblHole = New Windows.Forms.Label() {lblHole1, lblHole2, lblHole3, lblHole4, lblHole5, lblHole6, lblHole7, lblHole8, lblHole9, lblHole10, lblHole11, lblHole12, lblHole13, lblHole14, lblHole15, lblHole16, lblHole17, lblHole18}
-    m_lblPar = New Windows.Forms.Label() {lblPar1, lblPar2, lblPar3, lblPar4, lblPar5, lblPar6, lblPar7, lblPar8, lblPar9, lblPar10, lblPar11, lblPar12, lblPar13, lblPar14, lblPar15, lblPar16, lblPar17, lblPar18}
-    m_lblYards = New Windows.Forms.Label() {lblYards1, lblYards2, lblYards3, lblYards4, lblYards5, lblYards6, lblYards7, lblYards8, lblYards9, lblYards10, lblYards11, lblYards12, lblYards13, lblYards14, lblYards15, lblYards16, lblYards17, lblYards18}
-    m_lblESC = New Windows.Forms.Label() {lblESC1, lblESC2, lblESC3, lblESC4, lblESC5, lblESC6, lblESC7, lblESC8, lblESC9, lblESC10, lblESC11, lblESC12, lblESC13, lblESC14, lblESC15, lblESC16, lblESC17, lblESC18}
+    m_lblHole = New System.Windows.Forms.Label() {lblHole1, lblHole2, lblHole3, lblHole4, lblHole5, lblHole6, lblHole7, lblHole8, lblHole9, lblHole10, lblHole11, lblHole12, lblHole13, lblHole14, lblHole15, lblHole16, lblHole17, lblHole18}
+    m_lblPar = New System.Windows.Forms.Label() {lblPar1, lblPar2, lblPar3, lblPar4, lblPar5, lblPar6, lblPar7, lblPar8, lblPar9, lblPar10, lblPar11, lblPar12, lblPar13, lblPar14, lblPar15, lblPar16, lblPar17, lblPar18}
+    m_lblYards = New System.Windows.Forms.Label() {lblYards1, lblYards2, lblYards3, lblYards4, lblYards5, lblYards6, lblYards7, lblYards8, lblYards9, lblYards10, lblYards11, lblYards12, lblYards13, lblYards14, lblYards15, lblYards16, lblYards17, lblYards18}
+    m_lblESC = New System.Windows.Forms.Label() {lblESC1, lblESC2, lblESC3, lblESC4, lblESC5, lblESC6, lblESC7, lblESC8, lblESC9, lblESC10, lblESC11, lblESC12, lblESC13, lblESC14, lblESC15, lblESC16, lblESC17, lblESC18}
     m_txtGross = New GARMEREX.Infrastructure.Controls.GARMEREXTextbox() {txtGross1, txtGross2, txtGross3, txtGross4, txtGross5, txtGross6, txtGross7, txtGross8, txtGross9, txtGross10, txtGross11, txtGross12, txtGross13, txtGross14, txtGross15, txtGross16, txtGross17, txtGross18}
 
     Dim ctlChildren As Forms.GARMEREXControlList = New Forms.GARMEREXControlList(Me)
-    For Each ctlChild As Windows.Forms.Control In ctlChildren
+    For Each ctlChild As System.Windows.Forms.Control In ctlChildren
       AddHandler ctlChild.MouseDown, AddressOf MouseDownHandler
       AddHandler ctlChild.MouseMove, AddressOf MouseMoveHandler
     Next ctlChild

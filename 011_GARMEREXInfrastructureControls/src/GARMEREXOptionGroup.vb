@@ -20,8 +20,8 @@ Public Class GARMEREXOptionGroup
 
     Public Sub New()
         MyBase.New()
-        InitializeComponent()
         m_optItems = New CItems
+        InitializeComponent()
     End Sub
 
 #Region "Events"

@@ -73,6 +73,11 @@ Public Class CImportExport
     Public Const MasterFieldListFunction As String = "Function"
     Public Const MasterFieldListParams As String = "Parameters"
     Public Const MasterFieldListFormatMethod As String = "FormatMethod"
+    ''' <summary>
+    ''' Optional column; a field marked Required here (a course handicap column) has its imported
+    ''' value take over from the index and differential.
+    ''' </summary>
+    Public Const MasterFieldListRequired As String = "Required"
 
 #End Region
 
@@ -264,7 +269,7 @@ Public Class CImportExport
     Private Function BuildFileName(ByVal szFormat As String) As String
         szFormat = String.Format("{0}{1}", szFormat, mc_szExtension)
 
-        Return IO.Path.Combine(m_szPath, szFormat)
+        Return System.IO.Path.Combine(m_szPath, szFormat)
 
     End Function
 
@@ -668,11 +673,16 @@ Public Class CImportExport
                             End If
                         End If
 
+                        Dim objField As PlayerImportExportField
                         If bFunction = True Then
-                            alFields.Add(New PlayerImportExportField(szFieldName, nCallingObjectType, infoMethod, nLength, nReturnType, nFormatMethod, szObjectProperty, szFreeText, infoMethodIn, szParameters))
+                            objField = New PlayerImportExportField(szFieldName, nCallingObjectType, infoMethod, nLength, nReturnType, nFormatMethod, szObjectProperty, szFreeText, infoMethodIn, szParameters)
                         Else
-                            alFields.Add(New PlayerImportExportField(szFieldName, nCallingObjectType, infoProperty, nLength, nReturnType, nFormatMethod, szObjectProperty, szFreeText, infoPropertyIn, szParameters))
+                            objField = New PlayerImportExportField(szFieldName, nCallingObjectType, infoProperty, nLength, nReturnType, nFormatMethod, szObjectProperty, szFreeText, infoPropertyIn, szParameters)
                         End If
+                        If dtMaster.Columns.Contains(MasterFieldListRequired) AndAlso Not IsDBNull(drMaster.Item(MasterFieldListRequired)) Then
+                            objField.Required = Convert.ToBoolean(Convert.ToInt32(drMaster.Item(MasterFieldListRequired)))
+                        End If
+                        alFields.Add(objField)
                     ElseIf szFieldName Is Nothing OrElse szFieldName.Length = 0 Then
                         ' add a space
                         alFields.Add(New PlayerImportExportField(Nothing, PlayerImportExportField.CallingObjectTypes.Root, infoProperty, nLength, ReturnTypes.StringValue, DataFormatMethod.None, Nothing, szFreeText, CType(Nothing, PropertyInfo), Nothing))

@@ -39,6 +39,7 @@ Public Structure PlayerImportExportField
     Public ReturnType As CImportExport.ReturnTypes
     Public FormatMethod As CImportExport.DataFormatMethod
     Public CallingObject As CallingObjectTypes
+    Public Required As Boolean
 
     ''' <summary>
     ''' Only spaces are removed, so "Handicap Index" becomes "HandicapIndex". Other characters

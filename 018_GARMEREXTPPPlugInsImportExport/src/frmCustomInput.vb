@@ -378,14 +378,14 @@ Public Class frmCustomInput
     Private Function PromptChanges() As Boolean
         If IsDirty() Then
             Select Case MessageBox.Show("Would you like to save your changes?  If you do not save your changes, the player(s) will not be added to the tournament.", m_objTPP.Host.ApplicationName, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
-                Case Windows.Forms.DialogResult.Yes
+                Case System.Windows.Forms.DialogResult.Yes
                     Return Save()
-                Case Windows.Forms.DialogResult.No
+                Case System.Windows.Forms.DialogResult.No
                     Return True
-                Case Windows.Forms.DialogResult.Cancel
+                Case System.Windows.Forms.DialogResult.Cancel
                     Return False
-                Case Windows.Forms.DialogResult.Abort, Windows.Forms.DialogResult.Retry, _
-                    Windows.Forms.DialogResult.Ignore
+                Case System.Windows.Forms.DialogResult.Abort, System.Windows.Forms.DialogResult.Retry, _
+                    System.Windows.Forms.DialogResult.Ignore
 
             End Select
         Else

@@ -81,7 +81,7 @@ Public Class frmTemplateImportExport
         m_objImpExp = New CImportExport(CImportExport.FormatMethods.Players)
 
         ' Is there a Global selection for this type?
-        szSelect = modImportExport.GlobalExportFormat(m_objTPP.Host, m_nMode = ImportExportMode.Export)
+        szSelect = modPlayerImportExport.GlobalExportFormat(m_objTPP.Host, m_nMode = ImportExportMode.Export)
         LoadFormats(szSelect)
 
     End Sub

@@ -139,6 +139,18 @@ Module modPlayerImportExport
 
 
     ''' <summary>
+    ''' The format chosen last for every tournament (saved by frmPlayerExport or frmPlayerImport after
+    ''' a good run): the export format when bExport, else the import format. Empty when none is saved.
+    ''' </summary>
+    Public Function GlobalExportFormat(ByVal objHost As GARMEREX.TPP.Infrastructure.PlugIn.ITPPHost, ByVal bExport As Boolean) As String
+        If bExport Then
+            Return GARMEREX.TPP.Infrastructure.TPPGlobalPreferences.PreferenceGlobal(GARMEREX.TPP.Infrastructure.TPPGlobalStringPreferences.PlayerExportFormat)
+        Else
+            Return GARMEREX.TPP.Infrastructure.TPPGlobalPreferences.PreferenceGlobal(GARMEREX.TPP.Infrastructure.TPPGlobalStringPreferences.ImportFormat)
+        End If
+    End Function
+
+    ''' <summary>
     ''' Calls nest, so the wait cursor stays until every on call has a matching off call. The
     ''' count is clamped at zero so that surplus off calls cannot make a later nested pair reset
     ''' the cursor early.

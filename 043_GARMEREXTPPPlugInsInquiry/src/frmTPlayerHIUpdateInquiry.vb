@@ -103,7 +103,7 @@ Public Class frmTPlayerHIUpdateInquiry
         Me.cboReconcile.LoadFromEnum(GetType(InquiryMultipleSelector), False)
 
         'Load preferences
-        m_objTPP.Host.LoadPreferences(Me, Nothing)
+        m_objTPP.Host.LoadPreferences(Me)
 
         'Combobox required selection if not set by load preferences
         If cboMethod.SelectedIndex = -1 Then cboMethod.SelectedIndex = 0

@@ -9,6 +9,14 @@ Friend Module modStart
 
     <STAThread()> _
     Public Sub Main()
+        Start()
+        Application.Run(g_frmMain)
+    End Sub
+
+    ''' <summary>
+    ''' Everything before the main window runs; the tests start the program through this.
+    ''' </summary>
+    Friend Sub Start()
         Application.EnableVisualStyles()
 
         g_szAppPath = Application.StartupPath
@@ -23,8 +31,6 @@ Friend Module modStart
 
         g_frmMain = New frmMain()
         g_objPlugInList = GARMEREX.TPP.Infrastructure.PlugIn.TPPPlugInServices.FindPlugins(g_szAppPath, g_objPlugInHost)
-
-        Application.Run(g_frmMain)
     End Sub
 
 End Module
