@@ -298,7 +298,7 @@ Public Class frmScoring
             If Not (objRound Is Nothing) Then
                 ' BEGIN TASK 304 CHANGE ISLAND TO 1ST
                 ' ONLY DO IF NOT ISLAND FOR NOW
-                If objRound.RoundType <> TPPRoundTypes.Advance Then
+                If objRound.RoundType <> BusinessLayer.TPPRoundTypes.Advance Then
                     ' END TASK 304
                     Me.cboRound.SetRound(objRound)
                     m_objRound = objRound

@@ -260,9 +260,9 @@ Public Class CRealTimeSettings
     Public Property FTPMode() As CGHINFTPWindows.GHINFTPPassiveType
         Get
             If (m_objRegKey IsNot Nothing) Then
-                ' A missing value reads as Unknown. A stored name not in GHINFTPPassiveType
+                ' A missing value reads as Active. A stored name not in GHINFTPPassiveType
                 ' makes Enum.Parse throw.
-                Dim szValue As String = Convert.ToString(m_objRegKey.GetValue(mc_szRegistryFTPMode, CGHINFTPWindows.GHINFTPPassiveType.Unknown.ToString()))
+                Dim szValue As String = Convert.ToString(m_objRegKey.GetValue(mc_szRegistryFTPMode, CGHINFTPWindows.GHINFTPPassiveType.Active.ToString()))
                 Return CType([Enum].Parse(GetType(CGHINFTPWindows.GHINFTPPassiveType), szValue), CGHINFTPWindows.GHINFTPPassiveType)
             End If
         End Get

@@ -15,7 +15,7 @@ sealed class RpcParam
     public int Ordinal;
 }
 
-sealed class Session
+sealed partial class Session
 {
     readonly Stream m_net;
     readonly Dictionary<string, string> m_cfg;
@@ -337,6 +337,7 @@ WHERE lower(p.proname) = lower($1) AND n.nspname NOT IN ('pg_catalog', 'informat
     /// <summary>Runs a batch statement by statement; stops at the first error, which goes back as an ERROR token.</summary>
     bool RunSql(string batch, Dictionary<string, object> args, TdsOut o, byte done)
     {
+        if (Backup(ref batch, o, done) is bool backup) return backup;
         foreach (var st in Translator.Translate(batch, args?.Keys))
         {
             var part = new TdsOut();
@@ -519,7 +520,7 @@ sealed class TdsError : Exception
 /// The case in which names were written, per database: PostgreSQL folds unquoted names to lower case, and the
 /// program reads columns by the names its SQL and the scripts wrote. Kept in table tds_names of the database.
 /// </summary>
-sealed class NameMap
+sealed partial class NameMap
 {
     static readonly Dictionary<string, NameMap> s_maps = new();
     readonly Dictionary<string, string> m_names = new();
