@@ -596,8 +596,8 @@ BEGIN
     EXIT WHEN NOT bAny;
     nRound := nRound + 1;
   END LOOP;
-  RETURN QUERY SELECT nHoles[i], nDouble[i], nPriority[i], nGot[i] FROM generate_subscripts(nHoles, 1) AS i
-                WHERE nGot[i] > 0;
+  RETURN QUERY SELECT nHoles[k], nDouble[k], nPriority[k], nGot[k] FROM generate_subscripts(nHoles, 1) AS k
+                WHERE nGot[k] > 0;
 END $$
 GO
 -- ---------------------------------------------------------------------------------------------

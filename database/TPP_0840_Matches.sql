@@ -336,7 +336,7 @@ $$;
 
 -- Puts a member (a tournament player or a team, as the group's flight says; 0 for none) on
 -- side A or B of a match.
-CREATE FUNCTION MatchSideSet(nMatchID integer, bSideA boolean, nMemberID integer, bTBD boolean, bBye boolean)
+CREATE FUNCTION MatchSideSet(nMatchID integer, bSideA boolean, nMemberID integer, bIsTBD boolean, bIsBye boolean)
   RETURNS void LANGUAGE plpgsql AS $$
 DECLARE
   bPlayers boolean;
@@ -348,11 +348,11 @@ BEGIN
    WHERE m.MatchID = nMatchID;
   IF bSideA THEN
     UPDATE Match SET ATournamentPlayerID = CASE WHEN bPlayers THEN NULLIF(nMemberID, 0) END,
-           ATeamID = CASE WHEN NOT bPlayers THEN NULLIF(nMemberID, 0) END, ATBD = bTBD, ABye = bBye
+           ATeamID = CASE WHEN NOT bPlayers THEN NULLIF(nMemberID, 0) END, ATBD = bIsTBD, ABye = bIsBye
      WHERE MatchID = nMatchID;
   ELSE
     UPDATE Match SET BTournamentPlayerID = CASE WHEN bPlayers THEN NULLIF(nMemberID, 0) END,
-           BTeamID = CASE WHEN NOT bPlayers THEN NULLIF(nMemberID, 0) END, BTBD = bTBD, BBye = bBye
+           BTeamID = CASE WHEN NOT bPlayers THEN NULLIF(nMemberID, 0) END, BTBD = bIsTBD, BBye = bIsBye
      WHERE MatchID = nMatchID;
   END IF;
 END $$;

@@ -333,16 +333,18 @@ SELECT coalesce(CASE WHEN bTee = 1 THEN
                   WHERE tp.TournamentPlayerID = nTournamentPlayerID))
 $$;
 
--- The players' lines of the newspaper results (042): name, club and hometown, and team.
+-- The players' lines of the newspaper results (042): name, club and hometown, and team (of the
+-- tournament's first team group the player is on), one line a player.
 CREATE FUNCTION ReportScoringNewspaperPlayer(nTournamentID integer) RETURNS TABLE (TournamentPlayerID integer,
   FirstName varchar, LastName varchar, ClubName varchar, Hometown varchar, TeamID integer, TeamName varchar)
   LANGUAGE sql STABLE AS $$
-SELECT tp.TournamentPlayerID, coalesce(tp.FirstName, p.FirstName), coalesce(tp.LastName, p.LastName),
+SELECT DISTINCT ON (tp.TournamentPlayerID) tp.TournamentPlayerID, coalesce(tp.FirstName, p.FirstName), coalesce(tp.LastName, p.LastName),
        coalesce(tp.ClubName, p.ClubName), coalesce(tp.Hometown, p.Hometown), tm.TeamID, t.Name
   FROM TournamentPlayer tp JOIN Player p ON p.PlayerID = tp.PlayerID
        LEFT JOIN TeamMember tm ON tm.TournamentPlayerID = tp.TournamentPlayerID
        LEFT JOIN Team t ON t.TeamID = tm.TeamID
  WHERE tp.TournamentID = nTournamentID
+ ORDER BY tp.TournamentPlayerID, t.TeamGroupID
 $$
 GO
 -- ---------------------------------------------------------------------------------------------

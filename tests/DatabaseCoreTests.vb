@@ -100,7 +100,7 @@ Public Class DatabaseCoreTests
   <OneTimeTearDown>
   Public Sub RestoreSettings()
     If m_objTPP IsNot Nothing Then m_objTPP.Dispose()
-    m_objDatabase.Restore()
+    If m_objDatabase IsNot Nothing Then m_objDatabase.Restore()
   End Sub
 
   Private Shared Function SchemaObjects() As Integer

@@ -47,8 +47,8 @@ Public Class DatabaseTests
 
   <OneTimeTearDown>
   Public Sub RestoreSettings()
-    m_objTPP.Dispose()
-    m_objDatabase.Restore()
+    If m_objTPP IsNot Nothing Then m_objTPP.Dispose()
+    If m_objDatabase IsNot Nothing Then m_objDatabase.Restore()
   End Sub
 
   Private Function Round(ByVal nRound As Integer) As CTournamentRound
@@ -68,6 +68,170 @@ Public Class DatabaseTests
     Return objGroup.Flights()(0)
   End Function
 
+#Region " Flights, teams, pairings "
+
+  <Test>
+  Public Sub TwoFlightsByHandicapIndexSplitTheField()
+    Dim objGroup As CFlightGroup = m_objTournament.FlightGroups().Add("Net Flights", 2, TPPFlightMethod.HandicapIndex, TPPFlightSizeMethod.Groups, _
+                                                                        True, TPPScoreType.GrossNet, TPPTieBreakMethod.None, False, False)
+    objGroup.BuildFlights()
+
+    Using objRead As New CTPPEngine(False)
+      Dim objFlights As CFlights = objRead.Tournaments().Find(m_objTournament.TournamentID).FlightGroups().Find(objGroup.FlightGroupID).Flights()
+      Dim objNames As New List(Of String)
+      Assert.AreEqual(2, objFlights.Count)
+      For Each objFlight As CFlight In objFlights
+        Assert.AreEqual(4, objFlight.Members().Count, objFlight.Name)
+      Next
+      For Each objMember As CFlightMember In (From f As CFlight In objFlights Where f.Number = 1).First().Members()
+        objNames.Add(objMember.TournamentPlayer.LastName)
+      Next
+      CollectionAssert.AreEquivalent({"Adams", "Baker", "Clark", "Davis"}, objNames, "the low indexes fly first")
+    End Using
+  End Sub
+
+  <Test>
+  Public Sub TeamsOfTwoAreBuiltAndCarryTheirPlayersHandicaps()
+    Dim objGroup As CTeamGroup = m_objTournament.TeamGroups().Add("Better Ball", 2, TPPTeamMethod.HandicapIndex)
+    Dim nPlayers As Integer
+
+    objGroup.BuildTeams()
+    Using objRead As New CTPPEngine(False)
+      Dim objTeams As CTeams = objRead.Tournaments().Find(m_objTournament.TournamentID).TeamGroups().Find(objGroup.TeamGroupID).Teams()
+      Assert.AreEqual(4, objTeams.Count)
+      For Each objTeam As CTeam In objTeams
+        Assert.AreEqual(2, objTeam.Members().Count, objTeam.Name)
+        nPlayers += objTeam.Members().Count
+      Next
+      Assert.AreEqual(8, nPlayers)
+      ' A team's course handicap in a round is its players' (index * 113 / 113, no distribution set).
+      Dim objTeam1 As CTeam = objTeams(0)
+      Dim nSum As Integer
+      For Each objMember As CTeamMember In objTeam1.Members()
+        nSum += objMember.Member.PlayerRounds(Round(1)).CourseHandicap
+      Next
+      Assert.AreEqual(CDec(nSum), objTeam1.Rounds(Round(1))(0).CourseHandicap)
+    End Using
+  End Sub
+
+  <Test>
+  Public Sub StrokePlayPairingsPutTheFieldInTwoTeeTimes()
+    Dim objPairing As CPairing = m_objTournament.Pairings().Add(4, #6/1/2024#, False, Round(1), m_objCourse, TPPPairingTypes.Players, _
+                                                                 TPPPairingMethod.HandicapIndex)
+    objPairing.Waves().Add(1, 10, 10, 0, 2, TPPPairingWaveTee.Tee1, #8:00:00 AM#)
+    objPairing.BuildPairings()
+
+    Using objRead As New CTPPEngine(False)
+      Dim objGroups As CPairingGroups = objRead.Tournaments().Find(m_objTournament.TournamentID).Pairings()(0).Waves()(0).Groups()
+      Dim objNames As New List(Of String)
+      Assert.AreEqual(2, objGroups.Count)
+      Assert.AreEqual(#8:00:00 AM#.TimeOfDay, objGroups(0).Time.TimeOfDay)
+      Assert.AreEqual(#8:10:00 AM#.TimeOfDay, objGroups(1).Time.TimeOfDay)
+      For Each objMember As CPairingGroupMember In objGroups(0).Members()
+        objNames.Add(objMember.TournamentPlayer.LastName)
+      Next
+      CollectionAssert.AreEquivalent({"Adams", "Baker", "Clark", "Davis"}, objNames)
+      Assert.AreEqual(0, objRead.Tournaments().Find(m_objTournament.TournamentID).Pairings()(0).GetUnpairedIDs().Count, "everyone has a time")
+    End Using
+  End Sub
+
+#End Region
+
+#Region " Match play and round robin "
+
+  <Test>
+  Public Sub MatchPlayBracketOfEightSeedsOneAgainstEightAndTheWinnerGoesOn()
+    Dim objFlight As CFlight = FieldFlight("Match Play")
+    Dim objGroup As CMatchGroup = m_objTournament.MatchGroups().Add("Championship Bracket", objFlight, TPPMatchGroupTypes.Match, 0, _
+                                                                     TPPMatchPlayConsolationMethod.None, False, False, False, 0)
+    Dim objFirst As CMatches
+
+    objGroup.BuildMatches()
+    objFirst = objGroup.Rounds().Find(1, TPPMatchGroupRoundFind.Round).Matches()
+    Assert.AreEqual(3, objGroup.Rounds().Count)
+    Assert.AreEqual(4, objFirst.Count)
+    Assert.AreEqual({"Adams", "Davis", "Baker", "Clark"}, (From m As CMatch In objFirst Order By m.MatchNumber Select LastName(m.ATournamentPlayer)).ToArray())
+    Assert.AreEqual({"Hughes", "Evans", "Grant", "Foster"}, (From m As CMatch In objFirst Order By m.MatchNumber Select LastName(m.BTournamentPlayer)).ToArray())
+    Assert.AreEqual(Round(2).TournamentRoundID, objGroup.Rounds().Find(1, TPPMatchGroupRoundFind.Round).TournamentRoundID)
+    Assert.AreEqual(Round(4).TournamentRoundID, objGroup.Rounds().Find(3, TPPMatchGroupRoundFind.Round).TournamentRoundID)
+
+    ' Hughes beats Adams 3 and 2 and meets the winner of Davis and Evans in the semi-final.
+    With objFirst.Find(1, TPPMatchFind.MatchNumber)
+      .Winner = TPPMatchWinner.B
+      .Result = "3 and 2"
+      .Update()
+    End With
+    Using objRead As New CTPPEngine(False)
+      Dim objSemi As CMatch = objRead.Tournaments().Find(m_objTournament.TournamentID).MatchGroups().Find(objGroup.MatchGroupID) _
+                                .Rounds().Find(2, TPPMatchGroupRoundFind.Round).Matches().Find(1, TPPMatchFind.MatchNumber)
+      Assert.AreEqual("Hughes", LastName(objSemi.ATournamentPlayer))
+      Assert.AreEqual(TPPMatchContestantStatus.TBD, objSemi.BStatus)
+    End Using
+  End Sub
+
+  <Test>
+  Public Sub MatchHolesDecideTheMatch()
+    Dim objFlight As CFlight = FieldFlight("Hole Match")
+    Dim objGroup As CMatchGroup = m_objTournament.MatchGroups().Add("Hole by Hole", objFlight, TPPMatchGroupTypes.Match, 0, _
+                                                                     TPPMatchPlayConsolationMethod.None, False, False, False, 0)
+    Dim objMatch As CMatch
+    Dim objHoles As CMatchHoles
+
+    objGroup.BuildMatches()
+    objMatch = objGroup.Rounds().Find(1, TPPMatchGroupRoundFind.Round).Matches().Find(2, TPPMatchFind.MatchNumber)
+    objHoles = objMatch.Holes()
+    ' A wins holes 1 to 4 and halves the rest to the 14th: 4 up with 4 to play is not over yet ...
+    For nHole As Integer = 1 To 14
+      objHoles.Add(nHole, If(nHole <= 4, 3, 4), TPPMatchHoleScoreType.Regular, 4, TPPMatchHoleScoreType.Regular)
+    Next
+    objHoles.Update()
+    Assert.AreEqual(TPPMatchWinner.None, objMatch.Winner)
+    Assert.AreEqual(4, objHoles.Find(14).ResultAtTime)
+    ' ... until B, without a score on the 15th, loses it too: 5 and 3.
+    objHoles.Add(15, 4, TPPMatchHoleScoreType.Regular, 9999, TPPMatchHoleScoreType.X)
+    objHoles.Update()
+    Assert.AreEqual(TPPMatchWinner.A, objMatch.Winner)
+    Assert.AreEqual("5 and 3", objMatch.Result)
+    Assert.AreEqual(15, objMatch.HolesPlayed)
+  End Sub
+
+  <Test>
+  Public Sub RoundRobinOfFourTeamsPlaysEveryTeamOnce()
+    Dim objTeams As CTeamGroup = m_objTournament.TeamGroups().Add("Four Ball", 2, TPPTeamMethod.EntryNumber)
+    Dim objFlightGroup As CFlightGroup
+    Dim objFlight As CFlight
+    Dim objGroup As CMatchGroup
+    Dim objMet As New HashSet(Of String)
+    Dim nPosition As Integer
+
+    objTeams.BuildTeams()
+    objFlightGroup = m_objTournament.FlightGroups().Add("Team Flights", 1, TPPFlightMethod.EntryNumber, TPPFlightSizeMethod.Manual, _
+                                                        False, TPPScoreType.GrossNet, TPPTieBreakMethod.None, False, False, objTeams)
+    objFlight = objFlightGroup.Flights().Add("Round Robin", 1)
+    For Each objTeam As CTeam In objTeams.Teams()
+      nPosition += 1
+      objFlight.Members().Add(nPosition, objTeam)
+    Next
+    objGroup = m_objTournament.MatchGroups().Add("Team Round Robin", objFlight, TPPMatchGroupTypes.RoundRobin, 0, _
+                                                 TPPMatchPlayConsolationMethod.None, False, False, False, 0)
+    objGroup.BuildMatches()
+
+    Using objRead As New CTPPEngine(False)
+      Dim objRounds As CMatchGroupRounds = objRead.Tournaments().Find(m_objTournament.TournamentID).MatchGroups().Find(objGroup.MatchGroupID).Rounds()
+      Assert.AreEqual(3, objRounds.Count)
+      Assert.AreEqual(Round(5).TournamentRoundID, objRounds.Find(1, TPPMatchGroupRoundFind.Round).TournamentRoundID)
+      For Each objRound As CMatchGroupRound In objRounds
+        Assert.AreEqual(2, objRound.Matches().Count)
+        For Each objMatch As CMatch In objRound.Matches()
+          Assert.IsTrue(objMet.Add(String.Join("-", {objMatch.ATeam.Name, objMatch.BTeam.Name}.OrderBy(Function(s) s))), "met twice")
+        Next
+      Next
+      Assert.AreEqual(6, objMet.Count, "each of the four teams meets the three others")
+    End Using
+  End Sub
+
+#End Region
+
 #Region " Names the code calls "
 
   ''' <summary>
@@ -85,8 +249,8 @@ Public Class DatabaseTests
       New Regex("""[^""\n]*\b(?:FROM|JOIN)\s+(?:dbo\.)?(\w+)\s*\("), _
       New Regex("""[^""\n]*\bFROM\s+dbo\.(\w+)""", RegexOptions.IgnoreCase), _
       New Regex("""[^""\n]*\bdbo\.(\w+)\(", RegexOptions.IgnoreCase), _
-      New Regex("szFunction\s*=\s*""(\w+)"""), _
-      New Regex("FROM dbo\.""\)(?:[^\n]*\n){1,6}?\s*\.Append\(""(\w+)""\)")}
+      New Regex("szFunction\s*=\s*""(\w+)""")}
+    Dim objAppended As New Regex("FROM dbo\.""\)((?:[^\n]*\n){1,8})")
 
     For Each szFile As String In Directory.GetFiles(szRoot, "*.*", SearchOption.AllDirectories)
       ' 045 reads the handicap program's own database, through that program's assembly.
@@ -96,6 +260,11 @@ Public Class DatabaseTests
       For Each objPattern As Regex In aobjPatterns
         For Each objMatch As Match In objPattern.Matches(szText)
           objNames.Add(objMatch.Groups(1).Value)
+        Next
+      Next
+      For Each objMatch As Match In objAppended.Matches(szText)
+        For Each objName As Match In Regex.Matches(objMatch.Groups(1).Value, "\.Append\(""(\w+)""\)")
+          objNames.Add(objName.Groups(1).Value)
         Next
       Next
     Next

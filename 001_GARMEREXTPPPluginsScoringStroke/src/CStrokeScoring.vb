@@ -21,7 +21,7 @@ Namespace Global.GARMEREX.TPP.Infrastructure.Scoring.Stroke
             "LEFT JOIN CourseHole ch ON ch.CourseTeeID = tt.CourseTeeID AND ch.Hole = h.Hole " & _
             "WHERE tp.TournamentID = @nTournamentID " & _
             "AND (@nFlightID = 0 OR tp.TournamentPlayerID IN (SELECT TournamentPlayerID FROM FlightMember WHERE FlightID = @nFlightID)) " & _
-            "ORDER BY tp.TournamentPlayerID"
+            "ORDER BY tp.TournamentPlayerID, tpr.TournamentRoundID"
 
         Private Const mc_szSQLPairings As String = _
             "SELECT COALESCE(m.TournamentPlayerID, tm.TournamentPlayerID) AS TournamentPlayerID, m.Position, g.Hour, g.Minute, g.Tee, g.SubTee, " & _
@@ -89,7 +89,7 @@ Namespace Global.GARMEREX.TPP.Infrastructure.Scoring.Stroke
                     ' Gather the holes of this player round.
                     Dim nRoundID As Integer = Convert.ToInt32(dr("TournamentRoundID"))
                     Dim nCH As Integer = If(dr.IsNull("CourseHandicap"), 0, Convert.ToInt32(dr("CourseHandicap")))
-                    Dim nStrokes, nPar, nHoles As Integer
+                    Dim nStrokes As Integer = 0, nPar As Integer = 0, nHoles As Integer = 0
                     If Convert.ToBoolean(dr("Cut")) Then objTotal.Cut = True
                     If nRoundID = nToday Then
                         objTotal.PlaysToday = True

@@ -190,7 +190,7 @@ Public Class frmDistributionRunManual
         ' Trimming applies only to limited prizes or when no cut value is used. In that case,
         ' places beyond the number of distribution detail entries are dropped. With 5 detail
         ' entries, ranks 1, 2, 3, 3, 6 and an unranked row lose only the 6.
-        If objDist.Type = TPPPrizeTypes.ettLimited OrElse objDist.CutValueUse = False Then
+        If objDist.Type = TPPPrizeTypes.Merchandise OrElse objDist.CutValueUse = False Then
             nMax = objDist.Detail.Count
             While nLoop < dt.Rows.Count
                 With dt.Rows(nLoop)
@@ -599,7 +599,7 @@ Public Class frmDistributionRunManual
             With .Cols(CInt(GARMEREXPlaceColumns.Prize))
                 .DataType = GetType(String)
 
-                If objDist.Type = TPPPrizeTypes.ettLimited Then
+                If objDist.Type = TPPPrizeTypes.Merchandise Then
                     .Width = 120
                     .TextAlign = C1.Win.C1FlexGrid.TextAlignEnum.LeftCenter
                 Else

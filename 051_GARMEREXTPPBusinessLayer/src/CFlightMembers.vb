@@ -56,7 +56,7 @@ Public Class CFlightMembers : Inherits GARMEREXDataCollection
             If objFlightMember Is Nothing Then objFlightMember = New CFlightMember(m_objFlight)
 
             ' A row holds either a player or a team, so the unused column is null and loads as 0.
-            objFlightMember.LoadValues(dr("FlightMemberID"), NullToValue(dr("TournamentPlayerID"), 0), NullToValue(dr("TeamID"), 0), dr("Position"))
+            objFlightMember.LoadValues(CInt(dr("FlightMemberID")), CInt(NullToValue(dr("TournamentPlayerID"), 0)), CInt(NullToValue(dr("TeamID"), 0)), CInt(dr("Position")))
 
             Return objFlightMember
 

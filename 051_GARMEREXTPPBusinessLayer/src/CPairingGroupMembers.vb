@@ -58,10 +58,10 @@ Public Class CPairingGroupMembers
         objPairingGroupMember = New CPairingGroupMember(m_objPairingGroup)
       End If
 
-      objPairingGroupMember.LoadValues(dr("Position"), _
-                      NullToValue(dr("TournamentPlayerID"), 0), _
-                      NullToValue(dr("TeamID"), 0), _
-                      NullToValue(dr("MatchID"), 0))
+      objPairingGroupMember.LoadValues(CInt(dr("Position")), _
+                      CInt(NullToValue(dr("TournamentPlayerID"), 0)), _
+                      CInt(NullToValue(dr("TeamID"), 0)), _
+                      CInt(NullToValue(dr("MatchID"), 0)))
 
       LoadDataObject = objPairingGroupMember
 

@@ -45,12 +45,12 @@ Public Class TPPBusinessLayerException
     Public Sub New(ByVal Message As String, ByVal ex As Exception)
         ' Stores ex's inner exception when it has one, removing one layer of wrapping. ex must
         ' not be Nothing.
-        MyBase.New(Message, IIf(ex.InnerException Is Nothing, ex, ex.InnerException))
+        MyBase.New(Message, If(ex.InnerException, ex))
     End Sub
 
     Public Sub New(ByVal ex As Exception)
         ' Passing Nothing as the message leaves the base default text.
-        MyBase.New(Nothing, IIf(ex.InnerException Is Nothing, ex, ex.InnerException))
+        MyBase.New(Nothing, If(ex.InnerException, ex))
     End Sub
 
 #End Region

@@ -5,6 +5,7 @@ Public Enum TPPPrizeTypes
     <Description("Points")> Points
     <Description("Amount")> Dollars
     <Description("Merchandise")> Merchandise
+    <Description("Either")> Either
 End Enum
 
 
@@ -12,6 +13,7 @@ Public Enum TPPMerchandiseSignificance
     <Description("Gross")> Gross
     <Description("Net")> Net
     <Description("Same")> Equal
+    <Description("Points to Merit")> PointsToMerit
 End Enum
 
 Public Enum TPPMerchandiseConstants

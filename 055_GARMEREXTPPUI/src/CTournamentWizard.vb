@@ -73,7 +73,7 @@ Public Class CTournamentWizard
         ' opens.
         Application.DoEvents()
 
-        Return GARMEREX.Infrastructure.Utilities.Forms.SetupModalDialog(frm, , g_frmMain)
+        Return GARMEREX.Infrastructure.Utilities.Forms.SetupModalDialog(frm, False, g_frmMain)
     End Function
     ''' <summary>
     ''' Cancelling discards the tournament: it is removed by ID from the program's list, the
