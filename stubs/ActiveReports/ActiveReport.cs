@@ -150,12 +150,13 @@ namespace DataDynamics.ActiveReports
         public void Run() { Run(false); }
 
         /// <summary>Runs the report: its pages are added to Document.Pages.</summary>
-        public void Run(bool bSyncDocument) { RunCore(null, 0); }
+        public void Run(bool bSyncDocument) { RunCore(null, 0, 0); }
 
-        /// <summary>Runs as a subreport onto one open page of the given width; returns the height used.</summary>
-        internal float RunEmbedded(Page objTarget, float sWidth) { return RunCore(objTarget, sWidth); }
+        /// <summary>Runs as a subreport onto one open page of the given width; down-across columns turn at
+        /// sHeight, the room left below it on the page. Returns the height used.</summary>
+        internal float RunEmbedded(Page objTarget, float sWidth, float sHeight) { return RunCore(objTarget, sWidth, sHeight); }
 
-        private float RunCore(Page objTarget, float sWidth)
+        private float RunCore(Page objTarget, float sWidth, float sHeight)
         {
             m_bEmbedded = objTarget != null;
             m_objPage = null; m_nPageNumber = 0; m_nOpen = 0; m_bInBand = false; m_bBreakPending = false; m_bUnboundDone = false;
@@ -180,9 +181,11 @@ namespace DataDynamics.ActiveReports
                 }
             }
 
+            // The first record is read before the first page starts, so the page header shows its fields.
+            bool bFirst = Fetch(objRows), bFirstTaken = false;
             if (m_bEmbedded)
             {
-                m_objPage = objTarget; m_sY = 0; m_sLeft = 0; m_sWidth = sWidth; m_sBottom = float.MaxValue; m_bBodyEmpty = true;
+                m_objPage = objTarget; m_sY = 0; m_sLeft = 0; m_sWidth = sWidth; m_sBottom = sHeight; m_bBodyEmpty = true;
             }
             else NewPage();
             if (m_objRH != null) PrintSection(m_objRH);
@@ -194,7 +197,8 @@ namespace DataDynamics.ActiveReports
                 if (bFetch)
                 {
                     object[] objBefore = m_objFields.Snapshot();
-                    if (!Fetch(objRows)) break;
+                    if (!(bFirstTaken ? Fetch(objRows) : bFirst)) break;
+                    bFirstTaken = true;
                     object[] objNew = GroupKeys();
                     int k = bAny ? -1 : 0;
                     for (int i = 0; k < 0 && i < objNew.Length; i++) if (!Equals(objNew[i], objKeys[i])) k = i;
@@ -330,7 +334,7 @@ namespace DataDynamics.ActiveReports
             {
                 if (!c.Visible) continue;
                 SubReport sr = c as SubReport;
-                if (sr != null) sr.RunReport();
+                if (sr != null) sr.RunReport(m_sBottom == float.MaxValue ? float.MaxValue : Math.Max(0, m_sBottom - m_sY - c.Top));
                 if (s.CanGrow) h = Math.Max(h, c.Top + c.NeededHeight());
             }
             return h;
@@ -357,8 +361,8 @@ namespace DataDynamics.ActiveReports
             if (h < 0) return;
             float sNeed = h;
             if (gh != null && gh.GroupKeepTogether != GroupKeepTogether.None && m_objDetail != null) sNeed += m_objDetail.Height;
-            if (m_sY + sNeed > m_sBottom && !m_bBodyEmpty) { NewPage(); h = Prepare(s); if (h < 0) return; }
-            if (gf != null && gf.PrintAtBottom && m_sBottom < float.MaxValue) m_sY = Math.Max(m_sY, m_sBottom - h);
+            if (m_sY + sNeed > m_sBottom && !m_bBodyEmpty && !m_bEmbedded) { NewPage(); h = Prepare(s); if (h < 0) return; }
+            if (gf != null && gf.PrintAtBottom && !m_bEmbedded) m_sY = Math.Max(m_sY, m_sBottom - h);
             Place(s, m_sLeft, m_sY, h);
             m_sY += h; m_bBodyEmpty = false;
             if ((nBreak & ActiveReports.NewPage.After) != 0) m_bBreakPending = true;

@@ -309,12 +309,12 @@ namespace DataDynamics.ActiveReports
         private Page m_objRendered;
         private float m_sRenderedHeight;
 
-        internal void RunReport()
+        internal void RunReport(float sRoom)
         {
             m_objRendered = null; m_sRenderedHeight = 0;
             if (Report == null) return;
             m_objRendered = new Page();
-            m_sRenderedHeight = Report.RunEmbedded(m_objRendered, Width);
+            m_sRenderedHeight = Report.RunEmbedded(m_objRendered, Width, sRoom);
         }
 
         internal override float NeededHeight() { return Math.Max(Height, m_sRenderedHeight); }

@@ -208,12 +208,12 @@ sealed partial class Session
         var outputs = new List<(RpcParam p, object v)>();
         if (proc.Equals("sp_executesql", StringComparison.OrdinalIgnoreCase))
         {
-            var values = args.Skip(2).Where(p => p.Name != "").ToDictionary(p => p.Name, p => p.Value, StringComparer.OrdinalIgnoreCase);
+            var values = args.Skip(2).Where(p => p.Name != "").ToDictionary(p => p.Name.TrimEnd(), p => p.Value, StringComparer.OrdinalIgnoreCase);
             if (!RunSql(Convert.ToString(args[0].Value), values, o, 0xFF)) status = 1;
         }
         else if (proc.Equals("sp_fkeys", StringComparison.OrdinalIgnoreCase))
         {
-            var values = args.ToDictionary(p => p.Name, p => p.Value, StringComparer.OrdinalIgnoreCase);
+            var values = args.ToDictionary(p => p.Name.TrimEnd(), p => p.Value, StringComparer.OrdinalIgnoreCase);
             if (!RunSql(FKeysSql, values, o, 0xFF)) status = 1;
         }
         else
@@ -231,14 +231,16 @@ sealed partial class Session
             }
             string call = $"\"{fn.Schema}\".\"{fn.Name}\"({sql})";
             bool hasOut = fn.Modes.Any(m => m is "o" or "b");
-            if (fn.RetSet || fn.Modes.Contains("t"))
+            if (fn.RetType == "refcursor")
+                Cursors(call, values, o);
+            else if (fn.RetSet || fn.Modes.Contains("t"))
                 Send(Query($"SELECT * FROM {call}", values), o, 0xFF);
             else if (hasOut)
             {
                 var res = Query($"SELECT * FROM {call}", values)[0];
                 foreach (var p in ps.Where(p => (p.Status & 1) != 0))
                 {
-                    int c = res.Cols.FindIndex(col => col.Name.Equals(p.Name.TrimStart('@'), StringComparison.OrdinalIgnoreCase));
+                    int c = res.Cols.FindIndex(col => col.Name.Equals(p.Name.TrimStart('@').TrimEnd(), StringComparison.OrdinalIgnoreCase));
                     if (c >= 0 && res.Rows.Count > 0) outputs.Add((p, res.Rows[0][c]));
                 }
             }
@@ -255,6 +257,29 @@ sealed partial class Session
         o.ReturnStatus(status);
         foreach (var (p, v) in outputs) o.ReturnValue(p.Ordinal, TdsColumn.ForClientType(p.Name, p.Type), v);
         o.Done(0xFE, 0, 0, 0);
+    }
+
+    /// <summary>A function returning refcursor(s), PostgreSQL's way to hand back several result sets: within a transaction
+    /// (its own when the client has none open) each cursor's rows go back as a result set, in the order returned.</summary>
+    void Cursors(string call, List<object> values, TdsOut o)
+    {
+        bool mine = m_tranCount == 0;
+        if (mine) Run("BEGIN");
+        try
+        {
+            foreach (var row in Query($"SELECT * FROM {call}", values)[0].Rows)
+            {
+                string cursor = "\"" + Convert.ToString(row[0]).Replace("\"", "\"\"") + "\"";
+                Send(Query($"FETCH ALL FROM {cursor}", Array.Empty<object>()), o, 0xFF);
+                Run($"CLOSE {cursor}");
+            }
+            if (mine) Run("COMMIT");
+        }
+        catch when (mine && m_pg.State == System.Data.ConnectionState.Open)
+        {
+            Run("ROLLBACK");
+            throw;
+        }
     }
 
     const string FKeysSql = @"SELECT current_database() AS ""PKTABLE_QUALIFIER"", pn.nspname AS ""PKTABLE_OWNER"", pt.relname AS ""PKTABLE_NAME"",
@@ -276,7 +301,8 @@ ORDER BY 7, 9";
         public string Schema, Name, RetType;
         public bool RetSet;
         public string[] ArgNames, Modes, Types;
-        public int Arg(string name) => Array.FindIndex(ArgNames, n => n.Equals(name.TrimStart('@'), StringComparison.OrdinalIgnoreCase));
+        // SQL Server compares @names ignoring trailing blanks.
+        public int Arg(string name) => Array.FindIndex(ArgNames, n => n.Equals(name.TrimStart('@').TrimEnd(), StringComparison.OrdinalIgnoreCase));
     }
 
     /// <summary>The function of that name (any case) whose parameters take every @name the call gives.</summary>
