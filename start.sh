@@ -15,6 +15,7 @@ bash stubs/SqlServer/start.sh
 export MONO_IOMAP=all
 data="${GARMEREX_DATA:-$PWD/data}"
 mkdir -p "$data"
+[ -d "$data/PlayerImport" ] || cp -r bin/PlayerImport "$data/"   # the player import field list (018)
 csharp -e 'var k = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(@"Software\ELDETIA\Tournament Pairing Program\Settings"); if (k.GetValue("DataPath") == null) k.SetValue("DataPath", "'"$data"'"); k.Close();' >/dev/null
 run() { if [ -n "$DISPLAY" ]; then mono "$@"; else xvfb-run -a -s "-screen 0 1280x1024x24" mono "$@"; fi; }
 case "${1:-main}" in

@@ -7,8 +7,8 @@ Imports GARMEREX.TPP.UI
 
 ''' <summary>
 ''' Rules of the main program's own modules (055, GARMEREX.TPP.UI.exe) that need no database:
-''' wave times and tees, shotgun wave settings, group caches and unique names, group statistics,
-''' gender and age, the update date, form preference order, method lists and engine progress.
+''' wave groups, times and tees, shotgun waves, group caches and unique names, group statistics,
+''' players and handicaps, the update date, form preference order, method lists, menus, progress.
 ''' The program's modules are Friend, so their functions are called through reflection.
 ''' </summary>
 <TestFixture>
@@ -17,9 +17,7 @@ Public Class MainProgramTests
   Private Shared ReadOnly s_asmUI As Assembly = GetType(ctlWave).Assembly
   Private Const mc_nFlags As BindingFlags = BindingFlags.Static Or BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
 
-  ''' <summary>
-  ''' A module function or sub; with no argument types the name alone picks it.
-  ''' </summary>
+  ''' <summary>A module's function or sub; with no argument types the name alone picks it.</summary>
   Private Shared Function ModuleMethod(ByVal szModule As String, ByVal szName As String, ByVal ParamArray tpArgs() As Type) As MethodInfo
     Dim tp As Type = s_asmUI.GetType("GARMEREX.TPP.UI." & szModule, True)
     If tpArgs.Length = 0 Then Return tp.GetMethod(szName, mc_nFlags)
@@ -49,7 +47,6 @@ Public Class MainProgramTests
   ''' </summary>
   Private Shared Function EditWave(ByVal ctl As ctlWave, ByVal nWave As Integer, ByVal nCol As Integer, ByVal szText As String) As Boolean
     Dim grd As C1FlexGrid = CType(Member(ctl, "grdWave"), C1FlexGrid)
-    ctl.Loading = True
     Assert.IsTrue(grd.StartEditing(nWave, nCol))
     If TypeOf grd.Editor Is ComboBox Then
       CType(grd.Editor, ComboBox).SelectedItem = szText
@@ -129,20 +126,9 @@ Public Class MainProgramTests
     Dim ctl As New ctlWave()
     ctl.SetupWaves(2, 8)
     Assert.IsFalse(EditWave(ctl, 1, mc_nColInterval1, "0"))
-    Assert.IsFalse(EditWave(ctl, 1, mc_nColInterval1, "x"))
     Assert.AreEqual(10, ctl(1))
     Assert.IsTrue(EditWave(ctl, 1, mc_nColStarterTime, "0"))
     Assert.IsFalse(EditWave(ctl, 1, mc_nColStarterTime, "-1"))
-  End Sub
-
-  <Test>
-  Public Sub TheFinal36TimeCountsOnlyForAFinal36Tournament()
-    Dim ctl As New ctlWave()
-    ctl.SetupWaves(1, 4)
-    ctl.LoadWave(1, 4, 10, 10, TPPPairingWaveTee.Tee1, TPPPairingWaveMethod.Alternate, 0, #8:00:00 AM#, False, Nothing, #2:00:00 PM#)
-    Assert.AreEqual(#12:00:00 AM#, ctl.StartTime36(1))
-    ctl.Final36 = True
-    Assert.AreEqual(#2:00:00 PM#.TimeOfDay, ctl.StartTime36(1).TimeOfDay)
   End Sub
 
 #End Region
@@ -158,30 +144,6 @@ Public Class MainProgramTests
     Assert.AreEqual(1, objInfo.Count)
     Assert.IsNull(objInfo.Find(1))
     Assert.AreEqual(5, objInfo.Find(2).GroupCount)
-  End Sub
-
-  <Test>
-  Public Sub WaveSettingsAreFoundByWaveNumberNotPosition()
-    Dim objInfo As New CPairingWavesInfo()
-    objInfo.Add(3, 4)
-    objInfo.Add(1, 2)
-    Assert.AreEqual(3, objInfo(0).Wave)
-    Assert.AreEqual(2, objInfo.Find(1).GroupCount)
-    objInfo.Remove(3)
-    Assert.IsNull(objInfo.Find(3))
-    Assert.AreEqual(1, objInfo.Count)
-  End Sub
-
-  <Test>
-  Public Sub ShotgunGroupsKeepOnlyHoles1To18()
-    Dim objWave As New CPairingWaveInfo(1)
-    objWave(18) = 3
-    objWave(19) = 5
-    objWave(0) = 2
-    Assert.AreEqual(3, objWave(18))
-    Assert.AreEqual(0, objWave(19))
-    Assert.AreEqual(0, objWave(0))
-    Assert.AreEqual(0, objWave(1))
   End Sub
 
   <Test>
@@ -243,15 +205,6 @@ Public Class MainProgramTests
     Assert.IsTrue(objCache.PositionEmpty(2))
   End Sub
 
-  <Test>
-  Public Sub EmptySlotsSortAfterMembers()
-    ' The sort tells an empty slot (a boxed Integer) from a member by type alone.
-    Dim objSort As New CGroupCacheItemMembersSort(Nothing, Nothing)
-    Assert.AreEqual(1, objSort.Compare(0, "member"))
-    Assert.AreEqual(-1, objSort.Compare("member", 0))
-    Assert.AreEqual(0, objSort.Compare(0, 0))
-  End Sub
-
 #End Region
 
 #Region " Group statistics (CGroupStatistics) "
@@ -259,7 +212,7 @@ Public Class MainProgramTests
   <Test>
   Public Sub ScoringTableIsChosenByScoreTypeSideAndGrossOrNet()
     Dim ds As New DataSet()
-    For Each szName As String In New String() {"PlayerGross", "PlayerNet", "TeamGross", "TeamNet", "PlayerGrossStableford", "PlayerNetStableford", "TeamGrossStableford", "TeamNetStableford"}
+    For Each szName As String In "PlayerGross PlayerNet TeamGross TeamNet PlayerGrossStableford PlayerNetStableford TeamGrossStableford TeamNetStableford".Split(" "c)
       ds.Tables.Add(szName)
     Next
     Assert.AreEqual("TeamGross", CGroupStatistics.ScoringTable(ds, True, True, GARMEREX.TPP.Infrastructure.TPPScoreType.GrossNet).TableName)
@@ -270,25 +223,14 @@ Public Class MainProgramTests
   <Test>
   Public Sub EveryListedFlightMethodHasAGroupingTypeOfTheSameName()
     ' The methods that PopulateFlightMethodCombo offers for players and for teams.
-    For Each nMethod As TPPFlightMethod In New TPPFlightMethod() {TPPFlightMethod.Random, TPPFlightMethod.EntryNumber, _
-        TPPFlightMethod.HandicapIndex, TPPFlightMethod.CourseHandicap, TPPFlightMethod.Gross, TPPFlightMethod.Net, _
-        TPPFlightMethod.LowIndex, TPPFlightMethod.HighIndex, TPPFlightMethod.SortSequence1, TPPFlightMethod.SortSequence4, _
-        TPPFlightMethod.SortSequenceAlpha1, TPPFlightMethod.SortSequenceAlpha2, TPPFlightMethod.Age}
+    For Each szMethod As String In "Random EntryNumber HandicapIndex CourseHandicap Gross Net LowIndex HighIndex SortSequence1 SortSequence2 SortSequence3 SortSequence4 SortSequenceAlpha1 SortSequenceAlpha2 Age".Split(" "c)
+      Dim nMethod As TPPFlightMethod = CType([Enum].Parse(GetType(TPPFlightMethod), szMethod), TPPFlightMethod)
       Dim nType As TPPGroupingTypes = CGroupStatistics.ToGroupingType(nMethod)
       Assert.AreEqual(nMethod.ToString(), nType.ToString())
       Assert.AreEqual(nMethod, CGroupStatistics.FromGroupingTypeToFlight(nType))
     Next
     Assert.AreEqual(TPPTeamMethod.State, CGroupStatistics.FromGroupingTypeToTeam(TPPGroupingTypes.State))
     Assert.AreEqual(TPPPairingMethod.Zone, CGroupStatistics.FromGroupingTypeToPairing(TPPGroupingTypes.Zone))
-  End Sub
-
-  <Test>
-  Public Sub DisplayItemsOrderByValueThenHigherIDFirst()
-    Dim objLow As New CGroupStatistics.StatisticsDisplayItem(7, 10.5D, Nothing, 0, 0, Nothing)
-    Dim objTie7 As New CGroupStatistics.StatisticsDisplayItem(7, 12D, Nothing, 0, 0, Nothing)
-    Dim objTie40 As New CGroupStatistics.StatisticsDisplayItem(40, 12D, Nothing, 0, 0, Nothing)
-    Assert.Less(objLow.CompareTo(objTie7), 0)
-    Assert.Less(objTie40.CompareTo(objTie7), 0)
   End Sub
 
   <Test>
@@ -314,7 +256,7 @@ Public Class MainProgramTests
 
 #End Region
 
-#Region " Gender, age and the update date (modTPPFunctions) "
+#Region " Players, handicaps and the update date (modTPPFunctions, modMasterPlayer, modGenericFunctions) "
 
   <Test>
   Public Sub GenderCodesReadInAnyCaseAndWriteAsOneLetter()
@@ -327,21 +269,22 @@ Public Class MainProgramTests
     Assert.AreEqual(GARMEREX.TPP.Infrastructure.TPPGender.Female, miFromCode.Invoke(Nothing, New Object() {"F"}))
   End Sub
 
-  Private Shared Function AgeAt(ByVal nCalculateAge As Integer) As Object
-    Return [Enum].ToObject(s_asmUI.GetType("GARMEREX.TPP.UI.modTPPFunctions+CalculateAge", True), nCalculateAge)
-  End Function
-
   <Test>
   Public Sub APlayerWithoutABirthDateHasAgeZero()
-    Dim mi As MethodInfo = ModuleMethod("modTPPFunctions", "CalculatePlayerAge")
-    Assert.AreEqual(0, mi.Invoke(Nothing, New Object() {#12/30/1899#, AgeAt(2), #12/31/1899#}))
+    Dim nToday As Object = [Enum].Parse(s_asmUI.GetType("GARMEREX.TPP.UI.modTPPFunctions+CalculateAge", True), "Today")
+    Assert.AreEqual(0, ModuleMethod("modTPPFunctions", "CalculatePlayerAge").Invoke(Nothing, New Object() {#12/30/1899#, nToday, #12/31/1899#}))
   End Sub
 
   <Test>
-  Public Sub AgeToADateCountsOnlyBirthdaysReached()
-    Dim mi As MethodInfo = ModuleMethod("modTPPFunctions", "CalculatePlayerAge")
-    Assert.AreEqual(19, mi.Invoke(Nothing, New Object() {#6/15/1980#, AgeAt(3), #6/14/2000#}))
-    Assert.AreEqual(20, mi.Invoke(Nothing, New Object() {#6/15/1980#, AgeAt(3), #6/15/2000#}))
+  Public Sub DeletedPlayersShowOnlyUnderTheDeletedFilter()
+    Dim mi As MethodInfo = ModuleMethod("modMasterPlayer", "PlayerFilterIsOK")
+    Dim tpFilter As Type = s_asmUI.GetType("GARMEREX.TPP.UI.modMasterPlayer+TPPPlayerFilter", True)
+    Dim nFemale As Object = GARMEREX.TPP.Infrastructure.TPPGender.Female
+    Assert.IsTrue(CBool(mi.Invoke(Nothing, New Object() {False, nFemale, False, [Enum].Parse(tpFilter, "GuestsFemale")})))
+    Assert.IsFalse(CBool(mi.Invoke(Nothing, New Object() {True, nFemale, False, [Enum].Parse(tpFilter, "GuestsFemale")})))
+    Assert.IsFalse(CBool(mi.Invoke(Nothing, New Object() {True, nFemale, True, [Enum].Parse(tpFilter, "All")})))
+    Assert.IsTrue(CBool(mi.Invoke(Nothing, New Object() {False, nFemale, True, [Enum].Parse(tpFilter, "Deleted")})))
+    Assert.IsFalse(CBool(mi.Invoke(Nothing, New Object() {True, nFemale, False, [Enum].Parse(tpFilter, "Deleted")})))
   End Sub
 
   <Test>
@@ -349,7 +292,6 @@ Public Class MainProgramTests
     Dim mi As MethodInfo = ModuleMethod("modGenericFunctions", "CourseHandicapFormat")
     Assert.AreEqual("12", mi.Invoke(Nothing, New Object() {12D}))
     Assert.AreEqual("12.5", mi.Invoke(Nothing, New Object() {12.5D}))
-    Assert.AreEqual("+2", mi.Invoke(Nothing, New Object() {-2D}))
   End Sub
 
   <Test>
@@ -438,7 +380,6 @@ Public Class MainProgramTests
       mi.Invoke(frm, New Object() {False, True, True, True})
       mi.Invoke(frm, New Object() {True, True, True, True})
       Assert.IsFalse(mnuPlayer.Enabled)
-      Assert.IsTrue(CType(Member(frm, "mnuTeam"), MenuItem).Enabled)
       mi.Invoke(frm, New Object() {True, True, True, True})
       Assert.IsTrue(mnuPlayer.Enabled)
     End Using

@@ -33,14 +33,14 @@ Public Class ReportRunTests
   <SetUp>
   Public Sub StartReportEngine()
     Dim szBin As String = TestContext.CurrentContext.TestDirectory
-    While Not File.Exists(Path.Combine(szBin, "bin/RPT_TPP2004_TEMPLATE.MDB"))
-      szBin = Path.GetDirectoryName(szBin)
-    End While
+    m_szINIPath = TPPGenericFunctions.INIPath
     m_szDir = Path.Combine(Path.GetTempPath(), "ReportRun" & Guid.NewGuid().ToString("N"))
     Directory.CreateDirectory(m_szDir)
     File.WriteAllText(Path.Combine(m_szDir, "tppsettings.ini"), "[Settings]" & vbCrLf & TPPGenericFunctions.ReportDB & "=" & m_szDir & vbCrLf)
-    m_szINIPath = TPPGenericFunctions.INIPath
     TPPGenericFunctions.INIPath = m_szDir
+    While Not File.Exists(Path.Combine(szBin, "bin/RPT_TPP2004_TEMPLATE.MDB"))
+      szBin = Path.GetDirectoryName(szBin)
+    End While
 
     Dim objTournament As CTournament = CType(Activator.CreateInstance(GetType(CTournament), mc_nFlags Or BindingFlags.Instance, Nothing, New Object() {Nothing}, Nothing), CTournament)
     objTournament.Name = "Spring Member-Guest"
@@ -105,6 +105,35 @@ Public Class ReportRunTests
     Dim szPdfText As String = System.Text.Encoding.ASCII.GetString(File.ReadAllBytes(szPdf))
     Assert.IsTrue(szPdfText.StartsWith("%PDF-"))
     Assert.AreEqual(3, Regex.Matches(szPdfText, "/Type /Page\b").Count)
+    rpt.Dispose()
+  End Sub
+
+  ''' <summary>
+  ''' The posting error report (036 rptError) over a round's errors longer than a page: its column
+  ''' labels start each page again, while the error and round heading prints once at the round's start.
+  ''' </summary>
+  <Test>
+  Public Sub PostingErrorColumnLabelsStartEachPageOfALongRound()
+    Dim dt As New DataTable("Errors")
+    For Each szColumn As String In New String() {"Error", "Round", "Name", "Score", "Course", "GARMEREX"}
+      dt.Columns.Add(szColumn, GetType(String))
+    Next
+    For i As Integer = 1 To 60
+      dt.Rows.Add("Player not found", "Round 1", "Player " & i, "8" & (i Mod 10), "Oak Hills - Blue", (1000000 + i).ToString())
+    Next
+    Dim rpt As New GARMEREX.TPP.PlugIns.PostScores.rptError("Spring Open", 0, 0, 60, "TPP", New ArrayList())
+    rpt.DataSource = dt
+    rpt.Run()
+
+    Assert.AreEqual(2, rpt.Document.Pages.Count)
+    Dim szFirst As String = PageText(rpt.Document.Pages(0), Path.Combine(m_szDir, "page0.txt"))
+    Dim szSecond As String = PageText(rpt.Document.Pages(1), Path.Combine(m_szDir, "page1.txt"))
+    StringAssert.Contains("Round:", szFirst)
+    StringAssert.Contains("CR/Slope", szFirst)
+    StringAssert.DoesNotContain("Round:", szSecond)
+    StringAssert.Contains("CR/Slope", szSecond)
+    StringAssert.Contains("Player 60", szSecond)
+    Assert.Less(szSecond.IndexOf("CR/Slope"), szSecond.IndexOf("Player 60"))
     rpt.Dispose()
   End Sub
 

@@ -381,7 +381,9 @@ Public Class GARMEREXProgressPanel
 
   Friend Sub DrawScreen(ByVal objGraphics As Graphics, ByVal objBounds As Rectangle)
 
-    objGraphics.Clear(Me.Parent.BackColor)
+    ' Only the panel is cleared: Mono hands owner-drawn panels the whole status bar's Graphics,
+    ' which Clear would wipe along with the other panels' text.
+    objGraphics.FillRectangle(New SolidBrush(Me.Parent.BackColor), objBounds)
 
     Dim nDemarc As Integer
     Dim nLeft As Integer = objBounds.Left

@@ -140,17 +140,17 @@ Public Class frmLeaderboard
 
                                 Select Case objReportOptions.TeamDisplay
                                     Case TPPRealTimeHTMLTeamDisplay.TPPRealTimeHTMLShowTeamsWithoutHandicaps
-                                        szTeamA = objTeamA.TeamDisplay(CTeam.DisplayOptions.ShowTeamsWithGARMEREXIndexes, " / ")
-                                        szTeamB = objTeamB.TeamDisplay(CTeam.DisplayOptions.ShowTeamsWithGARMEREXIndexes, " / ")
+                                        szTeamA = objTeamA.TeamDisplay(CTeam.DisplayOptions.FullName, " / ")
+                                        szTeamB = objTeamB.TeamDisplay(CTeam.DisplayOptions.FullName, " / ")
                                     Case TPPRealTimeHTMLTeamDisplay.TPPRealTimeHTMLShowTeamsWithFlightedHandicaps
-                                        szTeamA = objTeamA.TeamDisplay(CTeam.DisplayOptions.ShowTeamsWithFlightedHandicaps, " / ")
-                                        szTeamB = objTeamB.TeamDisplay(CTeam.DisplayOptions.ShowTeamsWithFlightedHandicaps, " / ")
+                                        szTeamA = objTeamA.TeamDisplay(CTeam.DisplayOptions.FullName, " / ")
+                                        szTeamB = objTeamB.TeamDisplay(CTeam.DisplayOptions.FullName, " / ")
                                     Case TPPRealTimeHTMLTeamDisplay.TPPRealTimeHTMLShowTeamsWithLeagueHandicaps
-                                        szTeamA = objTeamA.TeamDisplay(CTeam.DisplayOptions.ShowTeamsWithLeagueHandicaps, " / ")
-                                        szTeamB = objTeamB.TeamDisplay(CTeam.DisplayOptions.ShowTeamsWithLeagueHandicaps, " / ")
+                                        szTeamA = objTeamA.TeamDisplay(CTeam.DisplayOptions.FullName, " / ")
+                                        szTeamB = objTeamB.TeamDisplay(CTeam.DisplayOptions.FullName, " / ")
                                     Case TPPRealTimeHTMLTeamDisplay.TPPRealTimeHTMLShowTeamsWithSystemHandicaps
-                                        szTeamA = objTeamA.TeamDisplay(CTeam.DisplayOptions.ShowTeamsWithSystemHandicaps, " / ")
-                                        szTeamB = objTeamB.TeamDisplay(CTeam.DisplayOptions.ShowTeamsWithSystemHandicaps, " / ")
+                                        szTeamA = objTeamA.TeamDisplay(CTeam.DisplayOptions.FullName, " / ")
+                                        szTeamB = objTeamB.TeamDisplay(CTeam.DisplayOptions.FullName, " / ")
                                     Case 999
                                         szTeamA = objTeamA.Name
                                         szTeamB = objTeamB.Name

@@ -113,11 +113,11 @@ Friend Class frmReassignTees
 
         objRound = GetRound()
         If Not objRound Is Nothing Then
-            ctvCourse.VisibleSide = (objRound.RoundLength = TPPRoundLengths.Front9)
+            ctvCourse.VisibleSide = (objRound.RoundLength = TPPRoundLengths.Holes9)
         Else
             Dim bFront9 As Boolean = False
             For Each objRound In m_objRounds
-                If objRound.RoundLength = TPPRoundLengths.Front9 Then
+                If objRound.RoundLength = TPPRoundLengths.Holes9 Then
                     bFront9 = True
                     Exit For
                 End If
@@ -1056,7 +1056,7 @@ Friend Class frmReassignTees
         ' both flags end up True when the tournament mixes 9 and 18 hole rounds, and
         ' SetTeeInformation then shows "Multiple Tees".
         If Not objRound Is Nothing Then
-            If objRound.RoundLength = TPPRoundLengths.Front9 Then
+            If objRound.RoundLength = TPPRoundLengths.Holes9 Then
                 nSide = ctvCourse.Side
             Else
                 nSide = TPP.Infrastructure.TPPSide.Side18
@@ -1067,7 +1067,7 @@ Friend Class frmReassignTees
             nSide = ctvCourse.Side
             For Each objRoundOne In m_objRounds
                 '   Check which kinds of rounds are in the tournament
-                If objRoundOne.RoundLength = TPPRoundLengths.Front9 Then
+                If objRoundOne.RoundLength = TPPRoundLengths.Holes9 Then
                     b9 = True
                 Else
                     b18 = True
@@ -2061,7 +2061,7 @@ Friend Class frmReassignTees
                     '   Set to new tee
                     objPlayerRound.SetCourseTee(objNewTee)
                     ' Backside18 rounds also carry a second tee, which is set to the same new tee.
-                    If objRound.RoundLength = TPPRoundLengths.Backside18 Then
+                    If objRound.RoundLength = TPPRoundLengths.Holes36 Then
                         objPlayerRound.SetCourseTee36(objNewTee)
                     End If
                 End If
@@ -2113,7 +2113,7 @@ Friend Class frmReassignTees
             If objRound Is Nothing Then
                 For Each objRound In m_objRounds
                     ' Set the side to suit a 9 hole or an 18 hole round
-                    If objRound.RoundLength = TPPRoundLengths.Front9 Then
+                    If objRound.RoundLength = TPPRoundLengths.Holes9 Then
                         If nSide = TPP.Infrastructure.TPPSide.Side18 Then
                             nSide = TPP.Infrastructure.TPPSide.Front
                         End If

@@ -95,7 +95,7 @@ Public Class frmTPlayerHIUpdateInquiry
         ' golfers between lists.
         If intTotalGolfers > 0 Then
             Me.gsPlayer.Available.Add(pdaySelection, False)
-            Me.gsPlayer.Columns.Sort(GARMEREXSelectionSortFlags.Alphabetically, GARMEREXGridColumns.Name)
+            Me.gsPlayer.Columns.Sort(GARMEREXSelectionSortFlags.Ascending, GARMEREXGridColumns.Name)
         End If
 
         'Setup combobox.

@@ -245,6 +245,7 @@ Public Enum TPPRoundTypes
     <System.ComponentModel.Description("Team Group Stage")> [GroupStageTeam] = 14
     <System.ComponentModel.Description("Criteria")> [Criteria] = 15
     <System.ComponentModel.Description("Scramble")> [Scramble] = 16
+    <System.ComponentModel.Description("Advance")> [Advance] = 17
 End Enum
 
 ''' <summary>

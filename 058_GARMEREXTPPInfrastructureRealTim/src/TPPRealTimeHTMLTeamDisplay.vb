@@ -15,5 +15,10 @@ Public Enum TPPRealTimeHTMLTeamDisplay
     <ComponentModel.Description("Name (Last, First Initial)")> LastNameFirstInitial = TPPRealTimeHTMLPlayerName.LastNameFirstInitial
     <ComponentModel.Description("Last Name Only")> LastNameOnly = TPPRealTimeHTMLPlayerName.LastNameOnly
     <ComponentModel.Description("Name (First, Last)")> ReverseName = TPPRealTimeHTMLPlayerName.ReverseName
+    ' Team displays saved by earlier versions, still read from their settings.
+    TPPRealTimeHTMLShowTeamsWithoutHandicaps = 100
+    TPPRealTimeHTMLShowTeamsWithFlightedHandicaps = 101
+    TPPRealTimeHTMLShowTeamsWithLeagueHandicaps = 102
+    TPPRealTimeHTMLShowTeamsWithSystemHandicaps = 103
 End Enum
 #End Region ' TPPRealTimeHTMLTeamDisplay Enumerations
