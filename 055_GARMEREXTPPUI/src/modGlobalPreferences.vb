@@ -179,7 +179,7 @@ Friend Module modGlobalPreferences
                                 .Checked = Convert.ToBoolean(objPref.ValueInteger)
                             End With
 
-                        Case "GHINTEXTBOX"
+                        Case "GARMEREXTEXTBOX"
                             With DirectCast(ctlTest, GARMEREXTextbox)
                                 .Text = objPref.ValueString
                             End With
@@ -199,7 +199,7 @@ Friend Module modGlobalPreferences
                                 ' preferences and failed sets are avoided.
                             End Try
 
-                        Case "GHINTEXTBOXNUMERIC"
+                        Case "GARMEREXTEXTBOXNUMERIC"
                             With DirectCast(ctlTest, GARMEREXTextboxNumeric)
                                 If .AllowDecimal Then
                                     .Text = objPref.ValueDecimal.ToString
@@ -210,7 +210,7 @@ Friend Module modGlobalPreferences
                                 End If
                             End With
 
-                        Case "GHINCOMBOBOX", "CTLCOMBOBOXROUND"
+                        Case "GARMEREXCOMBOBOX", "CTLCOMBOBOXROUND"
                             ' A combo hosted inside a ctlComboboxRound is left alone, and only the
                             ' outer control gets a value. The cast below needs ctlComboboxRound to
                             ' be a GARMEREXComboBox.
@@ -220,14 +220,14 @@ Friend Module modGlobalPreferences
                                 End With
                             End If
 
-                        Case "GHINCOLORCOMBOBOX"
+                        Case "GARMEREXCOLORCOMBOBOX"
                             Dim objColor As Color = GARMEREX.Infrastructure.Utilities.Drawing.ToColor(objPref.ValueInteger)
 
                             With DirectCast(ctlTest, GARMEREXColorComboBox)
                                 .Value = objColor
                             End With
 
-                        Case "GHINLISTBOX"
+                        Case "GARMEREXLISTBOX"
                             ' List boxes inside a ReportSelectionRound are skipped here. The round
                             ' control restores its own selection through InClause below.
                             If ctlTest.Parent.GetType IsNot GetType(ReportSelectionRound) Then
@@ -290,7 +290,7 @@ Friend Module modGlobalPreferences
                                 End Select
                             End With
 
-                        Case "GHINSELECTION"
+                        Case "GARMEREXSELECTION"
                             With DirectCast(ctlTest, GARMEREXSelection)
                                 Dim szValue As String
                                 Dim dblValue As Double
@@ -428,12 +428,12 @@ Friend Module modGlobalPreferences
                         End If
                     End With
 
-                Case "GHINTEXTBOX"
+                Case "GARMEREXTEXTBOX"
                     With DirectCast(ctlTest, GARMEREXTextbox)
                         szValue = .Text
                     End With
 
-                Case "GHINTEXTBOXNUMERIC"
+                Case "GARMEREXTEXTBOXNUMERIC"
                     With DirectCast(ctlTest, GARMEREXTextboxNumeric)
                         If .Text Is Nothing OrElse .Text.Length = 0 Then
                             nValueDecimal = 0
@@ -444,19 +444,19 @@ Friend Module modGlobalPreferences
                         End If
                     End With
 
-                Case "GHINCOMBOBOX", "CTLCOMBOBOXROUND"
+                Case "GARMEREXCOMBOBOX", "CTLCOMBOBOXROUND"
                     With DirectCast(ctlTest, GARMEREXComboBox)
                         ' Inner combos of a ctlComboboxRound are saved here too, although load
                         ' skips them.
                         szValue = .Value
                     End With
 
-                Case "GHINCOLORCOMBOBOX"
+                Case "GARMEREXCOLORCOMBOBOX"
                     With DirectCast(ctlTest, GARMEREXColorComboBox)
                         nValueInteger = GARMEREX.Infrastructure.Utilities.Drawing.FromColor(.Value)
                     End With
 
-                Case "GHINLISTBOX"
+                Case "GARMEREXLISTBOX"
                     With DirectCast(ctlTest, GARMEREXListBox)
                         ' If single select set value
                         If .SelectionMode = SelectionMode.One Then
@@ -504,7 +504,7 @@ Friend Module modGlobalPreferences
                         End Select
                     End With
 
-                Case "GHINSELECTION"
+                Case "GARMEREXSELECTION"
                     With DirectCast(ctlTest, GARMEREXSelection)
                         szValue = .Selected.InClause
                     End With
