@@ -93,14 +93,14 @@ Module modTPPMerchandise
         Return objRtn
     End Function
     ''' <summary>
-    ''' Lists every TPPTieBreakMethod except next playoff round and enter manually, then selects the
-    ''' first.
+    ''' Lists every tie-break method that post-processing (042) takes except next playoff round and
+    ''' enter manually, which are named by 010's enum, then selects the first.
     ''' </summary>
     Public Sub PopulateTieBreakMethod(ByVal cbo As GARMEREX.Infrastructure.Controls.GARMEREXComboBox)
         With cbo
             .LoadFromEnum(GetType(GARMEREX.TPP.Scoring.PostProcess.TPPTieBreakMethod), True)
-            .RemoveItem(GARMEREX.TPP.Scoring.PostProcess.TPPTieBreakMethod._NextPlayoffRound.ToString)
-            .RemoveItem(GARMEREX.TPP.Scoring.PostProcess.TPPTieBreakMethod._EnterManually.ToString)
+            .RemoveItem(GARMEREX.TPP.Infrastructure.TPPTieBreakMethod._NextPlayoffRound.ToString)
+            .RemoveItem(GARMEREX.TPP.Infrastructure.TPPTieBreakMethod._EnterManually.ToString)
             .SelectedIndex = 0
 
         End With

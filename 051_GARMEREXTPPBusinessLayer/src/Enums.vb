@@ -246,6 +246,7 @@ Public Enum TPPRoundTypes
     <System.ComponentModel.Description("Criteria")> [Criteria] = 15
     <System.ComponentModel.Description("Scramble")> [Scramble] = 16
     <System.ComponentModel.Description("Advance")> [Advance] = 17
+    <System.ComponentModel.Description("Final")> [Final] = 18
 End Enum
 
 ''' <summary>
