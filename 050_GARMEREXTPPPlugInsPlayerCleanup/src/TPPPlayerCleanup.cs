@@ -39,7 +39,7 @@ namespace GARMEREX.TPP.PlugIns.PlayerCleanup
         public void Initialize(ITPPHost objHost)
         {
             m_objHost = objHost;
-            m_objMenuRoot = m_objHost.FindMenu(TPPHostMenu.ToolsMenu);
+            m_objMenuRoot = m_objHost.FindMenu(TPPHostMenu.OtherPlugins);
             // In Windows Forms a "-" caption makes a separator line rather than a clickable entry.
             m_objMenuSep = m_objMenuRoot.MenuItems.Add("-");
             m_objMenuItem = m_objMenuRoot.MenuItems.Add("Player Cleanup", new EventHandler(this.MenuItem_Click));
