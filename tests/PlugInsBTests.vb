@@ -4,7 +4,7 @@ Imports NUnit.Framework
 Imports GARMEREX.TPP.Infrastructure.PlugIn
 
 ''' <summary>
-''' Rules of the plug-ins 028 (email players), 032 (player ages), 036 (post scores) and 044 (Chelsea)
+''' Rules of the plug-ins 028 (email players), 032 (player ages), 036 (post scores), 044 (Chelsea), 050 (player cleanup) and 057 (real time)
 ''' that need no window or database: where each puts its menu items through
 ''' the host, what Close takes away again, when the items are enabled, and the posting error report.
 ''' </summary>
@@ -185,6 +185,28 @@ Public Class PlugInsBTests
     Assert.AreEqual("Import From Chelsea|Export to Chelsea", Captions(objMenu.MenuItems(0)))
     objPlugIn.Close()
     Assert.AreEqual("", Captions(objMenu))
+  End Sub
+
+  <Test>
+  Public Sub PlayerCleanupCloseRemovesItsItemAndSeparator()
+    Dim objHost As New CTestHost()
+    Dim objPlugIn As New GARMEREX.TPP.PlugIns.PlayerCleanup.TPPPlayerCleanup()
+
+    objPlugIn.Initialize(objHost)
+    Dim objMenu As MenuItem = objHost.PlugInMenu
+    Assert.AreEqual("-|Player Cleanup", Captions(objMenu))
+    Assert.IsTrue(objPlugIn.Close())
+    Assert.AreEqual("", Captions(objMenu))
+  End Sub
+
+  <Test>
+  Public Sub RealTimeMenuStandsBeforeTheHostMenuUntilATournamentOpens()
+    Dim objHost As New CTestHost()
+    Dim objPlugIn As New GARMEREX.TPP.PlugIns.RealTime.TPPRealTime()
+
+    objPlugIn.Initialize(objHost)
+    Assert.AreEqual("Real Time|Host", Captions(objHost.PlugInMenu.Parent))
+    Assert.IsFalse(objHost.MainMenu(0).Enabled)
   End Sub
 
 End Class

@@ -146,7 +146,7 @@ Public Sub RunReports()
     Dim szReportPath As String = m_objParams.ReportPath(False)
 
     'Get some report information
-    Dim objStrokePlayReport As TPPRealTimeReportInfo = m_objParams.ReportSetup(TPPRealTimeReportList.StrokePlayAndPlaces, False)
+    Dim objStrokePlayReport As TPPRealTimeReportInfo = m_objParams.ReportSetup(TPPRealTimeReportList.TPPRealTime, False)
 
     Dim bStroke As Boolean
     Dim bMatch As Boolean
@@ -166,7 +166,7 @@ Public Sub RunReports()
             If bStroke AndAlso bMatch Then Exit For
         Next
 
-        ' The stylesheet file name comes from the StrokePlayAndPlaces setup. Every page header
+        ' The stylesheet file name comes from the TPPRealTime setup. Every page header
         ' links that same name, but the file is written only when that setup's Include is not
         ' None.
         If bStroke OrElse bMatch Then Call BuildStyleSheet(objStrokePlayReport)
@@ -191,7 +191,7 @@ Private Sub BuildStyleSheet(ByVal objStylesheet As TPPRealTimeReportInfo)
     Dim objWriter As StreamWriter
     Dim szPath As String
 
-    If objStylesheet.Include <> TPPRealTimeHTMLInclude.None Then
+    If objStylesheet.Include <> TPPRealTimeHTMLInclude.No Then
         szPath = Path.Combine(m_objParams.ReportPath(False), objStylesheet.Filename)
 
         objWriter = New StreamWriter(szPath, False)
@@ -215,7 +215,7 @@ Private Sub BuildStyleSheet(ByRef objWriter As StreamWriter)
         .WriteLine("<!--")
 
         'Set the colors for the regular rows
-        objColors = m_objParams.ReportSectionColors(TPPRealTimeColorSection.Even, False)
+        objColors = m_objParams.ReportSectionColors(TPPRealTimeColorSection.EvenRow, False)
         ' Lines that pass format arguments double their braces so WriteLine writes them
         ' literally. The fixed rules further down pass no arguments, are not formatted, and
         ' use single braces. The OR classes take the Even section colors and the ER classes
@@ -226,18 +226,18 @@ Private Sub BuildStyleSheet(ByRef objWriter As StreamWriter)
         .WriteLine(" .OROP {{ color: {0}; background-color: {1}; text-align: center}}", ColorTranslator.ToHtml(objColors.ForeColor), ColorTranslator.ToHtml(objColors.BackColor))
 
         'Color for alternate rows
-        objColors = m_objParams.ReportSectionColors(TPPRealTimeColorSection.Odd, False)
+        objColors = m_objParams.ReportSectionColors(TPPRealTimeColorSection.OddRow, False)
         .WriteLine(" .ER {{ color: {0}; background-color: {1}; text-align: center}}", ColorTranslator.ToHtml(objColors.ForeColor), ColorTranslator.ToHtml(objColors.BackColor))
         .WriteLine(" .ERUP {{ color: red; background-color: {0}; text-align: center}}", ColorTranslator.ToHtml(objColors.BackColor))
         .WriteLine(" .EREP {{ color: {0}; background-color: {1}; text-align: center}}", ColorTranslator.ToHtml(objColors.ForeColor), ColorTranslator.ToHtml(objColors.BackColor))
         .WriteLine(" .EROP {{ color: {0}; background-color: {1}; text-align: center}}", ColorTranslator.ToHtml(objColors.ForeColor), ColorTranslator.ToHtml(objColors.BackColor))
 
         'Color for table headers
-        objColors = m_objParams.ReportSectionColors(TPPRealTimeColorSection.Heading, False)
+        objColors = m_objParams.ReportSectionColors(TPPRealTimeColorSection.HeaderRow, False)
         .WriteLine(" .HR {{ color: {0}; background-color: {1}; text-align: center}}", ColorTranslator.ToHtml(objColors.ForeColor), ColorTranslator.ToHtml(objColors.BackColor))
 
         'Color for titles and page background
-        objColors = m_objParams.ReportSectionColors(TPPRealTimeColorSection.Titles, False)
+        objColors = m_objParams.ReportSectionColors(TPPRealTimeColorSection.TitleRow, False)
         ' The Titles section supplies the heading text color and the page background.
         .WriteLine(" .Title {{  color: {0}; font-size: 24px; text-align: center; font-family: Arial, Helvetica, sans-serif}}", ColorTranslator.ToHtml(objColors.ForeColor))
         .WriteLine(" .ST {{  color: {0}; font-size: 16px; text-align: center; font-family: Arial, Helvetica, sans-serif}}", ColorTranslator.ToHtml(objColors.ForeColor))
@@ -323,7 +323,7 @@ Private Sub BuildHTMLHeader(ByRef objWriter As StreamWriter, _
         'Add comment with creation date/time
         .WriteLine("<!-- on {0} {1} -->", Now.ToShortDateString(), Now.ToShortTimeString.ToLower)
         .WriteLine("<head>")
-        ' At every call site objReportCSS is the StrokePlayAndPlaces setup, so all pages link
+        ' At every call site objReportCSS is the TPPRealTime setup, so all pages link
         ' one shared stylesheet. Its class names must match the mc_szClass constants.
         .WriteLine("<link href=""{0}"" type=""text/css"" rel=""stylesheet"">", objReportCSS.Filename)
 
@@ -636,14 +636,14 @@ Public Sub BuildStrokePlayReport(Optional ByVal nTop As Integer = mc_nStrokeTop)
     Dim objTeamStrokePlaySubtotal As TPPRealTimeReportInfo
 
     With m_objParams
-        objStrokePlayReport = .ReportSetup(TPPRealTimeReportList.StrokePlayTop, False)
-        objStrokePlaySubtotal = .ReportSetup(TPPRealTimeReportList.StrokePlayOnTheCourse, False)
-        objStrokePlayAlpha = .ReportSetup(TPPRealTimeReportList.StrokePlayAlpha, False)
-        objReportCSS = .ReportSetup(TPPRealTimeReportList.StrokePlayAndPlaces, False)
-        objTeamStrokePlayReport = .ReportSetup(TPPRealTimeReportList.StrokePlayTopTeams, False)
-        objTeamStrokePlaySubtotal = .ReportSetup(TPPRealTimeReportList.StrokePlaySubtotalTeams, False)
-        objTeamStrokePlayAlpha = .ReportSetup(TPPRealTimeReportList.StrokePlayAlphaTeams, False)
-        objStrokePlayPlaces = .ReportSetup(TPPRealTimeReportList.StrokePlayXML, False)
+        objStrokePlayReport = .ReportSetup(TPPRealTimeReportList.Stroke, False)
+        objStrokePlaySubtotal = .ReportSetup(TPPRealTimeReportList.StrokeCompleted, False)
+        objStrokePlayAlpha = .ReportSetup(TPPRealTimeReportList.StrokeAlpha, False)
+        objReportCSS = .ReportSetup(TPPRealTimeReportList.TPPRealTime, False)
+        objTeamStrokePlayReport = .ReportSetup(TPPRealTimeReportList.StrokeTeam, False)
+        objTeamStrokePlaySubtotal = .ReportSetup(TPPRealTimeReportList.StrokeCompletedTeam, False)
+        objTeamStrokePlayAlpha = .ReportSetup(TPPRealTimeReportList.StrokeAlphaTeam, False)
+        objStrokePlayPlaces = .ReportSetup(TPPRealTimeReportList.TPPClubhouseStrokeData, False)
     End With
 
     Dim objCalculation As New CRealTimeCalculation(m_objTPP)
@@ -653,10 +653,10 @@ Public Sub BuildStrokePlayReport(Optional ByVal nTop As Integer = mc_nStrokeTop)
 
     ' Team results are calculated only when a team page or the XML is enabled.
     If bCalculateTeamsOnly Then
-        If objTeamStrokePlayReport.Include <> TPPRealTimeHTMLInclude.None OrElse _
-                objTeamStrokePlaySubtotal.Include <> TPPRealTimeHTMLInclude.None OrElse _
-                objTeamStrokePlayAlpha.Include <> TPPRealTimeHTMLInclude.None OrElse _
-                objStrokePlayPlaces.Include <> TPPRealTimeHTMLInclude.None Then
+        If objTeamStrokePlayReport.Include <> TPPRealTimeHTMLInclude.No OrElse _
+                objTeamStrokePlaySubtotal.Include <> TPPRealTimeHTMLInclude.No OrElse _
+                objTeamStrokePlayAlpha.Include <> TPPRealTimeHTMLInclude.No OrElse _
+                objStrokePlayPlaces.Include <> TPPRealTimeHTMLInclude.No Then
 
             objTeamStoredResult = objCalculation.CalculateStrokePlayResults(True)
             bMultipleCourseTeamsUsed = objTeamStoredResult.MultipleCoursesUsed
@@ -665,10 +665,10 @@ Public Sub BuildStrokePlayReport(Optional ByVal nTop As Integer = mc_nStrokeTop)
 
 
     'Only calculate stroke play results if we want something that uses them
-    If objStrokePlayReport.Include <> TPPRealTimeHTMLInclude.None OrElse _
-            objStrokePlaySubtotal.Include <> TPPRealTimeHTMLInclude.None OrElse _
-            objStrokePlayAlpha.Include <> TPPRealTimeHTMLInclude.None OrElse _
-            objStrokePlayPlaces.Include <> TPPRealTimeHTMLInclude.None Then
+    If objStrokePlayReport.Include <> TPPRealTimeHTMLInclude.No OrElse _
+            objStrokePlaySubtotal.Include <> TPPRealTimeHTMLInclude.No OrElse _
+            objStrokePlayAlpha.Include <> TPPRealTimeHTMLInclude.No OrElse _
+            objStrokePlayPlaces.Include <> TPPRealTimeHTMLInclude.No Then
         ' Player results are calculated only when one of these reports is enabled. The steps
         ' below that read objStoredResults without a check run under the same conditions.
         objStoredResults = objCalculation.CalculateStrokePlayResults(False)
@@ -715,24 +715,24 @@ Public Sub BuildStrokePlayReport(Optional ByVal nTop As Integer = mc_nStrokeTop)
         Select Case objOptions.Scorecards
             Case TPPRealTimeHTMLScorecards.None
                 nPiecesMax = 0
-            Case TPPRealTimeHTMLScorecards.StrokeOnly
+            Case TPPRealTimeHTMLScorecards.Players
                 nPiecesMax = 1
-            Case TPPRealTimeHTMLScorecards.StrokeTeams
+            Case TPPRealTimeHTMLScorecards.Teams
                 If bCalculateTeamsOnly Then nPiecesMax = 1
-            Case TPPRealTimeHTMLScorecards.stroke_stroketeam
+            Case TPPRealTimeHTMLScorecards.Both
                 nPiecesMax = 1
                 If bCalculateTeamsOnly Then nPiecesMax += 1
         End Select
 
-        If objStrokePlayReport.Include <> TPPRealTimeHTMLInclude.None Then nPieces += 2
-        If objStrokePlayAlpha.Include <> TPPRealTimeHTMLInclude.None Then nPieces += 1
-        If objStrokePlaySubtotal.Include <> TPPRealTimeHTMLInclude.None Then nPieces += 1
-        If objStrokePlayPlaces.Include <> TPPRealTimeHTMLInclude.None Then nPieces += 1
+        If objStrokePlayReport.Include <> TPPRealTimeHTMLInclude.No Then nPieces += 2
+        If objStrokePlayAlpha.Include <> TPPRealTimeHTMLInclude.No Then nPieces += 1
+        If objStrokePlaySubtotal.Include <> TPPRealTimeHTMLInclude.No Then nPieces += 1
+        If objStrokePlayPlaces.Include <> TPPRealTimeHTMLInclude.No Then nPieces += 1
 
         If bCalculateTeamsOnly Then
-            If objTeamStrokePlayReport.Include <> TPPRealTimeHTMLInclude.None Then nPieces += 2
-            If objTeamStrokePlayAlpha.Include <> TPPRealTimeHTMLInclude.None Then nPieces += 1
-            If objTeamStrokePlaySubtotal.Include <> TPPRealTimeHTMLInclude.None Then nPieces += 1
+            If objTeamStrokePlayReport.Include <> TPPRealTimeHTMLInclude.No Then nPieces += 2
+            If objTeamStrokePlayAlpha.Include <> TPPRealTimeHTMLInclude.No Then nPieces += 1
+            If objTeamStrokePlaySubtotal.Include <> TPPRealTimeHTMLInclude.No Then nPieces += 1
         End If
 
         nProgressMax = 100 - nPiecesMax * mc_nProgressStrokeCard
@@ -755,7 +755,7 @@ Public Sub BuildStrokePlayReport(Optional ByVal nTop As Integer = mc_nStrokeTop)
         If m_objTPP.Parameters.FlightGroupID > 0 Then objFlightGroup = m_objTPP.Tournament.FlightGroups.Find(m_objTPP.Parameters.FlightGroupID)
 
         'Produce the XML dataset
-        If objStrokePlayPlaces.Include <> TPPRealTimeHTMLInclude.None Then
+        If objStrokePlayPlaces.Include <> TPPRealTimeHTMLInclude.No Then
             ' The player results are always calculated when this report is enabled. The team
             ' tables are added when a team group is set.
             Dim objDataSet As DataSet
@@ -810,7 +810,7 @@ Public Sub BuildStrokePlayReport(Optional ByVal nTop As Integer = mc_nStrokeTop)
         'Build the team scorecards
         If bCalculateTeamsOnly Then
             Select Case objOptions.Scorecards
-                Case TPPRealTimeHTMLScorecards.StrokeTeams, TPPRealTimeHTMLScorecards.stroke_stroketeam
+                Case TPPRealTimeHTMLScorecards.Teams, TPPRealTimeHTMLScorecards.Both
                     Call HTMLProduceStrokePlayHBH(True, objReportCSS, objTeamStoredResult, objRoundMax, objIncludeInfo, objOptions, bPlaySuspended, szPlaySuspended, szStrokePath, m_objTPP.Tournament.Name)
                     nProgressMarker += mc_nProgressStrokeCard
                     SetProgressBar(mc_szProgressStroke, CInt(nProgressMarker))
@@ -818,7 +818,7 @@ Public Sub BuildStrokePlayReport(Optional ByVal nTop As Integer = mc_nStrokeTop)
         End If
 
         'Team listing by rank with the projected cut
-        If bCalculateTeamsOnly AndAlso objTeamStrokePlayReport.Include <> TPPRealTimeHTMLInclude.None Then
+        If bCalculateTeamsOnly AndAlso objTeamStrokePlayReport.Include <> TPPRealTimeHTMLInclude.No Then
 
             'Sort the array list
             objSort.Sort = CRealTimeStrokeResultsSort.SortMethod.Rank
@@ -843,7 +843,7 @@ Public Sub BuildStrokePlayReport(Optional ByVal nTop As Integer = mc_nStrokeTop)
         End If
 
         'Create the alphabetical team listing
-        If bCalculateTeamsOnly AndAlso objTeamStrokePlayAlpha.Include <> TPPRealTimeHTMLInclude.None Then
+        If bCalculateTeamsOnly AndAlso objTeamStrokePlayAlpha.Include <> TPPRealTimeHTMLInclude.No Then
 
             'Sort the array list
             objSort.Sort = CRealTimeStrokeResultsSort.SortMethod.AlphaNoFlight
@@ -869,7 +869,7 @@ Public Sub BuildStrokePlayReport(Optional ByVal nTop As Integer = mc_nStrokeTop)
         End If
 
         'Create the on the course team listing
-        If bCalculateTeamsOnly AndAlso objTeamStrokePlaySubtotal.Include <> TPPRealTimeHTMLInclude.None Then
+        If bCalculateTeamsOnly AndAlso objTeamStrokePlaySubtotal.Include <> TPPRealTimeHTMLInclude.No Then
 
             'Sort the array list
             objSort.Sort = CRealTimeStrokeResultsSort.SortMethod.Rank
@@ -895,7 +895,7 @@ Public Sub BuildStrokePlayReport(Optional ByVal nTop As Integer = mc_nStrokeTop)
         End If
 
         'build Team leaderboard
-        If bCalculateTeamsOnly AndAlso objTeamStrokePlayReport.Include <> TPPRealTimeHTMLInclude.None Then
+        If bCalculateTeamsOnly AndAlso objTeamStrokePlayReport.Include <> TPPRealTimeHTMLInclude.No Then
 
             'Create the filename
             objTeamStrokePlayReport.Filename = String.Format("{0}{1}{2}", Path.GetFileNameWithoutExtension(objTeamStrokePlayReport.Filename), nTop, Path.GetExtension(objTeamStrokePlayReport.Filename))
@@ -933,7 +933,7 @@ Public Sub BuildStrokePlayReport(Optional ByVal nTop As Integer = mc_nStrokeTop)
         Select Case objOptions.Scorecards
             ' Player cards advance the progress bar even when no player results exist, using
             ' up their reserved share.
-            Case TPPRealTimeHTMLScorecards.StrokeOnly, TPPRealTimeHTMLScorecards.stroke_stroketeam
+            Case TPPRealTimeHTMLScorecards.Players, TPPRealTimeHTMLScorecards.Both
                 If Not objStoredResults Is Nothing Then
                     'Actually build the HBH Scorecard
                     Call HTMLProduceStrokePlayHBH(False, objReportCSS, objStoredResults, objRoundMax, objIncludeInfo, objOptions, bPlaySuspended, szPlaySuspended, szStrokePath, m_objTPP.Tournament.Name)
@@ -944,7 +944,7 @@ Public Sub BuildStrokePlayReport(Optional ByVal nTop As Integer = mc_nStrokeTop)
 
 
         'Build listing by rank
-        If objStrokePlayReport.Include <> TPPRealTimeHTMLInclude.None Then
+        If objStrokePlayReport.Include <> TPPRealTimeHTMLInclude.No Then
 
             'Sort the array list
             objSort.Sort = CRealTimeStrokeResultsSort.SortMethod.Rank
@@ -965,7 +965,7 @@ Public Sub BuildStrokePlayReport(Optional ByVal nTop As Integer = mc_nStrokeTop)
         End If
 
         'Build alphabetical listing
-        If objStrokePlayAlpha.Include <> TPPRealTimeHTMLInclude.None Then
+        If objStrokePlayAlpha.Include <> TPPRealTimeHTMLInclude.No Then
 
             'Sort the array list
             objSort.Sort = CRealTimeStrokeResultsSort.SortMethod.AlphaNoFlight
@@ -986,7 +986,7 @@ Public Sub BuildStrokePlayReport(Optional ByVal nTop As Integer = mc_nStrokeTop)
         End If
 
         'Build on the course listing
-        If objStrokePlaySubtotal.Include <> TPPRealTimeHTMLInclude.None Then
+        If objStrokePlaySubtotal.Include <> TPPRealTimeHTMLInclude.No Then
 
             'Sort the array list
             objSort.Sort = CRealTimeStrokeResultsSort.SortMethod.OnCourseRank
@@ -1005,7 +1005,7 @@ Public Sub BuildStrokePlayReport(Optional ByVal nTop As Integer = mc_nStrokeTop)
         End If
 
         'build leaderboard release
-        If objStrokePlayReport.Include <> TPPRealTimeHTMLInclude.None Then
+        If objStrokePlayReport.Include <> TPPRealTimeHTMLInclude.No Then
 
             'Create the filename
             objStrokePlayReport.Filename = String.Format("{0}{1}{2}", Path.GetFileNameWithoutExtension(objStrokePlayReport.Filename), nTop, Path.GetExtension(objStrokePlayReport.Filename))
@@ -1278,11 +1278,11 @@ Private Sub HTMLProduceStrokePlayListingLine(ByVal objWriter As StreamWriter, _
     Select Case objOptions.Scorecards
         Case TPPRealTimeHTMLScorecards.None
             bLinkScoreCard = False
-        Case TPPRealTimeHTMLScorecards.StrokeOnly
+        Case TPPRealTimeHTMLScorecards.Players
             bLinkScoreCard = Not bTeams
-        Case TPPRealTimeHTMLScorecards.StrokeTeams
+        Case TPPRealTimeHTMLScorecards.Teams
             bLinkScoreCard = bTeams
-        Case TPPRealTimeHTMLScorecards.stroke_stroketeam
+        Case TPPRealTimeHTMLScorecards.Both
             bLinkScoreCard = True
     End Select
 
@@ -1667,11 +1667,11 @@ End Sub
 ''' tree report ID and a match group set.
 ''' </summary>
 Public Sub BuildMatchPlayTree()
-    Dim objMatchPlayTreeSetup As TPPRealTimeReportInfo = m_objParams.ReportSetup(TPPRealTimeReportList.MatchPlayTree, False)
-    Dim objMatchPlayReportSetup As TPPRealTimeReportInfo = m_objParams.ReportSetup(TPPRealTimeReportList.StrokePlayAndPlaces, False)
+    Dim objMatchPlayTreeSetup As TPPRealTimeReportInfo = m_objParams.ReportSetup(TPPRealTimeReportList.ReverseTree, False)
+    Dim objMatchPlayReportSetup As TPPRealTimeReportInfo = m_objParams.ReportSetup(TPPRealTimeReportList.TPPRealTime, False)
 
     'Only run the tree if it is requested
-    If objMatchPlayTreeSetup.Include = TPPRealTimeHTMLInclude.None Then Exit Sub
+    If objMatchPlayTreeSetup.Include = TPPRealTimeHTMLInclude.No Then Exit Sub
 
     Dim objOptions As TPPRealTimeReportOptions = m_objParams.ReportOptions(False)
     Dim nMatchID As Integer = m_objParams.MatchGroupID
@@ -1796,16 +1796,16 @@ Public Sub BuildMatchPlayListing()
     nMatchID = m_objParams.MatchGroupID
 
     'Get Reports Setups
-    objMatchPlayersReportsSetup = m_objParams.ReportSetup(TPPRealTimeReportList.MatchPlayMatches, False)
-    objMatchPlayReportSetup = m_objParams.ReportSetup(TPPRealTimeReportList.StrokePlayAndPlaces, False)
-    objHTMLExportInfo = m_objParams.ReportSetup(TPPRealTimeReportList.MatchPlayBracket, False)
+    objMatchPlayersReportsSetup = m_objParams.ReportSetup(TPPRealTimeReportList.Match, False)
+    objMatchPlayReportSetup = m_objParams.ReportSetup(TPPRealTimeReportList.TPPRealTime, False)
+    objHTMLExportInfo = m_objParams.ReportSetup(TPPRealTimeReportList.TPPClubhouseMatchData, False)
 
     objMatchGroups = m_objTPP.Tournament.MatchGroups
     objMatchGroup = objMatchGroups.Find(nMatchID)
 
     SetProgressBar(mc_szProgressMatch, 5)
 
-    If objHTMLExportInfo.Include <> TPPRealTimeHTMLInclude.None OrElse objMatchPlayersReportsSetup.Include <> TPPRealTimeHTMLInclude.None Then
+    If objHTMLExportInfo.Include <> TPPRealTimeHTMLInclude.No OrElse objMatchPlayersReportsSetup.Include <> TPPRealTimeHTMLInclude.No Then
         If Not objMatchGroup Is Nothing Then
             Dim dsTPP As DataSet = Nothing
             Dim dtMatch As DataTable = Nothing
@@ -1860,7 +1860,7 @@ Public Sub BuildMatchPlayListing()
             Next
 
             'Export XML if necessary
-            If objHTMLExportInfo.Include <> TPPRealTimeHTMLInclude.None Then
+            If objHTMLExportInfo.Include <> TPPRealTimeHTMLInclude.No Then
                 'Create Dataset
                 dsTPP = New DataSet("TPPClubhouse")
 
@@ -1914,7 +1914,7 @@ Public Sub BuildMatchPlayListing()
 
                     objTournamentPlayerRounds = objRound.PlayerRounds
 
-                    If objHTMLExportInfo.Include <> TPPRealTimeHTMLInclude.None Then
+                    If objHTMLExportInfo.Include <> TPPRealTimeHTMLInclude.No Then
                         'Round Information
                         objRow = dtMatchRound.NewRow
                         objRow("Round") = objMatchGroupRound.Round
@@ -1926,7 +1926,7 @@ Public Sub BuildMatchPlayListing()
                     End If
 
                     'Produce the actual match play table
-                    If objMatchPlayersReportsSetup.Include <> TPPRealTimeHTMLInclude.None Then
+                    If objMatchPlayersReportsSetup.Include <> TPPRealTimeHTMLInclude.No Then
                         szFileName = objMatchPlayersReportsSetup.Filename
                         ' The round number goes before the extension, so "Matches.html" for
                         ' round 2 becomes "Matches2.html".
@@ -1941,7 +1941,7 @@ Public Sub BuildMatchPlayListing()
 
             ' The data set is written once, after all rounds, with its schema, so the
             ' relations and column types travel with the data.
-            If objHTMLExportInfo.Include <> TPPRealTimeHTMLInclude.None Then dsTPP.WriteXml(Path.Combine(szMatchPath, objHTMLExportInfo.Filename), XmlWriteMode.WriteSchema)
+            If objHTMLExportInfo.Include <> TPPRealTimeHTMLInclude.No Then dsTPP.WriteXml(Path.Combine(szMatchPath, objHTMLExportInfo.Filename), XmlWriteMode.WriteSchema)
 
         End If
     End If
@@ -3231,15 +3231,15 @@ Private Sub HTMLAddDisplayColumn(ByRef objWriter As StreamWriter, ByVal objRepor
             .Write(">")
 
             Select Case nDetailType
-                Case TPPRealTimeHTMLPlayerDetail.City
+                Case TPPRealTimeHTMLPlayerDetail.AddressCity
                     .Write("<u>City</u>")
-                Case TPPRealTimeHTMLPlayerDetail.CityState
+                Case TPPRealTimeHTMLPlayerDetail.AddressCityState
                     .Write("<u>City/State</u>")
-                Case TPPRealTimeHTMLPlayerDetail.State
+                Case TPPRealTimeHTMLPlayerDetail.AddressState
                     .Write("<u>State</u>")
                 Case TPPRealTimeHTMLPlayerDetail.Club
                     .Write("<u>Club</u>")
-                Case TPPRealTimeHTMLPlayerDetail.TeamName
+                Case TPPRealTimeHTMLPlayerDetail.Team
                     .Write("<u>Team</u>")
             End Select
         End With
@@ -3281,7 +3281,7 @@ Public Sub BuildPairingReports()
     Dim objOptions As TPPRealTimeReportOptions = m_objParams.ReportOptions(False)
     Dim objInclude As TPPRealTimeIncludeInfo = m_objParams.ReportInclude(False)
     Dim objAlphaReport As TPPRealTimeReportInfo = m_objParams.ReportSetup(TPPRealTimeReportList.PairingAlpha, False)
-    Dim objRegularReport As TPPRealTimeReportInfo = m_objParams.ReportSetup(TPPRealTimeReportList.PairingFull, False)
+    Dim objRegularReport As TPPRealTimeReportInfo = m_objParams.ReportSetup(TPPRealTimeReportList.Pairing, False)
     Dim szPath As String = m_objParams.ReportPath(False)
     Dim bCalculateTeamsOnly As Boolean = (m_objParams.TeamGroupID > 0)
 
@@ -3289,7 +3289,7 @@ Public Sub BuildPairingReports()
     ' column appears on any pairing sheet.
     bCourse = (m_objTPP.Tournament.Rounds(0).RoundType = BusinessLayer.TPPRoundTypes.Match)
 
-    Dim objStrokePlaySubtotal As TPPRealTimeReportInfo = m_objParams.ReportSetup(TPPRealTimeReportList.StrokePlayAndPlaces, False)
+    Dim objStrokePlaySubtotal As TPPRealTimeReportInfo = m_objParams.ReportSetup(TPPRealTimeReportList.TPPRealTime, False)
     nFlightGroupID = m_objParams.FlightGroupID
     If nFlightGroupID > 0 Then
         objFlightGroups = m_objTPP.Tournament.FlightGroups
@@ -3303,7 +3303,7 @@ Public Sub BuildPairingReports()
     If Not Directory.Exists(szPath) Then Call Directory.CreateDirectory(szPath)
 
 
-    If objRegularReport.Include <> TPPRealTimeHTMLInclude.None OrElse objAlphaReport.Include <> TPPRealTimeHTMLInclude.None Then
+    If objRegularReport.Include <> TPPRealTimeHTMLInclude.No OrElse objAlphaReport.Include <> TPPRealTimeHTMLInclude.No Then
 
         BuildStyleSheet(objStrokePlaySubtotal)
 
@@ -3312,9 +3312,9 @@ Public Sub BuildPairingReports()
         ' The replacement is written into objOptions itself, so every pairing page built below
         ' uses it. With a team group the team detail setting stands in, and a detail that is
         ' still TeamName becomes None.
-        If objOptions.PlayerDetail = TPPRealTimeHTMLPlayerDetail.TeamName Then
+        If objOptions.PlayerDetail = TPPRealTimeHTMLPlayerDetail.Team Then
             If bCalculateTeamsOnly Then objOptions.PlayerDetail = objOptions.TeamPlayerDetail
-            If objOptions.PlayerDetail = TPPRealTimeHTMLPlayerDetail.TeamName Then objOptions.PlayerDetail = TPPRealTimeHTMLPlayerDetail.None
+            If objOptions.PlayerDetail = TPPRealTimeHTMLPlayerDetail.Team Then objOptions.PlayerDetail = TPPRealTimeHTMLPlayerDetail.None
         End If
 
         'Produce the reports for each round
@@ -3322,8 +3322,8 @@ Public Sub BuildPairingReports()
             ' A score column appears from round 2 on, never in match play.
             bSubTotal = objPairingRound.Round.Round > 1 AndAlso Not bCourse
 
-            If objAlphaReport.Include <> TPPRealTimeHTMLInclude.None Then HTMLPairingAlpha(objPairingRound.Results, bCalculateTeamsOnly, objPairingRound.Round, bSubTotal, szPath, objAlphaReport, objStrokePlaySubtotal, objOptions, objInclude, Nothing)
-            If objRegularReport.Include <> TPPRealTimeHTMLInclude.None Then HTMLPairingRegular(objPairingRound.Results, bCalculateTeamsOnly, objPairingRound.Round, bSubTotal, szPath, objRegularReport, objStrokePlaySubtotal, objOptions, objInclude, Nothing)
+            If objAlphaReport.Include <> TPPRealTimeHTMLInclude.No Then HTMLPairingAlpha(objPairingRound.Results, bCalculateTeamsOnly, objPairingRound.Round, bSubTotal, szPath, objAlphaReport, objStrokePlaySubtotal, objOptions, objInclude, Nothing)
+            If objRegularReport.Include <> TPPRealTimeHTMLInclude.No Then HTMLPairingRegular(objPairingRound.Results, bCalculateTeamsOnly, objPairingRound.Round, bSubTotal, szPath, objRegularReport, objStrokePlaySubtotal, objOptions, objInclude, Nothing)
 
         Next
         'Produce the reports for each round for the specified flights in the flight group
@@ -3334,8 +3334,8 @@ Public Sub BuildPairingReports()
 
                     bSubTotal = objPairingRound.Round.Round > 1 AndAlso Not bCourse
 
-                    If objAlphaReport.Include <> TPPRealTimeHTMLInclude.None Then HTMLPairingAlpha(objPairingRound.Results, bCalculateTeamsOnly, objPairingRound.Round, bSubTotal, szPath, objAlphaReport, objStrokePlaySubtotal, objOptions, objInclude, objFlight)
-                    If objRegularReport.Include <> TPPRealTimeHTMLInclude.None Then HTMLPairingRegular(objPairingRound.Results, bCalculateTeamsOnly, objPairingRound.Round, bSubTotal, szPath, objRegularReport, objStrokePlaySubtotal, objOptions, objInclude, objFlight)
+                    If objAlphaReport.Include <> TPPRealTimeHTMLInclude.No Then HTMLPairingAlpha(objPairingRound.Results, bCalculateTeamsOnly, objPairingRound.Round, bSubTotal, szPath, objAlphaReport, objStrokePlaySubtotal, objOptions, objInclude, objFlight)
+                    If objRegularReport.Include <> TPPRealTimeHTMLInclude.No Then HTMLPairingRegular(objPairingRound.Results, bCalculateTeamsOnly, objPairingRound.Round, bSubTotal, szPath, objRegularReport, objStrokePlaySubtotal, objOptions, objInclude, objFlight)
 
                 Next
             Next
@@ -3764,7 +3764,7 @@ Public Sub BuildCourseStatisticsReports()
         ' The setup is looked up by mc_nMatchListCSThru, and the page is written only when its
         ' Include is not None.
         objReportCSThru = .ReportSetup(mc_nMatchListCSThru, False)
-        objReportCSHOW = .ReportSetup(TPPRealTimeReportList.StrokePlayAndPlaces, False)
+        objReportCSHOW = .ReportSetup(TPPRealTimeReportList.TPPRealTime, False)
     End With
 
     objOptions = m_objParams.ReportOptions(False)
@@ -3772,7 +3772,7 @@ Public Sub BuildCourseStatisticsReports()
     bPlaySuspended = m_objParams.PlaySuspended
     szPlaySuspended = m_objParams.PlaySuspendedMessage
 
-    If objReportCSThru.Include <> TPPRealTimeHTMLInclude.None Then
+    If objReportCSThru.Include <> TPPRealTimeHTMLInclude.No Then
         SetProgressBar(mc_szProgressCourseStats, 0)
 
         Dim objRounds As CTournamentRounds

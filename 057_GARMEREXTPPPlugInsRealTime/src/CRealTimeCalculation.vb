@@ -173,7 +173,7 @@ Friend Class CRealTimeCalculation
                     objStrokeScoringSettings.HandicapMethod, _
                     objStrokeScoringSettings.ScoreType, _
                     objStrokeScoringSettings.TieBreakMethod, _
-                    Scoring.PostProcess.TPPScoringLeaderboard.ToParStrokeBased, _
+                    Scoring.PostProcess.TPPScoringLeaderboard.None, _
                     objScoreRounds, _
                     nTeamScoringSort, _
                     0, _
@@ -200,7 +200,7 @@ Friend Class CRealTimeCalculation
             ByVal nRoundLength As Integer, Optional ByVal bOnlyHouse As Boolean = False)
 
         'Sort the data set.
-        If bEndOfRound AndAlso nSortMethod = RealTimeSettings.TPPRealTimeHTMLEndOrRound.AtEndOfTheRound Then
+        If bEndOfRound AndAlso nSortMethod = RealTimeSettings.TPPRealTimeHTMLEndOrRound.Strokes Then
             ' At the end of the round, when the option asks for it, the order comes from the
             ' scoring rank. Otherwise it comes from the score to par.
             objResults.Sort(New CRealTimeStrokeResultsSort(CRealTimeStrokeResultsSort.SortMethod.Rank))
@@ -407,7 +407,7 @@ Friend Class CRealTimeCalculation
 
         'Set up a sort for team ranking
         If bTeams AndAlso objParameters.PlayersOnTeamReport Then
-            If objParameters.PlayerTeamSort = RealTimeSettings.TPPRealTimeHTMLPlayerTeam.TeamToPar Then
+            If objParameters.PlayerTeamSort = RealTimeSettings.TPPRealTimeHTMLPlayerTeam.Score Then
                 objSort = New CRealTimeStrokeResultsSort(CRealTimeStrokeResultsSort.SortMethod.ToPar)
             Else
                 objSort = New CRealTimeStrokeResultsSort(CRealTimeStrokeResultsSort.SortMethod.PlayerSeed)
@@ -957,18 +957,18 @@ Friend Class CRealTimeCalculation
 
         'If team, then don't show their subtotal
         dRoundModified = nTeamGroupID > 0
-        ' The handicap team detail has no meaning in a pairing line. It becomes the team
-        ' detail option when teams are in use, and the tee time if that is still the handicap
-        ' team option.
-        If objReportOptions.PlayerDetail = RealTimeSettings.TPPRealTimeHTMLPlayerDetail.HandicapTeamPlayerDetail Then
+        ' The team name detail has no meaning in a pairing line. It becomes the team
+        ' detail option when teams are in use, and no detail if that is still the team option,
+        ' as in BuildPairingReports.
+        If objReportOptions.PlayerDetail = RealTimeSettings.TPPRealTimeHTMLPlayerDetail.Team Then
 
             'If we have teams, then assume the team options, otherwise use the player options
             If dRoundModified Then objReportOptions.PlayerDetail = objReportOptions.TeamPlayerDetail
 
             'If still team player detail, then set to score so there is no score for indicating
             'that the round is modified
-            If objReportOptions.PlayerDetail = RealTimeSettings.TPPRealTimeHTMLPlayerDetail.HandicapTeamPlayerDetail Then
-                objReportOptions.PlayerDetail = RealTimeSettings.TPPRealTimeHTMLPlayerDetail.TeeTime
+            If objReportOptions.PlayerDetail = RealTimeSettings.TPPRealTimeHTMLPlayerDetail.Team Then
+                objReportOptions.PlayerDetail = RealTimeSettings.TPPRealTimeHTMLPlayerDetail.None
             End If
 
         End If

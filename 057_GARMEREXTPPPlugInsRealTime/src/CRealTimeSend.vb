@@ -119,19 +119,19 @@ Public Class CRealTimeSend
         Dim szRoundHTMLFile As String = Nothing
         Dim szRoundRosterFile As String = Nothing
 
-        ' Index and roster pages are listed whenever included, regardless of which scores changed.
-        objInfoIndex = Me.m_objParams.ReportSetup(TPP.Infrastructure.RealTimeSettings.TPPRealTimeReportList.IndexHTML)
-        objInfoRoster = Me.m_objParams.ReportSetup(TPP.Infrastructure.RealTimeSettings.TPPRealTimeReportList.PlayerRosterHTML)
+        ' The stylesheet and the course statistics page are listed whenever pushed, regardless of which scores changed.
+        objInfoIndex = Me.m_objParams.ReportSetup(TPP.Infrastructure.RealTimeSettings.TPPRealTimeReportList.TPPRealTime)
+        objInfoRoster = Me.m_objParams.ReportSetup(TPP.Infrastructure.RealTimeSettings.TPPRealTimeReportList.CourseStats)
         objRounds = Me.m_objTPP.Tournament.Rounds
         nRoundList = Me.m_objParams.SelectedRounds
         nRoundOnlyList = modTPPRealTimeFunctions.GetRoundList(nRoundList, objRounds)
         nOption = Me.m_objParams.ReportOptions
-        objInfoLegend = Me.m_objParams.ReportSetup(TPP.Infrastructure.RealTimeSettings.TPPRealTimeReportList.LegendHTML)
-        objInfoPairings = Me.m_objParams.ReportSetup(TPP.Infrastructure.RealTimeSettings.TPPRealTimeReportList.MatchPairingsHTML)
-        If objInfoIndex.Include = TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.Include Then
+        objInfoLegend = Me.m_objParams.ReportSetup(TPP.Infrastructure.RealTimeSettings.TPPRealTimeReportList.TPPClubhouseStrokeData)
+        objInfoPairings = Me.m_objParams.ReportSetup(TPP.Infrastructure.RealTimeSettings.TPPRealTimeReportList.TPPClubhouseMatchData)
+        If objInfoIndex.Include = TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.BuildPush Then
             br.Add(objInfoIndex.Filename)
         End If
-        If objInfoRoster.Include = TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.Include Then
+        If objInfoRoster.Include = TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.BuildPush Then
             br.Add(objInfoRoster.Filename)
         End If
 
@@ -212,11 +212,11 @@ Public Class CRealTimeSend
             End If
 
             If objPlayerScores IsNot Nothing AndAlso objPlayerScores.Rows.Count Then
-                objInfoPlayerHTML = Me.m_objParams.ReportSetup(TPP.Infrastructure.RealTimeSettings.TPPRealTimeReportList.CompleteLeaderboardHTML)
-                objInfoPlayerCard = Me.m_objParams.ReportSetup(TPP.Infrastructure.RealTimeSettings.TPPRealTimeReportList.CompleteScoresHTML)
-                objInfoInstructions = Me.m_objParams.ReportSetup(TPP.Infrastructure.RealTimeSettings.TPPRealTimeReportList.CmpltInstructHTML)
+                objInfoPlayerHTML = Me.m_objParams.ReportSetup(TPP.Infrastructure.RealTimeSettings.TPPRealTimeReportList.Stroke)
+                objInfoPlayerCard = Me.m_objParams.ReportSetup(TPP.Infrastructure.RealTimeSettings.TPPRealTimeReportList.StrokeAlpha)
+                objInfoInstructions = Me.m_objParams.ReportSetup(TPP.Infrastructure.RealTimeSettings.TPPRealTimeReportList.StrokeCompleted)
 
-                If objInfoPlayerHTML.Include = TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.Include Then
+                If objInfoPlayerHTML.Include = TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.BuildPush Then
                     br.Add(objInfoPlayerHTML.Filename)
                     ' The top list page is the base name plus 25 plus the extension, e.g.
                     ' "leaders.html" gives "leaders25.html". A flight suffix then gives
@@ -224,10 +224,10 @@ Public Class CRealTimeSend
                     szPlayerTopTens = String.Format("{0}{1}{2}", System.IO.Path.GetFileNameWithoutExtension(objInfoPlayerHTML.Filename), 25, IO.Path.GetExtension(objInfoPlayerHTML.Filename))
                     br.Add(szPlayerTopTens)
                 End If
-                If objInfoPlayerCard.Include = TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.Include Then
+                If objInfoPlayerCard.Include = TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.BuildPush Then
                     br.Add(objInfoPlayerCard.Filename)
                 End If
-                If objInfoInstructions.Include = TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.Include Then
+                If objInfoInstructions.Include = TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.BuildPush Then
                     br.Add(objInfoInstructions.Filename)
                 End If
                 ' Per-flight player pages are listed only when no team group is set. Per-flight
@@ -237,23 +237,23 @@ Public Class CRealTimeSend
                         Dim szAdd As String
 
                         szAdd = String.Format("_{0}", objFlight.Number)
-                        If objInfoPlayerHTML.Include = TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.Include Then
+                        If objInfoPlayerHTML.Include = TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.BuildPush Then
                             br.Add(BuildFileNameWithAddOn(objInfoPlayerHTML.Filename, szAdd))
                             ' szPlayerTopTens is set under the same Include test above, so it is
                             ' not Nothing here.
                             br.Add(BuildFileNameWithAddOn(szPlayerTopTens, szAdd))
                         End If
-                        If objInfoPlayerCard.Include = TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.Include Then
+                        If objInfoPlayerCard.Include = TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.BuildPush Then
                             br.Add(BuildFileNameWithAddOn(objInfoPlayerCard.Filename, szAdd))
                         End If
-                        If objInfoInstructions.Include = TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.Include Then
+                        If objInfoInstructions.Include = TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.BuildPush Then
                             br.Add(BuildFileNameWithAddOn(objInfoInstructions.Filename, szAdd))
                         End If
                     Next
                 End If
 
                 Select Case nOption.Scorecards
-                    Case GARMEREX.TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLScorecards.PlayerOnly, GARMEREX.TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLScorecards.PlayerAndTeam
+                    Case GARMEREX.TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLScorecards.Players, GARMEREX.TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLScorecards.Both
                         For Each objRow As DataRow In objPlayerScores.Rows
                             Dim szFile As String
 
@@ -263,30 +263,30 @@ Public Class CRealTimeSend
                         Next
                 End Select
 
-                If objInfoLegend.Include = TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.Include Then
+                If objInfoLegend.Include = TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.BuildPush Then
                     br.Add(objInfoLegend.Filename)
                 End If
             End If
 
             If objTeamScores IsNot Nothing AndAlso objTeamScores.Rows.Count Then
-                objInfoTeamHTML = Me.m_objParams.ReportSetup(TPP.Infrastructure.RealTimeSettings.TPPRealTimeReportList.CompleteLeaderboardByTeamHTML)
-                objInfoTeamCard = Me.m_objParams.ReportSetup(TPP.Infrastructure.RealTimeSettings.TPPRealTimeReportList.CompleteScoresByTeamHTML)
-                objInfoTeamRoster = Me.m_objParams.ReportSetup(TPP.Infrastructure.RealTimeSettings.TPPRealTimeReportList.CompleteRosterHTML)
+                objInfoTeamHTML = Me.m_objParams.ReportSetup(TPP.Infrastructure.RealTimeSettings.TPPRealTimeReportList.StrokeTeam)
+                objInfoTeamCard = Me.m_objParams.ReportSetup(TPP.Infrastructure.RealTimeSettings.TPPRealTimeReportList.StrokeAlphaTeam)
+                objInfoTeamRoster = Me.m_objParams.ReportSetup(TPP.Infrastructure.RealTimeSettings.TPPRealTimeReportList.StrokeCompletedTeam)
 
-                If objInfoTeamHTML.Include = TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.Include Then
+                If objInfoTeamHTML.Include = TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.BuildPush Then
                     br.Add(objInfoTeamHTML.Filename)
                     szTeamTopTens = String.Format("{0}{1}{2}", System.IO.Path.GetFileNameWithoutExtension(objInfoTeamHTML.Filename), 25, IO.Path.GetExtension(objInfoTeamHTML.Filename))
                     br.Add(szTeamTopTens)
                 End If
-                If objInfoTeamCard.Include = TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.Include Then
+                If objInfoTeamCard.Include = TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.BuildPush Then
                     br.Add(objInfoTeamCard.Filename)
                 End If
-                If objInfoTeamRoster.Include = TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.Include Then
+                If objInfoTeamRoster.Include = TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.BuildPush Then
                     br.Add(objInfoTeamRoster.Filename)
                 End If
                 ' The player block above may already have added the legend. The Contains check
                 ' keeps it from being listed twice.
-                If objInfoLegend.Include = TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.Include AndAlso Not br.Contains(objInfoLegend.Filename) Then
+                If objInfoLegend.Include = TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.BuildPush AndAlso Not br.Contains(objInfoLegend.Filename) Then
                     br.Add(objInfoLegend.Filename)
                 End If
                 If objFlights IsNot Nothing AndAlso Me.m_objTPP.Parameters.TeamGroupID > 0 Then
@@ -294,20 +294,20 @@ Public Class CRealTimeSend
                         Dim szAdd As String
 
                         szAdd = String.Format("_{0}", objFlight.Number)
-                        If objInfoTeamHTML.Include = TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.Include Then
+                        If objInfoTeamHTML.Include = TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.BuildPush Then
                             br.Add(BuildFileNameWithAddOn(objInfoTeamHTML.Filename, szAdd))
                             br.Add(BuildFileNameWithAddOn(szTeamTopTens, szAdd))
                         End If
-                        If objInfoTeamCard.Include = TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.Include Then
+                        If objInfoTeamCard.Include = TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.BuildPush Then
                             br.Add(BuildFileNameWithAddOn(objInfoTeamCard.Filename, szAdd))
                         End If
-                        If objInfoTeamRoster.Include = TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.Include Then
+                        If objInfoTeamRoster.Include = TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.BuildPush Then
                             br.Add(BuildFileNameWithAddOn(objInfoTeamRoster.Filename, szAdd))
                         End If
                     Next
                 End If
                 Select Case nOption.Scorecards
-                    Case GARMEREX.TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLScorecards.TeamOnly, GARMEREX.TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLScorecards.PlayerAndTeam
+                    Case GARMEREX.TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLScorecards.Teams, GARMEREX.TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLScorecards.Both
                         For Each objRow As DataRow In objTeamScores.Rows
                             Dim szFile As String
 
@@ -318,10 +318,10 @@ Public Class CRealTimeSend
             End If
         End If
 
-        objTeamRoundHTML = Me.m_objParams.ReportSetup(TPP.Infrastructure.RealTimeSettings.TPPRealTimeReportList.MatchLeaderboardHTML)
-        objTeamRoundRoster = Me.m_objParams.ReportSetup(TPP.Infrastructure.RealTimeSettings.TPPRealTimeReportList.MatchCardsHTML)
-        objInfoCard = Me.m_objParams.ReportSetup(TPP.Infrastructure.RealTimeSettings.TPPRealTimeReportList.MatchCardGraphicsHTML)
-        objInfoHTML = Me.m_objParams.ReportSetup(TPP.Infrastructure.RealTimeSettings.TPPRealTimeReportList.MatchLeaderboardGraphicHTML)
+        objTeamRoundHTML = Me.m_objParams.ReportSetup(TPP.Infrastructure.RealTimeSettings.TPPRealTimeReportList.Pairing)
+        objTeamRoundRoster = Me.m_objParams.ReportSetup(TPP.Infrastructure.RealTimeSettings.TPPRealTimeReportList.PairingAlpha)
+        objInfoCard = Me.m_objParams.ReportSetup(TPP.Infrastructure.RealTimeSettings.TPPRealTimeReportList.Match)
+        objInfoHTML = Me.m_objParams.ReportSetup(TPP.Infrastructure.RealTimeSettings.TPPRealTimeReportList.ReverseTree)
         If nMatchGroupID > 0 Then
 
             If fHasCupRound Then
@@ -352,13 +352,13 @@ Public Class CRealTimeSend
         ' Round pages are listed for every selected round whenever included. Only the existence
         ' check below removes them.
         For Each objRound As GARMEREX.TPP.BusinessLayer.CTournamentRound In nRoundOnlyList
-            If objTeamRoundHTML.Include = TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.Include Then
+            If objTeamRoundHTML.Include = TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.BuildPush Then
                 ' For example, base "mb.html" and round 2 give "mb2.html". A flight suffix then
                 ' gives "mb2_1.html".
                 szRoundHTMLFile = String.Format("{0}{1}{2}", IO.Path.GetFileNameWithoutExtension(objTeamRoundHTML.Filename), objRound.Round, IO.Path.GetExtension(objTeamRoundHTML.Filename))
                 br.Add(szRoundHTMLFile)
             End If
-            If objTeamRoundRoster.Include = TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.Include Then
+            If objTeamRoundRoster.Include = TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.BuildPush Then
                 szRoundRosterFile = String.Format("{0}{1}{2}", IO.Path.GetFileNameWithoutExtension(objTeamRoundRoster.Filename), objRound.Round, IO.Path.GetExtension(objTeamRoundRoster.Filename))
                 br.Add(szRoundRosterFile)
             End If
@@ -368,12 +368,12 @@ Public Class CRealTimeSend
                     Dim szAdd As String
 
                     szAdd = String.Format("_{0}", objFlight.Number)
-                    If objTeamRoundHTML.Include = TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.Include Then
+                    If objTeamRoundHTML.Include = TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.BuildPush Then
                         ' szRoundHTMLFile was set in this same iteration under the same Include
                         ' test.
                         br.Add(BuildFileNameWithAddOn(szRoundHTMLFile, szAdd))
                     End If
-                    If objTeamRoundRoster.Include = TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.Include Then
+                    If objTeamRoundRoster.Include = TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.BuildPush Then
                         br.Add(BuildFileNameWithAddOn(szRoundRosterFile, szAdd))
                     End If
                 Next
@@ -384,7 +384,7 @@ Public Class CRealTimeSend
             End If
             If objGroupRound IsNot Nothing Then
                 'Scorecards by Hole
-                If objInfoCard.Include = GARMEREX.TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.Include AndAlso objMatchScores.Rows.Count > 0 Then
+                If objInfoCard.Include = GARMEREX.TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.BuildPush AndAlso objMatchScores.Rows.Count > 0 Then
                     Dim objMatches() As DataRow
                     ' The filter on the numeric Round column is, for example, "Round = 2".
                     objMatches = objMatchScores.Select(String.Format("Round = {0}", objGroupRound.Round))
@@ -406,12 +406,12 @@ Public Class CRealTimeSend
             End If
             If objReportGroup IsNot Nothing AndAlso objMatchScores.Rows.Count > 0 Then
                 'Match Pairings
-                If objInfoPairings.Include = GARMEREX.TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.Include AndAlso Not br.Contains(objInfoPairings.Filename) Then
+                If objInfoPairings.Include = GARMEREX.TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.BuildPush AndAlso Not br.Contains(objInfoPairings.Filename) Then
                     br.Add(objInfoPairings.Filename)
                 End If
                 ' The overview page is added once across all rounds. Pairings use a Contains check
                 ' for the same purpose.
-                If objInfoHTML.Include = GARMEREX.TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.Include AndAlso Not blnOverviewAdded Then
+                If objInfoHTML.Include = GARMEREX.TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.BuildPush AndAlso Not blnOverviewAdded Then
                     br.Add(objInfoHTML.Filename)
                     blnOverviewAdded = True
                 End If

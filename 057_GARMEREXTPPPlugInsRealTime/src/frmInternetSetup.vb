@@ -66,8 +66,8 @@ Public Class frmInternetSetup
         'Check Entries
 
         objTPPConnection = GetConnectionMethod()
-        ' A list selection is required only for RAS; other methods skip this check.
-        If (objTPPConnection = TPPRealTimeConnection.RAS) AndAlso (Me.lstRAS.SelectedIndex < 0) Then
+        ' A list selection is required only for dial-up; other methods skip this check.
+        If (objTPPConnection = TPPRealTimeConnection.DialUp) AndAlso (Me.lstRAS.SelectedIndex < 0) Then
             MessageBox.Show("Please select a Dial-Up Connection and try again.", m_objTPP.Host.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return False
         End If
@@ -145,8 +145,8 @@ Public Class frmInternetSetup
         Dim objConnection As TPPRealTimeConnection
 
         objConnection = Me.GetConnectionMethod
-        ' The dial-up list can be used only when RAS is the chosen method.
-        Me.grpRAS.Enabled = (objConnection = TPPRealTimeConnection.RAS)
+        ' The dial-up list can be used only when dial-up is the chosen method.
+        Me.grpRAS.Enabled = (objConnection = TPPRealTimeConnection.DialUp)
     End Sub
 
 #End Region

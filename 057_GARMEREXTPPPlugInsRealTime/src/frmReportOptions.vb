@@ -106,10 +106,10 @@ Public Class frmReportOptions
                 .Item(nRow, GARMEREXGridColumns.Filename) = objReportInfo.Filename
 
                 ' if this is the match tree report - determine if we're enabling it
-                If (objReport = GARMEREX.TPP.Infrastructure.RealTimeSettings.TPPRealTimeReportList.tprtMatchTree) Then
+                If (objReport = GARMEREX.TPP.Infrastructure.RealTimeSettings.TPPRealTimeReportList.ReverseTree) Then
                     ' The match tree button is enabled only while this report is set to anything
                     ' but None. grdReport_AfterEdit applies the same rule when the cell is edited.
-                    cmdMatchTree.Enabled = (objReportInfo.Include <> TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.tpphtmlNone)
+                    cmdMatchTree.Enabled = (objReportInfo.Include <> TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.No)
                 End If
 
                 nRow += 1
@@ -125,10 +125,10 @@ Public Class frmReportOptions
         chkIncludeLocal.Checked = objInclude.LocalFiles
 
         ' color
-        LoadColor(txtForeEven, txtBackEven, m_objParams.ReportSectionColors(TPP.Infrastructure.RealTimeSettings.TPPRealTimeColorSection.tprtcsEven, bDefault))
-        LoadColor(txtForeOdd, txtBackOdd, m_objParams.ReportSectionColors(TPP.Infrastructure.RealTimeSettings.TPPRealTimeColorSection.tprtcsOdd, bDefault))
-        LoadColor(txtForeHeader, txtBackHeader, m_objParams.ReportSectionColors(TPP.Infrastructure.RealTimeSettings.TPPRealTimeColorSection.tprtcsHeader, bDefault))
-        LoadColor(txtForeTitle, txtBackTitle, m_objParams.ReportSectionColors(TPP.Infrastructure.RealTimeSettings.TPPRealTimeColorSection.tprtcsTitle, bDefault))
+        LoadColor(txtForeEven, txtBackEven, m_objParams.ReportSectionColors(TPP.Infrastructure.RealTimeSettings.TPPRealTimeColorSection.EvenRow, bDefault))
+        LoadColor(txtForeOdd, txtBackOdd, m_objParams.ReportSectionColors(TPP.Infrastructure.RealTimeSettings.TPPRealTimeColorSection.OddRow, bDefault))
+        LoadColor(txtForeHeader, txtBackHeader, m_objParams.ReportSectionColors(TPP.Infrastructure.RealTimeSettings.TPPRealTimeColorSection.HeaderRow, bDefault))
+        LoadColor(txtForeTitle, txtBackTitle, m_objParams.ReportSectionColors(TPP.Infrastructure.RealTimeSettings.TPPRealTimeColorSection.TitleRow, bDefault))
 
         ' options
         With m_objParams.ReportOptions(bDefault)
@@ -271,11 +271,11 @@ Public Class frmReportOptions
             ' description, not the enum, and GetHTMLInclude maps it back. Two members with the
             ' same description would make Add throw.
             dcInclude = New System.Collections.Specialized.ListDictionary
-            szText = GARMEREX.Infrastructure.Utilities.General.EnumeratedTypeGetDescription(GARMEREX.TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.tpphtmlAlways)
+            szText = GARMEREX.Infrastructure.Utilities.General.EnumeratedTypeGetDescription(GARMEREX.TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.BuildPush)
             dcInclude.Add(szText, szText)
-            szText = GARMEREX.Infrastructure.Utilities.General.EnumeratedTypeGetDescription(GARMEREX.TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.tpphtmlIfData)
+            szText = GARMEREX.Infrastructure.Utilities.General.EnumeratedTypeGetDescription(GARMEREX.TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.Build)
             dcInclude.Add(szText, szText)
-            szText = GARMEREX.Infrastructure.Utilities.General.EnumeratedTypeGetDescription(GARMEREX.TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.tpphtmlNone)
+            szText = GARMEREX.Infrastructure.Utilities.General.EnumeratedTypeGetDescription(GARMEREX.TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.No)
             dcInclude.Add(szText, szText)
             objCol.DataMap = dcInclude
             objCol.Width = 110
@@ -447,9 +447,9 @@ Public Class frmReportOptions
                 szFile = Convert.ToString(.Item(nRow, GARMEREXGridColumns.Filename))
                 objReport = CType([Enum].Parse(GetType(GARMEREX.TPP.Infrastructure.RealTimeSettings.TPPRealTimeReportList), .Item(nRow, GARMEREXGridColumns.Key).ToString()), GARMEREX.TPP.Infrastructure.RealTimeSettings.TPPRealTimeReportList)
 
-                ' A file name is required for every report not set to None. The tprtNone row
+                ' A file name is required for every report not set to No. The stylesheet (TPPRealTime) row
                 ' always needs one, whatever its Include setting.
-                If (objHTMLInclude <> TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.tpphtmlNone) OrElse (objReport = TPP.Infrastructure.RealTimeSettings.TPPRealTimeReportList.tprtNone) Then
+                If (objHTMLInclude <> TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.No) OrElse (objReport = TPP.Infrastructure.RealTimeSettings.TPPRealTimeReportList.TPPRealTime) Then
                     If (szFile Is Nothing) OrElse (szFile.Trim().Length = 0) Then
                         MessageBox.Show(String.Format("Please enter a file name for {0} and try again.", .Item(nRow, GARMEREXGridColumns.Report)), m_objTPP.Host.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                         Return False
@@ -459,10 +459,10 @@ Public Class frmReportOptions
         End With
 
         ' made it here - save it!
-        m_objParams.ReportSectionColors(TPP.Infrastructure.RealTimeSettings.TPPRealTimeColorSection.tprtcsEven, False) = objColor
-        m_objParams.ReportSectionColors(TPP.Infrastructure.RealTimeSettings.TPPRealTimeColorSection.tprtcsOdd, False) = objColorO
-        m_objParams.ReportSectionColors(TPP.Infrastructure.RealTimeSettings.TPPRealTimeColorSection.tprtcsHeader, False) = objColorH
-        m_objParams.ReportSectionColors(TPP.Infrastructure.RealTimeSettings.TPPRealTimeColorSection.tprtcsTitle, False) = objColorT
+        m_objParams.ReportSectionColors(TPP.Infrastructure.RealTimeSettings.TPPRealTimeColorSection.EvenRow, False) = objColor
+        m_objParams.ReportSectionColors(TPP.Infrastructure.RealTimeSettings.TPPRealTimeColorSection.OddRow, False) = objColorO
+        m_objParams.ReportSectionColors(TPP.Infrastructure.RealTimeSettings.TPPRealTimeColorSection.HeaderRow, False) = objColorH
+        m_objParams.ReportSectionColors(TPP.Infrastructure.RealTimeSettings.TPPRealTimeColorSection.TitleRow, False) = objColorT
 
         ' options
         m_objParams.ReportOptions(False) = objOptions
@@ -497,7 +497,7 @@ Public Class frmReportOptions
 
     ''' <summary>
     ''' Matches the cell text against each member's description, ignoring case. Text that matches
-    ''' nothing falls back to tpphtmlAlways rather than failing.
+    ''' nothing falls back to BuildPush rather than failing.
     ''' </summary>
     Private Function GetHTMLInclude(ByVal nRow As Integer) As GARMEREX.TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude
         With Me.grdReport
@@ -510,7 +510,7 @@ Public Class frmReportOptions
             Next
         End With
 
-        Return GARMEREX.TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.tpphtmlAlways
+        Return GARMEREX.TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.BuildPush
     End Function
 #End Region
 
@@ -670,9 +670,9 @@ Public Class frmReportOptions
                 Dim objReportInfo As Object = .Item(e.Row, GARMEREXGridColumns.Key)
                 Dim objInclude As GARMEREX.TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude
 
-                If Not (objReportInfo Is Nothing) AndAlso (String.Compare(objReportInfo.ToString(), TPP.Infrastructure.RealTimeSettings.TPPRealTimeReportList.tprtMatchTree.ToString(), True) = 0) Then
+                If Not (objReportInfo Is Nothing) AndAlso (String.Compare(objReportInfo.ToString(), TPP.Infrastructure.RealTimeSettings.TPPRealTimeReportList.ReverseTree.ToString(), True) = 0) Then
                     objInclude = GetHTMLInclude(e.Row)
-                    cmdMatchTree.Enabled = (objInclude <> TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.tpphtmlNone)
+                    cmdMatchTree.Enabled = (objInclude <> TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.No)
                 End If
             End If
         End With

@@ -125,21 +125,21 @@ Module modTPPRealTimeFunctions
     ''' </summary>
     Public Function GetTPPRealTimeHtmlPlayerDetail(ByVal objPlayer As GARMEREX.TPP.BusinessLayer.CTournamentPlayer, ByVal nDetail As GARMEREX.TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLPlayerDetail, Optional ByVal objAddress As GARMEREX.TPP.BusinessLayer.CAddress = Nothing, Optional ByVal objTeams As GARMEREX.TPP.BusinessLayer.CTeams = Nothing) As String
         Select Case nDetail
-            Case Infrastructure.RealTimeSettings.TPPRealTimeHTMLPlayerDetail.City
+            Case Infrastructure.RealTimeSettings.TPPRealTimeHTMLPlayerDetail.AddressCity
                 If objAddress Is Nothing Then
                     objAddress = objPlayer.Player.Address
                 End If
                 If Not objAddress Is Nothing Then
                     Return objAddress.City
                 End If
-            Case Infrastructure.RealTimeSettings.TPPRealTimeHTMLPlayerDetail.CityState
+            Case Infrastructure.RealTimeSettings.TPPRealTimeHTMLPlayerDetail.AddressCityState
                 If objAddress Is Nothing Then
                     objAddress = objPlayer.Player.Address
                 End If
                 If Not objAddress Is Nothing Then
                     Return objAddress.CityStateAP
                 End If
-            Case Infrastructure.RealTimeSettings.TPPRealTimeHTMLPlayerDetail.State
+            Case Infrastructure.RealTimeSettings.TPPRealTimeHTMLPlayerDetail.AddressState
                 If objAddress Is Nothing Then
                     objAddress = objPlayer.Player.Address
                 End If
@@ -164,21 +164,21 @@ Module modTPPRealTimeFunctions
     ''' </summary>
     Public Function GetTPPRealTimeHTMLPlayerName(ByVal objPlayer As GARMEREX.TPP.BusinessLayer.CTournamentPlayer, ByVal nDetail As GARMEREX.TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLPlayerName) As String
         Select Case nDetail
-            Case Infrastructure.RealTimeSettings.TPPRealTimeHTMLPlayerName.Full
+            Case Infrastructure.RealTimeSettings.TPPRealTimeHTMLPlayerName.FullName
                 Return objPlayer.NameFull
-            Case Infrastructure.RealTimeSettings.TPPRealTimeHTMLPlayerName.LastFirstInitial
+            Case Infrastructure.RealTimeSettings.TPPRealTimeHTMLPlayerName.LastNameFirstInitial
                 Return objPlayer.NameLastFirstInitial
-            Case Infrastructure.RealTimeSettings.TPPRealTimeHTMLPlayerName.Last
+            Case Infrastructure.RealTimeSettings.TPPRealTimeHTMLPlayerName.LastNameOnly
                 Return objPlayer.LastName
-            Case Infrastructure.RealTimeSettings.TPPRealTimeHTMLPlayerName.Reverse
+            Case Infrastructure.RealTimeSettings.TPPRealTimeHTMLPlayerName.ReverseName
                 Return objPlayer.NameReverse
         End Select
     End Function
 
     Public Function GetTPPRealTimeHTMLTeamDisplay(ByVal objTeam As GARMEREX.TPP.BusinessLayer.CTeam, ByVal nName As GARMEREX.TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLTeamDisplay) As String
-        ' Actual uses the stored team name; every other mode is composed by TeamDisplay with " / "
+        ' TeamName uses the stored team name; every other mode is composed by TeamDisplay with " / "
         ' between parts.
-        If nName = GARMEREX.TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLTeamDisplay.Actual Then
+        If nName = GARMEREX.TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLTeamDisplay.TeamName Then
             Return objTeam.Name
         Else
             Return objTeam.TeamDisplay(nName, " / ")
