@@ -276,7 +276,7 @@ CREATE FUNCTION ScoringTournamentPlayerList(nTournamentRoundID integer, nFlightG
   FlightID integer, TeamID integer, TeamPosition integer, TeamCourseHandicap integer, Hour integer, Minute integer,
   Tee integer, SubTee varchar, PairingPosition integer) LANGUAGE sql STABLE AS $$
 SELECT tpr.TournamentPlayerRoundID, tpr.TournamentPlayerID, tpr.TournamentTeeID, tpr.Side::integer,
-       coalesce(tpr.CourseHandicap, 999), tpr.StatusID::integer, tpr.DatePlayed, fl.FlightID, tm.TeamID,
+       coalesce(tpr.CourseHandicap, 999), tpr.StatusID::integer, tpr.DatePlayed, fl.FlightID, coalesce(tm.TeamID, 0),
        coalesce(tm.Position, 0),
        coalesce((SELECT round(h.CourseHandicap)::integer FROM TeamRoundHandicap(tm.TeamID, tpr.TournamentRoundID) h), 999),
        coalesce(pg.Hour, 0)::integer, coalesce(pg.Minute, 0)::integer, coalesce(pg.Tee, 0), pg.SubTee,

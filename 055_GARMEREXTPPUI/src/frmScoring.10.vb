@@ -599,19 +599,19 @@ Partial Public Class frmScoring
                     ' Keys are applied from least to most significant, so Round ends up as the
                     ' primary key, provided each sort keeps the prior order among ties. TeeTime
                     ' below swaps the order of StartingTee and TimeSlot.
-                    .Sort(nSortFlag, CInt(PlayerGridColumns.IsTeam))
+                    .Sort(nSortFlag, CInt(PlayerGridColumns.TeamSortSecondary))
                     .Sort(nSortFlag, CInt(PlayerGridColumns.TeeSort))
                     .Sort(nSortFlag, CInt(PlayerGridColumns.TimeSort))
-                    .Sort(nSortFlag, CInt(PlayerGridColumns.Round))
+                    .Sort(nSortFlag, CInt(PlayerGridColumns.PlayDate))
                     .ShowSortAt(nSortFlag, CInt(nColumn))
                 End With
                 e.Cancel = True
             Case PlayerGridColumns.TeeTime
                 With Me.grdPlayers
-                    .Sort(nSortFlag, CInt(PlayerGridColumns.IsTeam))
+                    .Sort(nSortFlag, CInt(PlayerGridColumns.TeamSortSecondary))
                     .Sort(nSortFlag, CInt(PlayerGridColumns.TimeSort))
                     .Sort(nSortFlag, CInt(PlayerGridColumns.TeeSort))
-                    .Sort(nSortFlag, CInt(PlayerGridColumns.Round))
+                    .Sort(nSortFlag, CInt(PlayerGridColumns.PlayDate))
                     .ShowSortAt(nSortFlag, CInt(nColumn))
                 End With
                 e.Cancel = True
@@ -641,7 +641,7 @@ Partial Public Class frmScoring
                 ' player's status is locked.
                 Dim nStatusCode As TPPStatus = CInt(System.Enum.Parse(GetType(TPPStatus), Me.grdPlayers.Item(e.Row, CInt(PlayerGridColumns.Status)).ToString))
                 e.Cancel = nStatusCode = TPPStatus.WD
-            Case PlayerGridColumns.Score
+            Case PlayerGridColumns.Gross
                 Select Case Me.m_objScoringSettings.ScoreEntryMethod
                     Case ScoreEntryMethod.PlayerTS, ScoreEntryMethod.PlayerFB, ScoreEntryMethod.PlayerHBH
                         e.Cancel = False
@@ -725,13 +725,13 @@ Partial Public Class frmScoring
                 'We are hiding the scores already entered; which means, we need to hiding the players that have scores
                 For iRow = .Rows.Fixed To .Rows.Count - 1
                     ' We do not want the rows to be hidden if there is a status indicator for those rows
-                    .Rows(iRow).Visible = (.Item(iRow, CInt(PlayerGridColumns.ScoreVisible)) Is Nothing)
+                    .Rows(iRow).Visible = (.Item(iRow, CInt(PlayerGridColumns.Gross)) Is Nothing)
                 Next
                 'if the current row is not visible set it to the first one that is visible
                 If Not .Rows(.Row).Visible Then
                     For iRow = .Rows.Fixed To .Rows.Count - 1
                         If .Rows(iRow).Visible Then
-                            .Select(iRow, CInt(PlayerGridColumns.DisplayPlayer), True)
+                            .Select(iRow, CInt(PlayerGridColumns.Player), True)
                             Exit For
                         End If
                     Next

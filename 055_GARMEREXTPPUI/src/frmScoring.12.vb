@@ -38,19 +38,11 @@ Partial Public Class frmScoring
         Status
         <System.ComponentModel.Description("Date")> PlayDate
         TeamSortSecondary
-        Complete
-        DisplayPlayer
+        ' Widths of columns that this grid does not have: they index m_nPlayerColumnWidths only.
         [In]
         Out
-        InvisiblePosition
-        IsTeam
-        Ldg
         Pair
-        Round
         SNum
-        Score
-        ScoreVisible
-        Width
     End Enum
 
     ''' <summary>

@@ -24,21 +24,21 @@ Partial Public Class frmScoring
         m_nPlayerColumnWidths(PlayerGridColumns.TeeSort) = 0
         m_nPlayerColumnWidths(PlayerGridColumns.TimeSort) = 0
         m_nPlayerColumnWidths(PlayerGridColumns.PositionSort) = 0
-        m_nPlayerColumnWidths(PlayerGridColumns.InvisiblePosition) = 33
-        m_nPlayerColumnWidths(PlayerGridColumns.Ldg) = 66
+        m_nPlayerColumnWidths(PlayerGridColumns.PositionSort) = 33
+        m_nPlayerColumnWidths(PlayerGridColumns.Team) = 66
         m_nPlayerColumnWidths(PlayerGridColumns.Player) = 132
         m_nPlayerColumnWidths(PlayerGridColumns.TimeTee) = 89
         m_nPlayerColumnWidths(PlayerGridColumns.TeeTime) = 89
         m_nPlayerColumnWidths(PlayerGridColumns.CourseSort) = 0
-        m_nPlayerColumnWidths(PlayerGridColumns.Width) = 380
+        m_nPlayerColumnWidths(PlayerGridColumns.Player) = 380
         m_nPlayerColumnWidths(PlayerGridColumns.CourseHandicap) = 35
         m_nPlayerColumnWidths(PlayerGridColumns.SNum) = 50
         m_nPlayerColumnWidths(PlayerGridColumns.Pair) = 40
         m_nPlayerColumnWidths(PlayerGridColumns.Out) = 40
         m_nPlayerColumnWidths(PlayerGridColumns.In) = 40
-        m_nPlayerColumnWidths(PlayerGridColumns.TotalGross) = 40
+        m_nPlayerColumnWidths(PlayerGridColumns.Gross) = 40
         m_nPlayerColumnWidths(PlayerGridColumns.Net) = 40
-        m_nPlayerColumnWidths(PlayerGridColumns.Complete) = 60
+        m_nPlayerColumnWidths(PlayerGridColumns.Status) = 60
         m_nPlayerColumnWidths(PlayerGridColumns.ESC) = 90
 
         With grdPlayers
@@ -75,7 +75,7 @@ Partial Public Class frmScoring
             End With
 
             ' and the ldg column
-            With .Cols(PlayerGridColumns.Ldg)
+            With .Cols(PlayerGridColumns.Team)
                 .StyleDisplay.ParseString(grdPlayers.Styles.Fixed.BuildString())
                 .TextAlign = TextAlignEnum.CenterCenter
                 .TextAlignFixed = TextAlignEnum.CenterCenter
@@ -91,9 +91,9 @@ Partial Public Class frmScoring
             End With
 
             ' the invisible position column
-            .Cols(PlayerGridColumns.InvisiblePosition).StyleDisplay.ParseString(.Styles.Fixed.BuildString)
+            .Cols(PlayerGridColumns.PositionSort).StyleDisplay.ParseString(.Styles.Fixed.BuildString)
             ' the complete column is the combobox column
-            With .Cols(PlayerGridColumns.Complete)
+            With .Cols(PlayerGridColumns.Status)
                 Dim fisrtSb As New Text.StringBuilder
                 Dim szName As String
                 ' The combo list is the TPPStatus names joined with "|" in declaration order, for
@@ -278,7 +278,7 @@ Partial Public Class frmScoring
 
         ' resize the player grid 
         With grdPlayers
-            .Cols(PlayerGridColumns.Width).Width += nChange
+            .Cols(PlayerGridColumns.Player).Width += nChange
             grdPlayers.Height = grdScoring.Top - grdPlayers.Top
         End With
     End Sub

@@ -64,10 +64,10 @@ Partial Public Class frmScoring
     Private m_SCTeam As GARMEREX.TPP.Scoring.ScoreCalculator
     Private m_nBaseWidth As Integer = 780
     ''' <summary>
-    ''' VB array bounds are upper indexes, so this holds 36 widths, indexes 0 to 35, one per
+    ''' VB array bounds are upper indexes, so this holds 27 widths, indexes 0 to 26, one per
     ''' PlayerGridColumns member.
     ''' </summary>
-    Private m_nPlayerColumnWidths(35) As Integer
+    Private m_nPlayerColumnWidths(26) As Integer
     ''' <summary>
     ''' Holds 9 values, indexes 0 to 8.
     ''' </summary>

@@ -521,7 +521,7 @@ namespace C1.Win.C1FlexGrid
                     TextRenderer.DrawText(g, "...", Font, rcButton, SystemColors.ControlText);
                     rcText.Width -= mc_nButtonWidth;
                 }
-                if (text.Length > 0 && rcText.Width > 0)
+                if (!string.IsNullOrEmpty(text) && rcText.Width > 0)
                     using (StringFormat sf = new StringFormat())
                     using (SolidBrush b = new SolidBrush(s.ForeColor))
                     {
@@ -853,8 +853,16 @@ namespace C1.Win.C1FlexGrid
             m_objEditor.Visible = true;
             m_objEditor.BringToFront();
             m_objEditor.Focus();
-            if (ch.HasValue && m_objEditor is TextBox tb) tb.Select(tb.TextLength, 0);
             Invalidate();
+            // The key that started editing is typed into the empty editor: KeyPressEdit, then
+            // ChangeEdit (whose handler may already move on and end editing).
+            if (ch.HasValue && m_objEditor is TextBox tb)
+            {
+                KeyPressEditEventArgs ke = new KeyPressEditEventArgs(row, col, ch.Value);
+                KeyPressEdit?.Invoke(this, ke);
+                if (!ke.Handled) tb.Text = ke.KeyChar.ToString();
+                if (m_objEditor == tb) tb.Select(tb.TextLength, 0);
+            }
             return true;
         }
 
@@ -899,7 +907,7 @@ namespace C1.Win.C1FlexGrid
                 dp.Value = v is DateTime d ? d : DateTime.Today;
                 return dp;
             }
-            return new TextBox { Font = s.Font, Text = text, BorderStyle = BorderStyle.FixedSingle };
+            return new TextBox { Font = s.Font, Text = ch.HasValue ? "" : text, BorderStyle = BorderStyle.FixedSingle };
         }
 
         /// <summary>The edited value: the custom editor's Value, the DataMap key of the chosen
