@@ -26,8 +26,8 @@ Public Class frmPairingRemoveStroke
     Private m_objPairings As CPairings
 
     ''' <summary>
-    ''' True only if at least one non-individual pairing exists. This form never removes
-    ''' individual pairings.
+    ''' True only if at least one non-match pairing exists. This form never removes
+    ''' match pairings.
     ''' </summary>
     Public Function LoadedOK() As Boolean
 
@@ -37,7 +37,7 @@ Public Class frmPairingRemoveStroke
         blnRetVal = False
 
         For Each iObjTournament In m_objPairings
-            If iObjTournament.Type <> TPPPairingTypes.Players Then
+            If iObjTournament.Type <> TPPPairingTypes.Match Then
                 blnRetVal = True
                 Exit For
             End If
@@ -64,7 +64,7 @@ Public Class frmPairingRemoveStroke
     End Sub
 
     ''' <summary>
-    ''' A chosen pairing is removed alone. Otherwise every non-individual pairing that matches
+    ''' A chosen pairing is removed alone. Otherwise every non-match pairing that matches
     ''' the round and course filter is removed, where -1 stands for any.
     ''' </summary>
     Private Function RemovePairings() As Boolean
@@ -89,7 +89,7 @@ Public Class frmPairingRemoveStroke
             Do While iIdx < m_objPairings.Count
                 objPairing = m_objPairings(iIdx)
 
-                If objPairing.Type = TPPPairingTypes.Players Then
+                If objPairing.Type = TPPPairingTypes.Match Then
                     iIdx = iIdx + 1
                 Else
 
@@ -98,7 +98,7 @@ Public Class frmPairingRemoveStroke
                         (objPairing.TournamentRound.TournamentRoundID = iTournamentRoundID AndAlso _
                         iTournamentCourseID = -1) OrElse _
                         objPairing.TournamentCourse.TournamentCourseID = iTournamentCourseID Then
-                        ' A round of -1 removes every non-individual pairing. A matching round
+                        ' A round of -1 removes every non-match pairing. A matching round
                         ' with a course of -1 removes all of that round.
                         m_objPairings.RemoveAt(iIdx)
                         ' The count can be 0, and the message then reads "0 set(s) of pairings
