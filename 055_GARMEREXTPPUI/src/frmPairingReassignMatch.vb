@@ -431,7 +431,7 @@ Public Class frmPairingReassignMatch
     End Sub
 
     Private Sub txtSize_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtSize.TextChanged
-        Call Me.EnableOK()
+        Me.cmdOK.Enabled = Me.EnableOK()
     End Sub
 
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
