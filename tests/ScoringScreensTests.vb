@@ -1,0 +1,194 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports NUnit.Framework
+Imports C1.Win.C1FlexGrid
+Imports GARMEREX.TPP.BusinessLayer
+Imports GARMEREX.TPP.Infrastructure
+Imports GARMEREX.TPP.UI
+
+''' <summary>
+''' Scoring and pairing screens of the main program on a tournament of four players with a stroke
+''' round, two match rounds and stroke and match pairings: stroke play scoring (frmScoring), removing
+''' stroke pairings (frmPairingRemoveStroke) and reassigning match starting times
+''' (frmPairingReassignMatch), used as the menus open them.
+''' </summary>
+<TestFixture>
+Public Class ScoringScreensTests
+
+  Private Const mc_nFlags As BindingFlags = BindingFlags.Static Or BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
+  Private Shared ReadOnly ms_aszNames() As String = {"Adams", "Baker", "Clark", "Davis"}
+
+  Private m_objDatabase As TPPTestDatabase
+  Private m_objTPP As CTPPEngine
+  Private m_objTournament As CTournament
+  Private m_objSaved As New Dictionary(Of String, Object)
+
+  Private Shared Function GlobalField(ByVal szName As String) As FieldInfo
+    Return GetType(frmScoring).Assembly.GetType("GARMEREX.TPP.UI.modGlobals", True).GetField(szName, mc_nFlags)
+  End Function
+
+  Private Sub SetGlobal(ByVal szName As String, ByVal objValue As Object)
+    If Not m_objSaved.ContainsKey(szName) Then m_objSaved(szName) = GlobalField(szName).GetValue(Nothing)
+    GlobalField(szName).SetValue(Nothing, objValue)
+  End Sub
+
+  Private Shared Function Member(ByVal obj As Object, ByVal szName As String) As Object
+    Dim pi As PropertyInfo = obj.GetType().GetProperty(szName, mc_nFlags)
+    If pi IsNot Nothing Then Return pi.GetValue(obj, Nothing)
+    Return obj.GetType().GetField(szName, mc_nFlags).GetValue(obj)
+  End Function
+
+  Private Shared Sub CallPrivate(ByVal obj As Object, ByVal szName As String, ByVal ParamArray aobjArgs() As Object)
+    obj.GetType().GetMethod(szName, mc_nFlags).Invoke(obj, aobjArgs)
+  End Sub
+
+  <OneTimeSetUp>
+  Public Sub MakeTournament()
+    Dim objTee As CCourseTee
+
+    m_objDatabase = New TPPTestDatabase("GarmerexScoringScreens")
+    m_objTPP = New CTPPEngine()
+    objTee = m_objTPP.CourseClubs().Add("Links Club").Courses().Add("Links").Tees().Add("Blue", TPPGender.Male, 72.0D, 113)
+    For nHole As Short = 1 To 18
+      objTee.Holes().Add(nHole, 400, 14, 4, nHole)
+    Next
+    m_objTournament = m_objTPP.Tournaments().Add("Club Championship", TPPGender.Male)
+    For nRound As Integer = 1 To 3
+      m_objTournament.Rounds().Add(nRound, If(nRound = 1, GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Stroke, GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Match), _
+                                   TPPRoundLengths.Holes18, objTee, CType(Nothing, CCourseTee), #6/1/2024#.AddDays(nRound - 1))
+    Next
+    For nPlayer As Integer = 0 To 3
+      m_objTournament.Players().Add(m_objTPP.Players().Add(Nothing, "Pat", Nothing, ms_aszNames(nPlayer), Nothing, TPPGender.Male, True), _
+                                    EntryNumber:=nPlayer + 1, HandicapIndex:=2.4D + nPlayer * 3)
+    Next
+
+    ' Stroke pairings for the first round, a bracket of four and match pairings for its first round.
+    Dim objStroke As CPairing = m_objTournament.Pairings().Add(4, #6/1/2024#, False, m_objTournament.Rounds().Find(1, TPPTournamentRoundFind.Round), _
+                                                                m_objTournament.Courses()(0), TPPPairingTypes.Players, TPPPairingMethod.HandicapIndex)
+    objStroke.Waves().Add(1, 10, 10, 0, 1, TPPPairingWaveTee.Tee1, #8:00:00 AM#)
+    objStroke.BuildPairings()
+
+    Dim objFlightGroup As CFlightGroup = m_objTournament.FlightGroups().Add("Match Play", 1, TPPFlightMethod.HandicapIndex, TPPFlightSizeMethod.Groups, _
+                                                                             True, TPPScoreType.GrossNet, TPPTieBreakMethod.None, False, False)
+    objFlightGroup.BuildFlights()
+    Dim objGroup As CMatchGroup = m_objTournament.MatchGroups().Add("Bracket", objFlightGroup.Flights()(0), TPPMatchGroupTypes.Match, 0, _
+                                                                     TPPMatchPlayConsolationMethod.None, False, False, False, 0)
+    objGroup.BuildMatches()
+    Dim objFlightList As New CFlightList(objFlightGroup)
+    objFlightList.Add(objGroup.Rounds().Find(1, TPPMatchGroupRoundFind.Round))
+    Dim objMatch As CPairing = m_objTournament.Pairings().Add(2, #6/2/2024#, True, m_objTournament.Rounds().Find(2, TPPTournamentRoundFind.Round), _
+                                                               m_objTournament.Courses()(0), objFlightList, 0)
+    objMatch.Waves().Add(1, 10, 10, 0, 0, TPPPairingWaveTee.Tee1, #8:00:00 AM#)
+    objMatch.BuildPairings(False)
+
+    SetGlobal("g_objTPP", m_objTPP)
+    SetGlobal("g_objTournament", m_objTournament)
+    SetGlobal("g_objHelp", New CContextSensitiveHelp())
+    SetGlobal("g_frmMain", New frmMain())
+    ' As the match pairing wizard leaves it: the screens open on the last pairing made.
+    GetType(frmScoring).Assembly.GetType("GARMEREX.TPP.UI.modPairingFunctions", True).GetProperty("PairingIDLastUsed").SetValue(Nothing, objMatch.PairingID, Nothing)
+  End Sub
+
+  <OneTimeTearDown>
+  Public Sub RestoreSettings()
+    Dim frm As Form = CType(GlobalField("g_frmMain").GetValue(Nothing), Form)
+    If frm IsNot Nothing AndAlso m_objSaved.ContainsKey("g_frmMain") Then frm.Dispose()
+    For Each objPair As KeyValuePair(Of String, Object) In m_objSaved
+      GlobalField(objPair.Key).SetValue(Nothing, objPair.Value)
+    Next
+    If m_objTPP IsNot Nothing Then m_objTPP.Dispose()
+    If m_objDatabase IsNot Nothing Then m_objDatabase.Restore()
+  End Sub
+
+  ''' <summary>The settings the Scoring Options dialog gives on OK as it opens (round 1, hole by hole).</summary>
+  Private Shared Function ScoringSettings() As CTPPScoringSettings
+    Using frm As New frmScoreEntryMethod()
+      Assert.IsTrue(frm.LoadedOK())
+      CallPrivate(frm, "cmdOK_Click", frm, EventArgs.Empty)
+      Return frm.Settings
+    End Using
+  End Function
+
+  ''' <summary>The player grid's text in a column (by caption) for a player's row (by name).</summary>
+  Private Shared Function PlayerCell(ByVal grd As C1FlexGrid, ByVal szPlayer As String, ByVal szCaption As String) As String
+    Dim nRow As Integer = grd.FindRow(szPlayer, grd.Rows.Fixed, 12, False, False, False)
+    Dim nCol As Integer = -1
+    Assert.Greater(nRow, 0, szPlayer)
+    For nCol = 0 To grd.Cols.Count - 1
+      If grd.Cols(nCol).Caption = szCaption AndAlso grd.Cols(nCol).Visible AndAlso grd.Cols(nCol).Width > 0 Then Exit For
+    Next
+    Assert.Less(nCol, grd.Cols.Count, szCaption & " is not shown")
+    Return Convert.ToString(grd(nRow, nCol))
+  End Function
+
+  <Test>
+  Public Sub StrokeScoresTypedHoleByHoleAreShownAgainAfterReopening()
+    Dim objSettings As CTPPScoringSettings = ScoringSettings()
+    Dim miKeyPress As MethodInfo = GetType(Control).GetMethod("OnKeyPress", mc_nFlags)
+
+    Using frm As New frmScoring(objSettings)
+      frm.Show()
+      Dim grdPlayers As C1FlexGrid = CType(Member(frm, "grdPlayers"), C1FlexGrid)
+      Dim grdScoring As C1FlexGrid = CType(Member(frm, "grdScoring"), C1FlexGrid)
+      grdPlayers.Row = grdPlayers.FindRow("Adams, Pat", grdPlayers.Rows.Fixed, 12, False, False, False)
+      ' Fives on every hole, typed as a user does from the first hole on: each key moves on.
+      grdScoring.Select(3, 1)
+      For nHole As Integer = 1 To 18
+        miKeyPress.Invoke(grdScoring, New Object() {New KeyPressEventArgs("5"c)})
+      Next
+      ' Another player's row saves Adams' card.
+      grdPlayers.Row = grdPlayers.FindRow("Baker, Pat", grdPlayers.Rows.Fixed, 12, False, False, False)
+      frm.Close()
+    End Using
+
+    Using frm As New frmScoring(objSettings)
+      frm.Show()
+      Dim grdPlayers As C1FlexGrid = CType(Member(frm, "grdPlayers"), C1FlexGrid)
+      ' Index 2.4 on slope 113 gives a course handicap of 2: 90 gross, 88 net.
+      Assert.AreEqual("2", PlayerCell(grdPlayers, "Adams, Pat", "C.H."))
+      Assert.AreEqual("90", PlayerCell(grdPlayers, "Adams, Pat", "Gross"))
+      Assert.AreEqual("88", PlayerCell(grdPlayers, "Adams, Pat", "Net"))
+      Assert.AreEqual("", PlayerCell(grdPlayers, "Baker, Pat", "Gross"))
+      frm.Close()
+    End Using
+  End Sub
+
+  <Test>
+  Public Sub ReassignMatchTimesOffersOKOnlyWithAGroupSize()
+    Using frm As New frmPairingReassignMatch()
+      Dim txtSize As Control = CType(Member(frm, "txtSize"), Control)
+      Dim cmdOK As Button = CType(Member(frm, "cmdOK"), Button)
+      frm.Show()
+      txtSize.Text = ""
+      Assert.IsFalse(cmdOK.Enabled)
+      txtSize.Text = "2"
+      Assert.IsTrue(cmdOK.Enabled)
+      frm.Close()
+    End Using
+  End Sub
+
+  <Test>
+  Public Sub RemoveStrokePairingsLeavesTheMatchPairings()
+    Dim objClose As New System.Windows.Forms.Timer() With {.Interval = 200}
+    ' Closes the count message that RemovePairings shows.
+    AddHandler objClose.Tick, Sub()
+                                For Each f As Form In Application.OpenForms
+                                  If f.GetType().Name = "MessageBoxForm" Then f.Close() : Exit For
+                                Next
+                              End Sub
+    Using frm As New frmPairingRemoveStroke()
+      Assert.IsTrue(frm.LoadedOK())
+      frm.Show()
+      objClose.Start()
+      CallPrivate(frm, "cmdOK_Click", frm, EventArgs.Empty)
+      objClose.Stop()
+    End Using
+
+    Using objRead As New CTPPEngine(False)
+      Dim objPairings As CPairings = objRead.Tournaments().Find(m_objTournament.TournamentID).Pairings()
+      Assert.AreEqual(1, objPairings.Count)
+      Assert.AreEqual(TPPPairingTypes.Match, objPairings(0).Type)
+    End Using
+  End Sub
+
+End Class
