@@ -8,9 +8,10 @@ Imports GARMEREX.TPP.UI
 
 ''' <summary>
 ''' Scoring and pairing screens of the main program on a tournament of four players with a stroke
-''' round, two match rounds and stroke and match pairings: stroke play scoring (frmScoring), removing
-''' stroke pairings (frmPairingRemoveStroke) and reassigning match starting times
-''' (frmPairingReassignMatch), used as the menus open them.
+''' round, two match rounds, three round robin rounds and stroke and match pairings: stroke play
+''' scoring (frmScoring), removing stroke pairings (frmPairingRemoveStroke), reassigning match
+''' starting times (frmPairingReassignMatch) and round robin scoring (plug-in 023 through the
+''' program's own host), used as the menus open them.
 ''' </summary>
 <TestFixture>
 Public Class ScoringScreensTests
@@ -53,8 +54,9 @@ Public Class ScoringScreensTests
       objTee.Holes().Add(nHole, 400, 14, 4, nHole)
     Next
     m_objTournament = m_objTPP.Tournaments().Add("Club Championship", TPPGender.Male)
-    For nRound As Integer = 1 To 3
-      m_objTournament.Rounds().Add(nRound, If(nRound = 1, GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Stroke, GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Match), _
+    For nRound As Integer = 1 To 6
+      m_objTournament.Rounds().Add(nRound, If(nRound = 1, GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Stroke, _
+                                   If(nRound <= 3, GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Match, GARMEREX.TPP.BusinessLayer.TPPRoundTypes.RoundRobin)), _
                                    TPPRoundLengths.Holes18, objTee, CType(Nothing, CCourseTee), #6/1/2024#.AddDays(nRound - 1))
     Next
     For nPlayer As Integer = 0 To 3
@@ -80,6 +82,13 @@ Public Class ScoringScreensTests
                                                                m_objTournament.Courses()(0), objFlightList, 0)
     objMatch.Waves().Add(1, 10, 10, 0, 0, TPPPairingWaveTee.Tee1, #8:00:00 AM#)
     objMatch.BuildPairings(False)
+
+    ' A round robin of the four over the last three rounds.
+    objFlightGroup = m_objTournament.FlightGroups().Add("Round Robin", 1, TPPFlightMethod.HandicapIndex, TPPFlightSizeMethod.Groups, _
+                                                        True, TPPScoreType.GrossNet, TPPTieBreakMethod.None, False, False)
+    objFlightGroup.BuildFlights()
+    m_objTournament.MatchGroups().Add("League", objFlightGroup.Flights()(0), TPPMatchGroupTypes.RoundRobin, 0, _
+                                      TPPMatchPlayConsolationMethod.None, False, False, False, 0).BuildMatches()
 
     SetGlobal("g_objTPP", m_objTPP)
     SetGlobal("g_objTournament", m_objTournament)
@@ -189,6 +198,41 @@ Public Class ScoringScreensTests
       Assert.AreEqual(1, objPairings.Count)
       Assert.AreEqual(TPPPairingTypes.Match, objPairings(0).Type)
     End Using
+  End Sub
+
+  <Test>
+  Public Sub RoundRobinWinnersAreScoredAndShownAgain()
+    Dim objPlugIn As New GARMEREX.TPP.Plugins.Scoring.LeagueRR.TPPLeagueRRScoring()
+
+    objPlugIn.Initialize(New CTPPPlugInHost())
+    Try
+      Using frm As New GARMEREX.TPP.Plugins.Scoring.LeagueRR.frmRoundRobinScoring(objPlugIn)
+        Dim grd As C1FlexGrid = CType(Member(frm, "grdScoring"), C1FlexGrid)
+        frm.Show()
+        ' The first match goes to its player A (Winner column, combo item 1).
+        grd.StartEditing(grd.Rows.Fixed, 3)
+        CType(grd.Editor, ComboBox).SelectedIndex = 1
+        grd.FinishEditing()
+        CallPrivate(frm, "cmdOK_Click", frm, EventArgs.Empty)
+        frm.Close()
+      End Using
+
+      Using frm As New GARMEREX.TPP.Plugins.Scoring.LeagueRR.frmRoundRobinScoring(objPlugIn)
+        Dim grd As C1FlexGrid = CType(Member(frm, "grdScoring"), C1FlexGrid)
+        frm.Show()
+        CType(Member(frm, "cboRound"), ComboBox).SelectedIndex = 0
+        ' Drawn as the screen draws it (blank cells where a score is 9999).
+        Using bmp As New System.Drawing.Bitmap(grd.Width, grd.Height)
+          grd.DrawToBitmap(bmp, New System.Drawing.Rectangle(0, 0, grd.Width, grd.Height))
+        End Using
+        Assert.AreEqual(grd(grd.Rows.Fixed, 1), grd(grd.Rows.Fixed, 3), "player A is the winner")
+        Assert.AreEqual(1D, Convert.ToDecimal(grd(grd.Rows.Fixed, 4)), "the winner's points")
+        Assert.AreEqual(0D, Convert.ToDecimal(grd(grd.Rows.Fixed, 5)), "the loser's points")
+        frm.Close()
+      End Using
+    Finally
+      objPlugIn.Close()
+    End Try
   End Sub
 
 End Class
