@@ -212,7 +212,7 @@ Partial Public Class frmEmail
 
 				nPlayerID = objPlayer.TournamentPlayerID
 				szName = objPlayer.NameFull
-				szEmail = objPlayer.Player.Address.Email
+				szEmail = If(objPlayer.Player.Address Is Nothing, Nothing, objPlayer.Player.Address.Email)
 
 				If Not (StringEmpty(szEmail)) Then
 					PopulateGridRow(Me.grdPlayer, nRow, nPlayerID, szName, szEmail)
