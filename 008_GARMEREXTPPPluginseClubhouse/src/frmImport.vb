@@ -638,7 +638,7 @@ CheckHandicapIndex:
                         If objPlayer Is Nothing Then
                             objPlayer = objPlayers.Add(szPrefix, szFirstName, szMiddleName, szLastName, szSuffix, eGender, bMember, 0, nGARMEREXNumber, nLocal, New CAddress(szAddress1, szCity, szState, szZip, szPhone, szFax, szEmail), dtBirthdate, objpro, eCaddieRequest, szPhonics, szClubName, szLocker, nIGNAssociation, szIGNNumber, szHometown, szSchool, szTeeTimePreference, szTeamPref, szFlightPref, szPairingPref, Nothing, szOptional1, szOptional2, szOptional3, szOptional4)
                         Else
-                            objPlayer.UpdatePlayerRecord(bOverwrite, nGARMEREXNumber, nLocal, szClubName, szLocker, nIGNAssociation, szIGNNumber, eGenderImport, szOptional1, szOptional2, szOptional3, szOptional4, szAddress1, szCity, szState, szZip, szEmail, szPhone, szFax, #12/31/1899#)
+                            objPlayer.UpdatePlayerRecord(bOverwrite, nGARMEREXNumber, nLocal, szClubName, szLocker, nIGNAssociation, szIGNNumber, eGenderImport, szOptional1, szOptional2, szOptional3, szOptional4, szAddress1, szCity, szState, szZip, szPhone, szFax, szEmail, #12/31/1899#)
                         End If
 
                         objTPlayer = objTournamentPlayers.Add(objPlayer, Nothing, Nothing, Nothing, Nothing,
@@ -648,7 +648,7 @@ CheckHandicapIndex:
 
                     Case ImportStatus.Exists
 
-                        objTPlayer.Player.UpdatePlayerRecord(bOverwrite, nGARMEREXNumber, nLocal, szClubName, szLocker, nIGNAssociation, szIGNNumber, eGenderImport, szOptional1, szOptional2, szOptional3, szOptional4, szAddress1, szCity, szState, szZip, szEmail, szPhone, szFax, #12/31/1899#)
+                        objTPlayer.Player.UpdatePlayerRecord(bOverwrite, nGARMEREXNumber, nLocal, szClubName, szLocker, nIGNAssociation, szIGNNumber, eGenderImport, szOptional1, szOptional2, szOptional3, szOptional4, szAddress1, szCity, szState, szZip, szPhone, szFax, szEmail, #12/31/1899#)
 
                         If bHandicap AndAlso Not (objHIRound Is Nothing) Then
                             objTPlayer.UpdateHandicapIndex(dHCPIndex, dHCPDiff, False, 999, objHIRound, True)

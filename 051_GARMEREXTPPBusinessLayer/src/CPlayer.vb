@@ -817,6 +817,7 @@ Public Class CPlayer : Implements IDisposable
             'Update the address if necessary
             If (Not szAddress Is Nothing AndAlso szAddress.Length > 0) OrElse (Not szCity Is Nothing AndAlso szCity.Length > 0) OrElse (Not szState Is Nothing AndAlso szState.Length > 0) OrElse (Not szFax Is Nothing AndAlso szFax.Length > 0) OrElse (Not szPhone Is Nothing AndAlso szPhone.Length > 0) OrElse (Not szZip Is Nothing AndAlso szZip.Length > 0) OrElse (Not szEmail Is Nothing AndAlso szEmail.Length > 0) Then
                 'Address ojbect
+                If Address Is Nothing Then Address = New CAddress(szAddress, szCity, szState, szZip, szPhone, szFax, szEmail)
                 fAddressObj = Address
                 'Overwrite all valid values and save it
                 With fAddressObj
@@ -853,6 +854,7 @@ Public Class CPlayer : Implements IDisposable
             'Add or update the address if necessary (careful not to overwrite any valid values)
             If (Not szAddress Is Nothing AndAlso szAddress.Length > 0) OrElse (Not szCity Is Nothing AndAlso szCity.Length > 0) OrElse (Not szState Is Nothing AndAlso szState.Length > 0) OrElse (Not szFax Is Nothing AndAlso szFax.Length > 0) OrElse (Not szPhone Is Nothing AndAlso szPhone.Length > 0) OrElse (Not szZip Is Nothing AndAlso szZip.Length > 0) OrElse (Not szEmail Is Nothing AndAlso szEmail.Length > 0) Then
                 'Address ojbect
+                If Address Is Nothing Then Address = New CAddress(szAddress, szCity, szState, szZip, szPhone, szFax, szEmail)
                 objAddress = Address
                 'Overwrite all valid values and save it
                 With objAddress
