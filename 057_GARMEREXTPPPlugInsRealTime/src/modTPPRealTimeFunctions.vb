@@ -83,7 +83,7 @@ Module modTPPRealTimeFunctions
         Return objRs.Find(nReportID)
     End Function
     ''' <summary>
-    ''' Round numbers with no matching round are skipped, and the list keeps the order of nRounds.
+    ''' Round IDs (TournamentRoundID) with no matching round are skipped, and the list keeps the order of nRounds.
     ''' Duplicates give duplicate entries, and an empty array gives an empty list.
     ''' </summary>
     Public Function GetRoundList(ByVal nRounds() As Integer, ByVal objRounds As GARMEREX.TPP.BusinessLayer.CTournamentRounds) As ArrayList
@@ -91,7 +91,7 @@ Module modTPPRealTimeFunctions
         Dim nRound As Integer
         Dim objTR As BusinessLayer.CTournamentRound
         For Each nRound In nRounds
-            objTR = objRounds.Find(nRound, BusinessLayer.TPPTournamentRoundFind.Round)
+            objTR = objRounds.Find(nRound, BusinessLayer.TPPTournamentRoundFind.ID)
             If Not objTR Is Nothing Then
                 objArray.Add(objTR)
             End If
@@ -100,7 +100,7 @@ Module modTPPRealTimeFunctions
     End Function
     ''' <summary>
     ''' Returns the last non-match-play round in the order of nRounds, not the highest round number.
-    ''' Example: {1, 3, 2}, all stroke play, returns round 2. Returns Nothing when no stroke-play
+    ''' Example: round IDs {1, 3, 2}, all stroke play, return the round with ID 2. Returns Nothing when no stroke-play
     ''' round is found.
     ''' </summary>
     Public Function GetStrokePlayMaxRound(ByVal nRounds() As Integer, ByVal objRounds As GARMEREX.TPP.BusinessLayer.CTournamentRounds) As GARMEREX.TPP.BusinessLayer.CTournamentRound
@@ -108,7 +108,7 @@ Module modTPPRealTimeFunctions
         Dim nRound As Integer
         Dim objTR As BusinessLayer.CTournamentRound
         For Each nRound In nRounds
-            objTR = objRounds.Find(nRound, BusinessLayer.TPPTournamentRoundFind.Round)
+            objTR = objRounds.Find(nRound, BusinessLayer.TPPTournamentRoundFind.ID)
             If Not objTR Is Nothing Then
                 If objTR.RoundType <> BusinessLayer.TPPRoundTypes.Match Then
                     objRoundMax = objTR
