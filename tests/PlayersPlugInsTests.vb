@@ -1,0 +1,126 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports NUnit.Framework
+Imports GARMEREX.TPP.BusinessLayer
+Imports GARMEREX.TPP.Infrastructure
+Imports GARMEREX.TPP.UI
+
+''' <summary>
+''' Plug-ins 028 (email players), 008 (eClubhouse import) and 057 (real time) on the program's own
+''' plug-in host (055 CTPPPlugInHost over the globals that modStart sets) and a database of two
+''' tournaments, so that the rounds of the second one, which the plug-ins work on, have IDs other
+''' than their round numbers.
+''' </summary>
+<TestFixture>
+Public Class PlayersPlugInsTests
+
+  Private Const mc_nFlags As BindingFlags = BindingFlags.Static Or BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
+
+  Private m_objDatabase As TPPTestDatabase
+  Private m_objTPP As CTPPEngine
+  Private m_objTournament As CTournament
+  Private m_frmMain As frmMain
+  Private m_objHost As CTPPPlugInHost
+
+  Private Shared Sub SetGlobal(ByVal szName As String, ByVal objValue As Object)
+    GetType(frmMain).Assembly.GetType("GARMEREX.TPP.UI.modGlobals", True).GetField(szName, mc_nFlags).SetValue(Nothing, objValue)
+  End Sub
+
+  <OneTimeSetUp>
+  Public Sub MakeTournaments()
+    m_objDatabase = New TPPTestDatabase("GarmerexPlayersPlugInsTests")
+    m_objTPP = New CTPPEngine()
+    Dim objTee As CCourseTee = m_objTPP.CourseClubs().Add("Lakeside Club").Courses().Add("Lakeside").Tees().Add("Blue", TPPGender.Male, 72.0D, 113)
+    For nHole As Short = 1 To 18
+      objTee.Holes().Add(nHole, 400, nHole, 4, nHole)
+    Next
+    For Each szName As String In New String() {"Spring Open", "Autumn Open"}
+      m_objTournament = m_objTPP.Tournaments().Add(szName, TPPGender.Male)
+      For nRound As Integer = 1 To 2
+        m_objTournament.Rounds().Add(nRound, GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Stroke, TPPRoundLengths.Holes18, objTee, CType(Nothing, CCourseTee), #6/1/2024#.AddDays(nRound))
+      Next
+    Next
+    SetGlobal("g_objTPP", m_objTPP)
+    SetGlobal("g_objTournament", m_objTournament)
+    SetGlobal("g_objHelp", New CContextSensitiveHelp())
+    m_frmMain = New frmMain()
+    SetGlobal("g_frmMain", m_frmMain)
+    m_objHost = New CTPPPlugInHost()
+  End Sub
+
+  <OneTimeTearDown>
+  Public Sub RestoreSettings()
+    SetGlobal("g_frmMain", Nothing)
+    SetGlobal("g_objTournament", Nothing)
+    SetGlobal("g_objTPP", Nothing)
+    If m_frmMain IsNot Nothing Then m_frmMain.Dispose()
+    If m_objTPP IsNot Nothing Then m_objTPP.Dispose()
+    If m_objDatabase IsNot Nothing Then m_objDatabase.Restore()
+  End Sub
+
+  <Test>
+  Public Sub EmailPlayersListsThePlayersThatHaveAnEmailAddress()
+    Dim objPlugIn As New GARMEREX.TPP.Plugins.Players.EmailPlayers.TPPEmailPlayers()
+
+    m_objTournament.Players().Add(m_objTPP.Players().Add(Nothing, "Pat", Nothing, "Adams", Nothing, TPPGender.Male, True, _
+      AddressObj:=New CAddress(Nothing, "Springfield", Nothing, Nothing, Nothing, Nothing, "pat@example.org")), EntryNumber:=1)
+    m_objTournament.Players().Add(m_objTPP.Players().Add(Nothing, "Sam", Nothing, "Baker", Nothing, TPPGender.Male, True), EntryNumber:=2)
+    objPlugIn.Initialize(m_objHost)
+    Using frm As New GARMEREX.TPP.Plugins.Players.EmailPlayers.frmEmail(objPlugIn)
+      Dim grd As C1.Win.C1FlexGrid.C1FlexGrid = DirectCast(frm.Controls.Find("grdPlayer", True)(0), C1.Win.C1FlexGrid.C1FlexGrid)
+      Dim objRows As New List(Of String)
+      For nRow As Integer = grd.Rows.Fixed To grd.Rows.Count - 1
+        objRows.Add(grd(nRow, 1).ToString() & " " & grd(nRow, 2).ToString())
+      Next
+      Assert.Contains("Adams, Pat pat@example.org", objRows)
+      Assert.IsFalse(objRows.Exists(Function(szRow) szRow.StartsWith("Baker")))
+    End Using
+    objPlugIn.Close()
+  End Sub
+
+  <Test>
+  Public Sub EClubhouseEventRowGivesAPlayerWithNoAddressItsPhoneFaxAndEmail()
+    Dim objPlugIn As New GARMEREX.TPP.Plugins.eClubhouse.TPPeClubhouse()
+    Dim ds As New DataSet()
+    Dim tbl As DataTable = ds.Tables.Add("Player")
+
+    m_objTournament.Players().Add(m_objTPP.Players().Add(Nothing, "Lee", Nothing, "Clark", Nothing, TPPGender.Male, True, GARMEREXNumber:=7001), EntryNumber:=3)
+    For Each szColumn As String In New String() {"PlayNo", "FName", "LName", "Member", "Pro", "HCPValue", "HCPDiff", "HCPIndex", "City", "Phone", "Fax", "Email"}
+      tbl.Columns.Add(szColumn)
+    Next
+    tbl.Rows.Add("7001", "Lee", "Clark", "true", "false", Nothing, Nothing, Nothing, "Springfield", "555-0101", "555-0102", "lee@example.org")
+    objPlugIn.Initialize(m_objHost)
+    Using frm As New GARMEREX.TPP.Plugins.eClubhouse.frmImport(objPlugIn)
+      GetType(GARMEREX.TPP.Plugins.eClubhouse.frmImport).GetMethod("LoadPlayers", mc_nFlags).Invoke(frm, New Object() {ds})
+    End Using
+
+    Using objRead As New CTPPEngine(False)
+      Dim objAddress As CAddress = objRead.Players().Find(7001, TPPPlayerFindMethod.GARMEREXNumber).Address
+      Assert.IsNotNull(objAddress)
+      Assert.AreEqual(New String() {"Springfield", "555-0101", "555-0102", "lee@example.org"}, New String() {objAddress.City, objAddress.Phone, objAddress.Fax, objAddress.Email})
+    End Using
+  End Sub
+
+  <Test>
+  Public Sub RealTimePairingReportsAreBuiltForTheRoundsOfTheSecondTournament()
+    Dim objPlugIn As New GARMEREX.TPP.PlugIns.RealTime.TPPRealTime()
+
+    objPlugIn.Initialize(m_objHost)
+    objPlugIn.TournamentChange()
+    Try
+      For Each objMenu As MenuItem In m_objHost.MainMenu
+        If objMenu.Text = "Real Time" Then
+          For Each objItem As MenuItem In objMenu.MenuItems
+            If objItem.Text = "Build Pairing Reports to Local PC" Then objItem.PerformClick()
+          Next
+        End If
+      Next
+      Assert.IsTrue(File.Exists(Path.Combine(m_objDatabase.ScriptPath, "Pairing1.html")))
+      Assert.IsTrue(File.Exists(Path.Combine(m_objDatabase.ScriptPath, "Pairing2.html")))
+    Finally
+      objPlugIn.Close()
+    End Try
+  End Sub
+
+End Class
