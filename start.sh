@@ -7,7 +7,8 @@
 #   ./start.sh installer     copies the *.sql scripts into each data path (031)
 #   ./start.sh compact FILE  compacts a report database file, keeping a backup (038)
 # It starts PostgreSQL and the SQL Server stand-in when they are not running, and on a fresh
-# machine seeds the program's data path setting (Mono's registry) with ./data.
+# machine seeds the program's data path setting (Mono's registry) with ./data and registers the
+# GARMEREX Handicap Program stand-in (bin/HandicapProgram).
 # Runs under xvfb-run when there is no display.
 set -e
 cd "$(dirname "$0")"
@@ -17,6 +18,8 @@ data="${GARMEREX_DATA:-$PWD/data}"
 mkdir -p "$data"
 [ -d "$data/PlayerImport" ] || cp -r bin/PlayerImport "$data/"   # the player import field list (018)
 csharp -e 'var k = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(@"Software\ELDETIA\Tournament Pairing Program\Settings"); if (k.GetValue("DataPath") == null) k.SetValue("DataPath", "'"$data"'"); k.Close();' >/dev/null
+# The GARMEREX Handicap Program stand-in (stubs/HandicapProgram), where 045 looks for the program.
+csharp -e 'var k = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(@"Software\ELDETIA\GARMEREX Handicap Program 2005\Settings"); if (k.GetValue("DataPathInstall") == null) k.SetValue("DataPathInstall", "'"$PWD/bin/HandicapProgram"'"); k.Close();' >/dev/null
 run() { if [ -n "$DISPLAY" ]; then mono "$@"; else xvfb-run -a -s "-screen 0 1280x1024x24" mono "$@"; fi; }
 case "${1:-main}" in
   main)      mono bin/GARMEREXTPPInstaller.exe >/dev/null; cd bin; run GARMEREX.TPP.UI.exe ;;

@@ -1,0 +1,52 @@
+' Stand-in for the GARMEREX Handicap Program (a host program of the maker, not rebuilt): its
+' preferences, read from the Preferences element of the store (HandicapProgram.xml).
+Namespace GARMEREX.CALSAVIA.Infrastructure
+
+    Public NotInheritable Class CALSAVIAPreferences
+
+        Private Sub New()
+        End Sub
+
+        Public Shared ReadOnly Property Management() As CPreferenceManagement
+            Get
+                Return New CPreferenceManagement()
+            End Get
+        End Property
+
+    End Class
+
+    Public Class CPreferenceManagement
+
+        Friend Sub New()
+        End Sub
+
+        Private Function Value(ByVal szField As String) As Object
+            Dim dt As DataTable = CStore.Table("Preferences")
+            If dt.Rows.Count = 0 OrElse dt.Rows(0).IsNull(szField) Then Return Nothing
+            Return dt.Rows(0)(szField)
+        End Function
+
+        Public ReadOnly Property ManagementPassword() As String
+            Get
+                Return CStr(Value("ManagementPassword"))
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Fields 1 to 4.
+        ''' </summary>
+        Public ReadOnly Property OptionalFieldDescription(ByVal nField As Integer) As String
+            Get
+                Return CStr(Value("OptionalFieldDescription" & nField))
+            End Get
+        End Property
+
+        Public ReadOnly Property OptionalFieldUse(ByVal nField As Integer) As Boolean
+            Get
+                Return CBool(If(Value("OptionalFieldUse" & nField), False))
+            End Get
+        End Property
+
+    End Class
+
+End Namespace
