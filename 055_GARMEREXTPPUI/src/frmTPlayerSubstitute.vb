@@ -395,7 +395,7 @@ Public Class frmTPlayerSubstitute : Inherits frmTemplateButtonsOnBottom
     ''' </summary>
     Private Sub PopulateClubGrid()
         Dim nArrayIndexSearch, nArrayIndex As Integer
-        Dim nGridMaxCount As Integer = m_objEOArray.GetUpperBound(1)
+        Dim nGridMaxCount As Integer = m_objEOArray.GetLength(1)
         Dim bSelect As Boolean
         Dim nRow, nGARMEREXNumber As Integer
         Dim nTDGender As TPPGender
