@@ -16,6 +16,9 @@ dotnet build build.proj -m -nologo -clp:ErrorsOnly
 dotnet build tests/GARMEREX.Tests.vbproj -nologo -clp:ErrorsOnly
 if [ -x stubs/SqlServer/start.sh ]; then stubs/SqlServer/start.sh; fi
 export MONO_IOMAP=all
+# The tests keep their settings in a registry of their own, apart from the machine's (start.sh
+# registers the handicap program stand-in there, which tests of "no handicap program" must not see).
+export MONO_REGISTRY_PATH="${MONO_REGISTRY_PATH:-$(mktemp -d)}"
 runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/nunit.consolerunner/3.16.3/tools/nunit3-console.exe"
 rm -f tests/bin/TestResult.xml
 rc=0
