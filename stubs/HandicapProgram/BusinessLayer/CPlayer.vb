@@ -37,6 +37,21 @@ Namespace GARMEREX.CALSAVIA.BusinessLayer
             Return Nothing
         End Function
 
+        Public Shared Function LoadByGARMEREXNumber(ByVal nGARMEREXNumber As Integer) As CPlayer
+            Return LoadBy("GARMEREXNumber", nGARMEREXNumber)
+        End Function
+
+        Public Shared Function LoadByLocalNumber(ByVal nLocalNumber As Integer) As CPlayer
+            Return LoadBy("LocalNumber", nLocalNumber)
+        End Function
+
+        Private Shared Function LoadBy(ByVal szField As String, ByVal nValue As Integer) As CPlayer
+            For Each dr As DataRow In CStore.Table("Player").Rows
+                If Object.Equals(dr(szField), nValue) Then Return New CPlayer(dr)
+            Next
+            Return Nothing
+        End Function
+
         Private Function Text(ByVal szField As String) As String
             If m_dr.IsNull(szField) Then Return Nothing
             Return m_dr(szField).ToString()

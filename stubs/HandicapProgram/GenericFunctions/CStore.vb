@@ -57,9 +57,10 @@ Namespace GARMEREX.CALSAVIA.Infrastructure
         Private Shared Function BuildSchema() As DataSet
             Dim ds As New DataSet("HandicapProgram")
             AddTable(ds, "Preferences", "ManagementPassword", "OptionalFieldDescription1", "OptionalFieldDescription2", "OptionalFieldDescription3", "OptionalFieldDescription4", _
-                "OptionalFieldUse1:Boolean", "OptionalFieldUse2:Boolean", "OptionalFieldUse3:Boolean", "OptionalFieldUse4:Boolean")
+                "OptionalFieldUse1:Boolean", "OptionalFieldUse2:Boolean", "OptionalFieldUse3:Boolean", "OptionalFieldUse4:Boolean", "TScore9:Boolean", "OffseasonMode:Boolean")
             AddTable(ds, "Club", "ClubID:Int32", "AssociationNumber:Int32", "AssociationName", "ClubNumber:Int32", "Name", "NameShort", _
                 "FullSeason:Boolean=True", "SeasonBegin:DateTime", "SeasonEnd:DateTime")
+            AddTable(ds, "ClubService", "ClubServiceID:Int32", "ClubID:Int32", "ServiceNumber:Int32", "Name", "Gender", "Holes:Int32=18", "HandicapChairman", "Password", "MemberTypeDefault")
             AddTable(ds, "IGN", "IGNID:Int32", "Number:Int32", "Name")
             AddTable(ds, "Player", "PlayerID:Int32", "ClubID:Int32=0", "ClubServiceID:Int32=0", "Active:Boolean=True", "GARMEREXNumber:Int32", "LocalNumber:Int32", _
                 "Prefix", "FirstName", "MiddleName", "LastName", "Suffix", "Address1", "Address2", "City", "State", "Zip", "Email", _
@@ -72,7 +73,7 @@ Namespace GARMEREX.CALSAVIA.Infrastructure
                 "TeeBackColor:Int32", "TeeForeColor:Int32")
             AddTable(ds, "Hole", "HoleID:Int32+", "TeeID:Int32", "Hole:Int32", "Par:Int32", "Yards:Int32", "Handicap:Int32", "Pace:Int32")
             Dim szScore As New List(Of String)(New String() {"ScoreID:Int32+", "PlayerID:Int32", "GARMEREXNumber:Int32", "Name", "Gender", "DatePlayed:DateTime", "DatePosted:DateTime", _
-                "Score:Int32", "Rating:Decimal", "Slope:Int32", "Type", "TeeID:Int32", "Side:Int32", "Holes:Int32", "Offseason:Boolean", "CourseName"})
+                "Score:Int32", "Rating:Decimal", "Slope:Int32", "Type", "TeeID:Int32", "Side:Int32", "Holes:Int32", "Offseason:Boolean", "IndexAtTime:Decimal", "CourseName"})
             For nHole As Integer = 1 To 18
                 szScore.Add(String.Format("Score{0}:Int32", nHole))
             Next
