@@ -239,11 +239,13 @@ ON CONFLICT (TeamGroupID, StartPosition) DO UPDATE SET EndPosition = EXCLUDED.En
    TieBreakMethod = EXCLUDED.TieBreakMethod
 $$;
 
--- Round and position 0 leave that filter out.
+-- Round and position 0 leave that filter out. KeyField is the collection's key (see
+-- CTeamGroupDistributions.BuildKey).
 CREATE FUNCTION TeamGroupDistributionList(nTeamGroupID integer, nTournamentRoundID integer, nPosition integer)
   RETURNS TABLE (TeamGroupID integer, TournamentRoundID integer, Round integer, "position" integer, Gender char(1),
-  HandicapPct numeric) LANGUAGE sql STABLE AS $$
-SELECT d.TeamGroupID, d.TournamentRoundID, tr.Round, d.Position, d.Gender, d.HandicapPct
+  HandicapPct numeric, KeyField text) LANGUAGE sql STABLE AS $$
+SELECT d.TeamGroupID, d.TournamentRoundID, tr.Round, d.Position, d.Gender, d.HandicapPct,
+       d.TournamentRoundID || ':' || d.Position || ':' || d.Gender
   FROM TeamGroupDistribution d JOIN TournamentRound tr ON tr.TournamentRoundID = d.TournamentRoundID
  WHERE d.TeamGroupID = nTeamGroupID AND (coalesce(nTournamentRoundID, 0) = 0 OR d.TournamentRoundID = nTournamentRoundID)
    AND (coalesce(nPosition, 0) = 0 OR d.Position = nPosition)

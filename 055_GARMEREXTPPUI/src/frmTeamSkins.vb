@@ -88,9 +88,9 @@ Public Overloads Sub SetupForm()
         If .Items.Count > 0 Then .SelectedIndex = 0
     End With
     PopulateFlights(m_nFlightGroupID)
-    ' m_objTeamRounds is only set through GetTeamRounds, which needs a team group. With no
-    ' team group there is nothing to fill the grid from.
-    If cboTG.Items.Count > 0 Then PopulateGrid(m_nFlightGroupID, m_nFlightID)
+    ' m_objTeamRounds is only set through GetTeamRounds, which needs a round and a team group.
+    ' Without both there is nothing to fill the grid from.
+    If LoadedOK() Then PopulateGrid(m_nFlightGroupID, m_nFlightID)
     SetWaitCursor(False)
     m_bLoading = False
 
@@ -213,6 +213,7 @@ Private Function SaveChanges(ByVal objTeamRounds As CTeamRounds) As Boolean
         End With
         ' Only reached when every row saved. After an exception, Changes stays True.
         Changes = False
+        Return True
     Catch objEX As Exception
         Throw objEX
     Finally
