@@ -22,6 +22,7 @@ Friend Module modStart
         g_szAppPath = Application.StartupPath
         g_objError = New GARMEREX.Infrastructure.ErrorHandling.GARMEREXErrorHandler("Tournament Pairing Program")
         AddHandler Application.ThreadException, AddressOf g_objError.ErrorHandler
+        AddHandler AppDomain.CurrentDomain.UnhandledException, AddressOf g_objError.ErrorHandler
 
         g_objHelp = New CContextSensitiveHelp()
         g_objAssistant = New CAssistant()
