@@ -177,6 +177,8 @@ Public Class frmMain
             End If
         Catch
         End Try
+        ' The caption shows the assistant's state also where no settings were restored.
+        ShowAssistantCaption()
 
 
     End Sub
