@@ -175,10 +175,10 @@ Public Class frmMain
                 End If
                 objReg.Close()
             End If
+            ' The caption shows the assistant's state also where no settings were restored.
+            ShowAssistantCaption()
         Catch
         End Try
-        ' The caption shows the assistant's state also where no settings were restored.
-        ShowAssistantCaption()
 
 
     End Sub

@@ -1,0 +1,201 @@
+Imports System.IO
+Imports System.Reflection
+Imports NUnit.Framework
+Imports C1.Win.C1FlexGrid
+Imports GARMEREX.Infrastructure.Updates.Start
+Imports GARMEREX.TPP.BusinessLayer
+Imports GARMEREX.TPP.Infrastructure
+Imports GARMEREX.TPP.UI
+
+''' <summary>
+''' Teams on a tournament of four players in teams of two with one stroke round: the team group's
+''' course handicap percentages (Teams > Team Settings) and the teams' skins (Teams > Assign Teams
+''' for Skins, 055 frmTeamSkins) through the program's own classes on the SQL Server stand-in.
+''' </summary>
+<TestFixture>
+Public Class TeamsTests
+
+  Private Const mc_nFlags As BindingFlags = BindingFlags.Static Or BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
+
+  Private m_objDatabase As TPPTestDatabase
+  Private m_objTPP As CTPPEngine
+  Private m_objTournament As CTournament
+  Private m_objGroup As CTeamGroup
+  Private m_objSaved As New Dictionary(Of String, Object)
+
+  <OneTimeSetUp>
+  Public Sub MakeTeams()
+    m_objDatabase = New TPPTestDatabase("GarmerexTeamsTests")
+    m_objTPP = New CTPPEngine()
+    Dim objTee As CCourseTee = m_objTPP.CourseClubs().Add("Lake Club").Courses().Add("Lake").Tees().Add("Blue", TPPGender.Male, 72.0D, 113)
+    For nHole As Short = 1 To 18
+      objTee.Holes().Add(nHole, 400, nHole, 4, nHole)
+    Next
+    m_objTournament = m_objTPP.Tournaments().Add("Two Ball Open", TPPGender.Male)
+    m_objTournament.Rounds().Add(1, GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Stroke, TPPRoundLengths.Holes18, objTee, CType(Nothing, CCourseTee), #6/1/2024#)
+    For nPlayer As Integer = 1 To 4
+      m_objTournament.Players().Add(m_objTPP.Players().Add(Nothing, "Pat", Nothing, "Player" & nPlayer, Nothing, TPPGender.Male, True), _
+                                    EntryNumber:=nPlayer, HandicapIndex:=nPlayer * 3.5D)
+    Next
+    m_objGroup = m_objTournament.TeamGroups().Add("Two Ball", 2, TPPTeamMethod.HandicapIndex)
+    m_objGroup.BuildTeams()
+  End Sub
+
+  <OneTimeTearDown>
+  Public Sub RestoreSettings()
+    For Each objPair As KeyValuePair(Of String, Object) In m_objSaved
+      GlobalField(objPair.Key).SetValue(Nothing, objPair.Value)
+    Next
+    If m_objTPP IsNot Nothing Then m_objTPP.Dispose()
+    If m_objDatabase IsNot Nothing Then m_objDatabase.Restore()
+  End Sub
+
+  Private Shared Function GlobalField(ByVal szName As String) As FieldInfo
+    Return GetType(frmTeamSkins).Assembly.GetType("GARMEREX.TPP.UI.modGlobals", True).GetField(szName, mc_nFlags)
+  End Function
+
+  Private Sub SetGlobal(ByVal szName As String, ByVal objValue As Object)
+    If Not m_objSaved.ContainsKey(szName) Then m_objSaved(szName) = GlobalField(szName).GetValue(Nothing)
+    GlobalField(szName).SetValue(Nothing, objValue)
+  End Sub
+
+  Private Function Round(ByVal objTournament As CTournament) As CTournamentRound
+    Return objTournament.Rounds().Find(1, TPPTournamentRoundFind.Round)
+  End Function
+
+  <Test>
+  Public Sub SavedHandicapPercentagesOfATeamGroupReadBack()
+    m_objGroup.Distribution().Add(Round(m_objTournament), 1, TPPGender.Male, 90D)
+    m_objGroup.Distribution().Add(Round(m_objTournament), 2, TPPGender.Male, 80D)
+
+    Using objRead As New CTPPEngine(False)
+      Dim objTournament As CTournament = objRead.Tournaments().Find(m_objTournament.TournamentID)
+      Dim objDistribution As CTeamGroupDistributions = objTournament.TeamGroups().Find(m_objGroup.TeamGroupID).Distribution()
+      Assert.AreEqual(90D, objDistribution.Find(Round(objTournament), 1, TPPGender.Male).Distribution)
+      Assert.AreEqual(80D, objDistribution.Find(Round(objTournament), 2, TPPGender.Male).Distribution)
+    End Using
+  End Sub
+
+  ''' <summary>
+  ''' Before any score the screen has nothing to load (frmMain then gives its message); once the round
+  ''' has scores, OK saves the ticked skins and lets the screen close.
+  ''' </summary>
+  <Test>
+  Public Sub AssignTeamsForSkinsWaitsForScoresThenSavesOnOK()
+    SetGlobal("g_objHelp", New CContextSensitiveHelp())
+    SetGlobal("g_objTournament", m_objTournament)
+    Using frmMainWindow As New frmMain()
+      SetGlobal("g_frmMain", frmMainWindow)
+      Using frm As New frmTeamSkins()
+        Assert.IsFalse(frm.LoadedOK())
+      End Using
+
+      For Each objPlayer As CTournamentPlayer In m_objTournament.Players()
+        Dim objRound As CTournamentPlayerRound = objPlayer.PlayerRounds(Round(m_objTournament))
+        objRound.GrossScore = 80
+        objRound.Update()
+      Next
+      Dim nTeamID As Integer
+      Using frm As New frmTeamSkins()
+        Assert.IsTrue(frm.LoadedOK())
+        Dim grd As C1FlexGrid = CType(frm.GetType().GetProperty("grdInfo", mc_nFlags).GetValue(frm, Nothing), C1FlexGrid)
+        nTeamID = Integer.Parse(grd(grd.Rows.Fixed, 0).ToString())
+        grd(grd.Rows.Fixed, 4) = True
+        frm.Changes = True
+        Assert.IsTrue(CBool(frm.GetType().GetMethod("Save", mc_nFlags).Invoke(frm, Nothing)), "OK would leave the screen open")
+      End Using
+      SetGlobal("g_frmMain", Nothing)
+
+      Using objRead As New CTPPEngine(False)
+        Dim objTournament As CTournament = objRead.Tournaments().Find(m_objTournament.TournamentID)
+        Dim objRounds As CTeamRounds = objTournament.TeamGroups().Find(m_objGroup.TeamGroupID).MemberRounds(Round(objTournament))
+        Assert.IsTrue(objRounds.Find(nTeamID, TPPTeamRoundFind.TeamID).GrossSkins)
+      End Using
+    End Using
+  End Sub
+
+End Class
+
+''' <summary>
+''' The programs' own dialogs where something goes wrong: the main program's start with a server that
+''' does not exist, and the software starter's (005) error dialog.
+''' </summary>
+<TestFixture>
+Public Class ProgramErrorDialogTests
+  Inherits ProgramSettingsFixture
+
+  ''' <summary>
+  ''' The start's SqlException goes to the program's error dialog, which waits for the user, instead
+  ''' of ending the program unhandled.
+  ''' </summary>
+  <Test>
+  Public Sub AServerThatDoesNotExistGetsTheProgramsErrorDialog()
+    Dim szData As String = NewFolder("WrongServer")
+    Try
+      For Each szScript As String In Directory.GetFiles(ProgramFolder(), "*.sql")
+        File.Copy(szScript, Path.Combine(szData, Path.GetFileName(szScript)))
+      Next
+      TPPGenericFunctions.DatabaseServer = "nosuchhost"
+      TPPGenericFunctions.DatabasePath = szData
+
+      Dim objStart As New ProcessStartInfo(Process.GetCurrentProcess().MainModule.FileName, """" & Path.Combine(ProgramFolder(), "GARMEREX.TPP.UI.exe") & """")
+      objStart.UseShellExecute = False
+      objStart.RedirectStandardError = True
+      Using objProgram As Process = Process.Start(objStart)
+        Dim objErrors = objProgram.StandardError.ReadToEndAsync()
+        Dim bEnded As Boolean = objProgram.WaitForExit(30000)
+        If Not bEnded Then objProgram.Kill()
+        objProgram.WaitForExit()
+        Assert.IsFalse(bEnded, "the program ended: " & objErrors.Result)
+        StringAssert.DoesNotContain("Unhandled Exception", objErrors.Result)
+      End Using
+    Finally
+      Directory.Delete(szData, True)
+    End Try
+  End Sub
+
+  <Test>
+  Public Sub TheStartersErrorDialogOpens()
+    Dim tpForm As Type = GetType(CAppStartConfig).Assembly.GetType("GARMEREX.Infrastructure.Updates.Start.frmGARMEREXErrorHandler", True)
+    Using frm As Form = CType(Activator.CreateInstance(tpForm, New Object() {Nothing, "GARMEREX Software Starter", New IOException("refused")}), Form)
+      Assert.IsNotNull(CType(tpForm.GetProperty("picIcon", mc_nFlags).GetValue(frm, Nothing), PictureBox).Image)
+    End Using
+  End Sub
+
+  Private Const mc_nFlags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
+
+End Class
+
+''' <summary>
+''' Help > Show/Hide Help Messages on the main window (055 frmMain) with the assistant (CAssistant).
+''' </summary>
+<TestFixture>
+Public Class HelpMessagesTests
+
+  Private Const mc_nFlags As BindingFlags = BindingFlags.Static Or BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
+
+  Private Shared Function GlobalField(ByVal szName As String) As FieldInfo
+    Return GetType(frmMain).Assembly.GetType("GARMEREX.TPP.UI.modGlobals", True).GetField(szName, mc_nFlags)
+  End Function
+
+  <Test>
+  Public Sub TheMenuOffersToHideHelpMessagesWhileTheyAreOnFromTheStart()
+    Dim objHelp As Object = GlobalField("g_objHelp").GetValue(Nothing)
+    Dim objAssistant As Object = GlobalField("g_objAssistant").GetValue(Nothing)
+    Using objNew As New CAssistant()
+      Try
+        GlobalField("g_objHelp").SetValue(Nothing, New CContextSensitiveHelp())
+        GlobalField("g_objAssistant").SetValue(Nothing, objNew)
+        Using frm As New frmMain()
+          Dim mnu As MenuItem = CType(GetType(frmMain).GetProperty("mnuHelpAssistant", mc_nFlags).GetValue(frm, Nothing), MenuItem)
+          Assert.IsTrue(objNew.UseAssistant)
+          Assert.AreEqual("Hide Help Messages", mnu.Text)
+        End Using
+      Finally
+        GlobalField("g_objHelp").SetValue(Nothing, objHelp)
+        GlobalField("g_objAssistant").SetValue(Nothing, objAssistant)
+      End Try
+    End Using
+  End Sub
+
+End Class
