@@ -175,6 +175,8 @@ Public Class frmMain
                 End If
                 objReg.Close()
             End If
+            ' The caption shows the assistant's state also where no settings were restored.
+            ShowAssistantCaption()
         Catch
         End Try
 
