@@ -608,7 +608,7 @@ GO
 CREATE FUNCTION ReassignTeesMLPlayers(nTournamentID integer, nTournamentRoundID integer) RETURNS TABLE (
   TournamentPlayerID integer, TournamentPlayerRoundID integer, TournamentTeeID integer, Side smallint,
   HandicapIndex numeric, Gender char(1)) LANGUAGE sql STABLE AS $$
-SELECT tp.TournamentPlayerID, tpr.TournamentPlayerRoundID, tpr.TournamentTeeID, tpr.Side, tpr.HandicapIndex, p.Gender
+SELECT tp.TournamentPlayerID, tpr.TournamentPlayerRoundID, coalesce(tpr.TournamentTeeID, 0), tpr.Side, tpr.HandicapIndex, p.Gender
   FROM TournamentPlayer tp JOIN Player p ON p.PlayerID = tp.PlayerID
        JOIN TournamentPlayerRound tpr ON tpr.TournamentPlayerID = tp.TournamentPlayerID
  WHERE tp.TournamentID = nTournamentID AND tpr.TournamentRoundID = nTournamentRoundID

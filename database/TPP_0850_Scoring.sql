@@ -80,7 +80,7 @@ CREATE FUNCTION ScoringTournamentRound(nTournamentRoundID integer) RETURNS TABLE
   MenSide smallint, WomenSide smallint, MenTournamentTeeID integer, WomenTournamentTeeID integer)
   LANGUAGE sql STABLE AS $$
 SELECT tr.TournamentRoundID, tr.TournamentID, tr.Round, tr.RoundLength, tr.RoundType, coalesce(t.ChicagoQuota, 36),
-       t.Gender, tr.MenSide, tr.WomenSide, tr.MenTournamentTeeID, tr.WomenTournamentTeeID
+       t.Gender, tr.MenSide, tr.WomenSide, coalesce(tr.MenTournamentTeeID, 0), coalesce(tr.WomenTournamentTeeID, 0)
   FROM TournamentRound tr JOIN Tournament t ON t.TournamentID = tr.TournamentID
  WHERE tr.TournamentRoundID = nTournamentRoundID
 $$;
@@ -156,7 +156,7 @@ CREATE FUNCTION ScoringScoreListPlayer(bUseFlights integer, bNoTeams integer, nT
   NetFront integer, NetBack integer, PlayerGrossSkins boolean, PlayerNetSkins boolean, TeamGrossSkins boolean,
   TeamNetSkins boolean, TotalTeamCourseHandicap integer) LANGUAGE sql STABLE AS $$
 SELECT tpr.TournamentPlayerRoundID, tpr.TournamentPlayerID, tp.PlayerID, tm.TeamID, ttr.TeamRoundID,
-       coalesce(tm.Position, 0), fl.FlightID, tpr.TournamentRoundID, tr.Round, tpr.TournamentTeeID,
+       coalesce(tm.Position, 0), fl.FlightID, tpr.TournamentRoundID, tr.Round, coalesce(tpr.TournamentTeeID, 0),
        coalesce(tpr.TournamentTeeID36, 0), tpr.Side::integer, tpr.StatusID::integer, tpr.Cut,
        coalesce(tpr.CourseHandicap, 999), tpr.HandicapIndex, coalesce(tp.Pro, p.Pro, 0::smallint),
        coalesce(tpr.ReturnSequence, 0), coalesce(tpr.GrossScore, 9999), coalesce(tpr.GrossScoreFront9, 9999),
@@ -221,7 +221,7 @@ CREATE FUNCTION ScoringScoreListESC(nTournamentRoundID integer) RETURNS TABLE (T
   TournamentPlayerID integer, PlayerID integer, Round integer, TournamentTeeID integer, TournamentTeeID36 integer,
   Side integer, StatusID integer, Cut boolean, HandicapIndex numeric, CourseHandicapRaw integer, ESCScore integer)
   LANGUAGE sql STABLE AS $$
-SELECT tpr.TournamentPlayerRoundID, tpr.TournamentPlayerID, tp.PlayerID, tr.Round, tpr.TournamentTeeID,
+SELECT tpr.TournamentPlayerRoundID, tpr.TournamentPlayerID, tp.PlayerID, tr.Round, coalesce(tpr.TournamentTeeID, 0),
        coalesce(tpr.TournamentTeeID36, 0), tpr.Side::integer, tpr.StatusID::integer, tpr.Cut,
        coalesce(tpr.HandicapIndex, 999), coalesce(tpr.CourseHandicapRaw, 999), coalesce(tpr.ESCScore, tpr.GrossScore, 9999)
   FROM TournamentPlayerRound tpr JOIN TournamentRound tr ON tr.TournamentRoundID = tpr.TournamentRoundID

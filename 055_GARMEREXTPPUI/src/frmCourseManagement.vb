@@ -1463,6 +1463,8 @@ GetOut:
         ' only after the user confirms it.
         Dim txtSlope As GARMEREX.Infrastructure.Controls.GARMEREXTextboxNumeric = CType(sender, GARMEREX.Infrastructure.Controls.GARMEREXTextboxNumeric)
         Dim nSlope As Integer
+        ' A disabled box (no tee chosen) is not validated, as on Windows; Mono's close validates every child.
+        If Not txtSlope.Enabled Then Exit Sub
         If txtSlope.Text Is Nothing OrElse Not IsNumeric(txtSlope.Text) Then
             MessageBox.Show("Please enter a valid slope and try again.", "Tournament Pairing Program", MessageBoxButtons.OK, MessageBoxIcon.Information)
             e.Cancel = True
@@ -1479,6 +1481,7 @@ GetOut:
     Private Sub Rating_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtRating18.Validating, txtRatingBack9.Validating, txtRatingFront9.Validating
         Dim txtRating As C1.Win.C1Input.C1TextBox = CType(sender, C1.Win.C1Input.C1TextBox)
         Dim dblRating As Single
+        If Not txtRating.Enabled Then Exit Sub
         If txtRating.Text Is Nothing OrElse Not IsNumeric(txtRating.Text) Then
             MessageBox.Show(Me, "Please enter a valid rating", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
             e.Cancel = True

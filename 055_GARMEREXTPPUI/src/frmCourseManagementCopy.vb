@@ -20,9 +20,12 @@ Partial Public Class frmCourseManagementCopy
 
 #Region " Properties "
 
+    ' The tee chosen at OK: once the dialog is hidden, Mono's tree has no selection any more.
+    Private m_objCourseTee As CCourseTee
+
     Public ReadOnly Property CourseTee() As CCourseTee
         Get
-            Return ctvCourse.CourseTee
+            Return m_objCourseTee
         End Get
     End Property
 
@@ -49,7 +52,8 @@ Partial Public Class frmCourseManagementCopy
 
         ' Setting DialogResult closes the modal dialog, so it only closes with OK while a tee is
         ' selected; otherwise the click does nothing.
-        If Not (ctvCourse.CourseTee Is Nothing) Then
+        m_objCourseTee = ctvCourse.CourseTee
+        If Not (m_objCourseTee Is Nothing) Then
             Me.DialogResult = DialogResult.OK
         End If
 

@@ -396,7 +396,6 @@ Public Class frmMain
     Private Sub mnuFileExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFileExit.Click
 
         Me.Close()
-        Me.Dispose()
 
     End Sub
 #End Region

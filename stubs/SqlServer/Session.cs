@@ -206,7 +206,12 @@ sealed partial class Session
         var args = ps.Where(p => (p.Status & 2) == 0).ToList();
         int status = 0;
         var outputs = new List<(RpcParam p, object v)>();
-        if (proc.Equals("sp_executesql", StringComparison.OrdinalIgnoreCase))
+        if (proc.StartsWith('#'))
+        {
+            var values = args.ToDictionary(p => p.Name.TrimEnd(), p => p.Value, StringComparer.OrdinalIgnoreCase);
+            if (!RunTempProc(proc, values, o)) status = 1;
+        }
+        else if (proc.Equals("sp_executesql", StringComparison.OrdinalIgnoreCase))
         {
             var values = args.Skip(2).Where(p => p.Name != "").ToDictionary(p => p.Name.TrimEnd(), p => p.Value, StringComparer.OrdinalIgnoreCase);
             if (!RunSql(Convert.ToString(args[0].Value), values, o, 0xFF)) status = 1;
@@ -270,7 +275,9 @@ sealed partial class Session
             foreach (var row in Query($"SELECT * FROM {call}", values)[0].Rows)
             {
                 string cursor = "\"" + Convert.ToString(row[0]).Replace("\"", "\"\"") + "\"";
-                Send(Query($"FETCH ALL FROM {cursor}", Array.Empty<object>()), o, 0xFF);
+                var res = Query($"FETCH ALL FROM {cursor}", Array.Empty<object>());
+                if (m_fmtOnly) CursorIdentity(Convert.ToString(row[0]), res[0].Cols);
+                Send(res, o, 0xFF);
                 Run($"CLOSE {cursor}");
             }
             if (mine) Run("COMMIT");
@@ -280,6 +287,14 @@ sealed partial class Session
             Run("ROLLBACK");
             throw;
         }
+    }
+
+    /// <summary>A FETCH tells no table: the identity columns of the table that the cursor's "SELECT * FROM table" reads.</summary>
+    void CursorIdentity(string cursor, List<TdsColumn> cols)
+    {
+        var ids = Query(@"SELECT a.attname::text FROM pg_cursors c, pg_attribute a
+WHERE c.name = $1 AND a.attrelid = to_regclass(substring(c.statement FROM '^\s*SELECT \* FROM (\w+)')) AND a.attidentity <> ''", new object[] { cursor })[0].Rows;
+        foreach (var c in cols) c.Identity = ids.Any(r => c.Name.Equals((string)r[0], StringComparison.OrdinalIgnoreCase));
     }
 
     const string FKeysSql = @"SELECT current_database() AS ""PKTABLE_QUALIFIER"", pn.nspname AS ""PKTABLE_OWNER"", pt.relname AS ""PKTABLE_NAME"",
@@ -364,6 +379,7 @@ WHERE lower(p.proname) = lower($1) AND n.nspname NOT IN ('pg_catalog', 'informat
     bool RunSql(string batch, Dictionary<string, object> args, TdsOut o, byte done)
     {
         if (Backup(ref batch, o, done) is bool backup) return backup;
+        if (TempProcBatch(batch, o, done) is bool temp) return temp;
         foreach (var st in Translator.Translate(batch, args?.Keys))
         {
             var part = new TdsOut();
@@ -427,6 +443,8 @@ WHERE lower(p.proname) = lower($1) AND n.nspname NOT IN ('pg_catalog', 'informat
                 {
                     var res = new Result();
                     for (int i = 0; i < rd.FieldCount; i++) res.Cols.Add(TdsColumn.ForPostgres(ColumnName(rd.GetName(i), names), rd.GetDataTypeName(i)));
+                    if (m_fmtOnly && rd.FieldCount > 0)          // FillSchema (SET FMTONLY ON) learns the identity columns, as from SQL Server
+                        foreach (var (c, col) in rd.GetColumnSchema().Zip(res.Cols)) col.Identity = c.IsIdentity == true;
                     while (rd.Read())
                     {
                         var row = new object[rd.FieldCount];

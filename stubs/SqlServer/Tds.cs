@@ -200,6 +200,7 @@ sealed class TdsColumn
     public Kind Kind;
     public int Size;                 // chars for NVarChar (0 = max)
     public byte Precision = 38, Scale;
+    public bool Identity;            // an identity column of a table (fIdentity), reported to schema requests
 
     /// <summary>The kind for a PostgreSQL type as Npgsql names it, e.g. "numeric(9,2)", "character varying(50)".</summary>
     public static TdsColumn ForPostgres(string name, string pgType)
@@ -315,7 +316,7 @@ sealed class TdsOut
     public void ColMetaData(IList<TdsColumn> cols)
     {
         U8(0x81); U16(cols.Count);
-        foreach (var c in cols) { I32(0); U16(0x0009); TypeInfo(c); BVarChar(c.Name); }
+        foreach (var c in cols) { I32(0); U16(c.Identity ? 0x0019 : 0x0009); TypeInfo(c); BVarChar(c.Name); }
     }
 
     public void ReturnValue(int ordinal, TdsColumn c, object value)

@@ -253,6 +253,11 @@ static class Translator
                         sb.Append('$').Append(idx + 1);
                     }
                     break;
+                case Tk.Num:
+                    // SQL Server ends a number where a letter begins ("3ORDER BY"); PostgreSQL wants them apart.
+                    sb.Append(t.Text);
+                    if (i + 1 < toks.Count && toks[i + 1].Kind == Tk.Word) sb.Append(' ');
+                    break;
                 case Tk.Sym when t.Text == "(":
                     depth++; sb.Append('(');
                     break;

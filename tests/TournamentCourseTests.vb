@@ -1,0 +1,59 @@
+Imports System.IO
+Imports NUnit.Framework
+Imports GARMEREX.TPP.BusinessLayer
+Imports GARMEREX.TPP.Infrastructure
+
+''' <summary>
+''' Tournament > Import Tournament of a file that Export Tournament wrote: 051's CTournamentImportExport makes the
+''' tournament anew, remaps the IDs through the foreign keys sp_fkeys reports and loads the other tables through a
+''' temporary procedure with OPENXML.
+''' </summary>
+<TestFixture>
+Public Class TournamentCourseTests
+
+  Private m_objDatabase As TPPTestDatabase
+  Private m_objTPP As CTPPEngine
+
+  <OneTimeSetUp>
+  Public Sub OpenDatabase()
+    m_objDatabase = New TPPTestDatabase("GarmerexTournamentCourseTests")
+    m_objTPP = New CTPPEngine()
+  End Sub
+
+  <OneTimeTearDown>
+  Public Sub RestoreSettings()
+    If m_objTPP IsNot Nothing Then m_objTPP.Dispose()
+    If m_objDatabase IsNot Nothing Then m_objDatabase.Restore()
+  End Sub
+
+  <Test>
+  Public Sub ImportedTournamentKeepsItsTeesAndPreferences()
+    Dim objTee As CCourseTee = m_objTPP.CourseClubs().Add("Cove Club").Courses().Add("Cove").Tees().Add("Blue", TPPGender.Male, 71.2D, 126)
+    For nHole As Short = 1 To 18
+      objTee.Holes().Add(nHole, 380, nHole, 4, nHole)
+    Next
+    Dim objTournament As CTournament = m_objTPP.Tournaments().Add("Cove Open", TPPGender.Male)
+    objTournament.Rounds().Add(1, GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Stroke, TPPRoundLengths.Holes18, objTee, CType(Nothing, CCourseTee), #7/6/2024#)
+    objTournament.Players().Add(m_objTPP.Players().Add(Nothing, "Ray", Nothing, "Rowe", Nothing, TPPGender.Male, True), EntryNumber:=1)
+    Dim objPreferences As New TPPPreferences(objTournament.TournamentID, 0, "frmTournamentBasic", "chkOption", Nothing, False)
+    objPreferences.Add(objTournament.TournamentID, 0, "frmTournamentBasic", "chkOption", Nothing, "Checked", Nothing, 1, 0)
+    objPreferences.Update()
+    Dim szFile As String = Path.Combine(m_objDatabase.ScriptPath, "Cove Open.tpz")
+    Dim nNewID As Integer
+
+    Using objImport As New CTournamentImportExport(m_objTPP)
+      Assert.IsTrue(objImport.Export(szFile, objTournament.TournamentID))
+      nNewID = objImport.Import(szFile, TPPTournamentImportResolution.GARMEREX, False)
+    End Using
+
+    Dim objCopy As CTournament = m_objTPP.Tournaments().Find(nNewID)
+    Assert.AreNotEqual(objTournament.TournamentID, nNewID)
+    Assert.AreEqual(1, objCopy.Players().Count)
+    Dim objCopyTee As CTournamentTee = objCopy.Rounds()(0).TeeMen
+    Assert.IsNotNull(objCopyTee, "the round's tee is one of the copy's own")
+    Assert.AreEqual("Blue", objCopyTee.TeeObject.Name)
+    Assert.AreEqual(objCopyTee.TournamentTeeID, objCopy.Players()(0).PlayerRounds(objCopy.Rounds()(0)).TournamentTeeID)
+    Assert.AreEqual(1, New TPPPreferences(nNewID, 0, "frmTournamentBasic", "chkOption", Nothing, False).Count)
+  End Sub
+
+End Class
