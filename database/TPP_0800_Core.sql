@@ -793,7 +793,7 @@ SELECT p.PlayerID, p.Prefix, p.FirstName, p.MiddleName, p.LastName, p.Suffix, p.
  WHERE coalesce(nPlayerID, 0) = 0 OR p.PlayerID = nPlayerID
 $$;
 
--- A new player with entry number 0 gets the next free one; a birth date before 1900 means none.
+-- A new player with entry number 0 gets the next free one; the birth date is kept as sent.
 CREATE FUNCTION PlayerUpdate(INOUT nPlayerID integer DEFAULT NULL, szPrefix varchar DEFAULT NULL,
   szFirstName varchar DEFAULT NULL, szMiddleName varchar DEFAULT NULL, szLastName varchar DEFAULT NULL,
   szSuffix varchar DEFAULT NULL, szGender varchar DEFAULT NULL, INOUT nEntryNumber integer DEFAULT NULL,
@@ -807,7 +807,7 @@ CREATE FUNCTION PlayerUpdate(INOUT nPlayerID integer DEFAULT NULL, szPrefix varc
   szOptional2 varchar DEFAULT NULL, szOptional3 varchar DEFAULT NULL, szOptional4 varchar DEFAULT NULL,
   bDeleted boolean DEFAULT NULL) LANGUAGE plpgsql AS $$
 DECLARE
-  dtBirthdate timestamp := CASE WHEN dtBirth >= '1900-01-01' THEN dtBirth END;
+  dtBirthdate timestamp := dtBirth;
 BEGIN
   IF coalesce(nEntryNumber, 0) = 0 THEN
     SELECT coalesce(MAX(EntryNumber), 0) + 1 INTO nEntryNumber FROM Player WHERE PlayerID <> coalesce(nPlayerID, 0);

@@ -666,5 +666,28 @@ SELECT f.FlightID, t.TeamID, t.Name, t.TeamNumber
  WHERE f.FlightGroupID = nFlightGroupID
 $$
 GO
+-- The pairing sheet a line a player, a team's members each (Chelsea export, 044): the group's tee, time and
+-- course and the player's number and tee.
+CREATE VIEW ReportPairingPlayer AS
+SELECT tr.TournamentID, p.TournamentRoundID, tr.Round, p.TournamentCourseID, g.PairingGroupID, w.WaveNumber,
+       g.GroupNumber, g.Tee, g.SubTee, (g.Tee || coalesce(g.SubTee, ''))::varchar AS FullTeeNumber, ct.Name AS FullTee,
+       (lpad(g.Hour::text, 2, '0') || ':' || lpad(g.Minute::text, 2, '0'))::varchar AS StartingTime,
+       g.Hour * 60 + g.Minute AS StartingTimeRaw, (cc.Name || ' - ' || cn.Name)::varchar AS Course_ClubName,
+       cn.Name AS CourseName, cn.ShortName AS CourseShortName,
+       (coalesce(cc.ShortName, cc.Name) || ' - ' || coalesce(cn.ShortName, cn.Name))::varchar AS Course_ClubShortName,
+       m.Position, tp.TournamentPlayerID, pl.GARMEREXNumber
+  FROM PairingGroupMembers m JOIN PairingGroup g ON g.PairingGroupID = m.PairingGroupID
+       JOIN PairingWave w ON w.PairingWaveID = g.PairingWaveID JOIN Pairing p ON p.PairingID = w.PairingID
+       JOIN TournamentRound tr ON tr.TournamentRoundID = p.TournamentRoundID
+       JOIN TournamentCourse tc ON tc.TournamentCourseID = p.TournamentCourseID
+       JOIN CourseName cn ON cn.CourseID = tc.CourseID JOIN CourseClub cc ON cc.CourseClubID = cn.CourseClubID
+       JOIN TournamentPlayer tp ON tp.TournamentPlayerID = m.TournamentPlayerID
+         OR tp.TournamentPlayerID IN (SELECT tm.TournamentPlayerID FROM TeamMember tm WHERE tm.TeamID = m.TeamID)
+       JOIN Player pl ON pl.PlayerID = tp.PlayerID
+       LEFT JOIN TournamentPlayerRound tpr ON tpr.TournamentPlayerID = tp.TournamentPlayerID
+         AND tpr.TournamentRoundID = p.TournamentRoundID
+       LEFT JOIN TournamentTee tt ON tt.TournamentTeeID = tpr.TournamentTeeID
+       LEFT JOIN CourseTee ct ON ct.CourseTeeID = tt.CourseTeeID
+GO
 UPDATE Version SET Version = 8.3
 GO

@@ -122,7 +122,7 @@ SELECT g.GiftCertificateID, g.Number, g.Score, g.DecimalValue, g.IssuedDate, g.E
   FROM GiftCertificate g
 $$;
 
--- Number 0 takes the next number; the no-date value 12/31/1899 (or earlier) is kept as NULL.
+-- Number 0 takes the next number; the dates are kept as sent (the no-date values too).
 CREATE FUNCTION GiftCertificateUpdate(INOUT nGiftCertificateID integer DEFAULT NULL, INOUT nNumber integer DEFAULT NULL,
   nScore integer DEFAULT NULL, decValue numeric DEFAULT NULL, dtIssued timestamp DEFAULT NULL,
   dtExpired timestamp DEFAULT NULL, bRedeemed boolean DEFAULT NULL, szLastName varchar DEFAULT NULL,
@@ -138,8 +138,7 @@ BEGIN
      WHERE GiftCertificateID <> coalesce(nGiftCertificateID, 0);
   END IF;
   UPDATE GiftCertificate SET Number = nNumber, Score = nScore, DecimalValue = decValue,
-         IssuedDate = CASE WHEN dtIssued > '1900-01-01' THEN dtIssued END,
-         ExpiredDate = CASE WHEN dtExpired > '1900-01-01' THEN dtExpired END, Redeemed = coalesce(bRedeemed, false),
+         IssuedDate = dtIssued, ExpiredDate = dtExpired, Redeemed = coalesce(bRedeemed, false),
          LastName = szLastName, FirstName = szFirstName, MiddleName = szMiddleName, Prefix = szPrefix, Suffix = szSuffix,
          ScoreDisplay = szScore, StringValue = szValue, Tournament = szTournament, Team = szTeam, Flight = szFlight,
          Club = szClub, PlayerClub = szPlayerClub, PlayerCity = szPlayerCity, PlayerState = szPlayerState,
@@ -149,8 +148,7 @@ BEGIN
     INSERT INTO GiftCertificate (Number, Score, DecimalValue, IssuedDate, ExpiredDate, Redeemed, LastName, FirstName,
            MiddleName, Prefix, Suffix, ScoreDisplay, StringValue, Tournament, Team, Flight, Club, PlayerClub, PlayerCity,
            PlayerState, Association, Reason)
-    VALUES (nNumber, nScore, decValue, CASE WHEN dtIssued > '1900-01-01' THEN dtIssued END,
-           CASE WHEN dtExpired > '1900-01-01' THEN dtExpired END, coalesce(bRedeemed, false), szLastName, szFirstName,
+    VALUES (nNumber, nScore, decValue, dtIssued, dtExpired, coalesce(bRedeemed, false), szLastName, szFirstName,
            szMiddleName, szPrefix, szSuffix, szScore, szValue, szTournament, szTeam, szFlight, szClub, szPlayerClub,
            szPlayerCity, szPlayerState, szAssociation, szReason)
     RETURNING GiftCertificateID INTO nGiftCertificateID;

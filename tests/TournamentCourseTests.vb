@@ -56,4 +56,19 @@ Public Class TournamentCourseTests
     Assert.AreEqual(1, New TPPPreferences(nNewID, 0, "frmTournamentBasic", "chkOption", Nothing, False).Count)
   End Sub
 
+  <Test>
+  Public Sub NoDateValuesComeBackAsSent()
+    Dim nPlayerID As Integer = m_objTPP.Players().Add(Nothing, "Nat", Nothing, "Nodate", Nothing, TPPGender.Male, True).PlayerID
+    Using objPrizes As New GARMEREX.TPP.BusinessLayer.CTPPPrizeEngine(m_objTPP)
+      objPrizes.GiftCertificates().Add(dtIssued:=#1/1/1900#, szLastName:="Nodate")
+    End Using
+
+    Using objRead As New CTPPEngine(False)
+      Assert.AreEqual(#12/30/1899#, objRead.Players().Find(nPlayerID, TPPPlayerFindMethod.ID).Birthdate)
+      For Each objGC As GARMEREX.TPP.BusinessLayer.CGiftCertificate In New GARMEREX.TPP.BusinessLayer.CTPPPrizeEngine(objRead).GiftCertificates()
+        If objGC.LastName = "Nodate" Then Assert.AreEqual(#1/1/1900#, objGC.DateIssued)
+      Next
+    End Using
+  End Sub
+
 End Class

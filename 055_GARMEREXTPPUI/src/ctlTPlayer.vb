@@ -178,10 +178,10 @@ Partial Public Class ctlTPlayer
     End Function
 
     ''' <summary>
-    ''' A birthdate on or before 12/31/1899 is unknown and gives age 0.
+    ''' A birthdate on or before 1/1/1900 (the box's value when empty) is unknown and gives age 0.
     ''' </summary>
     Private Function AgeOf(ByVal objMaster As CPlayer) As Integer
-        If objMaster.Birthdate <= #12/31/1899# Then Return 0
+        If objMaster.Birthdate <= #1/1/1900# Then Return 0
         Return GARMEREX.Infrastructure.Utilities.General.CalculateAge(objMaster.Birthdate)
     End Function
 
