@@ -129,6 +129,14 @@ Public Class SqlServerStandInTests
   End Sub
 
   <Test>
+  Public Sub NumberRightBeforeOrderByEndsThere()
+    AddPlayer("Smith", "Jo", 1D)
+
+    ' As 044's Chelsea export writes it: "... = 1ORDER BY".
+    Assert.AreEqual("Smith", SQLServer.ExecuteScalar("SELECT LastName FROM TestPlayer WHERE PlayerID = 1ORDER BY LastName", m_szConnect))
+  End Sub
+
+  <Test>
   Public Sub ProcedureInRolledBackTransactionLeavesNoRow()
     Using objConnection As New SqlConnection(m_szConnect)
       objConnection.Open()
