@@ -438,13 +438,19 @@ WHERE lower(p.proname) = lower($1) AND n.nspname NOT IN ('pg_catalog', 'informat
             {
                 foreach (var v in values)
                     cmd.Parameters.Add(v is string or null or DBNull ? new NpgsqlParameter { Value = v ?? DBNull.Value, NpgsqlDbType = NpgsqlDbType.Unknown } : new NpgsqlParameter { Value = v });
-                using var rd = cmd.ExecuteReader();
+                using var rd = cmd.ExecuteReader(m_fmtOnly ? System.Data.CommandBehavior.KeyInfo : System.Data.CommandBehavior.Default);
                 do
                 {
                     var res = new Result();
                     for (int i = 0; i < rd.FieldCount; i++) res.Cols.Add(TdsColumn.ForPostgres(ColumnName(rd.GetName(i), names), rd.GetDataTypeName(i)));
-                    if (m_fmtOnly && rd.FieldCount > 0)          // FillSchema (SET FMTONLY ON) learns the identity columns, as from SQL Server
-                        foreach (var (c, col) in rd.GetColumnSchema().Zip(res.Cols)) col.Identity = c.IsIdentity == true;
+                    // Schema requests (SET FMTONLY ON: FillSchema, SqlCommandBuilder) learn identity, key and base columns, as from SQL Server.
+                    if (m_fmtOnly && rd.FieldCount > 0)
+                        foreach (var (c, col) in rd.GetColumnSchema().Zip(res.Cols))
+                        {
+                            col.Identity = c.IsIdentity == true;
+                            col.Key = c.IsKey == true;
+                            if (!string.IsNullOrEmpty(c.BaseTableName)) (col.BaseTable, col.BaseColumn) = (m_names.Get(c.BaseTableName) ?? c.BaseTableName, c.BaseColumnName);
+                        }
                     while (rd.Read())
                     {
                         var row = new object[rd.FieldCount];
@@ -483,6 +489,7 @@ WHERE lower(p.proname) = lower($1) AND n.nspname NOT IN ('pg_catalog', 'informat
                 c.Scale = (byte)res.Rows.Select(r => r[i] is decimal d ? (decimal.GetBits(d)[3] >> 16) & 0xFF : 0).DefaultIfEmpty(0).Max();
             }
             o.ColMetaData(res.Cols);
+            o.BrowseInfo(res.Cols);
             foreach (var row in res.Rows)
             {
                 o.U8(0xD1);

@@ -201,6 +201,8 @@ sealed class TdsColumn
     public int Size;                 // chars for NVarChar (0 = max)
     public byte Precision = 38, Scale;
     public bool Identity;            // an identity column of a table (fIdentity), reported to schema requests
+    public string BaseTable, BaseColumn;   // the table column it comes from, and whether it is of the primary key:
+    public bool Key;                       // browse information (TABNAME, COLINFO) for schema requests
 
     /// <summary>The kind for a PostgreSQL type as Npgsql names it, e.g. "numeric(9,2)", "character varying(50)".</summary>
     public static TdsColumn ForPostgres(string name, string pgType)
@@ -317,6 +319,25 @@ sealed class TdsOut
     {
         U8(0x81); U16(cols.Count);
         foreach (var c in cols) { I32(0); U16(c.Identity ? 0x0019 : 0x0009); TypeInfo(c); BVarChar(c.Name); }
+    }
+
+    /// <summary>TABNAME and COLINFO after COLMETADATA: the tables and columns behind the result (SqlCommandBuilder reads them).</summary>
+    public void BrowseInfo(IList<TdsColumn> cols)
+    {
+        var tables = cols.Where(c => c.BaseTable != null).Select(c => c.BaseTable).Distinct().ToList();
+        if (tables.Count == 0) return;
+        Token(0xA4, t => { foreach (var n in tables) { t.U8(1); t.UsVarChar(n); } });
+        Token(0xA5, t =>
+        {
+            for (int i = 0; i < cols.Count; i++)
+            {
+                var c = cols[i];
+                bool renamed = c.BaseColumn != null && !c.BaseColumn.Equals(c.Name, StringComparison.OrdinalIgnoreCase);
+                t.U8(i + 1); t.U8(tables.IndexOf(c.BaseTable) + 1);
+                t.U8((c.BaseTable == null ? 0x04 : 0) | (c.Key ? 0x08 : 0) | (renamed ? 0x20 : 0));
+                if (renamed) t.BVarChar(c.BaseColumn);
+            }
+        });
     }
 
     public void ReturnValue(int ordinal, TdsColumn c, object value)
