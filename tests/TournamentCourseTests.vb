@@ -1,4 +1,6 @@
 Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
 Imports NUnit.Framework
 Imports GARMEREX.TPP.BusinessLayer
 Imports GARMEREX.TPP.Infrastructure
@@ -68,6 +70,21 @@ Public Class TournamentCourseTests
       For Each objGC As GARMEREX.TPP.BusinessLayer.CGiftCertificate In New GARMEREX.TPP.BusinessLayer.CTPPPrizeEngine(objRead).GiftCertificates()
         If objGC.LastName = "Nodate" Then Assert.AreEqual(#1/1/1900#, objGC.DateIssued)
       Next
+    End Using
+  End Sub
+
+  <Test>
+  Public Sub CopyTeeHandsBackTheTeeChosenAtOK()
+    Dim objTee As CCourseTee = m_objTPP.CourseClubs().Add("Copy Club").Courses().Add("Copy").Tees().Add("Gold", TPPGender.Male, 73.5D, 131)
+    GetType(GARMEREX.TPP.UI.ctlWave).Assembly.GetType("GARMEREX.TPP.UI.modGlobals", True).GetField("g_objTPP", BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic).SetValue(Nothing, m_objTPP)
+
+    Using frm As New GARMEREX.TPP.UI.frmCourseManagementCopy()
+      AddHandler frm.Shown, Sub()
+                              CType(frm.GetType().GetField("_ctvCourse", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm), GARMEREX.TPP.UI.ctlTreeviewCourse).CourseTeeID = objTee.CourseTeeID
+                              frm.cmdOK.PerformClick()
+                            End Sub
+      Assert.AreEqual(DialogResult.OK, frm.ShowDialog())
+      Assert.AreEqual(objTee.CourseTeeID, frm.CourseTee.CourseTeeID)
     End Using
   End Sub
 
