@@ -1,0 +1,91 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports NUnit.Framework
+Imports GARMEREX.TPP.BusinessLayer
+Imports GARMEREX.TPP.Infrastructure
+
+''' <summary>
+''' Tournament > Import Tournament of a file that Export Tournament wrote: 051's CTournamentImportExport makes the
+''' tournament anew, remaps the IDs through the foreign keys sp_fkeys reports and loads the other tables through a
+''' temporary procedure with OPENXML.
+''' </summary>
+<TestFixture>
+Public Class TournamentCourseTests
+
+  Private m_objDatabase As TPPTestDatabase
+  Private m_objTPP As CTPPEngine
+
+  <OneTimeSetUp>
+  Public Sub OpenDatabase()
+    m_objDatabase = New TPPTestDatabase("GarmerexTournamentCourseTests")
+    m_objTPP = New CTPPEngine()
+  End Sub
+
+  <OneTimeTearDown>
+  Public Sub RestoreSettings()
+    If m_objTPP IsNot Nothing Then m_objTPP.Dispose()
+    If m_objDatabase IsNot Nothing Then m_objDatabase.Restore()
+  End Sub
+
+  <Test>
+  Public Sub ImportedTournamentKeepsItsTeesAndPreferences()
+    Dim objTee As CCourseTee = m_objTPP.CourseClubs().Add("Cove Club").Courses().Add("Cove").Tees().Add("Blue", TPPGender.Male, 71.2D, 126)
+    For nHole As Short = 1 To 18
+      objTee.Holes().Add(nHole, 380, nHole, 4, nHole)
+    Next
+    Dim objTournament As CTournament = m_objTPP.Tournaments().Add("Cove Open", TPPGender.Male)
+    objTournament.Rounds().Add(1, GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Stroke, TPPRoundLengths.Holes18, objTee, CType(Nothing, CCourseTee), #7/6/2024#)
+    objTournament.Players().Add(m_objTPP.Players().Add(Nothing, "Ray", Nothing, "Rowe", Nothing, TPPGender.Male, True), EntryNumber:=1)
+    Dim objPreferences As New TPPPreferences(objTournament.TournamentID, 0, "frmTournamentBasic", "chkOption", Nothing, False)
+    objPreferences.Add(objTournament.TournamentID, 0, "frmTournamentBasic", "chkOption", Nothing, "Checked", Nothing, 1, 0)
+    objPreferences.Update()
+    Dim szFile As String = Path.Combine(m_objDatabase.ScriptPath, "Cove Open.tpz")
+    Dim nNewID As Integer
+
+    Using objImport As New CTournamentImportExport(m_objTPP)
+      Assert.IsTrue(objImport.Export(szFile, objTournament.TournamentID))
+      nNewID = objImport.Import(szFile, TPPTournamentImportResolution.GARMEREX, False)
+    End Using
+
+    Dim objCopy As CTournament = m_objTPP.Tournaments().Find(nNewID)
+    Assert.AreNotEqual(objTournament.TournamentID, nNewID)
+    Assert.AreEqual(1, objCopy.Players().Count)
+    Dim objCopyTee As CTournamentTee = objCopy.Rounds()(0).TeeMen
+    Assert.IsNotNull(objCopyTee, "the round's tee is one of the copy's own")
+    Assert.AreEqual("Blue", objCopyTee.TeeObject.Name)
+    Assert.AreEqual(objCopyTee.TournamentTeeID, objCopy.Players()(0).PlayerRounds(objCopy.Rounds()(0)).TournamentTeeID)
+    Assert.AreEqual(1, New TPPPreferences(nNewID, 0, "frmTournamentBasic", "chkOption", Nothing, False).Count)
+  End Sub
+
+  <Test>
+  Public Sub NoDateValuesComeBackAsSent()
+    Dim nPlayerID As Integer = m_objTPP.Players().Add(Nothing, "Nat", Nothing, "Nodate", Nothing, TPPGender.Male, True).PlayerID
+    Using objPrizes As New GARMEREX.TPP.BusinessLayer.CTPPPrizeEngine(m_objTPP)
+      objPrizes.GiftCertificates().Add(dtIssued:=#1/1/1900#, szLastName:="Nodate")
+    End Using
+
+    Using objRead As New CTPPEngine(False)
+      Assert.AreEqual(#12/30/1899#, objRead.Players().Find(nPlayerID, TPPPlayerFindMethod.ID).Birthdate)
+      For Each objGC As GARMEREX.TPP.BusinessLayer.CGiftCertificate In New GARMEREX.TPP.BusinessLayer.CTPPPrizeEngine(objRead).GiftCertificates()
+        If objGC.LastName = "Nodate" Then Assert.AreEqual(#1/1/1900#, objGC.DateIssued)
+      Next
+    End Using
+  End Sub
+
+  <Test>
+  Public Sub CopyTeeHandsBackTheTeeChosenAtOK()
+    Dim objTee As CCourseTee = m_objTPP.CourseClubs().Add("Copy Club").Courses().Add("Copy").Tees().Add("Gold", TPPGender.Male, 73.5D, 131)
+    GetType(GARMEREX.TPP.UI.ctlWave).Assembly.GetType("GARMEREX.TPP.UI.modGlobals", True).GetField("g_objTPP", BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic).SetValue(Nothing, m_objTPP)
+
+    Using frm As New GARMEREX.TPP.UI.frmCourseManagementCopy()
+      AddHandler frm.Shown, Sub()
+                              CType(frm.GetType().GetField("_ctvCourse", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm), GARMEREX.TPP.UI.ctlTreeviewCourse).CourseTeeID = objTee.CourseTeeID
+                              frm.cmdOK.PerformClick()
+                            End Sub
+      Assert.AreEqual(DialogResult.OK, frm.ShowDialog())
+      Assert.AreEqual(objTee.CourseTeeID, frm.CourseTee.CourseTeeID)
+    End Using
+  End Sub
+
+End Class
