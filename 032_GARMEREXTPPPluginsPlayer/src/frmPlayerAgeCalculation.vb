@@ -249,7 +249,7 @@ Public Class frmPlayerAgeCalculation
 
         m_objTPP.SetProgressBar(Nothing, 0)
         ' Preferences are saved only when ages are calculated. Cancel does not save them.
-        m_objTPP.Host.SavePreferences(Me, Nothing, Nothing)
+        m_objTPP.Host.SavePreferences(Me)
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
 
         Return True
