@@ -635,7 +635,7 @@ Friend Class CImport
         If (objTournamentPlayer Is Nothing) AndAlso (objPlayer Is Nothing) Then
             Select Case m_nImportResolution
                 ' Local-number matching is skipped under ResolveAll.
-                Case BusinessLayer.TPPTournamentImportResolution.GARMEREXLocalPromptName, BusinessLayer.TPPTournamentImportResolution.GARMEREXLocalName, BusinessLayer.TPPTournamentImportResolution.GARMEREXLocalName
+                Case BusinessLayer.TPPTournamentImportResolution.GARMEREXLocalPromptName, BusinessLayer.TPPTournamentImportResolution.GARMEREXLocalName, BusinessLayer.TPPTournamentImportResolution.GARMEREXLocal
                     If LocalNumber > 0 Then
                         If bMasterPlayerOnly = False Then objTournamentPlayer = objTournamentPlayers.Find(LocalNumber, BusinessLayer.TPPTournamentPlayerFind.LocalNumber)
                         If objTournamentPlayer Is Nothing Then
@@ -662,7 +662,7 @@ Friend Class CImport
                 eImportStatus = ImportLine.ImportLineStatus.Error
             Else
                 Select Case m_nImportResolution
-                    Case BusinessLayer.TPPTournamentImportResolution.GARMEREXLocalName, BusinessLayer.TPPTournamentImportResolution.GARMEREXLocalPromptName, BusinessLayer.TPPTournamentImportResolution.GARMEREXPromptName, BusinessLayer.TPPTournamentImportResolution.GARMEREXLocalName
+                    Case BusinessLayer.TPPTournamentImportResolution.GARMEREXLocalName, BusinessLayer.TPPTournamentImportResolution.GARMEREXLocalPromptName, BusinessLayer.TPPTournamentImportResolution.GARMEREXPromptName, BusinessLayer.TPPTournamentImportResolution.GARMEREXAndName
                         szNameFull = BusinessLayer.CPlayer.BuildNameFull(Me.Prefix, Me.FirstName, Me.MiddleName, Me.LastName, Me.Suffix)
                         If bMasterPlayerOnly = False Then objTournamentPlayer = objTournamentPlayers.Find(szNameFull)
                         If (objTournamentPlayer Is Nothing) Then
@@ -670,7 +670,7 @@ Friend Class CImport
                         End If
                         If (Not objTournamentPlayer Is Nothing) Then
                             Select Case m_nImportResolution
-                                Case BusinessLayer.TPPTournamentImportResolution.GARMEREXLocalName, BusinessLayer.TPPTournamentImportResolution.GARMEREXLocalName
+                                Case BusinessLayer.TPPTournamentImportResolution.GARMEREXLocalName, BusinessLayer.TPPTournamentImportResolution.GARMEREXAndName
                                     eImportStatus = ImportLine.ImportLineStatus.Exists
                                 ' ResolveAll and ResolveIfLocalAssigned ask the user before
                                 ' accepting a name match; the other modes accept it directly.
@@ -679,7 +679,7 @@ Friend Class CImport
                             End Select
                         ElseIf Not objPlayer Is Nothing Then
                             Select Case m_nImportResolution
-                                Case BusinessLayer.TPPTournamentImportResolution.GARMEREXLocalName, BusinessLayer.TPPTournamentImportResolution.GARMEREXLocalName
+                                Case BusinessLayer.TPPTournamentImportResolution.GARMEREXLocalName, BusinessLayer.TPPTournamentImportResolution.GARMEREXAndName
                                     eImportStatus = ImportLine.ImportLineStatus.OK
                                 Case BusinessLayer.TPPTournamentImportResolution.GARMEREXPromptName, BusinessLayer.TPPTournamentImportResolution.GARMEREXLocalPromptName
                                     eImportStatus = ImportLine.ImportLineStatus.ResolutionNeeded
@@ -703,6 +703,8 @@ Friend Class CImport
                     ' updating one.
                     objTournamentPlayer = Nothing
                     objPlayer = Nothing
+                Case DialogResult.Ignore
+                    eImportStatus = ImportLine.ImportLineStatus.OK
                 Case DialogResult.Cancel
                     'They want to over import this guy in, this is acutally wrong since they could be answering it for a different field
                     'that wasn't the primary key
