@@ -112,6 +112,7 @@ Public Class frmPlayerMasterAdd
     '*****************************************************************************************************
     Private Sub Clear()
         mpInfo.Clear()
+        m_objPlayer = Nothing
 
     End Sub
 
