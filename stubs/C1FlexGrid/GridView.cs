@@ -10,7 +10,8 @@
 //   BeforeSort, AfterSort, AfterResizeColumn, AfterScroll, OwnerDrawCell, BeforeDragRow
 // Editing: a column's own Editor control if it has one (its Value property, else its Text,
 // carries the cell value), a drop-down list for a ComboList or DataMap, a date picker for dates,
-// else a text box; Boolean cells show a check box that a click or the space bar toggles.
+// else a text box; Boolean cells show a check box that a click or the space bar toggles (BeforeEdit,
+// StartEdit, ValidateEdit, AfterEdit, as a real edit).
 using System;
 using System.Collections;
 using System.Collections.Generic;
@@ -817,6 +818,9 @@ namespace C1.Win.C1FlexGrid
             e = new RowColEventArgs(r, c);
             StartEdit?.Invoke(this, e);
             if (e.Cancel) return;
+            ValidateEditEventArgs ve = new ValidateEditEventArgs(r, c);
+            ValidateEdit?.Invoke(this, ve);
+            if (ve.Cancel) return;
             SetData(r, c, !(GetData(r, c) is bool b && b));
             AfterEdit?.Invoke(this, new RowColEventArgs(r, c));
         }
