@@ -1,0 +1,177 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports NUnit.Framework
+Imports C1.Win.C1FlexGrid
+Imports GARMEREX.Infrastructure.Controls
+Imports GARMEREX.Infrastructure.Controls.Grid
+Imports GARMEREX.TPP.BusinessLayer
+Imports GARMEREX.TPP.Infrastructure
+Imports GARMEREX.TPP.UI
+Imports GARMEREX.TPP.PlugIns.ImportExport
+
+''' <summary>
+''' The player options of the Players menu on the SQL Server stand-in, with the main program's own
+''' plug-in host and globals: player ages (032), player export and import (018), rapid entry and
+''' carts/caddies (055). The forms are made as their menus make them and driven through their own
+''' handlers; their private members are reached through reflection.
+''' </summary>
+<TestFixture>
+Public Class PlayerOptionsTests
+
+  Private Const mc_nFlags As BindingFlags = BindingFlags.Static Or BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
+
+  Private m_objDatabase As TPPTestDatabase
+  Private m_objTPP As CTPPEngine
+  Private m_objTournament As CTournament
+  Private m_frmMain As frmMain
+  Private m_objHost As CTPPPlugInHost
+
+  Private Shared Sub SetGlobal(ByVal szName As String, ByVal objValue As Object)
+    GetType(CTPPPlugInHost).Assembly.GetType("GARMEREX.TPP.UI.modGlobals", True).GetField(szName, mc_nFlags).SetValue(Nothing, objValue)
+  End Sub
+
+  Private Shared Function Member(ByVal obj As Object, ByVal szName As String) As Object
+    Dim pi As PropertyInfo = obj.GetType().GetProperty(szName, mc_nFlags)
+    If pi IsNot Nothing Then Return pi.GetValue(obj, Nothing)
+    Return obj.GetType().GetField(szName, mc_nFlags).GetValue(obj)
+  End Function
+
+  ''' <summary>The OK button's handler, in the form's own class or the one it inherits from.</summary>
+  Private Shared Sub ClickOK(ByVal frm As Form)
+    Dim tp As Type = frm.GetType()
+    While tp.GetMethod("cmdOK_Click", mc_nFlags Or BindingFlags.DeclaredOnly) Is Nothing
+      tp = tp.BaseType
+    End While
+    tp.GetMethod("cmdOK_Click", mc_nFlags Or BindingFlags.DeclaredOnly).Invoke(frm, New Object() {Nothing, EventArgs.Empty})
+  End Sub
+
+  <OneTimeSetUp>
+  Public Sub OpenTournament()
+    Dim objTee As CCourseTee
+
+    m_objDatabase = New TPPTestDatabase("GarmerexPlayerOptionsTests")
+    m_objTPP = New CTPPEngine()
+    objTee = m_objTPP.CourseClubs().Add("Lakeside Club").Courses().Add("Lakeside").Tees().Add("Blue", TPPGender.Male, 72.0D, 113)
+    For nHole As Short = 1 To 18
+      objTee.Holes().Add(nHole, 400, nHole, 4, nHole)
+    Next
+    m_objTournament = m_objTPP.Tournaments().Add("Spring Open", TPPGender.Male)
+    m_objTournament.Rounds().Add(1, GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Stroke, TPPRoundLengths.Holes18, objTee, CType(Nothing, CCourseTee), #6/1/2024#)
+    For Each szLast As String In New String() {"Adams", "Baker", "Clark"}
+      m_objTournament.Players().Add(m_objTPP.Players().Add(Nothing, "Pat", Nothing, szLast, Nothing, TPPGender.Male, True, Birthdate:=#5/1/1950#))
+    Next
+
+    Directory.CreateDirectory(Path.Combine(m_objDatabase.ScriptPath, CImportExport.FolderNamePlayer))
+    File.Copy(Path.Combine(Path.GetDirectoryName(GetType(CImportExport).Assembly.Location), "PlayerImport/MasterFieldList.xml"), _
+      Path.Combine(m_objDatabase.ScriptPath, CImportExport.FolderNamePlayer, "MasterFieldList.xml"))
+
+    SetGlobal("g_objTPP", m_objTPP)
+    SetGlobal("g_objTournament", m_objTournament)
+    SetGlobal("g_objHelp", New CContextSensitiveHelp())
+    m_frmMain = New frmMain()
+    SetGlobal("g_frmMain", m_frmMain)
+    m_objHost = New CTPPPlugInHost()
+  End Sub
+
+  <OneTimeTearDown>
+  Public Sub CloseTournament()
+    SetGlobal("g_frmMain", Nothing)
+    SetGlobal("g_objTournament", Nothing)
+    SetGlobal("g_objTPP", Nothing)
+    If m_frmMain IsNot Nothing Then m_frmMain.Dispose()
+    If m_objTPP IsNot Nothing Then m_objTPP.Dispose()
+    If m_objDatabase IsNot Nothing Then m_objDatabase.Restore()
+  End Sub
+
+  <Test>
+  Public Sub AgesAreSavedAndTheChosenDateComesBackOnReopening()
+    Dim objPlugIn As New GARMEREX.TPP.Plugins.Player.TPPPlayerAgeCalculation()
+
+    objPlugIn.Initialize(m_objHost)
+    Try
+      Using frm As New GARMEREX.TPP.Plugins.Player.frmPlayerAgeCalculation(objPlugIn)
+        CType(Member(frm, "cboAgeMethod"), GARMEREXComboBox).Value = "Calculation"
+        CType(Member(frm, "dteCalc"), C1.Win.C1Input.C1DateEdit).Value = #1/1/2030#
+        ClickOK(frm)
+      End Using
+      Assert.AreEqual(79, m_objTournament.Players().Find("Adams, Pat").Age)
+
+      Using frm As New GARMEREX.TPP.Plugins.Player.frmPlayerAgeCalculation(objPlugIn)
+        Assert.AreEqual("Calculation", CType(Member(frm, "cboAgeMethod"), GARMEREXComboBox).Value)
+        Assert.AreEqual(#1/1/2030#, CType(Member(frm, "dteCalc"), C1.Win.C1Input.C1DateEdit).Value)
+      End Using
+    Finally
+      objPlugIn.Close()
+    End Try
+  End Sub
+
+  <Test>
+  Public Sub ExportOffersEveryMasterPlayer()
+    Dim objPlugIn As New TPPPlayerImportExport()
+
+    objPlugIn.Initialize(m_objHost)
+    Try
+      Using frm As New frmPlayerExport(objPlugIn, True)
+        Assert.AreEqual(m_objTPP.Players().Count, CType(Member(frm, "gsPlayer"), GARMEREXSelection).Selected.Count)
+      End Using
+    Finally
+      objPlugIn.Close()
+    End Try
+  End Sub
+
+  <Test>
+  Public Sub ImportByNumberOrNameUpdatesTheMasterPlayerOfThatName()
+    Dim objPlugIn As New TPPPlayerImportExport()
+    Dim objIE As New CImportExport(CImportExport.FormatMethods.Players)
+    Dim ds As DataSet = objIE.CreateNew("Names")
+    Dim tpImport As Type = GetType(CImportExport).Assembly.GetType("GARMEREX.TPP.PlugIns.ImportExport.CImport", True)
+
+    For Each szField As String In New String() {"First Name", "Last Name"}
+      ds.Tables(CImportExport.TableNameFieldInfo).Rows.Add(szField, 20, Nothing)
+    Next
+    Assert.IsTrue(objIE.SaveFormat("Names", ds))
+    objPlugIn.Initialize(m_objHost)
+    Try
+      Dim objImport As Object = Activator.CreateInstance(tpImport, mc_nFlags, Nothing, New Object() {objPlugIn, objIE, TPPTournamentImportResolution.GARMEREXAndName}, Nothing)
+      Dim nCount As Integer = m_objTPP.Players().Count
+      tpImport.GetMethod("ImportDataLine", mc_nFlags).Invoke(objImport, New Object() {New String() {"Pat", "Baker"}, objIE.PlayerImportExportFields("Names"), Nothing, m_objTPP.Players(), True, False, Nothing})
+      Assert.AreEqual(nCount, m_objTPP.Players().Count)
+    Finally
+      objPlugIn.Close()
+    End Try
+  End Sub
+
+  <Test>
+  Public Sub RapidEntryAddsEachPlayerEntered()
+    Dim nCount As Integer = m_objTPP.Players().Count
+
+    Using frmParent As New Form()
+      frmParent.IsMdiContainer = True
+      Using frm As New frmPlayerMasterAdd()
+        frm.MdiParent = frmParent
+        For Each szLast As String In New String() {"Ames", "Bell"}
+          CType(Member(frm, "mpInfo"), ctlMasterPlayer).FirstName = "Tess"
+          CType(Member(frm, "mpInfo"), ctlMasterPlayer).LastName = szLast
+          ClickOK(frm)
+        Next
+      End Using
+    End Using
+    Assert.AreEqual(nCount + 2, m_objTPP.Players().Count)
+  End Sub
+
+  <Test>
+  Public Sub ACartTickedInTheGridIsSavedForThatPlayer()
+    Dim nID As Integer
+
+    Using frm As New frmPlayerCart(True)
+      Dim grd As C1FlexGrid = CType(Member(frm, "grdInfo"), C1FlexGrid)
+      grd.Select(1, 4)
+      GetType(Control).GetMethod("OnKeyDown", mc_nFlags).Invoke(grd, New Object() {New KeyEventArgs(Keys.Space)})
+      nID = CInt(grd(1, 0))
+      ClickOK(frm)
+    End Using
+    Assert.AreEqual(TPPCaddieRequest.Cart, m_objTPP.Players().Find(nID, TPPPlayerFindMethod.ID).CaddieRequest)
+  End Sub
+
+End Class
