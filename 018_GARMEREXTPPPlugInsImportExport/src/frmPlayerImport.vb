@@ -53,7 +53,7 @@ Public Class frmPlayerImport
     If m_bMasterPlayerOnly = False Then
       m_objRounds = objTPP.Tournament.Rounds
       cboRound.PopulateRounds(objTPP.Tournament, m_objRounds, _
-        True, True, True, True, TPPScoringExists.Player, Nothing, False, True)
+        True, True, True, True, TPPScoringExists.AllRounds, Nothing, False, True)
     End If
 
     'Comparison
