@@ -350,7 +350,7 @@ Public Class frmTPlayerFromMasterIndex
             Dim decHI, decTD As Decimal
             ' In the player array, dimension 1 indexes players. Column 1 is matched to the
             ' GARMEREX number, 9 gives the holes, 10 the index and 11 the differential.
-            Dim nCount As Integer = m_objCALSAVIAPlayers.GetUpperBound(1)
+            Dim nCount As Integer = m_objCALSAVIAPlayers.GetLength(1)
             Dim bOverrideEquitable As Boolean
             Dim nCH, nRow, nIndex As Integer
             With grdIndex
