@@ -6,12 +6,14 @@
 #   ./start.sh copy          the database copy: backup, restore, upload (007)
 #   ./start.sh installer     copies the *.sql scripts into each data path (031)
 #   ./start.sh compact FILE  compacts a report database file, keeping a backup (038)
-# It starts PostgreSQL and the SQL Server stand-in when they are not running, and on a fresh
+# It starts PostgreSQL, the SQL Server stand-in and the stand-in for the maker's servers (web
+# services and upload FTP, stubs/WebServices) when they are not running, and on a fresh
 # machine seeds the program's data path setting (Mono's registry) with ./data.
 # Runs under xvfb-run when there is no display.
 set -e
 cd "$(dirname "$0")"
 bash stubs/SqlServer/start.sh
+bash stubs/WebServices/start.sh
 export MONO_IOMAP=all
 data="${GARMEREX_DATA:-$PWD/data}"
 mkdir -p "$data"

@@ -130,7 +130,9 @@ Public Class CClubDataViaWeb
 
             ' Attempt to download the data
             Dim objWebPage As New CGHINWeb
-            objWebPage.URL = mc_szURL
+            ' An AppSettings entry overrides the service address.
+            objWebPage.URL = System.Configuration.ConfigurationSettings.AppSettings("GARMEREX.TPP.PlugIns.ESInterface.ClubDataURL")
+            If General.StringEmpty(objWebPage.URL) Then objWebPage.URL = mc_szURL
             objWebPage.PostMethod = GARMEREXWebPostMethod.GET
 
             With DirectCast(objHost.TPPEngine, CTPPEngine).ClubNumber

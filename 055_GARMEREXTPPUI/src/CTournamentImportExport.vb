@@ -328,7 +328,7 @@ Public Class CTournamentImportExport
                 TournamentExportToFile(szTemp)
 
                 'send the temporary file to the FTP server
-                szFile = TournamentExportFTP(szTemp, mc_szFTPServer, mc_szFTPUser, mc_szFTPPassword, mc_nFTPPort, CGHINFTPWindows.GHINFTPPassiveType.Passive, mc_szFTPPath)
+                szFile = TournamentExportFTP(szTemp, FTPSetting("Server", mc_szFTPServer), FTPSetting("User", mc_szFTPUser), FTPSetting("Password", mc_szFTPPassword), CInt(FTPSetting("Port", mc_nFTPPort.ToString)), CGHINFTPWindows.GHINFTPPassiveType.Passive, FTPSetting("Path", mc_szFTPPath))
 
                 If Not StringEmpty(szFile) Then
                     MessageBox.Show(String.Format("The tournament has been sent to the GARMEREX Server under the name: {0}", szFile), "Tournament Pairing Program", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -339,6 +339,14 @@ Public Class CTournamentImportExport
             SetWaitCursor(False)
         End Try
     End Sub
+    ''' <summary>
+    ''' An AppSettings entry GARMEREX.TPP.UI.ExportFTP.szName overrides the constant szDefault.
+    ''' </summary>
+    Private Shared Function FTPSetting(ByVal szName As String, ByVal szDefault As String) As String
+        Dim szValue As String = System.Configuration.ConfigurationSettings.AppSettings("GARMEREX.TPP.UI.ExportFTP." & szName)
+        If StringEmpty(szValue) Then szValue = szDefault
+        Return szValue
+    End Function
     ''' <summary>
     ''' Uploads szFile under the name built by TournamentExportFile, inside szPath when one is
     ''' given. Returns that bare name on success and Nothing when no internet connection is
