@@ -258,9 +258,11 @@ def updates_list(q):
                       'Size': os.path.getsize(full), 'Optional': 'true' if optional else 'false',
                       'OptionalName': os.path.splitext(name)[0] if optional else '',
                       'OptionalDescription': open(desc).read().strip() if os.path.exists(desc) else name})
-    newest = max([f['DateModified'] for f in files] or ['0'])
+    # The update's version is the date of its newest file (year.month.day.hhmm).
+    newest = max([f['DateModified'] for f in files] or ['2000-01-01T00:00:00'])
+    version = '.'.join(str(int(p)) for p in re.split(r'[-T:]', newest)[:3] + [newest[11:13] + newest[14:16]])
     return dataset([('Information', ['DownloadURL', 'Version', 'IgnoreAppVersion'],
-                     [{'DownloadURL': 'files', 'Version': re.sub(r'\D', '', newest)[:8], 'IgnoreAppVersion': '0'}]),
+                     [{'DownloadURL': 'files', 'Version': version, 'IgnoreAppVersion': 'false'}]),
                     ('Files', ['DateModified', 'Version', 'Path', 'PathAlt', 'File', 'Size', 'Optional', 'OptionalName',
                                'OptionalDescription'], files)])
 
