@@ -11,9 +11,10 @@ Imports GARMEREX.TPP.PlugIns.ESInterface
 ''' <summary>
 ''' The jobs that end at the maker's servers, against the stand-in (stubs/WebServices) that the
 ''' fixture starts on 127.0.0.1:8481 (the tests' settings, tests/App.config) over a data folder of
-''' its own: a club and two golfers.
+''' its own: a club and two golfers. It runs first: under Mono, in NUnit's test domain, the
+''' settings read empty once InternetWebTests has served a request through HttpListener.
 ''' </summary>
-<TestFixture>
+<TestFixture, Order(1)>
 Public Class MakerServersTests
 
   Private Const mc_nPort As Integer = 8481
