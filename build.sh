@@ -5,7 +5,7 @@
 set -e
 cd "$(dirname "$0")"
 need=""
-for p in mono-complete xvfb xauth postgresql python3-pyftpdlib; do
+for p in mono-complete xvfb xauth openbox libx11-dev postgresql python3-pyftpdlib; do
   dpkg -s "$p" >/dev/null 2>&1 || need="$need $p"
 done
 if [ -n "$need" ]; then

@@ -20,7 +20,8 @@ mkdir -p "$data"
 csharp -e 'var k = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(@"Software\ELDETIA\Tournament Pairing Program\Settings"); if (k.GetValue("DataPath") == null) k.SetValue("DataPath", "'"$data"'"); k.Close();' >/dev/null
 # The GARMEREX Handicap Program stand-in (stubs/HandicapProgram), where 045 looks for the program.
 csharp -e 'var k = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(@"Software\ELDETIA\GARMEREX Handicap Program 2005\Settings"); if (k.GetValue("DataPathInstall") == null) k.SetValue("DataPathInstall", "'"$PWD/bin/HandicapProgram"'"); k.Close();' >/dev/null
-run() { if [ -n "$DISPLAY" ]; then mono "$@"; else xvfb-run -a -s "-screen 0 1280x1024x24" mono "$@"; fi; }
+# Under xvfb-run a window manager (openbox) keeps the active window, as Windows does.
+run() { if [ -n "$DISPLAY" ]; then mono "$@"; else xvfb-run -a -s "-screen 0 1280x1024x24" sh -c 'openbox >/dev/null 2>&1 & exec mono "$@"' mono "$@"; fi; }
 case "${1:-main}" in
   main)      mono bin/GARMEREXTPPInstaller.exe >/dev/null; cd bin; run GARMEREX.TPP.UI.exe ;;
   starter)   mono bin/GARMEREXTPPInstaller.exe >/dev/null; run bin/GARMEREXInfrastructureUpdatesSta.exe ;;

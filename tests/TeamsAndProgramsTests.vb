@@ -198,4 +198,26 @@ Public Class HelpMessagesTests
     End Using
   End Sub
 
+  ''' <summary>
+  ''' The balloon the assistant shows for the focused control (033 GARMEREXBalloonPopup): shown beside
+  ''' a control, shown again for the next (which first hides the last), then hidden.
+  ''' </summary>
+  <Test>
+  Public Sub TheHelpBalloonShowsForAControlAndHidesAgain()
+    Using frm As New Form(), objBalloon As New GARMEREX.Infrastructure.Controls.GARMEREXBalloonPopup()
+      Dim chk As New CheckBox()
+      frm.Controls.Add(chk)
+      frm.Show()
+      objBalloon.Title = "Save Changes to Master Player"
+      objBalloon.Text = "When checked, changes are also saved to the master player."
+      objBalloon.Parent = chk
+      objBalloon.Show()
+      Assert.IsTrue(objBalloon.IsVisible)
+      objBalloon.Show()
+      Assert.IsTrue(objBalloon.IsVisible)
+      objBalloon.Hide()
+      Assert.IsFalse(objBalloon.IsVisible)
+    End Using
+  End Sub
+
 End Class

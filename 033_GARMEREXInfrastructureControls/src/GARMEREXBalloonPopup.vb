@@ -365,6 +365,7 @@ Public Class GARMEREXBalloonPopup
 
         Dim tc As New CreateParams()
         tc.ClassName = Win32API.TOOLTIPS_CLASS
+        tc.Caption = String.Empty                 ' Mono's window system makes no window without a caption
         ' TTS_NOPREFIX shows ampersands literally, TTS_ALWAYSTIP shows the tip even when the owner
         ' window is inactive, and TTS_CLOSE adds a close button.
         tc.Style = Win32API.WS_POPUP Or Win32API.TTS_BALLOON Or Win32API.TTS_ALWAYSTIP Or Win32API.TTS_NOPREFIX _
@@ -538,7 +539,11 @@ Public Class GARMEREXBalloonPopup
         '''''' Hide the Tooltip
         Display(False)
         ' Destroying the handle is what makes Visible and IsVisible report False.
-        m_objTool.DestroyHandle()
+        Try
+            m_objTool.DestroyHandle()
+        Catch ex As InvalidCastException          ' Mono destroys only a control's window: the handle is let go
+            m_objTool.ReleaseHandle()
+        End Try
         RaiseEvent CloseBalloon(Me, Nothing)
     End Sub
 

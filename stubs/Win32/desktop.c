@@ -2,8 +2,8 @@
  * desktop and its devices. A window's WS_VISIBLE style is what Mono's window system (XplatUI,
  * under Windows Forms) holds for the handle; every other call answers as a Windows machine
  * would where the thing asked for does not exist here: a Mono window handle is no Win32 window
- * to measure, move or message, there is no HTML Help viewer, no printer device context, no
- * dial-up entry and no right to shut the machine down. Documents are opened with the desktop's
+ * to move (window.c measures and messages it), there is no HTML Help viewer, no printer device
+ * context, no dial-up entry and no right to shut the machine down. Documents are opened with the desktop's
  * own opener (xdg-open), as Windows opens them with the program registered for them. */
 #include "win32.h"
 
@@ -62,30 +62,9 @@ EXPORT int GetWindowLong(intptr_t hwnd, int index)
   return *(unsigned char *)g_unbox(result) ? WS_VISIBLE : 0;
 }
 
-EXPORT BOOL GetClientRect(intptr_t hwnd, void *rect)
-{
-  (void)hwnd, (void)rect;
-  errno = ERROR_INVALID_WINDOW_HANDLE;
-  return 0;
-}
-
-EXPORT BOOL ClientToScreen(intptr_t hwnd, void *point)
-{
-  (void)hwnd, (void)point;
-  errno = ERROR_INVALID_WINDOW_HANDLE;
-  return 0;
-}
-
 EXPORT BOOL SetWindowPos(intptr_t hwnd, intptr_t after, int x, int y, int cx, int cy, unsigned flags)
 {
   (void)hwnd, (void)after, (void)x, (void)y, (void)cx, (void)cy, (void)flags;
-  errno = ERROR_INVALID_WINDOW_HANDLE;
-  return 0;
-}
-
-EXPORT intptr_t SendMessage(intptr_t hwnd, unsigned msg, intptr_t wparam, intptr_t lparam)
-{
-  (void)hwnd, (void)msg, (void)wparam, (void)lparam;
   errno = ERROR_INVALID_WINDOW_HANDLE;
   return 0;
 }
