@@ -411,7 +411,7 @@ Public Class GARMEREXBalloonPopup
         Win32API.SetWindowPos(m_objTool.Handle, Win32API.HWND_TOPMOST, 0, 0, 0, 0, Win32API.SWP_NOACTIVATE Or Win32API.SWP_NOSIZE Or Win32API.SWP_NOMOVE)
 
         nAddress = Marshal.AllocHGlobal(Marshal.SizeOf(struct_TI)) ' allocate the structure in unmanaged memory
-        Marshal.StructureToPtr(struct_TI, nAddress, True)
+        Marshal.StructureToPtr(struct_TI, nAddress, False)
 
         Win32API.SendMessage(m_objTool.Handle, TTM_ADDTOOL, Nothing, nAddress)
 
@@ -504,7 +504,7 @@ Public Class GARMEREXBalloonPopup
         Dim res As Boolean = Nothing
         Do Until (res = True OrElse count = 3)
             Try
-                Marshal.StructureToPtr(struct_TI, nAddress, True)
+                Marshal.StructureToPtr(struct_TI, nAddress, False)
                 res = True
             Catch ex As Exception
                 count += 1
