@@ -5,7 +5,7 @@
 set -e
 cd "$(dirname "$0")"
 need=""
-for p in mono-complete xvfb xauth postgresql python3-pyftpdlib; do
+for p in mono-complete xvfb xauth postgresql python3-pyftpdlib cups printer-driver-cups-pdf; do
   dpkg -s "$p" >/dev/null 2>&1 || need="$need $p"
 done
 if [ -n "$need" ]; then
@@ -15,6 +15,7 @@ fi
 dotnet build build.proj -m -nologo -clp:ErrorsOnly
 dotnet build tests/GARMEREX.Tests.vbproj -nologo -clp:ErrorsOnly
 if [ -x stubs/SqlServer/start.sh ]; then stubs/SqlServer/start.sh; fi
+bash stubs/Printer/start.sh
 export MONO_IOMAP=all
 runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/nunit.consolerunner/3.16.3/tools/nunit3-console.exe"
 rm -f tests/bin/TestResult.xml

@@ -12,15 +12,18 @@
 set -e
 cd "$(dirname "$0")"
 bash stubs/SqlServer/start.sh
+bash stubs/Printer/start.sh >/dev/null
 export MONO_IOMAP=all
 data="${GARMEREX_DATA:-$PWD/data}"
 mkdir -p "$data"
 [ -d "$data/PlayerImport" ] || cp -r bin/PlayerImport "$data/"   # the player import field list (018)
 csharp -e 'var k = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(@"Software\ELDETIA\Tournament Pairing Program\Settings"); if (k.GetValue("DataPath") == null) k.SetValue("DataPath", "'"$data"'"); k.Close();' >/dev/null
+# 031 copies the database scripts and the score card files (053) into the data path.
+copy_files() { mono bin/GARMEREXTPPInstaller.exe >/dev/null; mono bin/GARMEREXTPPInstaller.exe "*corecard*.xml" >/dev/null; }
 run() { if [ -n "$DISPLAY" ]; then mono "$@"; else xvfb-run -a -s "-screen 0 1280x1024x24" mono "$@"; fi; }
 case "${1:-main}" in
-  main)      mono bin/GARMEREXTPPInstaller.exe >/dev/null; cd bin; run GARMEREX.TPP.UI.exe ;;
-  starter)   mono bin/GARMEREXTPPInstaller.exe >/dev/null; run bin/GARMEREXInfrastructureUpdatesSta.exe ;;
+  main)      copy_files; cd bin; run GARMEREX.TPP.UI.exe ;;
+  starter)   copy_files; run bin/GARMEREXInfrastructureUpdatesSta.exe ;;
   datapath)  run bin/GARMEREXTPPUIDataPath.exe ;;
   copy)      run bin/GARMEREXTPPUITPPCopy.exe ;;
   installer) mono bin/GARMEREXTPPInstaller.exe ;;

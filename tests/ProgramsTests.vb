@@ -183,6 +183,25 @@ Public Class InstallerTests
     End Try
   End Sub
 
+  ''' <summary>start.sh copies the score card files (053) as it copies the scripts; the engine then lists the Standard card.</summary>
+  <Test>
+  Public Sub ScoreCardFilesGoIntoTheDataPath()
+    Dim szCurrent As String = NewFolder("Installer")
+    Try
+      TPPGenericFunctions.DatabasePath = szCurrent
+      TPPGenericFunctions.ReportDatabasePath = szCurrent
+      Using objRun As Process = StartProgram("GARMEREXTPPInstaller.exe", """*corecard*.xml""")
+        Assert.IsTrue(objRun.WaitForExit(60000), "the installer did not finish")
+      End Using
+
+      Dim objEngine As New GARMEREX.TPP.ScoreCards.CTppScoreCardEngine(Nothing)
+      Dim objTypes As Object = objEngine.GetType().GetProperty("ScorecardTypes", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).GetValue(objEngine, Nothing)
+      Assert.IsNotNull(objTypes.Item("Standard"))
+    Finally
+      Directory.Delete(szCurrent, True)
+    End Try
+  End Sub
+
 End Class
 
 ''' <summary>
