@@ -88,15 +88,16 @@ namespace DataDynamics.ActiveReports.Document
                     }
                 }
                 int nPage = 0;
-                objPrint.QueryPageSettings += (s, e) =>
-                {
-                    e.PageSettings.Landscape = m_objPages[nPage].Width > m_objPages[nPage].Height;
-                };
+                // Mono takes the paper once per document and turns only the first landscape page: the
+                // paper is the first page's size, wide or tall.
+                objPrint.DefaultPageSettings.PaperSize = new PaperSize("Custom", (int)Math.Round(m_objPages[0].Width * 100), (int)Math.Round(m_objPages[0].Height * 100));
                 objPrint.PrintPage += (s, e) =>
                 {
                     Page pg = m_objPages[nPage];
+                    // Mono's printer graphics drops text laid out in a rectangle: each page goes as a picture.
                     e.Graphics.PageUnit = GraphicsUnit.Pixel;
-                    pg.Draw(e.Graphics, new RectangleF(0, 0, pg.Width, pg.Height));
+                    using (Bitmap bmp = pg.ToBitmap(200f))
+                        e.Graphics.DrawImage(bmp, 0, 0, pg.Width * e.Graphics.DpiX, pg.Height * e.Graphics.DpiY);
                     nPage++;
                     e.HasMorePages = nPage < m_objPages.Count;
                 };
