@@ -31,7 +31,7 @@ Public Class ReportsTests
     m_szReports = Path.Combine(m_szDir, "Reports.mdb")
     File.Copy(Path.Combine(szRoot, "bin/Reports_Template.mdb"), m_szTemplate)
 
-    Execute(m_szTemplate, "INSERT INTO ReportGroup (Name, FromClause, SortOrder, AllowCustom) VALUES (?, ?, ?, ?)", "Players", "Players", 1, True)
+    Execute(m_szTemplate, "INSERT INTO ReportGroup (GroupID, Name, FromClause, SortOrder, AllowCustom) VALUES (?, ?, ?, ?, ?)", 1, "Players", "Players", 1, True)
     For Each szField As String In New String() {"LastName", "FirstName"}
       Execute(m_szTemplate, "INSERT INTO AvailableFields (GroupID, Name, [Column], [Database], DataTable) VALUES (?, ?, ?, ?, ?)", 1, szField, szField, True, "Players")
     Next

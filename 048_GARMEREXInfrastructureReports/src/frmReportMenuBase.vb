@@ -358,9 +358,9 @@ Public Class frmReportMenuBase
                 ' siblings.
                 If objRG.ReportGroupIDParent > 0 Then
                     objTNFound = TreeviewFindNode(tvGroup, ReportGroupKey(objRG.ReportGroupIDParent), objTN)
-                    objTNFound.Nodes.Insert(objRG.SortOrder, objTNParent)
+                    objTNFound.Nodes.Insert(Math.Min(objRG.SortOrder, objTNFound.Nodes.Count), objTNParent)
                 Else
-                    objTN.Nodes.Insert(objRG.SortOrder, objTNParent)
+                    objTN.Nodes.Insert(Math.Min(objRG.SortOrder, objTN.Nodes.Count), objTNParent)
                 End If
 
             Next objRG

@@ -31,6 +31,7 @@ Friend Module modStart
 
         g_frmMain = New frmMain()
         g_objPlugInList = GARMEREX.TPP.Infrastructure.PlugIn.TPPPlugInServices.FindPlugins(g_szAppPath, g_objPlugInHost)
+        g_objTPPRE.SetupOptionalConditions()
     End Sub
 
 End Module
