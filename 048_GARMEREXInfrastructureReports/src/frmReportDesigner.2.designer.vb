@@ -328,7 +328,7 @@ Partial Public Class frmReportDesigner
     Me.pnlToolbar.Dock = System.Windows.Forms.DockStyle.Top
     Me.pnlToolbar.Location = New System.Drawing.Point(0, 28)
     Me.pnlToolbar.Name = "pnlToolbar"
-    Me.pnlToolbar.Size = New System.Drawing.Size(780, 28)
+    Me.pnlToolbar.Size = New System.Drawing.Size(780, 26)
     Me.pnlToolbar.TabIndex = 9
     '
     'tlbReport
@@ -479,7 +479,7 @@ Partial Public Class frmReportDesigner
     Me.panAdd.Dock = System.Windows.Forms.DockStyle.Top
     Me.panAdd.Location = New System.Drawing.Point(0, 56)
     Me.panAdd.Name = "panAdd"
-    Me.panAdd.Size = New System.Drawing.Size(780, 24)
+    Me.panAdd.Size = New System.Drawing.Size(780, 26)
     Me.panAdd.TabIndex = 10
     '
     'tlbARToolbox
