@@ -159,4 +159,64 @@ Public Class ReportsTests
     Assert.IsNull(CField.FromStringProperty("Width", szStored))
   End Sub
 
+  ''' <summary>
+  ''' The designer shown for a new report settles: its toolbars stop resizing in their panels, so it is drawn.
+  ''' Save then keeps the report with its field in its group.
+  ''' </summary>
+  <Test, Timeout(30000)>
+  Public Sub TheDesignerSettlesAndSavesTheNewReport()
+    Dim objReport As CReport
+    Dim objDetail As CSection
+    Dim frm As frmReportDesigner
+    Dim nResized As Integer
+
+    StartEngine()
+    objReport = New CReport(Players())
+    objReport.Name = "Names"
+    objDetail = objReport.Sections.Find(MelviLorSection.Detail)
+    objDetail.Fields.Add(New CFieldDatabase(objDetail, Players().AvailableFields.Find("LastName", False)))
+    frm = New frmReportDesigner(objReport)
+    frm.Show()
+    For i As Integer = 1 To 20
+      System.Windows.Forms.Application.DoEvents()
+    Next
+    For Each szName As String In New String() {"tlbARToolbox", "tlbReport"}
+      AddHandler frm.Controls.Find(szName, True)(0).SizeChanged, Sub(sender As Object, e As EventArgs) nResized += 1
+    Next
+    For i As Integer = 1 To 20
+      System.Windows.Forms.Application.DoEvents()
+    Next
+    CType(frm.Controls.Find("cmdOK", True)(0), System.Windows.Forms.Button).PerformClick()
+    frm.Close()
+
+    Assert.AreEqual(0, nResized)
+    Assert.AreEqual(1, Players().Reports.Find("Names").Sections.Find(MelviLorSection.Detail).Fields.Count)
+  End Sub
+
+  ''' <summary>Export and import as Reports > Export and Import run them (CImportExport is the forms' Friend class).</summary>
+  <Test>
+  Public Sub AnExportedReportImportsBackAfterItWasDeleted()
+    Dim objReport As CReport
+    Dim objDetail As CSection
+    Dim objZip As Object = Activator.CreateInstance(GetType(CReport).Assembly.GetType("GARMEREX.Infrastructure.Reports.CImportExport"), True)
+    Dim szZip As String = Path.Combine(m_szDir, "Export.zip")
+    Dim alIDs As New ArrayList
+
+    StartEngine()
+    objReport = New CReport(Players())
+    objReport.Name = "Names"
+    objDetail = objReport.Sections.Find(MelviLorSection.Detail)
+    objDetail.Fields.Add(New CFieldDatabase(objDetail, Players().AvailableFields.Find("LastName", False)))
+    Players().Reports.Add(objReport)
+    alIDs.Add(CInt(OLEDB.ExecuteScalar("SELECT ReportID FROM Report WHERE Name = 'Names'", Connect(m_szReports), 0)))
+
+    objZip.ExportToFile(szZip, m_objEngine.ReportDatabaseConnectionString, m_objEngine.ReportGroups, alIDs)
+    Players().Reports.Remove("Names")
+    Assert.IsNull(Players().Reports.Find("Names"))
+    Assert.IsTrue(objZip.ImportFromFile(szZip, m_objEngine.ReportDatabaseConnectionString, m_objEngine.ReportGroups, alIDs, False, Nothing))
+
+    objDetail = Players().Reports.Find("Names").Sections.Find(MelviLorSection.Detail)
+    Assert.AreEqual("LastName", CType(objDetail.Fields(0), CFieldDatabase).AvailableField.Name)
+  End Sub
+
 End Class
