@@ -23,6 +23,8 @@ Public Class ReportMenuTests
     Dim szBin As String = TestContext.CurrentContext.TestDirectory
 
     m_objDatabase = New TPPTestDatabase("GarmerexReportMenuTests")
+    ' The business layer keeps the connection string of the first database it was given.
+    TPPDatabase.CloseConnection()
     m_objTPP = New CTPPEngine()
     While Not File.Exists(Path.Combine(szBin, "bin/RPT_TPP2004_TEMPLATE.MDB"))
       szBin = Path.GetDirectoryName(szBin)
