@@ -65,7 +65,7 @@ Public Class TournamentExportTests
     Assert.AreEqual(m_objPlayer.PlayerID, Convert.ToInt32(dsRead.Tables("TournamentPlayer").Rows(0)("PlayerID")))
     Assert.AreEqual("Sutton", dsRead.Tables("Player").Rows(0)("LastName"))
     Assert.AreEqual(18, dsRead.Tables("CourseHole").Rows.Count)
-    Assert.AreEqual(8.7D, Convert.ToDecimal(dsRead.Tables("Version").Rows(0)("Version")))
+    Assert.AreEqual(m_objDatabase.ScriptsVersion(), Convert.ToDecimal(dsRead.Tables("Version").Rows(0)("Version")))
     Assert.IsTrue(dsRead.Relations.Count > 0, "the foreign keys go along as relations")
   End Sub
 
