@@ -15,6 +15,7 @@ set -e
 cd "$(dirname "$0")"
 bash stubs/SqlServer/start.sh
 bash stubs/WebServices/start.sh
+bash stubs/Printer/start.sh >/dev/null
 export MONO_IOMAP=all
 data="${GARMEREX_DATA:-$PWD/data}"
 mkdir -p "$data"
@@ -22,11 +23,13 @@ mkdir -p "$data"
 csharp -e 'var k = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(@"Software\ELDETIA\Tournament Pairing Program\Settings"); if (k.GetValue("DataPath") == null) k.SetValue("DataPath", "'"$data"'"); k.Close();' >/dev/null
 # The GARMEREX Handicap Program stand-in (stubs/HandicapProgram), where 045 looks for the program.
 csharp -e 'var k = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(@"Software\ELDETIA\GARMEREX Handicap Program 2005\Settings"); if (k.GetValue("DataPathInstall") == null) k.SetValue("DataPathInstall", "'"$PWD/bin/HandicapProgram"'"); k.Close();' >/dev/null
+# 031 copies the database scripts and the score card files (053) into the data path.
+copy_files() { mono bin/GARMEREXTPPInstaller.exe >/dev/null; mono bin/GARMEREXTPPInstaller.exe "*corecard*.xml" >/dev/null; }
 # Under xvfb-run a window manager (openbox) keeps the active window, as Windows does.
 run() { if [ -n "$DISPLAY" ]; then mono "$@"; else xvfb-run -a -s "-screen 0 1280x1024x24" sh -c 'openbox >/dev/null 2>&1 & exec mono "$@"' mono "$@"; fi; }
 case "${1:-main}" in
-  main)      mono bin/GARMEREXTPPInstaller.exe >/dev/null; cd bin; run GARMEREX.TPP.UI.exe ;;
-  starter)   mono bin/GARMEREXTPPInstaller.exe >/dev/null; run bin/GARMEREXInfrastructureUpdatesSta.exe ;;
+  main)      copy_files; cd bin; run GARMEREX.TPP.UI.exe ;;
+  starter)   copy_files; run bin/GARMEREXInfrastructureUpdatesSta.exe ;;
   datapath)  run bin/GARMEREXTPPUIDataPath.exe ;;
   copy)      run bin/GARMEREXTPPUITPPCopy.exe ;;
   installer) mono bin/GARMEREXTPPInstaller.exe ;;
