@@ -117,12 +117,12 @@ def player_row(g, n, member):
             'HCPValue': '' if i is None else '%.1f' % i, 'HCPDiff': g.get('HcpDiff', '') or '9999',
             'Holes': g.get('Holes', '') or '18', 'Adr1': g.get('Address', ''), 'City': g.get('City', ''),
             'State': g.get('State', ''), 'Zip': g.get('Zip', ''), 'Email': g.get('Email', ''),
-            'Phone': g.get('Phone', ''), 'BDay': g.get('BirthDate', '') or '00000000', 'Pro': 'false',
+            'Phone': g.get('Phone', ''), 'Fax': g.get('Fax', ''), 'BDay': g.get('BirthDate', '') or '00000000', 'Pro': 'false',
             'Member': 'true' if member else 'false', 'ClubName': (club(g.get('Assoc'), g.get('Club')) or {}).get('ClubName', '')}
 
 
 PLAYER = ['PlayerID', 'PlayNo', 'FName', 'LName', 'FullName', 'Gender', 'HCPIndex', 'HCPValue', 'HCPDiff', 'Holes',
-          'Adr1', 'City', 'State', 'Zip', 'Email', 'Phone', 'BDay', 'Pro', 'Member', 'ClubName']
+          'Adr1', 'City', 'State', 'Zip', 'Email', 'Phone', 'Fax', 'BDay', 'Pro', 'Member', 'ClubName']
 
 
 # --- The services ---
