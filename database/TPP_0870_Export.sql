@@ -72,7 +72,7 @@ BEGIN
     'TournamentPlayerRoundAudit', 'TournamentPlayerRoundID IN (' || szPlayerRounds || ')',
     'TournamentPlayerRoundAuditRetrieval', 'TournamentPlayerRoundID IN (' || szPlayerRounds || ')',
     'TournamentRoundHole', 'TournamentRoundID IN (' || szRounds || ')',
-    'TournamentTeamRound', 'TeamID IN (' || szTeams || ')',
+    'TournamentTeamRoundList(0, 0, 0)', 'TeamID IN (' || szTeams || ')',
     'Flight', 'FlightGroupID IN (' || szFlightGroups || ')',
     'FlightGroupFlightSetup', 'FlightGroupID IN (' || szFlightGroups || ')',
     'FlightGroupTieBreakRanges', 'FlightGroupID IN (' || szFlightGroups || ')',
