@@ -56,7 +56,7 @@ BEGIN
     'TeamGroup', 'TournamentID = $1',
     'TournamentBestBall', 'TournamentID = $1',
     'TournamentCourse', 'TournamentID = $1',
-    'TournamentPlayer', 'TournamentID = $1',
+    'TournamentPlayerList($1)', 'TournamentID = $1',
     'TournamentPlayerWaiting', 'TournamentID = $1',
     'TournamentPlayoffHole', 'TournamentID = $1',
     'TournamentRound', 'TournamentID = $1',

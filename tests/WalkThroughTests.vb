@@ -24,7 +24,7 @@ Public Class WalkThroughTests
     If m_objDatabase IsNot Nothing Then m_objDatabase.Restore()
   End Sub
 
-  ''' <summary>Export Tournament then Import Tournament of a tournament with teams: the team rounds load into the copy.</summary>
+  ''' <summary>Export Tournament then Import Tournament of a tournament with teams: the team rounds load into the copy, and its players keep their names.</summary>
   <Test>
   Public Sub ImportedTournamentKeepsItsTeams()
     Dim objTee As CCourseTee = m_objTPP.CourseClubs().Add("Walk Club").Courses().Add("Walk").Tees().Add("Blue", TPPGender.Male, 71.2D, 126)
@@ -47,6 +47,7 @@ Public Class WalkThroughTests
 
     Dim objCopy As CTournament = m_objTPP.Tournaments().Find(nNewID)
     Assert.AreEqual(4, objCopy.Players().Count)
+    Assert.AreEqual("Rowe1", objCopy.Players().Find(1, TPPTournamentPlayerFind.EntryNumber).LastName)
     Assert.AreEqual(2, objCopy.TeamGroups()(0).Teams().Count)
   End Sub
 
