@@ -85,20 +85,20 @@ Module modTPPPairingSlick
 
         Select Case nDetail
             Case TPPPairingSlickDetail.City
-                szDetail = objAddress.City
+                szDetail = If(objAddress Is Nothing, Nothing, objAddress.City)
             Case TPPPairingSlickDetail.CityState
-                szDetail = objAddress.CityState
+                szDetail = If(objAddress Is Nothing, Nothing, objAddress.CityState)
             Case TPPPairingSlickDetail.ClubName
                 szDetail = objPlayer.ClubName
             Case TPPPairingSlickDetail.None
                 ' With no detail, only the name is returned below.
                 szDetail = Nothing
             Case TPPPairingSlickDetail.State
-                szDetail = objAddress.State
+                szDetail = If(objAddress Is Nothing, Nothing, objAddress.State)
             Case TPPPairingSlickDetail.StateAP
-                szDetail = objAddress.StateAP
+                szDetail = If(objAddress Is Nothing, Nothing, objAddress.StateAP)
             Case TPPPairingSlickDetail.CityStateAP
-                szDetail = objAddress.CityStateAP
+                szDetail = If(objAddress Is Nothing, Nothing, objAddress.CityStateAP)
         End Select
 
         ' If either part is missing, the separator is dropped, so the result never starts or

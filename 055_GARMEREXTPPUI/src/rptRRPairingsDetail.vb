@@ -329,13 +329,14 @@ Public Sub New()
 
 
         '* Day
-        dtTime = m_objPairing.DatePlayed
+        ' A round that is not paired yet shows no day, course, time or tee.
+        If Not m_objPairing Is Nothing Then dtTime = m_objPairing.DatePlayed
         ' Every match in a round shows the date of that round's pairing, so the Day group changes
         ' only when a new round's date differs.
-        Me.Fields.Item(mc_szFieldDay).Value = rptRRPairings.DateFormat(dtTime, m_nDate)
+        Me.Fields.Item(mc_szFieldDay).Value = If(m_objPairing Is Nothing, Nothing, rptRRPairings.DateFormat(dtTime, m_nDate))
 
         '* Course
-        Select Case m_nCourse
+        Select Case If(m_objPairing Is Nothing, rptRRPairings.CourseDisplay.None, m_nCourse)
             Case rptRRPairings.CourseDisplay.CourseOnly
                 Me.Fields.Item(mc_szFieldCourse).Value = m_objPairing.TournamentCourse.CourseObject.Name
 
@@ -350,6 +351,8 @@ Public Sub New()
         '- Time and tee
         bMatchFound = False
         ' Time and tee stay blank when the match is not in any group of the pairing.
+        Me.Fields.Item(mc_szFieldTime).Value = Nothing
+        Me.Fields.Item(mc_szFieldTee).Value = Nothing
         If Not m_objPairing Is Nothing Then
             objPairingWaves = m_objPairing.Waves
             objGroup = PairingFindGroupFromMember(m_objPairing, objMatch.MatchID)
