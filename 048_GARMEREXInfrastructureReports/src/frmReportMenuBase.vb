@@ -149,6 +149,9 @@ Public Class frmReportMenuBase
                 ' repopulated.
                 nNewRow = PopulateReportsRow(objNew)
                 grdReport.Row = nNewRow
+                ' The first report of an empty group lands on the row the grid already stands on,
+                ' which raises no AfterRowColChange (as in CopyReport), so the buttons are refreshed here.
+                If nNewRow = grdReport.Rows.Fixed Then ReportIndexChanged()
             End If
         End If
     End Sub
