@@ -517,6 +517,18 @@ INSERT INTO AvailableFields (GroupID, Name, [Column], Sort, [Database], DataTabl
 GO
 INSERT INTO AvailableFields (GroupID, Name, [Column], Sort, [Database], DataTable) VALUES (15, 'Team', 'TeamName', 'TeamName', True, 'vwRptScoring')
 GO
+INSERT INTO AvailableFields (GroupID, Name, [Column], Sort, [Database], DataTable) VALUES (15, 'Gross Position', 'Rank', 'RankNumeric', False, 'PlayerGross')
+GO
+INSERT INTO ReportGroupJoin (GroupID, DataTable, JoinType, SourceField, SourceFieldDB, DataTableField, Position) VALUES (15, 'PlayerGross', 1, 'TournamentPlayerID', True, 'TournamentPlayerID', 0)
+GO
+INSERT INTO ReportGroupJoin (GroupID, DataTable, JoinType, SourceField, SourceFieldDB, DataTableField, Position) VALUES (15, 'PlayerGross', 1, 'TournamentRoundID', True, 'TournamentRoundID', 1)
+GO
+INSERT INTO AvailableFields (GroupID, Name, [Column], Sort, [Database], DataTable) VALUES (15, 'Net Position', 'Rank', 'RankNumeric', False, 'PlayerNet')
+GO
+INSERT INTO ReportGroupJoin (GroupID, DataTable, JoinType, SourceField, SourceFieldDB, DataTableField, Position) VALUES (15, 'PlayerNet', 1, 'TournamentPlayerID', True, 'TournamentPlayerID', 0)
+GO
+INSERT INTO ReportGroupJoin (GroupID, DataTable, JoinType, SourceField, SourceFieldDB, DataTableField, Position) VALUES (15, 'PlayerNet', 1, 'TournamentRoundID', True, 'TournamentRoundID', 1)
+GO
 INSERT INTO AvailableFields (GroupID, Name, [Column], Sort, [Database], DataTable) VALUES (32, 'Round', 'Round', 'Round', True, 'vwRptScoring')
 GO
 INSERT INTO AvailableFields (GroupID, Name, [Column], Sort, [Database], DataTable) VALUES (32, 'Last Name', 'LastName', 'LastName', True, 'vwRptScoring')
