@@ -95,14 +95,13 @@ namespace C1.Win.C1FlexGrid
 
         /// <summary>In ListBox mode each row keeps its own flag; otherwise a row is selected while
         /// it lies in the selected range or was marked selected (a flag set before the grid is put
-        /// in ListBox mode, e.g. by a form's constructor, holds). In Default mode the lone cursor
-        /// cell, which is not highlighted, selects no row.</summary>
+        /// in ListBox mode, e.g. by a form's constructor, holds). In Default mode, as in the real
+        /// grid, only the row's own flag counts (the cursor and cell ranges select no row).</summary>
         public override bool Selected
         {
             get
             {
-                if (Grid.SelectionMode == SelectionModeEnum.ListBox || m_bSelected) return m_bSelected;
-                if (Grid.SelectionMode == SelectionModeEnum.Default && Grid.Row == Grid.RowSel && Grid.Col == Grid.ColSel) return false;
+                if (Grid.SelectionMode == SelectionModeEnum.ListBox || Grid.SelectionMode == SelectionModeEnum.Default || m_bSelected) return m_bSelected;
                 int i = Index;
                 return i >= Grid.Rows.Fixed && i >= Math.Min(Grid.Row, Grid.RowSel) && i <= Math.Max(Grid.Row, Grid.RowSel) && Grid.Row >= 0;
             }

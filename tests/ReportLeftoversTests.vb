@@ -1,0 +1,170 @@
+Imports System.IO
+Imports System.Reflection
+Imports NUnit.Framework
+Imports GARMEREX.Infrastructure.Controls.Grid
+Imports GARMEREX.Infrastructure.Reports
+Imports GARMEREX.TPP.BusinessLayer
+Imports GARMEREX.TPP.Infrastructure
+Imports GARMEREX.TPP.UI
+
+''' <summary>
+''' Reports of the report menu on a tournament of four players without an address: a stroke round
+''' scored hole by hole, and a round robin of the four whose rounds are not paired yet.
+''' </summary>
+<TestFixture>
+Public Class ReportLeftoversTests
+
+  Private Const mc_nFlags As BindingFlags = BindingFlags.Static Or BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
+  Private Shared ReadOnly ms_aszNames() As String = {"Adams", "Baker", "Clark", "Davis"}
+
+  Private m_objDatabase As TPPTestDatabase
+  Private m_objTPP As CTPPEngine
+  Private m_objTournament As CTournament
+  Private m_objEngine As CReportEngine
+  Private m_szDir As String
+  Private m_objSaved As New Dictionary(Of String, Object)
+
+  Private Shared Function GlobalField(ByVal szName As String) As FieldInfo
+    Return GetType(frmReportSelectionPlayer).Assembly.GetType("GARMEREX.TPP.UI.modGlobals", True).GetField(szName, mc_nFlags)
+  End Function
+
+  Private Sub SetGlobal(ByVal szName As String, ByVal objValue As Object)
+    If Not m_objSaved.ContainsKey(szName) Then m_objSaved(szName) = GlobalField(szName).GetValue(Nothing)
+    GlobalField(szName).SetValue(Nothing, objValue)
+  End Sub
+
+  <OneTimeSetUp>
+  Public Sub MakeTournament()
+    Dim szBin As String = TestContext.CurrentContext.TestDirectory
+    Dim objTee As CCourseTee
+
+    m_objDatabase = New TPPTestDatabase("GarmerexReportLeftovers")
+    TPPDatabase.CloseConnection()
+    m_objTPP = New CTPPEngine()
+    objTee = m_objTPP.CourseClubs().Add("Links Club").Courses().Add("Links").Tees().Add("Blue", TPPGender.Male, 72.0D, 113)
+    For nHole As Short = 1 To 18
+      objTee.Holes().Add(nHole, 400, nHole, 4, nHole)
+    Next
+    m_objTournament = m_objTPP.Tournaments().Add("Club Cup", TPPGender.Male)
+    For nRound As Integer = 1 To 4
+      m_objTournament.Rounds().Add(nRound, If(nRound = 1, TPPRoundTypes.Stroke, TPPRoundTypes.RoundRobin), TPPRoundLengths.Holes18, objTee, _
+                                   CType(Nothing, CCourseTee), #6/1/2024#.AddDays(nRound - 1))
+    Next
+    ' Handicap indexes 2.4, 5.4, 8.4 and 11.4 give course handicaps 2, 5, 8 and 11; the gross scores
+    ' 85, 86, 87 and 88 then give the nets 83, 81, 79 and 77, the other way round.
+    For nPlayer As Integer = 0 To 3
+      Dim objPlayer As CTournamentPlayer = m_objTournament.Players().Add(m_objTPP.Players().Add(Nothing, "Pat", Nothing, ms_aszNames(nPlayer), Nothing, TPPGender.Male, True), _
+                                                                         EntryNumber:=nPlayer + 1, HandicapIndex:=2.4D + nPlayer * 3)
+      Dim objRound = objPlayer.PlayerRounds(m_objTournament.Rounds().Find(1, TPPTournamentRoundFind.Round))
+      Dim objHoles = objRound.Holes
+      For nHole As Integer = 1 To 18
+        objHoles.Add(nHole, If(nHole <= 13 + nPlayer, 5, 4), False)
+      Next
+      objRound.Holes = objHoles
+    Next
+    Dim objFlightGroup As CFlightGroup = m_objTournament.FlightGroups().Add("Round Robin", 1, TPPFlightMethod.HandicapIndex, TPPFlightSizeMethod.Groups, _
+                                                                             True, TPPScoreType.GrossNet, TPPTieBreakMethod.None, False, False)
+    objFlightGroup.BuildFlights()
+    m_objTournament.MatchGroups().Add("League", objFlightGroup.Flights()(0), TPPMatchGroupTypes.RoundRobin, 0, _
+                                      TPPMatchPlayConsolationMethod.None, False, False, False, 0).BuildMatches()
+
+    SetGlobal("g_objTPP", m_objTPP)
+    SetGlobal("g_objTournament", m_objTournament)
+    SetGlobal("g_objHelp", New CContextSensitiveHelp())
+    SetGlobal("g_frmMain", New frmMain())
+
+    While Not File.Exists(Path.Combine(szBin, "bin/RPT_TPP2004_TEMPLATE.MDB"))
+      szBin = Path.GetDirectoryName(szBin)
+    End While
+    m_szDir = Path.Combine(Path.GetTempPath(), "ReportLeftovers" & Guid.NewGuid().ToString("N"))
+    Directory.CreateDirectory(m_szDir)
+    m_objEngine = New CReportEngine(TPPGenericFunctions.ConnectionString(), Path.Combine(m_szDir, "RPT_TPP2004.MDB"), "", "Report leftovers tests", True, _
+                                    Path.Combine(szBin, "bin/RPT_TPP2004_TEMPLATE.MDB"))
+  End Sub
+
+  <OneTimeTearDown>
+  Public Sub RestoreSettings()
+    If m_objSaved.ContainsKey("g_frmMain") Then CType(GlobalField("g_frmMain").GetValue(Nothing), frmMain).Dispose()
+    For Each objPair As KeyValuePair(Of String, Object) In m_objSaved
+      GlobalField(objPair.Key).SetValue(Nothing, objPair.Value)
+    Next
+    If m_objEngine IsNot Nothing Then m_objEngine.Dispose()
+    If m_objTPP IsNot Nothing Then m_objTPP.Dispose()
+    If m_objDatabase IsNot Nothing Then m_objDatabase.Restore()
+    If m_szDir IsNot Nothing Then Directory.Delete(m_szDir, True)
+  End Sub
+
+  Private Shared Function Selection(ByVal frm As frmReportSelectionPlayer) As GARMEREXSelection
+    Return CType(GetType(frmReportSelectionPlayer).GetProperty("gsPlayer", mc_nFlags).GetValue(frm, Nothing), GARMEREXSelection)
+  End Function
+
+  ''' <summary>The players chosen for a report of the master list are the ones chosen when it opens again.</summary>
+  <Test>
+  Public Sub PlayersChosenForAReportAreChosenAgainNextTime()
+    Dim objReport As New CReport(m_objEngine.ReportGroups().Find(28))
+
+    Using frm As New frmReportSelectionPlayer()
+      frm.SetupForm(objReport)
+      Dim gs As GARMEREXSelection = Selection(frm)
+      gs.MoveToAvailable(True)
+      For nRow As Integer = 0 To gs.Available.Count - 1
+        gs.Available.Selected(nRow) = (nRow = 1 OrElse nRow = 3)
+      Next
+      gs.MoveToSelected(False)
+      Assert.AreEqual(2, gs.Selected.Count)
+      frm.SavePreferences()
+    End Using
+    Using frm As New frmReportSelectionPlayer()
+      frm.SetupForm(objReport)
+      Assert.AreEqual(2, Selection(frm).Selected.Count)
+      Assert.AreEqual(2, Selection(frm).Available.Count)
+    End Using
+  End Sub
+
+  ''' <summary>A player without an address shows on the pairing slick by name alone, whatever detail is chosen.</summary>
+  <Test>
+  Public Sub SlickDetailOfAPlayerWithoutAnAddressIsTheNameAlone()
+    Dim miDetail As MethodInfo = GetType(GARMEREX.TPP.Plugins.PairingSlick.TPPPairingSlickDetail).Assembly _
+      .GetType("GARMEREX.TPP.Plugins.PairingSlick.modTPPPairingSlick", True).GetMethod("PairingSlickNameWithDetail", mc_nFlags)
+    Dim objPlayer As CTournamentPlayer = m_objTournament.Players().Cast(Of CTournamentPlayer)().First(Function(p) p.LastName = ms_aszNames(0))
+
+    Assert.IsNull(objPlayer.Player.Address)
+    Assert.AreEqual("Adams, Pat", miDetail.Invoke(Nothing, New Object() {objPlayer, GARMEREX.TPP.Plugins.PairingSlick.TPPPairingSlickName.LastFirst, _
+                                                                     GARMEREX.TPP.Plugins.PairingSlick.TPPPairingSlickDetail.CityStateAP, False}))
+  End Sub
+
+  ''' <summary>The round robin pairings report runs while its rounds are not paired yet.</summary>
+  <Test>
+  Public Sub RoundRobinPairingsRunBeforeTheRoundsArePaired()
+    Dim objGroups As New ArrayList
+    objGroups.Add(m_objTournament.MatchGroups()(0))
+
+    Dim rpt As New rptRRPairings(objGroups, rptRRPairings.NameDisplay.LastFirst, rptRRPairings.SeedMethod.Numeric, rptRRPairings.HIDisplay.HI, _
+                                 rptRRPairings.CourseDisplay.Full, rptRRPairings.DateDisplay.DayAndFullDate, True, True, True)
+    rpt.Run()
+    Assert.Greater(rpt.Document.Pages.Count, 0)
+  End Sub
+
+  ''' <summary>A leaderboard of the Scoring - Players group, sorted by its gross or net position, lists the players in that order.</summary>
+  <Test>
+  Public Sub LeaderboardFollowsGrossOrNetPosition()
+    Dim objRounds As New CRounds()
+    objRounds.Add(m_objTournament.Rounds().Find(1, TPPTournamentRoundFind.Round).TournamentRoundID)
+    Dim dsScores As DataSet = New GARMEREX.TPP.Scoring.PostProcess.CScoringPostProcess().RunScoring(m_objTournament, False, False, False, TPPHandicapMethod.USGA, _
+      TPPScoreType.GrossNet, GARMEREX.TPP.Scoring.PostProcess.TPPTieBreakMethod.None, GARMEREX.TPP.Scoring.PostProcess.TPPScoringLeaderboard.None, objRounds, 0, 0, 0, False, True)
+
+    For Each szKind As String In New String() {"Gross", "Net"}
+      Dim objGroup As CReportGroup = m_objEngine.ReportGroups().Find(15)
+      Dim objReport As New CReport(objGroup)
+      Dim objDetail As CSection = objReport.Sections().Find(MelviLorSection.Detail)
+      For Each szField As String In New String() {szKind & " Position", "Last Name"}
+        objDetail.Fields().Add(New CFieldDatabase(objDetail, objGroup.AvailableFields().Find(szField, False)))
+      Next
+      objReport.SortFields().Add(objGroup.AvailableFields().Find(szKind & " Position", False), True)
+      Dim dv As DataView = CType(objReport.RunReport(Nothing, Nothing, dsScores, False).DataSource, DataView)
+      Dim szOrder As String = String.Join(",", dv.Cast(Of DataRowView)().Select(Function(r) Convert.ToString(r("vwRptScoring_LastName"))).ToArray())
+      Assert.AreEqual(If(szKind = "Gross", "Adams,Baker,Clark,Davis", "Davis,Clark,Baker,Adams"), szOrder, szKind)
+    Next
+  End Sub
+
+End Class
