@@ -88,4 +88,59 @@ Public Class TournamentCourseTests
     End Using
   End Sub
 
+  ''' <summary>
+  ''' Answers every message box the code shows while a test runs (a form of Mono's MessageBoxForm,
+  ''' found by a timer that ticks in its modal loop), so a test fails instead of waiting for a user.
+  ''' </summary>
+  Private Shared Function AnswerMessageBoxes(ByVal nAnswer As DialogResult, ByVal alShown As ArrayList) As Timer
+    Dim tmr As New Timer()
+    tmr.Interval = 100
+    AddHandler tmr.Tick, Sub()
+                           For Each frm As Form In Application.OpenForms
+                             If frm.GetType().Name.IndexOf("MessageBox", StringComparison.OrdinalIgnoreCase) >= 0 AndAlso frm.Visible Then
+                               alShown.Add(frm.Text)
+                               frm.DialogResult = nAnswer
+                               Exit For
+                             End If
+                           Next
+                         End Sub
+    tmr.Start()
+    Return tmr
+  End Function
+
+  ''' <summary>Course > Management > Cancel with no tee chosen: the disabled, empty slope and rating boxes let the form close.</summary>
+  <Test, Timeout(30000)>
+  Public Sub CancelWithNoTeeChosenIsNotStoppedByTheEmptyDisabledBoxes()
+    Dim alShown As New ArrayList
+    m_objTPP.CourseClubs().Add("Cancel Club")
+    GetType(GARMEREX.TPP.UI.ctlWave).Assembly.GetType("GARMEREX.TPP.UI.modGlobals", True).GetField("g_objTPP", BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic).SetValue(Nothing, m_objTPP)
+
+    Using frm As New GARMEREX.TPP.UI.frmCourseManagement(), tmr As Timer = AnswerMessageBoxes(DialogResult.OK, alShown)
+      For Each aszBox As String() In New String()() {New String() {"txtSlope18", "Slope_Validating"}, New String() {"txtRating18", "Rating_Validating"}}
+        Dim ctl As Control = CType(frm.GetType().GetField("_" & aszBox(0), BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm), Control)
+        Dim e As New System.ComponentModel.CancelEventArgs()
+        ctl.Text = ""
+        ctl.Enabled = False
+        frm.GetType().GetMethod(aszBox(1), BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, New Object() {ctl, e})
+        Assert.IsFalse(e.Cancel, aszBox(0))
+      Next
+    End Using
+    Assert.AreEqual(0, alShown.Count)
+  End Sub
+
+  ''' <summary>Tournament > Exit answered No: the main window stays, not disposed.</summary>
+  <Test, Timeout(30000)>
+  Public Sub ExitAnsweredNoKeepsTheMainWindow()
+    Dim alShown As New ArrayList
+    Dim asmUI As Assembly = GetType(GARMEREX.TPP.UI.ctlWave).Assembly
+    asmUI.GetType("GARMEREX.TPP.UI.modGlobals", True).GetField("g_objHelp", BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic).SetValue(Nothing, New GARMEREX.TPP.UI.CContextSensitiveHelp())
+
+    Using frm As New GARMEREX.TPP.UI.frmMain(), tmr As Timer = AnswerMessageBoxes(DialogResult.No, alShown)
+      Assert.AreNotEqual(IntPtr.Zero, frm.Handle)
+      frm.GetType().GetMethod("mnuFileExit_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, New Object() {Nothing, EventArgs.Empty})
+      Assert.AreEqual(1, alShown.Count)
+      Assert.IsFalse(frm.IsDisposed)
+    End Using
+  End Sub
+
 End Class
