@@ -1,8 +1,14 @@
+Imports System.Data.OleDb
 Imports System.IO
 Imports System.Net.Sockets
+Imports System.Reflection
 Imports System.Windows.Forms
+Imports Microsoft.Win32
 Imports NUnit.Framework
+Imports GARMEREX.Infrastructure.ADO
+Imports GARMEREX.Infrastructure.Controls.Grid
 Imports GARMEREX.Infrastructure.Inquiry
+Imports GARMEREX.Infrastructure.Reports
 Imports GARMEREX.TPP.BusinessLayer
 Imports GARMEREX.TPP.Infrastructure
 Imports GARMEREX.TPP.Infrastructure.PlugIn
@@ -12,12 +18,15 @@ Imports GARMEREX.TPP.PlugIns.ESInterface
 ''' The jobs that end at the maker's servers, against the stand-in (stubs/WebServices) that the
 ''' fixture starts on 127.0.0.1:8481 (the tests' settings, tests/App.config) over a data folder of
 ''' its own: a club and two golfers. It runs first: under Mono, in NUnit's test domain, the
-''' settings read empty once InternetWebTests has served a request through HttpListener.
+''' settings read empty once InternetWebTests has served a request through HttpListener, and so they
+''' do once a query value with a space has been encoded: the names the tests send have none.
 ''' </summary>
 <TestFixture, Order(1)>
 Public Class MakerServersTests
 
   Private Const mc_nPort As Integer = 8481
+  Private Const mc_nFlags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
+  Private m_szRoot As String
   Private m_szData As String
   Private m_objServer As Process
   Private m_objDatabase As TPPTestDatabase
@@ -29,6 +38,7 @@ Public Class MakerServersTests
     While Not File.Exists(Path.Combine(szRoot, "stubs/WebServices/webservices.py"))
       szRoot = Path.GetDirectoryName(szRoot)
     End While
+    m_szRoot = szRoot
     m_szData = Path.Combine(Path.GetTempPath(), "GARMEREXMakerServers" & Guid.NewGuid().ToString("N"))
     Directory.CreateDirectory(m_szData)
     File.WriteAllText(Path.Combine(m_szData, "clubs.csv"), "Assoc,Club,Password,ClubName" & vbLf & "12,345,demo,Riverside Golf Club" & vbLf)
@@ -69,23 +79,130 @@ Public Class MakerServersTests
     Assert.AreEqual(CGHINInquiryItem.GolferStatus.Invalid, objResult.InquiryList(1).Status)
   End Sub
 
+  ''' <summary>The engine over the fixture's database, its club number that of the stand-in's club.</summary>
+  Private Function TPP() As CTPPEngine
+    If m_objTPP Is Nothing Then
+      m_objDatabase = New TPPTestDatabase("GarmerexMakerServers")
+      m_objTPP = New CTPPEngine()
+      With m_objTPP.ClubNumber()
+        .AssociationNumber1 = 12
+        .ClubNumber1 = 345
+        .Password = "demo"
+        .Update()
+      End With
+    End If
+    Return m_objTPP
+  End Function
+
+  Private Shared Sub Invoke(ByVal obj As Object, ByVal szMethod As String, ByVal ParamArray aobjArgs() As Object)
+    obj.GetType().GetMethod(szMethod, mc_nFlags).Invoke(obj, aobjArgs)
+  End Sub
+
+  Private Shared Function Selection(ByVal frm As Form) As GARMEREXSelection
+    Return CType(frm.Controls.Find("gsReport", True)(0), GARMEREXSelection)
+  End Function
+
   <Test>
   Public Sub ClubDataListsTheMembersOfTheClub()
-    m_objDatabase = New TPPTestDatabase("GarmerexMakerServers")
-    m_objTPP = New CTPPEngine()
-    With m_objTPP.ClubNumber()
-      .AssociationNumber1 = 12
-      .ClubNumber1 = 345
-      .Password = "demo"
-      .Update()
-    End With
-
-    Dim objData As CClubDataViaWeb = CClubDataViaWeb.LoadFromWeb(New CHost(m_objTPP), AddressOf Progress)
+    Dim objData As CClubDataViaWeb = CClubDataViaWeb.LoadFromWeb(New CHost(TPP()), AddressOf Progress)
 
     Assert.IsNotNull(objData)
     Assert.AreEqual("Riverside Golf Club", objData.ClubName())
     Assert.AreEqual(1, objData.Player().Rows.Count)
     Assert.AreEqual(1000001, CClubDataViaWeb.PlayerGARMEREXNumber(objData.Player().Rows(0)))
+  End Sub
+
+  ''' <summary>
+  ''' Reports > Import from GARMEREX Server: a report that Reports > Export wrote (CImportExport, the forms'
+  ''' Friend class) and the server holds is listed by the import form and imported at OK.
+  ''' </summary>
+  <Test>
+  Public Sub AReportHeldOnTheServerIsListedAndImported()
+    Dim szDir As String = Path.Combine(m_szData, "reportdb")
+    Dim szReports As String = Path.Combine(szDir, "Reports.mdb")
+    Dim objZip As Object = Activator.CreateInstance(GetType(CReport).Assembly.GetType("GARMEREX.Infrastructure.Reports.CImportExport"), True)
+    Dim alIDs As New ArrayList
+    Directory.CreateDirectory(szDir)
+    Directory.CreateDirectory(Path.Combine(m_szData, "reports"))
+    File.Copy(Path.Combine(m_szRoot, "bin/Reports_Template.mdb"), Path.Combine(szDir, "Reports_Template.mdb"))
+    Using cn As New OleDbConnection(OLEDB.BuildAccessConnectString(Path.Combine(szDir, "Reports_Template.mdb"), "", "Admin", ""))
+      cn.Open()
+      Using com As New OleDbCommand("INSERT INTO ReportGroup (GroupID, Name, FromClause, SortOrder, AllowCustom) VALUES (1, 'Players', 'Players', 1, 1)", cn)
+        com.ExecuteNonQuery()
+      End Using
+    End Using
+
+    Using objEngine As New CReportEngine("", szReports, "", "Maker servers tests", True)
+      Dim objReport As New CReport(objEngine.ReportGroups.Find(1))
+      objReport.Name = "Names"
+      objEngine.ReportGroups.Find(1).Reports.Add(objReport)
+      alIDs.Add(CInt(OLEDB.ExecuteScalar("SELECT ReportID FROM Report WHERE Name = 'Names'", objEngine.ReportDatabaseConnectionString, 0)))
+      objZip.ExportToFile(Path.Combine(m_szData, "reports/Names.zip"), objEngine.ReportDatabaseConnectionString, objEngine.ReportGroups, alIDs)
+      objEngine.ReportGroups.Find(1).Reports.Remove("Names")
+
+      Using frm As New GARMEREX.Infrastructure.Reports.frmImportExport(objEngine, 12, 345, "demo", GARMEREX.Infrastructure.Reports.ImportExportModes.ImportFromWeb)
+        Assert.AreEqual(1, Selection(frm).Available.Count)
+        Selection(frm).MoveToSelected(True)
+        Invoke(frm, "cmdOK_Click", frm, EventArgs.Empty)
+      End Using
+      Assert.IsNotNull(objEngine.ReportGroups.Find(1).Reports.Find("Names"))
+    End Using
+  End Sub
+
+  ''' <summary>
+  ''' Score Cards > Import from GARMEREX Server: a card that Score Cards > Export wrote from one data folder and
+  ''' the server holds is listed and imported, layout file and all, into another.
+  ''' </summary>
+  <Test>
+  Public Sub AScoreCardHeldOnTheServerIsListedAndImported()
+    Dim szShipped As String = Path.Combine(m_szRoot, "053_GARMEREXTPPScoreCards/src")
+    Dim szFrom As String = Path.Combine(m_szData, "cardsfrom")
+    Dim szTo As String = Path.Combine(m_szData, "cardsto")
+    Dim objSaved As Object
+    Dim objEngine As GARMEREX.TPP.ScoreCards.CTppScoreCardEngine
+    Using objKey As RegistryKey = Registry.LocalMachine.CreateSubKey(TPPGenericFunctions.SettingsKey)
+      objSaved = objKey.GetValue(TPPGenericFunctions.ReportDB)
+    End Using
+    For Each szDir As String In New String() {szFrom, szTo}
+      Directory.CreateDirectory(szDir)
+      For Each szFile As String In New String() {"ScorecardsTemplate.xml", "scorecard_Standard.xml"}
+        File.Copy(Path.Combine(szShipped, szFile), Path.Combine(szDir, szFile))
+      Next
+    Next
+    File.WriteAllText(Path.Combine(szFrom, "Scorecards.xml"), File.ReadAllText(Path.Combine(szShipped, "ScorecardsTemplate.xml")).Replace("</Scorecards>", _
+      "<Card><Name>ClubCard</Name><File>scorecard_ClubCard.xml</File><Description>Ours</Description><ValidIndividual>true</ValidIndividual><ValidPairingGroup>true</ValidPairingGroup>" & _
+      "<ValidTeam>true</ValidTeam><ValidMatch>true</ValidMatch><ValidBlank>true</ValidBlank><AllowScoring>true</AllowScoring><ReadOnly>false</ReadOnly></Card></Scorecards>"))
+    File.Copy(Path.Combine(szShipped, "scorecard_Standard.xml"), Path.Combine(szFrom, "scorecard_ClubCard.xml"))
+    Directory.CreateDirectory(Path.Combine(m_szData, "scorecards"))
+
+    Try
+      TPPGenericFunctions.ReportDatabasePath = szFrom
+      Using frm As New GARMEREX.TPP.ScoreCards.frmImportExport(New GARMEREX.TPP.ScoreCards.CTppScoreCardEngine(TPP()), GARMEREX.TPP.ScoreCards.ImportExportModes.Export)
+        Selection(frm).MoveToSelected(True)
+        frm.Controls.Find("txtFile", True)(0).Text = Path.Combine(m_szData, "scorecards/Cards.zip")
+        Invoke(frm, "Export")
+      End Using
+
+      TPPGenericFunctions.ReportDatabasePath = szTo
+      objEngine = New GARMEREX.TPP.ScoreCards.CTppScoreCardEngine(TPP())
+      Using frm As New GARMEREX.TPP.ScoreCards.frmImportExport(objEngine, GARMEREX.TPP.ScoreCards.ImportExportModes.ImportFromWeb)
+        Assert.IsTrue(frm.LoadedOK)
+        Assert.AreEqual(1, Selection(frm).Available.Count)
+        Selection(frm).MoveToSelected(True)
+        Invoke(frm, "cmdOK_Click", frm, EventArgs.Empty)
+      End Using
+    Finally
+      Using objKey As RegistryKey = Registry.LocalMachine.CreateSubKey(TPPGenericFunctions.SettingsKey)
+        If objSaved Is Nothing Then
+          objKey.DeleteValue(TPPGenericFunctions.ReportDB, False)
+        Else
+          objKey.SetValue(TPPGenericFunctions.ReportDB, objSaved)
+        End If
+      End Using
+    End Try
+    Dim objTypes As Object = objEngine.GetType().GetProperty("ScorecardTypes", mc_nFlags).GetValue(objEngine, Nothing)
+    Assert.IsNotNull(objTypes.Item("ClubCard"))
+    Assert.IsTrue(File.Exists(Path.Combine(szTo, "scorecard_ClubCard.xml")))
   End Sub
 
   Private Sub Progress(ByVal szText As String, ByVal nPct As Integer)
