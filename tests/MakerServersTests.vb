@@ -79,7 +79,7 @@ Public Class MakerServersTests
     Assert.AreEqual(CGHINInquiryItem.GolferStatus.Invalid, objResult.InquiryList(1).Status)
   End Sub
 
-  ''' <summary>The engine over the fixture's database, its club number that of the stand-in's club.</summary>
+  ''' <summary>The engine over the fixture's database, its club number that of the stand-in's club, on a LAN.</summary>
   Private Function TPP() As CTPPEngine
     If m_objTPP Is Nothing Then
       m_objDatabase = New TPPTestDatabase("GarmerexMakerServers")
@@ -90,6 +90,7 @@ Public Class MakerServersTests
         .Password = "demo"
         .Update()
       End With
+      TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetConnectionMethod) = GARMEREX.Infrastructure.Internet.GARMEREXConnectionMethod.LAN.ToString()
     End If
     Return m_objTPP
   End Function
@@ -205,16 +206,79 @@ Public Class MakerServersTests
     Assert.IsTrue(File.Exists(Path.Combine(szTo, "scorecard_ClubCard.xml")))
   End Sub
 
+  ''' <summary>
+  ''' Answers the modal dialogs the code shows, as a user would, from a timer that ticks in their modal
+  ''' loops: a dialog named in the answers gets its answer; any other is cancelled and noted in alOther.
+  ''' </summary>
+  Private Shared Function AnswerDialogs(ByVal objAnswers As Dictionary(Of String, Action(Of Form)), ByVal alOther As ArrayList) As Timer
+    Dim tmr As New Timer()
+    tmr.Interval = 100
+    AddHandler tmr.Tick, Sub()
+                           For Each frm As Form In Application.OpenForms
+                             If frm.Visible AndAlso frm.Modal AndAlso frm.DialogResult = DialogResult.None Then
+                               If objAnswers.ContainsKey(frm.GetType().Name) Then
+                                 objAnswers(frm.GetType().Name)(frm)
+                               Else
+                                 alOther.Add(frm.GetType().Name & ": " & frm.Text)
+                                 frm.DialogResult = DialogResult.Cancel
+                               End If
+                               Exit For
+                             End If
+                           Next
+                         End Sub
+    tmr.Start()
+    Return tmr
+  End Function
+
+  ''' <summary>
+  ''' Import Players from eClubhouse Event: the logon, the event list and the event's players come from the
+  ''' stand-in's eClubhouse data; the players that its golfer file knows join the tournament.
+  ''' </summary>
+  <Test, Timeout(60000)>
+  Public Sub EClubhouseEventPlayersJoinTheTournament()
+    Dim objTournament As CTournament = TPP().Tournaments().Add("Eclubhouse Cup", TPPGender.Male)
+    Dim objPlugIn As New GARMEREX.TPP.Plugins.eClubhouse.TPPeClubhouse()
+    Dim alOther As New ArrayList
+    Dim objAnswers As New Dictionary(Of String, Action(Of Form))
+    Directory.CreateDirectory(Path.Combine(m_szData, "eclubhouse"))
+    File.WriteAllText(Path.Combine(m_szData, "eclubhouse/users.csv"), "Username,Password" & vbLf & "riverside,demo" & vbLf)
+    File.WriteAllText(Path.Combine(m_szData, "eclubhouse/events.csv"), "ID,Name" & vbLf & "1,Club Championship" & vbLf & "2,Member-Guest" & vbLf)
+    File.WriteAllText(Path.Combine(m_szData, "eclubhouse/entries.csv"), "EventID,GARMEREXNumber,Team" & vbLf & "1,1000001," & vbLf & "2,1000001," & vbLf & "2,1000005," & vbLf & "2,1234567," & vbLf)
+    objAnswers("frmLogon") = Sub(frm As Form)
+                               frm.Controls.Find("txtUsername", True)(0).Text = "riverside"
+                               frm.Controls.Find("txtPassword", True)(0).Text = "demo"
+                               frm.DialogResult = DialogResult.OK
+                             End Sub
+    objAnswers("frmTournaments") = Sub(frm As Form)
+                                     Dim lst As Object = frm.Controls.Find("lstTournaments", True)(0)
+                                     lst.Value = "2"
+                                     frm.DialogResult = DialogResult.OK
+                                   End Sub
+    objAnswers("frmPrompt") = Sub(frm As Form) frm.DialogResult = DialogResult.OK
+    GetType(GARMEREX.TPP.Plugins.eClubhouse.TPPeClubhouse).GetField("m_objHost", mc_nFlags).SetValue(objPlugIn, New CHost(TPP(), objTournament))
+
+    Using frm As New GARMEREX.TPP.Plugins.eClubhouse.frmImport(objPlugIn), tmr As Timer = AnswerDialogs(objAnswers, alOther)
+      CType(frm.Controls.Find("chkUseTeams", True)(0), CheckBox).Checked = False
+      Assert.IsTrue(CBool(frm.GetType().GetMethod("Import", mc_nFlags).Invoke(frm, Nothing)))
+    End Using
+
+    Assert.IsEmpty(alOther)
+    Assert.AreEqual(2, objTournament.Players().Count)
+    Assert.IsNotNull(TPP().Players().Find(1000005, TPPPlayerFindMethod.GARMEREXNumber))
+  End Sub
+
   Private Sub Progress(ByVal szText As String, ByVal nPct As Integer)
   End Sub
 
-  ''' <summary>A host as the plug-ins see it, with the engine only.</summary>
+  ''' <summary>A host as the plug-ins see it, with the engine and the open tournament only.</summary>
   Private Class CHost
     Implements ITPPHost
 
     Private ReadOnly m_objEngine As Object
-    Public Sub New(ByVal objEngine As Object)
+    Private ReadOnly m_objTournament As Object
+    Public Sub New(ByVal objEngine As Object, Optional ByVal objTournament As Object = Nothing)
       m_objEngine = objEngine
+      m_objTournament = objTournament
     End Sub
 
     Public Function FindMenu(ByVal nItem As TPPHostMenu) As MenuItem Implements ITPPHost.FindMenu
@@ -227,7 +291,7 @@ Public Class MakerServersTests
     End Property
     Public ReadOnly Property Tournament() As Object Implements ITPPHost.Tournament
       Get
-        Return Nothing
+        Return m_objTournament
       End Get
     End Property
     Public ReadOnly Property MainForm() As Form Implements ITPPHost.MainForm
