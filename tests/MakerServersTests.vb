@@ -19,7 +19,8 @@ Imports GARMEREX.TPP.PlugIns.ESInterface
 ''' fixture starts on 127.0.0.1:8481 (the tests' settings, tests/App.config) over a data folder of
 ''' its own: a club and two golfers. It runs first: under Mono, in NUnit's test domain, the
 ''' settings read empty once InternetWebTests has served a request through HttpListener, and so they
-''' do once a query value with a space has been encoded: the names the tests send have none.
+''' do once a query value with a space has been encoded (System.Web's HttpUtility): the names the tests
+''' send have none, but for the posted score's course name, which is why that test's name sorts last.
 ''' </summary>
 <TestFixture, Order(1)>
 Public Class MakerServersTests
@@ -229,6 +230,42 @@ Public Class MakerServersTests
     tmr.Start()
     Return tmr
   End Function
+
+  ''' <summary>
+  ''' Post Scores to GARMEREX Enterprise Server: the round's score reaches the stand-in's record of posted
+  ''' scores and the player's round is marked posted.
+  ''' </summary>
+  <Test, Timeout(60000)>
+  Public Sub PostedScoreReachesTheServerAndIsMarkedPosted()
+    Dim objTee As CCourseTee = TPP().CourseClubs().Add("Riverside").Courses().Add("Riverside").Tees().Add("Blue", TPPGender.Male, 71.2D, 126)
+    For nHole As Short = 1 To 18
+      objTee.Holes().Add(nHole, 380, nHole, 4, nHole)
+    Next
+    Dim objTournament As CTournament = TPP().Tournaments().Add("Posting Cup", TPPGender.Male)
+    Dim objRound As CTournamentRound = objTournament.Rounds().Add(1, GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Stroke, TPPRoundLengths.Holes18, objTee, CType(Nothing, CCourseTee), #9/5/2026#)
+    Dim objTPlayer As CTournamentPlayer = objTournament.Players().Add(TPP().Players().Add(Nothing, "Alan", Nothing, "Baker", Nothing, TPPGender.Male, True, GARMEREXNumber:=1000001), EntryNumber:=1)
+    Dim objPlugIn As New GARMEREX.TPP.PlugIns.PostScores.TPPPostScoresCALSAVIA()
+    Dim alOther As New ArrayList
+    Dim objAnswers As New Dictionary(Of String, Action(Of Form))
+    With objTPlayer.PlayerRounds(objRound)
+      .GrossScore = 84
+      .Update()
+    End With
+    objAnswers("frmErrors") = Sub(frm As Form) frm.DialogResult = DialogResult.OK
+    GetType(GARMEREX.TPP.PlugIns.PostScores.TPPPostScoresCALSAVIA).GetField("m_objHost", mc_nFlags).SetValue(objPlugIn, New CHost(TPP(), objTournament))
+
+    Using frm As New GARMEREX.TPP.PlugIns.PostScores.frmScoringPost(objPlugIn, GARMEREX.TPP.PlugIns.PostScores.frmScoringPost.PostingMode.ES), tmr As Timer = AnswerDialogs(objAnswers, alOther)
+      CType(frm.Controls.Find("rssRound", True)(0), GARMEREX.TPP.UI.ReportSelectionRound).SetSelectedRounds(New Integer() {objRound.TournamentRoundID})
+      Assert.IsTrue(CBool(frm.GetType().GetMethod("PostScores", mc_nFlags).Invoke(frm, Nothing)))
+    End Using
+
+    Assert.IsEmpty(alOther)
+    StringAssert.Contains("1000001,20260905,84,", File.ReadAllText(Path.Combine(m_szData, "posted.csv")))
+    Using objRead As New CTPPEngine(False)
+      Dim objReadTournament As CTournament = objRead.Tournaments().Find(objTournament.TournamentID)
+      Assert.IsTrue(objReadTournament.Players()(0).PlayerRounds(objReadTournament.Rounds()(0)).PostedToCALSAVIA)
+    End Using
+  End Sub
 
   ''' <summary>
   ''' Import Players from eClubhouse Event: the logon, the event list and the event's players come from the
