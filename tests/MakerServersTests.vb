@@ -268,6 +268,50 @@ Public Class MakerServersTests
   End Sub
 
   ''' <summary>
+  ''' Tournament > Export Tournament > To GARMEREX Server: the export, confirmed, arrives in the upload folder of
+  ''' the FTP server the settings name (Debian's pyftpdlib, started here on port 8482).
+  ''' </summary>
+  <Test, Timeout(60000)>
+  Public Sub ExportedTournamentArrivesOnTheUploadServer()
+    Dim szFtp As String = Path.Combine(m_szData, "ftp")
+    Dim tpGlobals As Type = GetType(GARMEREX.TPP.UI.frmMain).Assembly.GetType("GARMEREX.TPP.UI.modGlobals", True)
+    Dim alOther As New ArrayList
+    Dim objAnswers As New Dictionary(Of String, Action(Of Form))
+    Directory.CreateDirectory(Path.Combine(szFtp, "TPP2004"))
+    Dim objStart As New ProcessStartInfo("/usr/bin/python3", String.Format("-m pyftpdlib -i 127.0.0.1 -p 8482 -w -d ""{0}"" -u tpp -P tpp", szFtp))
+    objStart.UseShellExecute = False
+    objStart.RedirectStandardError = True
+    Dim objFtp As Process = Process.Start(objStart)
+    objAnswers("MessageBoxForm") = Sub(frm As Form) frm.DialogResult = DialogResult.OK
+    Try
+      For nTry As Integer = 1 To 50
+        Try
+          Using objProbe As New TcpClient("127.0.0.1", 8482)
+            Exit For
+          End Using
+        Catch ex As SocketException
+          Threading.Thread.Sleep(100)
+        End Try
+      Next
+      tpGlobals.GetField("g_objTPP", mc_nFlags Or BindingFlags.Static).SetValue(Nothing, TPP())
+      tpGlobals.GetField("g_objTournament", mc_nFlags Or BindingFlags.Static).SetValue(Nothing, TPP().Tournaments().Add("Export Cup", TPPGender.Male))
+      tpGlobals.GetField("g_objHelp", mc_nFlags Or BindingFlags.Static).SetValue(Nothing, New GARMEREX.TPP.UI.CContextSensitiveHelp())
+      Using frmMainWindow As New GARMEREX.TPP.UI.frmMain(), tmr As Timer = AnswerDialogs(objAnswers, alOther)
+        tpGlobals.GetField("g_frmMain", mc_nFlags Or BindingFlags.Static).SetValue(Nothing, frmMainWindow)
+        GARMEREX.TPP.UI.CTournamentImportExport.TournamentExport(GARMEREX.TPP.UI.CTournamentImportExport.ExportMode.ToGARMEREX)
+      End Using
+    Finally
+      For Each szGlobal As String In New String() {"g_frmMain", "g_objTournament", "g_objTPP"}
+        tpGlobals.GetField(szGlobal, mc_nFlags Or BindingFlags.Static).SetValue(Nothing, Nothing)
+      Next
+      If Not objFtp.HasExited Then objFtp.Kill()
+    End Try
+
+    Assert.IsEmpty(alOther)
+    Assert.AreEqual(1, Directory.GetFiles(Path.Combine(szFtp, "TPP2004")).Length)
+  End Sub
+
+  ''' <summary>
   ''' Import Players from eClubhouse Event: the logon, the event list and the event's players come from the
   ''' stand-in's eClubhouse data; the players that its golfer file knows join the tournament.
   ''' </summary>
