@@ -162,6 +162,7 @@ Public Class MakerServersTests
     Dim szTo As String = Path.Combine(m_szData, "cardsto")
     Dim objSaved As Object
     Dim objEngine As GARMEREX.TPP.ScoreCards.CTppScoreCardEngine
+    Dim objTPP As CTPPEngine = TPP()
     Using objKey As RegistryKey = Registry.LocalMachine.CreateSubKey(TPPGenericFunctions.SettingsKey)
       objSaved = objKey.GetValue(TPPGenericFunctions.ReportDB)
     End Using
@@ -179,14 +180,14 @@ Public Class MakerServersTests
 
     Try
       TPPGenericFunctions.ReportDatabasePath = szFrom
-      Using frm As New GARMEREX.TPP.ScoreCards.frmImportExport(New GARMEREX.TPP.ScoreCards.CTppScoreCardEngine(TPP()), GARMEREX.TPP.ScoreCards.ImportExportModes.Export)
+      Using frm As New GARMEREX.TPP.ScoreCards.frmImportExport(New GARMEREX.TPP.ScoreCards.CTppScoreCardEngine(objTPP), GARMEREX.TPP.ScoreCards.ImportExportModes.Export)
         Selection(frm).MoveToSelected(True)
         frm.Controls.Find("txtFile", True)(0).Text = Path.Combine(m_szData, "scorecards/Cards.zip")
         Invoke(frm, "Export")
       End Using
 
       TPPGenericFunctions.ReportDatabasePath = szTo
-      objEngine = New GARMEREX.TPP.ScoreCards.CTppScoreCardEngine(TPP())
+      objEngine = New GARMEREX.TPP.ScoreCards.CTppScoreCardEngine(objTPP)
       Using frm As New GARMEREX.TPP.ScoreCards.frmImportExport(objEngine, GARMEREX.TPP.ScoreCards.ImportExportModes.ImportFromWeb)
         Assert.IsTrue(frm.LoadedOK)
         Assert.AreEqual(1, Selection(frm).Available.Count)
