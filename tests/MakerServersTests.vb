@@ -1,8 +1,14 @@
+Imports System.Data.OleDb
 Imports System.IO
 Imports System.Net.Sockets
+Imports System.Reflection
 Imports System.Windows.Forms
+Imports Microsoft.Win32
 Imports NUnit.Framework
+Imports GARMEREX.Infrastructure.ADO
+Imports GARMEREX.Infrastructure.Controls.Grid
 Imports GARMEREX.Infrastructure.Inquiry
+Imports GARMEREX.Infrastructure.Reports
 Imports GARMEREX.TPP.BusinessLayer
 Imports GARMEREX.TPP.Infrastructure
 Imports GARMEREX.TPP.Infrastructure.PlugIn
@@ -12,12 +18,16 @@ Imports GARMEREX.TPP.PlugIns.ESInterface
 ''' The jobs that end at the maker's servers, against the stand-in (stubs/WebServices) that the
 ''' fixture starts on 127.0.0.1:8481 (the tests' settings, tests/App.config) over a data folder of
 ''' its own: a club and two golfers. It runs first: under Mono, in NUnit's test domain, the
-''' settings read empty once InternetWebTests has served a request through HttpListener.
+''' settings read empty once InternetWebTests has served a request through HttpListener, and so they
+''' do once a query value with a space has been encoded (System.Web's HttpUtility): the names the tests
+''' send have none, but for the posted score's course name, which is why that test's name sorts last.
 ''' </summary>
 <TestFixture, Order(1)>
 Public Class MakerServersTests
 
   Private Const mc_nPort As Integer = 8481
+  Private Const mc_nFlags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
+  Private m_szRoot As String
   Private m_szData As String
   Private m_objServer As Process
   Private m_objDatabase As TPPTestDatabase
@@ -29,6 +39,7 @@ Public Class MakerServersTests
     While Not File.Exists(Path.Combine(szRoot, "stubs/WebServices/webservices.py"))
       szRoot = Path.GetDirectoryName(szRoot)
     End While
+    m_szRoot = szRoot
     m_szData = Path.Combine(Path.GetTempPath(), "GARMEREXMakerServers" & Guid.NewGuid().ToString("N"))
     Directory.CreateDirectory(m_szData)
     File.WriteAllText(Path.Combine(m_szData, "clubs.csv"), "Assoc,Club,Password,ClubName" & vbLf & "12,345,demo,Riverside Golf Club" & vbLf)
@@ -69,18 +80,33 @@ Public Class MakerServersTests
     Assert.AreEqual(CGHINInquiryItem.GolferStatus.Invalid, objResult.InquiryList(1).Status)
   End Sub
 
+  ''' <summary>The engine over the fixture's database, its club number that of the stand-in's club, on a LAN.</summary>
+  Private Function TPP() As CTPPEngine
+    If m_objTPP Is Nothing Then
+      m_objDatabase = New TPPTestDatabase("GarmerexMakerServers")
+      m_objTPP = New CTPPEngine()
+      With m_objTPP.ClubNumber()
+        .AssociationNumber1 = 12
+        .ClubNumber1 = 345
+        .Password = "demo"
+        .Update()
+      End With
+      TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetConnectionMethod) = GARMEREX.Infrastructure.Internet.GARMEREXConnectionMethod.LAN.ToString()
+    End If
+    Return m_objTPP
+  End Function
+
+  Private Shared Sub Invoke(ByVal obj As Object, ByVal szMethod As String, ByVal ParamArray aobjArgs() As Object)
+    obj.GetType().GetMethod(szMethod, mc_nFlags).Invoke(obj, aobjArgs)
+  End Sub
+
+  Private Shared Function Selection(ByVal frm As Form) As GARMEREXSelection
+    Return CType(frm.Controls.Find("gsReport", True)(0), GARMEREXSelection)
+  End Function
+
   <Test>
   Public Sub ClubDataListsTheMembersOfTheClub()
-    m_objDatabase = New TPPTestDatabase("GarmerexMakerServers")
-    m_objTPP = New CTPPEngine()
-    With m_objTPP.ClubNumber()
-      .AssociationNumber1 = 12
-      .ClubNumber1 = 345
-      .Password = "demo"
-      .Update()
-    End With
-
-    Dim objData As CClubDataViaWeb = CClubDataViaWeb.LoadFromWeb(New CHost(m_objTPP), AddressOf Progress)
+    Dim objData As CClubDataViaWeb = CClubDataViaWeb.LoadFromWeb(New CHost(TPP()), AddressOf Progress)
 
     Assert.IsNotNull(objData)
     Assert.AreEqual("Riverside Golf Club", objData.ClubName())
@@ -88,16 +114,253 @@ Public Class MakerServersTests
     Assert.AreEqual(1000001, CClubDataViaWeb.PlayerGARMEREXNumber(objData.Player().Rows(0)))
   End Sub
 
+  ''' <summary>
+  ''' Reports > Import from GARMEREX Server: a report that Reports > Export wrote (CImportExport, the forms'
+  ''' Friend class) and the server holds is listed by the import form and imported at OK.
+  ''' </summary>
+  <Test>
+  Public Sub AReportHeldOnTheServerIsListedAndImported()
+    Dim szDir As String = Path.Combine(m_szData, "reportdb")
+    Dim szReports As String = Path.Combine(szDir, "Reports.mdb")
+    Dim objZip As Object = Activator.CreateInstance(GetType(CReport).Assembly.GetType("GARMEREX.Infrastructure.Reports.CImportExport"), True)
+    Dim alIDs As New ArrayList
+    Directory.CreateDirectory(szDir)
+    Directory.CreateDirectory(Path.Combine(m_szData, "reports"))
+    File.Copy(Path.Combine(m_szRoot, "bin/Reports_Template.mdb"), Path.Combine(szDir, "Reports_Template.mdb"))
+    Using cn As New OleDbConnection(OLEDB.BuildAccessConnectString(Path.Combine(szDir, "Reports_Template.mdb"), "", "Admin", ""))
+      cn.Open()
+      Using com As New OleDbCommand("INSERT INTO ReportGroup (GroupID, Name, FromClause, SortOrder, AllowCustom) VALUES (1, 'Players', 'Players', 1, 1)", cn)
+        com.ExecuteNonQuery()
+      End Using
+    End Using
+
+    Using objEngine As New CReportEngine("", szReports, "", "Maker servers tests", True)
+      Dim objReport As New CReport(objEngine.ReportGroups.Find(1))
+      objReport.Name = "Names"
+      objEngine.ReportGroups.Find(1).Reports.Add(objReport)
+      alIDs.Add(CInt(OLEDB.ExecuteScalar("SELECT ReportID FROM Report WHERE Name = 'Names'", objEngine.ReportDatabaseConnectionString, 0)))
+      objZip.ExportToFile(Path.Combine(m_szData, "reports/Names.zip"), objEngine.ReportDatabaseConnectionString, objEngine.ReportGroups, alIDs)
+      objEngine.ReportGroups.Find(1).Reports.Remove("Names")
+
+      Using frm As New GARMEREX.Infrastructure.Reports.frmImportExport(objEngine, 12, 345, "demo", GARMEREX.Infrastructure.Reports.ImportExportModes.ImportFromWeb)
+        Assert.AreEqual(1, Selection(frm).Available.Count)
+        Selection(frm).MoveToSelected(True)
+        Invoke(frm, "cmdOK_Click", frm, EventArgs.Empty)
+      End Using
+      Assert.IsNotNull(objEngine.ReportGroups.Find(1).Reports.Find("Names"))
+    End Using
+  End Sub
+
+  ''' <summary>
+  ''' Score Cards > Import from GARMEREX Server: a card that Score Cards > Export wrote from one data folder and
+  ''' the server holds is listed and imported, layout file and all, into another.
+  ''' </summary>
+  <Test>
+  Public Sub AScoreCardHeldOnTheServerIsListedAndImported()
+    Dim szShipped As String = Path.Combine(m_szRoot, "053_GARMEREXTPPScoreCards/src")
+    Dim szFrom As String = Path.Combine(m_szData, "cardsfrom")
+    Dim szTo As String = Path.Combine(m_szData, "cardsto")
+    Dim objSaved As Object
+    Dim objEngine As GARMEREX.TPP.ScoreCards.CTppScoreCardEngine
+    Dim objTPP As CTPPEngine = TPP()
+    Using objKey As RegistryKey = Registry.LocalMachine.CreateSubKey(TPPGenericFunctions.SettingsKey)
+      objSaved = objKey.GetValue(TPPGenericFunctions.ReportDB)
+    End Using
+    For Each szDir As String In New String() {szFrom, szTo}
+      Directory.CreateDirectory(szDir)
+      For Each szFile As String In New String() {"ScorecardsTemplate.xml", "scorecard_Standard.xml"}
+        File.Copy(Path.Combine(szShipped, szFile), Path.Combine(szDir, szFile))
+      Next
+    Next
+    File.WriteAllText(Path.Combine(szFrom, "Scorecards.xml"), File.ReadAllText(Path.Combine(szShipped, "ScorecardsTemplate.xml")).Replace("</Scorecards>", _
+      "<Card><Name>ClubCard</Name><File>scorecard_ClubCard.xml</File><Description>Ours</Description><ValidIndividual>true</ValidIndividual><ValidPairingGroup>true</ValidPairingGroup>" & _
+      "<ValidTeam>true</ValidTeam><ValidMatch>true</ValidMatch><ValidBlank>true</ValidBlank><AllowScoring>true</AllowScoring><ReadOnly>false</ReadOnly></Card></Scorecards>"))
+    File.Copy(Path.Combine(szShipped, "scorecard_Standard.xml"), Path.Combine(szFrom, "scorecard_ClubCard.xml"))
+    Directory.CreateDirectory(Path.Combine(m_szData, "scorecards"))
+
+    Try
+      TPPGenericFunctions.ReportDatabasePath = szFrom
+      Using frm As New GARMEREX.TPP.ScoreCards.frmImportExport(New GARMEREX.TPP.ScoreCards.CTppScoreCardEngine(objTPP), GARMEREX.TPP.ScoreCards.ImportExportModes.Export)
+        Selection(frm).MoveToSelected(True)
+        frm.Controls.Find("txtFile", True)(0).Text = Path.Combine(m_szData, "scorecards/Cards.zip")
+        Invoke(frm, "Export")
+      End Using
+
+      TPPGenericFunctions.ReportDatabasePath = szTo
+      objEngine = New GARMEREX.TPP.ScoreCards.CTppScoreCardEngine(objTPP)
+      Using frm As New GARMEREX.TPP.ScoreCards.frmImportExport(objEngine, GARMEREX.TPP.ScoreCards.ImportExportModes.ImportFromWeb)
+        Assert.IsTrue(frm.LoadedOK)
+        Assert.AreEqual(1, Selection(frm).Available.Count)
+        Selection(frm).MoveToSelected(True)
+        Invoke(frm, "cmdOK_Click", frm, EventArgs.Empty)
+      End Using
+    Finally
+      Using objKey As RegistryKey = Registry.LocalMachine.CreateSubKey(TPPGenericFunctions.SettingsKey)
+        If objSaved Is Nothing Then
+          objKey.DeleteValue(TPPGenericFunctions.ReportDB, False)
+        Else
+          objKey.SetValue(TPPGenericFunctions.ReportDB, objSaved)
+        End If
+      End Using
+    End Try
+    Dim objTypes As Object = objEngine.GetType().GetProperty("ScorecardTypes", mc_nFlags).GetValue(objEngine, Nothing)
+    Assert.IsNotNull(objTypes.Item("ClubCard"))
+    Assert.IsTrue(File.Exists(Path.Combine(szTo, "scorecard_ClubCard.xml")))
+  End Sub
+
+  ''' <summary>
+  ''' Answers the modal dialogs the code shows, as a user would, from a timer that ticks in their modal
+  ''' loops: a dialog named in the answers gets its answer; any other is cancelled and noted in alOther.
+  ''' </summary>
+  Private Shared Function AnswerDialogs(ByVal objAnswers As Dictionary(Of String, Action(Of Form)), ByVal alOther As ArrayList) As Timer
+    Dim tmr As New Timer()
+    tmr.Interval = 100
+    AddHandler tmr.Tick, Sub()
+                           For Each frm As Form In Application.OpenForms
+                             If frm.Visible AndAlso frm.Modal AndAlso frm.DialogResult = DialogResult.None Then
+                               If objAnswers.ContainsKey(frm.GetType().Name) Then
+                                 objAnswers(frm.GetType().Name)(frm)
+                               Else
+                                 alOther.Add(frm.GetType().Name & ": " & frm.Text)
+                                 frm.DialogResult = DialogResult.Cancel
+                               End If
+                               Exit For
+                             End If
+                           Next
+                         End Sub
+    tmr.Start()
+    Return tmr
+  End Function
+
+  ''' <summary>
+  ''' Post Scores to GARMEREX Enterprise Server: the round's score reaches the stand-in's record of posted
+  ''' scores and the player's round is marked posted.
+  ''' </summary>
+  <Test, Timeout(60000)>
+  Public Sub PostedScoreReachesTheServerAndIsMarkedPosted()
+    Dim objTee As CCourseTee = TPP().CourseClubs().Add("Riverside").Courses().Add("Riverside").Tees().Add("Blue", TPPGender.Male, 71.2D, 126)
+    For nHole As Short = 1 To 18
+      objTee.Holes().Add(nHole, 380, nHole, 4, nHole)
+    Next
+    Dim objTournament As CTournament = TPP().Tournaments().Add("Posting Cup", TPPGender.Male)
+    Dim objRound As CTournamentRound = objTournament.Rounds().Add(1, GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Stroke, TPPRoundLengths.Holes18, objTee, CType(Nothing, CCourseTee), #9/5/2026#)
+    Dim objTPlayer As CTournamentPlayer = objTournament.Players().Add(TPP().Players().Add(Nothing, "Alan", Nothing, "Baker", Nothing, TPPGender.Male, True, GARMEREXNumber:=1000001), EntryNumber:=1)
+    Dim objPlugIn As New GARMEREX.TPP.PlugIns.PostScores.TPPPostScoresCALSAVIA()
+    Dim alOther As New ArrayList
+    Dim objAnswers As New Dictionary(Of String, Action(Of Form))
+    With objTPlayer.PlayerRounds(objRound)
+      .GrossScore = 84
+      .Update()
+    End With
+    objAnswers("frmErrors") = Sub(frm As Form) frm.DialogResult = DialogResult.OK
+    GetType(GARMEREX.TPP.PlugIns.PostScores.TPPPostScoresCALSAVIA).GetField("m_objHost", mc_nFlags).SetValue(objPlugIn, New CHost(TPP(), objTournament))
+
+    Using frm As New GARMEREX.TPP.PlugIns.PostScores.frmScoringPost(objPlugIn, GARMEREX.TPP.PlugIns.PostScores.frmScoringPost.PostingMode.ES), tmr As Timer = AnswerDialogs(objAnswers, alOther)
+      CType(frm.Controls.Find("rssRound", True)(0), GARMEREX.TPP.UI.ReportSelectionRound).SetSelectedRounds(New Integer() {objRound.TournamentRoundID})
+      Assert.IsTrue(CBool(frm.GetType().GetMethod("PostScores", mc_nFlags).Invoke(frm, Nothing)))
+    End Using
+
+    Assert.IsEmpty(alOther)
+    StringAssert.Contains("1000001,20260905,84,", File.ReadAllText(Path.Combine(m_szData, "posted.csv")))
+    Using objRead As New CTPPEngine(False)
+      Dim objReadTournament As CTournament = objRead.Tournaments().Find(objTournament.TournamentID)
+      Assert.IsTrue(objReadTournament.Players()(0).PlayerRounds(objReadTournament.Rounds()(0)).PostedToCALSAVIA)
+    End Using
+  End Sub
+
+  ''' <summary>
+  ''' Tournament > Export Tournament > To GARMEREX Server: the export, confirmed, arrives in the upload folder of
+  ''' the FTP server the settings name (Debian's pyftpdlib, started here on port 8482).
+  ''' </summary>
+  <Test, Timeout(60000)>
+  Public Sub ExportedTournamentArrivesOnTheUploadServer()
+    Dim szFtp As String = Path.Combine(m_szData, "ftp")
+    Dim tpGlobals As Type = GetType(GARMEREX.TPP.UI.frmMain).Assembly.GetType("GARMEREX.TPP.UI.modGlobals", True)
+    Dim alOther As New ArrayList
+    Dim objAnswers As New Dictionary(Of String, Action(Of Form))
+    Directory.CreateDirectory(Path.Combine(szFtp, "TPP2004"))
+    Dim objStart As New ProcessStartInfo("/usr/bin/python3", String.Format("-m pyftpdlib -i 127.0.0.1 -p 8482 -w -d ""{0}"" -u tpp -P tpp", szFtp))
+    objStart.UseShellExecute = False
+    objStart.RedirectStandardError = True
+    Dim objFtp As Process = Process.Start(objStart)
+    objAnswers("MessageBoxForm") = Sub(frm As Form) frm.DialogResult = DialogResult.OK
+    Try
+      For nTry As Integer = 1 To 50
+        Try
+          Using objProbe As New TcpClient("127.0.0.1", 8482)
+            Exit For
+          End Using
+        Catch ex As SocketException
+          Threading.Thread.Sleep(100)
+        End Try
+      Next
+      tpGlobals.GetField("g_objTPP", mc_nFlags Or BindingFlags.Static).SetValue(Nothing, TPP())
+      tpGlobals.GetField("g_objTournament", mc_nFlags Or BindingFlags.Static).SetValue(Nothing, TPP().Tournaments().Add("Export Cup", TPPGender.Male))
+      tpGlobals.GetField("g_objHelp", mc_nFlags Or BindingFlags.Static).SetValue(Nothing, New GARMEREX.TPP.UI.CContextSensitiveHelp())
+      Using frmMainWindow As New GARMEREX.TPP.UI.frmMain(), tmr As Timer = AnswerDialogs(objAnswers, alOther)
+        tpGlobals.GetField("g_frmMain", mc_nFlags Or BindingFlags.Static).SetValue(Nothing, frmMainWindow)
+        GARMEREX.TPP.UI.CTournamentImportExport.TournamentExport(GARMEREX.TPP.UI.CTournamentImportExport.ExportMode.ToGARMEREX)
+      End Using
+    Finally
+      For Each szGlobal As String In New String() {"g_frmMain", "g_objTournament", "g_objTPP"}
+        tpGlobals.GetField(szGlobal, mc_nFlags Or BindingFlags.Static).SetValue(Nothing, Nothing)
+      Next
+      If Not objFtp.HasExited Then objFtp.Kill()
+    End Try
+
+    Assert.IsEmpty(alOther)
+    Assert.AreEqual(1, Directory.GetFiles(Path.Combine(szFtp, "TPP2004")).Length)
+  End Sub
+
+  ''' <summary>
+  ''' Import Players from eClubhouse Event: the logon, the event list and the event's players come from the
+  ''' stand-in's eClubhouse data; the players that its golfer file knows join the tournament.
+  ''' </summary>
+  <Test, Timeout(60000)>
+  Public Sub EClubhouseEventPlayersJoinTheTournament()
+    Dim objTournament As CTournament = TPP().Tournaments().Add("Eclubhouse Cup", TPPGender.Male)
+    Dim objPlugIn As New GARMEREX.TPP.Plugins.eClubhouse.TPPeClubhouse()
+    Dim alOther As New ArrayList
+    Dim objAnswers As New Dictionary(Of String, Action(Of Form))
+    Directory.CreateDirectory(Path.Combine(m_szData, "eclubhouse"))
+    File.WriteAllText(Path.Combine(m_szData, "eclubhouse/users.csv"), "Username,Password" & vbLf & "riverside,demo" & vbLf)
+    File.WriteAllText(Path.Combine(m_szData, "eclubhouse/events.csv"), "ID,Name" & vbLf & "1,Club Championship" & vbLf & "2,Member-Guest" & vbLf)
+    File.WriteAllText(Path.Combine(m_szData, "eclubhouse/entries.csv"), "EventID,GARMEREXNumber,Team" & vbLf & "1,1000001," & vbLf & "2,1000001," & vbLf & "2,1000005," & vbLf & "2,1234567," & vbLf)
+    objAnswers("frmLogon") = Sub(frm As Form)
+                               frm.Controls.Find("txtUsername", True)(0).Text = "riverside"
+                               frm.Controls.Find("txtPassword", True)(0).Text = "demo"
+                               frm.DialogResult = DialogResult.OK
+                             End Sub
+    objAnswers("frmTournaments") = Sub(frm As Form)
+                                     Dim lst As Object = frm.Controls.Find("lstTournaments", True)(0)
+                                     lst.Value = "2"
+                                     frm.DialogResult = DialogResult.OK
+                                   End Sub
+    objAnswers("frmPrompt") = Sub(frm As Form) frm.DialogResult = DialogResult.OK
+    GetType(GARMEREX.TPP.Plugins.eClubhouse.TPPeClubhouse).GetField("m_objHost", mc_nFlags).SetValue(objPlugIn, New CHost(TPP(), objTournament))
+
+    Using frm As New GARMEREX.TPP.Plugins.eClubhouse.frmImport(objPlugIn), tmr As Timer = AnswerDialogs(objAnswers, alOther)
+      CType(frm.Controls.Find("chkUseTeams", True)(0), CheckBox).Checked = False
+      Assert.IsTrue(CBool(frm.GetType().GetMethod("Import", mc_nFlags).Invoke(frm, Nothing)))
+    End Using
+
+    Assert.IsEmpty(alOther)
+    Assert.AreEqual(2, objTournament.Players().Count)
+    Assert.IsNotNull(TPP().Players().Find(1000005, TPPPlayerFindMethod.GARMEREXNumber))
+  End Sub
+
   Private Sub Progress(ByVal szText As String, ByVal nPct As Integer)
   End Sub
 
-  ''' <summary>A host as the plug-ins see it, with the engine only.</summary>
+  ''' <summary>A host as the plug-ins see it, with the engine and the open tournament only.</summary>
   Private Class CHost
     Implements ITPPHost
 
     Private ReadOnly m_objEngine As Object
-    Public Sub New(ByVal objEngine As Object)
+    Private ReadOnly m_objTournament As Object
+    Public Sub New(ByVal objEngine As Object, Optional ByVal objTournament As Object = Nothing)
       m_objEngine = objEngine
+      m_objTournament = objTournament
     End Sub
 
     Public Function FindMenu(ByVal nItem As TPPHostMenu) As MenuItem Implements ITPPHost.FindMenu
@@ -110,7 +373,7 @@ Public Class MakerServersTests
     End Property
     Public ReadOnly Property Tournament() As Object Implements ITPPHost.Tournament
       Get
-        Return Nothing
+        Return m_objTournament
       End Get
     End Property
     Public ReadOnly Property MainForm() As Form Implements ITPPHost.MainForm
