@@ -176,13 +176,13 @@ Public Class ScoringScreensTests
     End Using
   End Sub
 
-  <Test>
+  <Test, Timeout(60000)>
   Public Sub RemoveStrokePairingsLeavesTheMatchPairings()
     Dim objClose As New System.Windows.Forms.Timer() With {.Interval = 200}
     ' Closes the count message that RemovePairings shows.
     AddHandler objClose.Tick, Sub()
                                 For Each f As Form In Application.OpenForms
-                                  If f.GetType().Name = "MessageBoxForm" Then f.Close() : Exit For
+                                  If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then f.Close() : Exit For
                                 Next
                               End Sub
     Using frm As New frmPairingRemoveStroke()
