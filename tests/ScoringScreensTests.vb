@@ -178,19 +178,11 @@ Public Class ScoringScreensTests
 
   <Test, Timeout(60000)>
   Public Sub RemoveStrokePairingsLeavesTheMatchPairings()
-    Dim objClose As New System.Windows.Forms.Timer() With {.Interval = 200}
-    ' Closes the count message that RemovePairings shows.
-    AddHandler objClose.Tick, Sub()
-                                For Each f As Form In Application.OpenForms
-                                  If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then f.Close() : Exit For
-                                Next
-                              End Sub
-    Using frm As New frmPairingRemoveStroke()
+    ' The count message that RemovePairings shows is answered OK.
+    Using frm As New frmPairingRemoveStroke(), tmr As System.Windows.Forms.Timer = TournamentCourseTests.AnswerMessageBoxes(DialogResult.OK, New ArrayList())
       Assert.IsTrue(frm.LoadedOK())
       frm.Show()
-      objClose.Start()
       CallPrivate(frm, "cmdOK_Click", frm, EventArgs.Empty)
-      objClose.Stop()
     End Using
 
     Using objRead As New CTPPEngine(False)

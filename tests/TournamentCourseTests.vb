@@ -92,7 +92,7 @@ Public Class TournamentCourseTests
   ''' Answers every message box the code shows while a test runs (a form of Mono's MessageBoxForm,
   ''' found by a timer that ticks in its modal loop), so a test fails instead of waiting for a user.
   ''' </summary>
-  Private Shared Function AnswerMessageBoxes(ByVal nAnswer As DialogResult, ByVal alShown As ArrayList) As Timer
+  Friend Shared Function AnswerMessageBoxes(ByVal nAnswer As DialogResult, ByVal alShown As ArrayList) As Timer
     Dim tmr As New Timer()
     tmr.Interval = 100
     AddHandler tmr.Tick, Sub()
