@@ -106,7 +106,7 @@ Public Class MakerServersTests
 
   <Test>
   Public Sub ClubDataListsTheMembersOfTheClub()
-    Dim objData As CClubDataViaWeb = CClubDataViaWeb.LoadFromWeb(New CHost(TPP()), AddressOf Progress)
+    Dim objData As CClubDataViaWeb = CClubDataViaWeb.LoadFromWeb(New PlugInsBTests.CTestHost() With {.Engine = TPP()}, AddressOf Progress)
 
     Assert.IsNotNull(objData)
     Assert.AreEqual("Riverside Golf Club", objData.ClubName())
@@ -253,7 +253,7 @@ Public Class MakerServersTests
       .Update()
     End With
     objAnswers("frmErrors") = Sub(frm As Form) frm.DialogResult = DialogResult.OK
-    GetType(GARMEREX.TPP.PlugIns.PostScores.TPPPostScoresCALSAVIA).GetField("m_objHost", mc_nFlags).SetValue(objPlugIn, New CHost(TPP(), objTournament))
+    GetType(GARMEREX.TPP.PlugIns.PostScores.TPPPostScoresCALSAVIA).GetField("m_objHost", mc_nFlags).SetValue(objPlugIn, New PlugInsBTests.CTestHost() With {.Engine = TPP(), .Tournament = objTournament})
 
     Using frm As New GARMEREX.TPP.PlugIns.PostScores.frmScoringPost(objPlugIn, GARMEREX.TPP.PlugIns.PostScores.frmScoringPost.PostingMode.ES), tmr As Timer = AnswerDialogs(objAnswers, alOther)
       CType(frm.Controls.Find("rssRound", True)(0), GARMEREX.TPP.UI.ReportSelectionRound).SetSelectedRounds(New Integer() {objRound.TournamentRoundID})
@@ -337,7 +337,7 @@ Public Class MakerServersTests
                                      frm.DialogResult = DialogResult.OK
                                    End Sub
     objAnswers("frmPrompt") = Sub(frm As Form) frm.DialogResult = DialogResult.OK
-    GetType(GARMEREX.TPP.Plugins.eClubhouse.TPPeClubhouse).GetField("m_objHost", mc_nFlags).SetValue(objPlugIn, New CHost(TPP(), objTournament))
+    GetType(GARMEREX.TPP.Plugins.eClubhouse.TPPeClubhouse).GetField("m_objHost", mc_nFlags).SetValue(objPlugIn, New PlugInsBTests.CTestHost() With {.Engine = TPP(), .Tournament = objTournament})
 
     Using frm As New GARMEREX.TPP.Plugins.eClubhouse.frmImport(objPlugIn), tmr As Timer = AnswerDialogs(objAnswers, alOther)
       CType(frm.Controls.Find("chkUseTeams", True)(0), CheckBox).Checked = False
@@ -351,94 +351,5 @@ Public Class MakerServersTests
 
   Private Sub Progress(ByVal szText As String, ByVal nPct As Integer)
   End Sub
-
-  ''' <summary>A host as the plug-ins see it, with the engine and the open tournament only.</summary>
-  Private Class CHost
-    Implements ITPPHost
-
-    Private ReadOnly m_objEngine As Object
-    Private ReadOnly m_objTournament As Object
-    Public Sub New(ByVal objEngine As Object, Optional ByVal objTournament As Object = Nothing)
-      m_objEngine = objEngine
-      m_objTournament = objTournament
-    End Sub
-
-    Public Function FindMenu(ByVal nItem As TPPHostMenu) As MenuItem Implements ITPPHost.FindMenu
-      Return Nothing
-    End Function
-    Public ReadOnly Property MainMenu() As Menu.MenuItemCollection Implements ITPPHost.MainMenu
-      Get
-        Return Nothing
-      End Get
-    End Property
-    Public ReadOnly Property Tournament() As Object Implements ITPPHost.Tournament
-      Get
-        Return m_objTournament
-      End Get
-    End Property
-    Public ReadOnly Property MainForm() As Form Implements ITPPHost.MainForm
-      Get
-        Return Nothing
-      End Get
-    End Property
-    Public ReadOnly Property TPPEngine() As Object Implements ITPPHost.TPPEngine
-      Get
-        Return m_objEngine
-      End Get
-    End Property
-    Public ReadOnly Property ReportEngine() As Object Implements ITPPHost.ReportEngine
-      Get
-        Return Nothing
-      End Get
-    End Property
-    Public ReadOnly Property ApplicationPath() As String Implements ITPPHost.ApplicationPath
-      Get
-        Return TestContext.CurrentContext.TestDirectory
-      End Get
-    End Property
-    Public ReadOnly Property ApplicationName() As String Implements ITPPHost.ApplicationName
-      Get
-        Return "TPP"
-      End Get
-    End Property
-    Public Function AddGuest(Optional ByVal objTPlayers As Object = Nothing) As Object Implements ITPPHost.AddGuest
-      Return Nothing
-    End Function
-    Public Sub SetupTournamentDisplay() Implements ITPPHost.SetupTournamentDisplay
-    End Sub
-    Public Sub SetupShowUpdate(ByVal bShow As Boolean) Implements ITPPHost.SetupShowUpdate
-    End Sub
-    Public Sub SetupPlayerTeamFlightMenu(ByVal bEnablePlayer As Boolean, ByVal bEnableFlight As Boolean, ByVal bEnableTeam As Boolean, ByVal bEnablePairing As Boolean) Implements ITPPHost.SetupPlayerTeamFlightMenu
-    End Sub
-    Public Sub SetProgressBar(ByVal Text As String, ByVal Value As Integer) Implements ITPPHost.SetProgressBar
-    End Sub
-    Public Sub LoadPreferences(ByVal frm As Form, Optional ByVal objReport As Object = Nothing) Implements ITPPHost.LoadPreferences
-    End Sub
-    Public Sub LoadPreferences(ByVal frm As Form, ByVal nTournamentID As Integer, Optional ByVal objReport As Object = Nothing) Implements ITPPHost.LoadPreferences
-    End Sub
-    Public Sub LoadPreferences(ByVal frm As Form, ByVal nTournamentID As Integer, ByVal szGroupName As String) Implements ITPPHost.LoadPreferences
-    End Sub
-    Public Sub LoadPreferences(ByVal frm As Form, ByVal szGroupName As String) Implements ITPPHost.LoadPreferences
-    End Sub
-    Public Sub SavePreferences(ByVal frm As Form, Optional ByVal objReport As Object = Nothing, Optional ByVal objTPPPrefList As Object = Nothing) Implements ITPPHost.SavePreferences
-    End Sub
-    Public Sub SavePreferences(ByVal frm As Form, ByVal nTournamentID As Integer, Optional ByVal objReport As Object = Nothing, Optional ByVal objTPPPrefList As Object = Nothing) Implements ITPPHost.SavePreferences
-    End Sub
-    Public Sub SavePreferences(ByVal frm As Form, ByVal nTournamentID As Integer, ByVal szGroupName As String, Optional ByVal objTPPPrefList As Object = Nothing) Implements ITPPHost.SavePreferences
-    End Sub
-    Public Sub SavePreferences(ByVal frm As Form, ByVal szGroupName As String, Optional ByVal objTPPPrefList As Object = Nothing) Implements ITPPHost.SavePreferences
-    End Sub
-    Public Sub DisplayReport(ByVal objReport As Object, ByVal szTitle As String) Implements ITPPHost.DisplayReport
-    End Sub
-    Public Function ReportRoundList(ByVal objReport As Object) As Integer() Implements ITPPHost.ReportRoundList
-      Return New Integer() {}
-    End Function
-    Public Function ShutdownApplication() As Boolean Implements ITPPHost.ShutdownApplication
-      Return False
-    End Function
-    Public Function CloseAllWindows() As Boolean Implements ITPPHost.CloseAllWindows
-      Return True
-    End Function
-  End Class
 
 End Class

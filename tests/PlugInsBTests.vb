@@ -13,14 +13,15 @@ Public Class PlugInsBTests
 
   ''' <summary>
   ''' A host as the plug-ins see it: a main menu holding one menu, which FindMenu gives for every
-  ''' TPPHostMenu value, and a tournament that is open or not.
+  ''' TPPHostMenu value, an engine, and a tournament that is open or not.
   ''' </summary>
-  Private Class CTestHost
+  Friend Class CTestHost
     Implements ITPPHost
 
     Private ReadOnly m_objMenu As New System.Windows.Forms.MainMenu()
     Public ReadOnly PlugInMenu As MenuItem = m_objMenu.MenuItems.Add("Host")
     Public Tournament As Object
+    Public Engine As Object
 
     Public Function FindMenu(ByVal nItem As TPPHostMenu) As MenuItem Implements ITPPHost.FindMenu
       Return PlugInMenu
@@ -45,7 +46,7 @@ Public Class PlugInsBTests
     End Property
     Public ReadOnly Property TPPEngine() As Object Implements ITPPHost.TPPEngine
       Get
-        Return Nothing
+        Return Engine
       End Get
     End Property
     Public ReadOnly Property ReportEngine() As Object Implements ITPPHost.ReportEngine
