@@ -23,9 +23,10 @@ Public Class frmPlayerAgeCalculation
     Private m_objRounds As CTournamentRounds
     Private Const mc_nCols As Integer = 3
     ''' <summary>
-    ''' Birth dates on or before this value count as not set.
+    ''' Birth dates on or before this value count as not set: 1/1/1900 is the Birthdate box's value
+    ''' when empty (a guest entered without one), and 12/30/1899 and 12/31/1899 come before it.
     ''' </summary>
-    Private Const mc_dtNull As Date = #12/31/1899#
+    Private Const mc_dtNull As Date = #1/1/1900#
 
 #End Region
 
