@@ -13,8 +13,8 @@ Imports GARMEREX.TPP.PlugIns.ImportExport
 ''' <summary>
 ''' The player options of the Players menu on the SQL Server stand-in, with the main program's own
 ''' plug-in host and globals: player ages (032), player export and import (018), rapid entry and
-''' carts/caddies (055). The forms are made as their menus make them and driven through their own
-''' handlers; their private members are reached through reflection.
+''' carts/caddies (055), the handicap index inquiry (043). The forms are made as their menus make
+''' them and driven through their own handlers; their private members are reached through reflection.
 ''' </summary>
 <TestFixture>
 Public Class PlayerOptionsTests
@@ -172,6 +172,36 @@ Public Class PlayerOptionsTests
       ClickOK(frm)
     End Using
     Assert.AreEqual(TPPCaddieRequest.Cart, m_objTPP.Players().Find(nID, TPPPlayerFindMethod.ID).CaddieRequest)
+  End Sub
+
+  <Test>
+  Public Sub AGuestWithoutABirthdateGetsNoAge()
+    Dim objPlugIn As New GARMEREX.TPP.Plugins.Player.TPPPlayerAgeCalculation()
+
+    m_objTournament.Players().Add(m_objTPP.Players().Add(Nothing, "Guy", Nothing, "Guest", Nothing, TPPGender.Male, False, Birthdate:=#1/1/1900#))
+    objPlugIn.Initialize(m_objHost)
+    Try
+      Using frm As New GARMEREX.TPP.Plugins.Player.frmPlayerAgeCalculation(objPlugIn)
+        ClickOK(frm)
+      End Using
+      Assert.AreEqual(0, m_objTournament.Players().Find("Guest, Guy").Age)
+    Finally
+      objPlugIn.Close()
+    End Try
+  End Sub
+
+  <Test>
+  Public Sub HandicapInquiryOffersARoundBeforeAnyScores()
+    Dim objPlugIn As New GARMEREX.TPP.PlugIns.Inquiry.TPPInquiry()
+
+    objPlugIn.Initialize(m_objHost)
+    Try
+      Using frm As New GARMEREX.TPP.PlugIns.Inquiry.frmTPlayerHIUpdateInquiry(objPlugIn)
+        Assert.IsNotNull(CType(Member(frm, "cboRound"), ctlComboboxRound).GetRound(m_objTournament.Rounds()))
+      End Using
+    Finally
+      objPlugIn.Close()
+    End Try
   End Sub
 
 End Class

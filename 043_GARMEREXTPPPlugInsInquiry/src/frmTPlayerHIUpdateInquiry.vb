@@ -63,7 +63,7 @@ Public Class frmTPlayerHIUpdateInquiry
         m_objRounds = m_objTPP.Tournament.Rounds()
 
         'Load List of Rounds
-        Me.cboRound.PopulateRounds(m_objTPP.Tournament, m_objRounds, True, True, True, True, TPPScoringExists.Player, Nothing, False, True)
+        Me.cboRound.PopulateRounds(m_objTPP.Tournament, m_objRounds, True, True, True, True, TPPScoringExists.AllRounds, Nothing, False, True)
 
         'Set up golfer grid
         SetupGrid()
