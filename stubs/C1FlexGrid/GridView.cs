@@ -894,6 +894,8 @@ namespace C1.Win.C1FlexGrid
                     foreach (string item in c.ComboList.Split('|'))
                         if (!(bEditable && item.Length == 0)) cb.Items.Add(item);
                 int n = cb.Items.IndexOf(text);
+                // A list keeps its current item when the key that started the edit matches none.
+                if (n < 0 && !bEditable) n = cb.Items.IndexOf(GetDataDisplay(row, col));
                 if (n >= 0) cb.SelectedIndex = n;
                 else if (bEditable) cb.Text = text;
                 cb.DropDown += (o, a) => ComboDropDown?.Invoke(this, new RowColEventArgs(row, col));
