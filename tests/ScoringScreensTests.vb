@@ -227,4 +227,33 @@ Public Class ScoringScreensTests
     End Try
   End Sub
 
+  <Test, Timeout(60000)>
+  Public Sub CreateStrokePairingsInALaterTournamentOnTheSameCourse()
+    ' A second tournament on the course: its tournament course ID is no longer the course's ID.
+    Dim objTournament As CTournament = m_objTPP.Tournaments().Add("Autumn Open", TPPGender.Male)
+    objTournament.Rounds().Add(1, GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Stroke, TPPRoundLengths.Holes18, _
+                               m_objTournament.Courses()(0).CourseObject.Tees()(0), CType(Nothing, CCourseTee), #9/1/2024#)
+    For Each objPlayer As CTournamentPlayer In m_objTournament.Players()
+      objTournament.Players().Add(objPlayer.Player, EntryNumber:=objPlayer.EntryNumber, HandicapIndex:=2.4D)
+    Next
+    Assert.AreNotEqual(objTournament.Courses()(0).CourseObject.CourseID, objTournament.Courses()(0).TournamentCourseID)
+
+    GlobalField("g_objTournament").SetValue(Nothing, objTournament)
+    Try
+      Using frm As New frmPairingCreateStroke()
+        Assert.IsTrue(frm.LoadedOK())
+        frm.Show()
+        CallPrivate(frm, "cmdOK_Click", frm, EventArgs.Empty)
+      End Using
+    Finally
+      GlobalField("g_objTournament").SetValue(Nothing, m_objTournament)
+    End Try
+
+    Using objRead As New CTPPEngine(False)
+      Dim objPairings As CPairings = objRead.Tournaments().Find(objTournament.TournamentID).Pairings()
+      Assert.AreEqual(1, objPairings.Count)
+      Assert.AreEqual(objTournament.Courses()(0).TournamentCourseID, objPairings(0).TournamentCourse.TournamentCourseID)
+    End Using
+  End Sub
+
 End Class

@@ -378,7 +378,7 @@ SetSelection:
             'the last one setup by the user.
             If cboRound.SelectedIndex > -1 AndAlso cboCourse.SelectedIndex > -1 Then
                 m_objRound = Me.cboRound.GetRound(CType(Me.m_objRounds, GARMEREX.TPP.BusinessLayer.CTournamentRounds))
-                m_objCourse = m_objCourses.Find(Integer.Parse(Me.cboCourse.Value), GARMEREX.TPP.BusinessLayer.TPPTournamentCourseFind.CourseID)
+                m_objCourse = m_objCourses.Find(Integer.Parse(Me.cboCourse.Value), GARMEREX.TPP.BusinessLayer.TPPTournamentCourseFind.ID)
                 cdePlayed.Value = m_objRound.DatePlayedBegin
             End If
         End If
@@ -758,7 +758,7 @@ SetSelection:
 
         If cboCourse.SelectedIndex > -1 Then
             GetCourse = m_objCourses.Find(Integer.Parse(cboCourse.Value), _
-                        GARMEREX.TPP.BusinessLayer.TPPTournamentCourseFind.CourseID)
+                        GARMEREX.TPP.BusinessLayer.TPPTournamentCourseFind.ID)
         Else
         End If
 
