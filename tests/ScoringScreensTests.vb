@@ -230,6 +230,7 @@ Public Class ScoringScreensTests
   <Test, Timeout(60000)>
   Public Sub CreateStrokePairingsInALaterTournamentOnTheSameCourse()
     ' A second tournament on the course: its tournament course ID is no longer the course's ID.
+    Dim alShown As New ArrayList
     Dim objTournament As CTournament = m_objTPP.Tournaments().Add("Autumn Open", TPPGender.Male)
     objTournament.Rounds().Add(1, GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Stroke, TPPRoundLengths.Holes18, _
                                m_objTournament.Courses()(0).CourseObject.Tees()(0), CType(Nothing, CCourseTee), #9/1/2024#)
@@ -240,7 +241,7 @@ Public Class ScoringScreensTests
 
     GlobalField("g_objTournament").SetValue(Nothing, objTournament)
     Try
-      Using frm As New frmPairingCreateStroke()
+      Using frm As New frmPairingCreateStroke(), tmr As System.Windows.Forms.Timer = TournamentCourseTests.AnswerMessageBoxes(DialogResult.OK, alShown)
         Assert.IsTrue(frm.LoadedOK())
         frm.Show()
         CallPrivate(frm, "cmdOK_Click", frm, EventArgs.Empty)
