@@ -207,10 +207,12 @@ End Class
 ''' <summary>
 ''' 005 Updates.Start: started from bin/ with no arguments, it reads the configuration shipped beside
 ''' it and starts the program that the configuration names (how it applies updates is in
-''' InternetTests). The program it starts is stopped again at once.
+''' InternetTests), and the configuration's folders send an update's data files into the data path
+''' setting. The program it starts is stopped again at once.
 ''' </summary>
 <TestFixture>
 Public Class StarterProgramTests
+  Inherits ProgramSettingsFixture
 
   ''' <summary>The process that nParent started with szExe on its command line, or 0.</summary>
   Private Shared Function Child(ByVal nParent As Integer, ByVal szExe As String) As Integer
@@ -255,6 +257,18 @@ Public Class StarterProgramTests
         objDatabase.Restore()
       End Try
     End Using
+  End Sub
+
+  <Test>
+  Public Sub ShippedConfigurationPutsDataFilesIntoTheDataPath()
+    Dim objKey As RegistryKey = Registry.LocalMachine.CreateSubKey(TPPGenericFunctions.SettingsKey)
+    objKey.SetValue(TPPGenericFunctions.DataPath, "/srv/TPPNUnitStarter")
+    objKey.Close()
+    Dim objConfig As New CAppStartConfig(Path.Combine(ProgramFolder(), "GARMEREXInfrastructureUpdatesSta.config"))
+
+    Assert.AreEqual("/srv/TPPNUnitStarter", objConfig.GetVariableValue("DATA"))
+    Assert.AreEqual(Path.Combine("/srv/TPPNUnitStarter", "SQLProcessed"), objConfig.GetVariableValue("SQLPROCESSED"))
+    Assert.AreEqual(ProgramFolder(), objConfig.GetVariableValue("BIN"))
   End Sub
 
 End Class
