@@ -5,13 +5,15 @@
 set -e
 cd "$(dirname "$0")"
 need=""
-for p in mono-complete xvfb xauth openbox libx11-dev postgresql python3-pyftpdlib cups printer-driver-cups-pdf; do
+for p in mono-complete xvfb xauth openbox libx11-dev postgresql python3-pyftpdlib cups printer-driver-cups-pdf fonts-liberation2; do
   dpkg -s "$p" >/dev/null 2>&1 || need="$need $p"
 done
 if [ -n "$need" ]; then
   apt-get update -q
   DEBIAN_FRONTEND=noninteractive apt-get install -y -q $need
 fi
+# The family named Arial that the report designers choose (fonts/60-garmerex-arial.conf).
+cmp -s fonts/60-garmerex-arial.conf /etc/fonts/conf.d/60-garmerex-arial.conf || { cp fonts/60-garmerex-arial.conf /etc/fonts/conf.d/; fc-cache -f; }
 dotnet build build.proj -m -nologo -clp:ErrorsOnly
 dotnet build tests/GARMEREX.Tests.vbproj -nologo -clp:ErrorsOnly
 if [ -x stubs/SqlServer/start.sh ]; then stubs/SqlServer/start.sh; fi
