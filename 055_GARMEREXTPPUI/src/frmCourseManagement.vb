@@ -7,6 +7,12 @@ Public Class frmCourseManagement
     Private m_bDirty As Boolean
     Private m_bLoaded As Boolean 'used to disable events during form load
     Private m_bLoadedOK As Boolean
+    ' Cancel discards the edits; Mono's close validates every box first, so the boxes are not checked then.
+    Private m_bCancelling As Boolean
+    ' The slope or rating box last refused and its text: Mono validates the focused box again each time
+    ' the window is reactivated (after every message box), so a refused box is refused again without
+    ' another message until its text changes.
+    Private m_ctlRefused As Control, m_szRefused As String
     Private m_szProName As String
     Private m_szTournamentChair As String
 
@@ -125,6 +131,7 @@ Public Class frmCourseManagement
 #Region "      Button Events"
 
     Private Sub cmdCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
+        m_bCancelling = True
         Me.Close()
     End Sub
 
@@ -1464,7 +1471,9 @@ GetOut:
         Dim txtSlope As GARMEREX.Infrastructure.Controls.GARMEREXTextboxNumeric = CType(sender, GARMEREX.Infrastructure.Controls.GARMEREXTextboxNumeric)
         Dim nSlope As Integer
         ' A disabled box (no tee chosen) is not validated, as on Windows; Mono's close validates every child.
-        If Not txtSlope.Enabled Then Exit Sub
+        If Not txtSlope.Enabled OrElse m_bCancelling Then Exit Sub
+        If txtSlope Is m_ctlRefused AndAlso txtSlope.Text = m_szRefused Then e.Cancel = True : Exit Sub
+        m_ctlRefused = txtSlope : m_szRefused = txtSlope.Text
         If txtSlope.Text Is Nothing OrElse Not IsNumeric(txtSlope.Text) Then
             MessageBox.Show("Please enter a valid slope and try again.", "Tournament Pairing Program", MessageBoxButtons.OK, MessageBoxIcon.Information)
             e.Cancel = True
@@ -1476,12 +1485,15 @@ GetOut:
                 e.Cancel = True
             End If
         End If
+        If Not e.Cancel Then m_ctlRefused = Nothing
     End Sub
 
     Private Sub Rating_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtRating18.Validating, txtRatingBack9.Validating, txtRatingFront9.Validating
         Dim txtRating As C1.Win.C1Input.C1TextBox = CType(sender, C1.Win.C1Input.C1TextBox)
         Dim dblRating As Single
-        If Not txtRating.Enabled Then Exit Sub
+        If Not txtRating.Enabled OrElse m_bCancelling Then Exit Sub
+        If txtRating Is m_ctlRefused AndAlso txtRating.Text = m_szRefused Then e.Cancel = True : Exit Sub
+        m_ctlRefused = txtRating : m_szRefused = txtRating.Text
         If txtRating.Text Is Nothing OrElse Not IsNumeric(txtRating.Text) Then
             MessageBox.Show(Me, "Please enter a valid rating", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
             e.Cancel = True
@@ -1505,6 +1517,7 @@ GetOut:
                 End If
             End If
         End If
+        m_ctlRefused = Nothing
     End Sub
 
     ''' <summary>
