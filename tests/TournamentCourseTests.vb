@@ -128,6 +128,33 @@ Public Class TournamentCourseTests
     Assert.AreEqual(0, alShown.Count)
   End Sub
 
+  ''' <summary>
+  ''' Course > Management with a tee chosen: the emptied 18-hole slope box, validated again with its text unchanged
+  ''' (as Mono does each time a message box closes and the window is reactivated), answers once; Cancel closes the form.
+  ''' </summary>
+  <Test, Timeout(30000)>
+  Public Sub EmptiedSlopeAnswersOnceAndCancelCloses()
+    Dim alShown As New ArrayList
+    Dim objTee As CCourseTee = m_objTPP.CourseClubs().Add("Slope Club").Courses().Add("Slope").Tees().Add("Red", TPPGender.Male, 70.5D, 120)
+    GetType(GARMEREX.TPP.UI.ctlWave).Assembly.GetType("GARMEREX.TPP.UI.modGlobals", True).GetField("g_objTPP", BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic).SetValue(Nothing, m_objTPP)
+
+    Using frm As New GARMEREX.TPP.UI.frmCourseManagement(), tmr As Timer = AnswerMessageBoxes(DialogResult.OK, alShown)
+      frm.Show()
+      CType(frm.GetType().GetField("_ctvCourse", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm), GARMEREX.TPP.UI.ctlTreeviewCourse).CourseTeeID = objTee.CourseTeeID
+      Dim ctl As Control = CType(frm.GetType().GetField("_txtSlope18", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm), Control)
+      ctl.Text = ""
+      For nTime As Integer = 1 To 2
+        Dim e As New System.ComponentModel.CancelEventArgs()
+        frm.GetType().GetMethod("Slope_Validating", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, New Object() {ctl, e})
+        Assert.IsTrue(e.Cancel)
+      Next
+      Assert.AreEqual(1, alShown.Count)
+      frm.cmdCancel.PerformClick()
+      Assert.IsTrue(frm.IsDisposed)
+    End Using
+    Assert.AreEqual(1, alShown.Count)
+  End Sub
+
   ''' <summary>Tournament > Exit answered No: the main window stays, not disposed.</summary>
   <Test, Timeout(30000)>
   Public Sub ExitAnsweredNoKeepsTheMainWindow()
