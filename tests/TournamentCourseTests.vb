@@ -129,8 +129,9 @@ Public Class TournamentCourseTests
   End Sub
 
   ''' <summary>
-  ''' Course > Management with a tee chosen: the emptied 18-hole slope box, validated again with its text unchanged
-  ''' (as Mono does each time a message box closes and the window is reactivated), answers once; Cancel closes the form.
+  ''' Course > Management with a tee chosen: focus leaving the emptied 18-hole slope box for Apply answers once, and
+  ''' the box validated again unchanged (as Mono does each time a message box closes and the window is reactivated)
+  ''' answers no more; a click on Cancel moves the focus there without validating, and Cancel closes the form.
   ''' </summary>
   <Test, Timeout(30000)>
   Public Sub EmptiedSlopeAnswersOnceAndCancelCloses()
@@ -142,13 +143,16 @@ Public Class TournamentCourseTests
       frm.Show()
       CType(frm.GetType().GetField("_ctvCourse", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm), GARMEREX.TPP.UI.ctlTreeviewCourse).CourseTeeID = objTee.CourseTeeID
       Dim ctl As Control = CType(frm.GetType().GetField("_txtSlope18", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm), Control)
+      ctl.Focus()
       ctl.Text = ""
-      For nTime As Integer = 1 To 2
-        Dim e As New System.ComponentModel.CancelEventArgs()
-        frm.GetType().GetMethod("Slope_Validating", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, New Object() {ctl, e})
-        Assert.IsTrue(e.Cancel)
-      Next
+      frm.cmdApply.Focus()
+      Assert.AreSame(ctl, frm.ActiveControl)
+      Dim e As New System.ComponentModel.CancelEventArgs()
+      frm.GetType().GetMethod("Slope_Validating", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, New Object() {ctl, e})
+      Assert.IsTrue(e.Cancel)
       Assert.AreEqual(1, alShown.Count)
+      frm.cmdCancel.Focus()
+      Assert.AreSame(frm.cmdCancel, frm.ActiveControl)
       frm.cmdCancel.PerformClick()
       Assert.IsTrue(frm.IsDisposed)
     End Using

@@ -55,6 +55,9 @@ Partial Public Class frmTemplateButtonsOnBottom
         Me.pnlButtons.Name = "pnlButtons"
         Me.pnlButtons.Size = New System.Drawing.Size(676, 36)
         Me.pnlButtons.TabIndex = 1001
+        ' Mono validates the box being left unless every control from Cancel up to the form skips
+        ' validation, so the panel skips it too (Windows looks at Cancel alone; OK and the others still validate).
+        Me.pnlButtons.CausesValidation = False
         '
         'cmdCancel
         '
