@@ -44,7 +44,7 @@ Public Class MakerServersTests
     Directory.CreateDirectory(m_szData)
     File.WriteAllText(Path.Combine(m_szData, "clubs.csv"), "Assoc,Club,Password,ClubName" & vbLf & "12,345,demo,Riverside Golf Club" & vbLf)
     File.WriteAllText(Path.Combine(m_szData, "golfers.csv"), "GARMEREXNumber,FirstName,LastName,Gender,HcpDiff,HcpDate,Assoc,Club,Holes" & vbLf & _
-      "1000001,Alan,Baker,M,151,20260901,12,345,18" & vbLf & "1000005,Ed,Fox,M,42,20260815,12,346,18" & vbLf)
+      "1000001,Alan,Baker,M,151,20260901,12,345,18" & vbLf & "1000005,Ed,Fox,M,42,20260815,12,346,18" & vbLf & "1000005,Ed,Fox,M,60,20260901,12,347,18" & vbLf)
 
     Dim objStart As New ProcessStartInfo("/usr/bin/python3", String.Format("""{0}"" {1} ""{2}""", Path.Combine(szRoot, "stubs/WebServices/webservices.py"), mc_nPort, m_szData))
     objStart.UseShellExecute = False
@@ -68,6 +68,28 @@ Public Class MakerServersTests
     If m_objDatabase IsNot Nothing Then m_objDatabase.Restore()
     If m_objServer IsNot Nothing AndAlso Not m_objServer.HasExited Then m_objServer.Kill()
     Directory.Delete(m_szData, True)
+  End Sub
+
+  ''' <summary>Update Handicap Indexes via Inquiry, Prompt: a golfer of two clubs is answered for each, and the user picks one (frmInquiryReconcile).</summary>
+  <Test, Timeout(30000)>
+  Public Sub AGolferOfTwoClubsIsReconciledByTheUser()
+    Dim nShown As Integer
+    Using tmr As New Timer() With {.Interval = 100}
+      AddHandler tmr.Tick, Sub()
+                             For Each frm As Form In Application.OpenForms
+                               If TypeOf frm Is frmInquiryReconcile AndAlso frm.Visible Then
+                                 Dim grd As C1.Win.C1FlexGrid.C1FlexGrid = CType(frm.Controls.Find("grdHI", True)(0), C1.Win.C1FlexGrid.C1FlexGrid)
+                                 nShown = grd.Rows.Count - grd.Rows.Fixed
+                                 frm.DialogResult = DialogResult.OK
+                                 Exit For
+                               End If
+                             Next
+                           End Sub
+      tmr.Start()
+      Dim objResult As CGHINInquiryResult = New CGHINInquiry(12, 345, "demo").MultipleGolfers(New Integer() {1000005}, InquiryMultipleSelector.Prompt)
+      Assert.AreEqual(1, objResult.InquiryList.Count)
+    End Using
+    Assert.AreEqual(2, nShown)
   End Sub
 
   <Test>
@@ -115,8 +137,9 @@ Public Class MakerServersTests
   End Sub
 
   ''' <summary>
-  ''' Reports > Import from GARMEREX Server: a report that Reports > Export wrote (CImportExport, the forms'
-  ''' Friend class) and the server holds is listed by the import form and imported at OK.
+  ''' Reports > Import from GARMEREX Server: the two reports of an export that Reports > Export wrote
+  ''' (CImportExport, the forms' Friend class) and the server holds are listed by the import form and
+  ''' imported at OK, each once (each row's file holds its report alone).
   ''' </summary>
   <Test>
   Public Sub AReportHeldOnTheServerIsListedAndImported()
@@ -135,19 +158,24 @@ Public Class MakerServersTests
     End Using
 
     Using objEngine As New CReportEngine("", szReports, "", "Maker servers tests", True)
-      Dim objReport As New CReport(objEngine.ReportGroups.Find(1))
-      objReport.Name = "Names"
-      objEngine.ReportGroups.Find(1).Reports.Add(objReport)
-      alIDs.Add(CInt(OLEDB.ExecuteScalar("SELECT ReportID FROM Report WHERE Name = 'Names'", objEngine.ReportDatabaseConnectionString, 0)))
+      For Each szName As String In New String() {"Names", "Scores"}
+        Dim objReport As New CReport(objEngine.ReportGroups.Find(1))
+        objReport.Name = szName
+        objEngine.ReportGroups.Find(1).Reports.Add(objReport)
+        alIDs.Add(CInt(OLEDB.ExecuteScalar("SELECT ReportID FROM Report WHERE Name = '" & szName & "'", objEngine.ReportDatabaseConnectionString, 0)))
+      Next
       objZip.ExportToFile(Path.Combine(m_szData, "reports/Names.zip"), objEngine.ReportDatabaseConnectionString, objEngine.ReportGroups, alIDs)
       objEngine.ReportGroups.Find(1).Reports.Remove("Names")
+      objEngine.ReportGroups.Find(1).Reports.Remove("Scores")
 
       Using frm As New GARMEREX.Infrastructure.Reports.frmImportExport(objEngine, 12, 345, "demo", GARMEREX.Infrastructure.Reports.ImportExportModes.ImportFromWeb)
-        Assert.AreEqual(1, Selection(frm).Available.Count)
+        Assert.AreEqual(2, Selection(frm).Available.Count)
         Selection(frm).MoveToSelected(True)
+        CType(frm.Controls.Find("chkImportName", True)(0), CheckBox).Checked = True
         Invoke(frm, "cmdOK_Click", frm, EventArgs.Empty)
       End Using
-      Assert.IsNotNull(objEngine.ReportGroups.Find(1).Reports.Find("Names"))
+      Assert.AreEqual(2, objEngine.ReportGroups.Find(1).Reports.Count)
+      Assert.IsNotNull(objEngine.ReportGroups.Find(1).Reports.Find("Scores"))
     End Using
   End Sub
 

@@ -6,6 +6,7 @@ the requests the program sends, working on the files of its data folder (README.
     webservices.py [PORT [DATA]]     (defaults: webservices.ini beside this file)
 """
 import csv, datetime, html, http.server, io, os, re, struct, sys, urllib.parse, zipfile
+import xml.dom.minidom
 import xml.etree.ElementTree as ET
 
 HERE = os.path.dirname(os.path.abspath(__file__))
@@ -90,8 +91,18 @@ def to_int(v):
         return 0
 
 
+def memberships():
+    """The rows of golfers.csv: one a club that a golfer belongs to (a golfer of several clubs has a
+    row for each, with the same number)."""
+    return [g for g in rows('golfers.csv') if to_int(g.get('GARMEREXNumber'))]
+
+
 def golfers():
-    return {to_int(g['GARMEREXNumber']): g for g in rows('golfers.csv') if to_int(g.get('GARMEREXNumber'))}
+    """Each golfer by number, as his first row (his home club) gives him."""
+    found = {}
+    for g in memberships():
+        found.setdefault(to_int(g['GARMEREXNumber']), g)
+    return found
 
 
 def index(g):
@@ -129,27 +140,29 @@ PLAYER = ['PlayerID', 'PlayNo', 'FName', 'LName', 'FullName', 'Gender', 'HCPInde
 
 def inquiry(q):
     """lookup.cgi: gm holds 25 seven-digit golfer numbers; each non-zero one is answered from the
-    golfer file (Status 1 when unknown), with the scores posted here when Scores=1."""
+    golfer file (Status 1 when unknown), one row for each club he belongs to (rows of one number
+    together, as the program reconciles them), with the scores posted here when Scores=1."""
     c = login(q)
     tables = [('Login', ['Success', 'Message'], [{'Success': '1' if c else '0', 'Message': '' if c else 'INCORRECT PASSWORD'}])]
     if c:
-        known, found, scores = golfers(), [], []
+        known, found, scores = memberships(), [], []
         gm = q.get('gm', '')
         for n in [to_int(gm[i:i + 7]) for i in range(0, len(gm), 7)]:
-            g = known.get(n)
+            clubs = [g for g in known if to_int(g['GARMEREXNumber']) == n]
             if n == 0:
                 continue
-            if g is None:
+            if not clubs:
                 found.append({'GARMEREXNumber': n, 'Status': 1})
                 continue
-            holes9, female = g.get('Holes') == '9', g.get('Gender', 'M')[:1].upper() == 'F'
-            home = club(g.get('Assoc'), g.get('Club')) or {}
-            found.append({'GARMEREXNumber': n, 'Status': 0, 'FirstName': g.get('FirstName', ''),
-                          'LastName': g.get('LastName', ''), 'HcpIndex': index_text(g),
-                          'HCPDiff': g.get('HcpDiff', '') or '9999', 'HcpDate': g.get('HcpDate', ''),
-                          'AddressLine1': g.get('Address', ''), 'City': g.get('City', ''), 'State': g.get('State', ''),
-                          'Zip': g.get('Zip', ''), 'ClubNumber': '%02d%03d' % (to_int(g.get('Assoc')), to_int(g.get('Club'))),
-                          'ClubName': home.get('ClubName', ''), 'MemberStatus': (3 if holes9 else 1) + (1 if female else 0)})
+            for g in clubs:
+                holes9, female = g.get('Holes') == '9', g.get('Gender', 'M')[:1].upper() == 'F'
+                home = club(g.get('Assoc'), g.get('Club')) or {}
+                found.append({'GARMEREXNumber': n, 'Status': 0, 'FirstName': g.get('FirstName', ''),
+                              'LastName': g.get('LastName', ''), 'HcpIndex': index_text(g),
+                              'HCPDiff': g.get('HcpDiff', '') or '9999', 'HcpDate': g.get('HcpDate', ''),
+                              'AddressLine1': g.get('Address', ''), 'City': g.get('City', ''), 'State': g.get('State', ''),
+                              'Zip': g.get('Zip', ''), 'ClubNumber': '%02d%03d' % (to_int(g.get('Assoc')), to_int(g.get('Club'))),
+                              'ClubName': home.get('ClubName', ''), 'MemberStatus': (3 if holes9 else 1) + (1 if female else 0)})
             if q.get('Scores') == '1':
                 scores += [{'GARMEREXNumber': n, 'Score': s['Score'], 'Rating': s['Rating'], 'Slope': s['Slope'],
                             'Type': s['Type'], 'Date': s['Date'], 'Course': s['Course']}
@@ -171,8 +184,11 @@ def club_data(q):
             if c and c not in clubs:
                 clubs.append(c)
         keys = {(to_int(c['Assoc']), to_int(c['Club'])) for c in clubs}
-        members = [player_row(g, n + 1, True) for n, g in enumerate(
-            g for g in golfers().values() if (to_int(g.get('Assoc')), to_int(g.get('Club'))) in keys)]
+        member = {}
+        for g in memberships():
+            if (to_int(g.get('Assoc')), to_int(g.get('Club'))) in keys:
+                member.setdefault(to_int(g['GARMEREXNumber']), g)
+        members = [player_row(g, n + 1, True) for n, g in enumerate(member.values())]
     return dataset([('Club', ['AssocNumber', 'ClubNumber', 'ClubName'],
                      [{'AssocNumber': c['Assoc'], 'ClubNumber': c['Club'], 'ClubName': c['ClubName']} for c in clubs]),
                     ('Player', PLAYER, members)])
@@ -288,13 +304,45 @@ def children(xml, tag):
 
 
 def reports_list(q):
-    """getlist.asp: every report in the held report exports (zips made by Reports > Export)."""
+    """getlist.asp: every report in the held report exports (zips made by Reports > Export), each
+    with a file of its own (<export>.zip!<ReportID>, which getfile.asp serves)."""
     found = []
     for z in zips('reports'):
         with zipfile.ZipFile(z) as f:
             for r in children(f.read('GARMEREX_Report_Export.XML'), 'Report'):
-                found.append({'GroupID': r.findtext('GroupID'), 'Name': r.findtext('Name'), 'File': os.path.basename(z)})
+                found.append({'GroupID': r.findtext('GroupID'), 'Name': r.findtext('Name'),
+                              'File': '%s!%s' % (os.path.basename(z), r.findtext('ReportID'))})
     return dataset([('Report', ['GroupID', 'Name', 'File'], found)])
+
+
+def report_file(name):
+    """getfile.asp: <export>.zip!<ReportID> is a report export (a zip holding
+    GARMEREX_Report_Export.XML, the DataSet with its schema) with that report alone: its Report,
+    ReportSection, ReportSort rows (ReportID), its sections' ReportSectionField rows (SectionID) and
+    their ReportSectionFieldConcat rows (SectionFieldID); the schema and the other tables as held.
+    A plain <export>.zip is the held file."""
+    held, _, report = os.path.basename(name).partition('!')
+    if not held or not os.path.isfile(path('reports', held)):
+        return None
+    if not report:
+        return open(path('reports', held), 'rb').read()
+    with zipfile.ZipFile(path('reports', held)) as f:
+        doc = xml.dom.minidom.parseString(f.read('GARMEREX_Report_Export.XML'))
+    data = [e for e in doc.documentElement.childNodes if e.nodeType == e.ELEMENT_NODE and e.localName != 'schema']
+    columns = lambda e: {c.localName: ''.join(t.data for t in c.childNodes if t.nodeType == t.TEXT_NODE).strip()
+                         for c in e.childNodes if c.nodeType == c.ELEMENT_NODE}
+    keep = {'ReportID': {report}, 'SectionID': set(), 'SectionFieldID': set()}
+    for table, key, parent in (('ReportSection', 'SectionID', 'ReportID'), ('ReportSectionField', 'SectionFieldID', 'SectionID')):
+        keep[key] |= {columns(e)[key] for e in data if e.localName == table and columns(e).get(parent) in keep[parent]}
+    for e in data:
+        if any(value not in keep[column] for column, value in columns(e).items() if column in keep):
+            if e.previousSibling is not None and e.previousSibling.nodeType == e.TEXT_NODE:
+                doc.documentElement.removeChild(e.previousSibling)
+            doc.documentElement.removeChild(e)
+    buf = io.BytesIO()
+    with zipfile.ZipFile(buf, 'w', zipfile.ZIP_DEFLATED) as z:
+        z.writestr('GARMEREX_Report_Export.XML', doc.toxml(encoding='utf-8'))
+    return buf.getvalue()
 
 
 def scorecards_list(q):
@@ -333,8 +381,7 @@ class Handler(http.server.BaseHTTPRequestHandler):
         elif page == 'reports/getlist.asp':
             body = reports_list(q)
         elif page == 'reports/getfile.asp':
-            name = os.path.basename(q.get('File', ''))
-            body = open(path('reports', name), 'rb').read() if name and os.path.isfile(path('reports', name)) else None
+            body = report_file(q.get('File', ''))
         elif page == 'scorecards/getlist.asp':
             body = scorecards_list(q)
         elif page == 'scorecards/getfile.asp':
