@@ -141,8 +141,11 @@ static void drop(intptr_t h)
 static int wait_for(int sock, short events, int timeout)
 {
   struct pollfd p = {sock, events, 0};
+  int n;
 
-  return poll(&p, 1, timeout) > 0;
+  /* A signal (Mono's garbage collector stops threads by one) is no timeout: wait on. */
+  while ((n = poll(&p, 1, timeout)) < 0 && errno == EINTR) continue;
+  return n > 0;
 }
 
 static int connect_to(const struct sockaddr *addr, socklen_t len, int timeout)
