@@ -159,6 +159,23 @@ Public Class TournamentCourseTests
     Assert.AreEqual(1, alShown.Count)
   End Sub
 
+  ''' <summary>Course > Management OK on a tee whose nine-hole slopes and ratings are 0: saved and closed without a question.</summary>
+  <Test, Timeout(30000)>
+  Public Sub OKClosesWithoutAskingOfBoxesNotLeft()
+    Dim alShown As New ArrayList
+    Dim objTee As CCourseTee = m_objTPP.CourseClubs().Add("Nine Club").Courses().Add("Nine").Tees().Add("Red", TPPGender.Male, 70.5D, 120)
+    GetType(GARMEREX.TPP.UI.ctlWave).Assembly.GetType("GARMEREX.TPP.UI.modGlobals", True).GetField("g_objTPP", BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic).SetValue(Nothing, m_objTPP)
+
+    Using frm As New GARMEREX.TPP.UI.frmCourseManagement(), tmr As Timer = AnswerMessageBoxes(DialogResult.Yes, alShown)
+      frm.Show()
+      CType(frm.GetType().GetField("_ctvCourse", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm), GARMEREX.TPP.UI.ctlTreeviewCourse).CourseTeeID = objTee.CourseTeeID
+      frm.cmdOK.Focus()
+      frm.cmdOK.PerformClick()
+      Assert.IsTrue(frm.IsDisposed)
+    End Using
+    Assert.AreEqual(0, alShown.Count)
+  End Sub
+
   ''' <summary>Tournament > Exit answered No: the main window stays, not disposed.</summary>
   <Test, Timeout(30000)>
   Public Sub ExitAnsweredNoKeepsTheMainWindow()

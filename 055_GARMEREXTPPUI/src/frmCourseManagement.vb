@@ -7,8 +7,9 @@ Public Class frmCourseManagement
     Private m_bDirty As Boolean
     Private m_bLoaded As Boolean 'used to disable events during form load
     Private m_bLoadedOK As Boolean
-    ' Cancel discards the edits; Mono's close validates every box first, so the boxes are not checked then.
-    Private m_bCancelling As Boolean
+    ' Cancel discards the edits and OK has saved them; Mono's close validates every box first, so the
+    ' boxes are not checked then.
+    Private m_bClosing As Boolean
     ' The slope or rating box last refused and its text: Mono validates the focused box again each time
     ' the window is reactivated (after every message box), so a refused box is refused again without
     ' another message until its text changes.
@@ -131,7 +132,7 @@ Public Class frmCourseManagement
 #Region "      Button Events"
 
     Private Sub cmdCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
-        m_bCancelling = True
+        m_bClosing = True
         Me.Close()
     End Sub
 
@@ -139,7 +140,7 @@ Public Class frmCourseManagement
     ''' The form closes only when the save succeeds, so a failed validation keeps it open.
     ''' </summary>
     Private Sub cmdOk_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdOK.Click
-        If SaveChanges() Then Me.Close()
+        If SaveChanges() Then m_bClosing = True : Me.Close()
     End Sub
 
     Private Sub cmdApply_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdApply.Click
@@ -1471,7 +1472,7 @@ GetOut:
         Dim txtSlope As GARMEREX.Infrastructure.Controls.GARMEREXTextboxNumeric = CType(sender, GARMEREX.Infrastructure.Controls.GARMEREXTextboxNumeric)
         Dim nSlope As Integer
         ' A disabled box (no tee chosen) is not validated, as on Windows; Mono's close validates every child.
-        If Not txtSlope.Enabled OrElse m_bCancelling Then Exit Sub
+        If Not txtSlope.Enabled OrElse m_bClosing Then Exit Sub
         If txtSlope Is m_ctlRefused AndAlso txtSlope.Text = m_szRefused Then e.Cancel = True : Exit Sub
         m_ctlRefused = txtSlope : m_szRefused = txtSlope.Text
         If txtSlope.Text Is Nothing OrElse Not IsNumeric(txtSlope.Text) Then
@@ -1491,7 +1492,7 @@ GetOut:
     Private Sub Rating_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtRating18.Validating, txtRatingBack9.Validating, txtRatingFront9.Validating
         Dim txtRating As C1.Win.C1Input.C1TextBox = CType(sender, C1.Win.C1Input.C1TextBox)
         Dim dblRating As Single
-        If Not txtRating.Enabled OrElse m_bCancelling Then Exit Sub
+        If Not txtRating.Enabled OrElse m_bClosing Then Exit Sub
         If txtRating Is m_ctlRefused AndAlso txtRating.Text = m_szRefused Then e.Cancel = True : Exit Sub
         m_ctlRefused = txtRating : m_szRefused = txtRating.Text
         If txtRating.Text Is Nothing OrElse Not IsNumeric(txtRating.Text) Then
