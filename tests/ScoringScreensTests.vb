@@ -205,6 +205,10 @@ Public Class ScoringScreensTests
         grd.StartEditing(grd.Rows.Fixed, 3)
         CType(grd.Editor, ComboBox).SelectedIndex = 1
         grd.FinishEditing()
+        ' "2" typed on the second match's Winner cell (the form's own key) gives it to its player B.
+        grd.Select(grd.Rows.Fixed + 1, 3)
+        GetType(Control).GetMethod("OnKeyPress", mc_nFlags).Invoke(grd, New Object() {New KeyPressEventArgs("2"c)})
+        grd.FinishEditing()
         CallPrivate(frm, "cmdOK_Click", frm, EventArgs.Empty)
         frm.Close()
       End Using
@@ -220,37 +224,8 @@ Public Class ScoringScreensTests
         Assert.AreEqual(grd(grd.Rows.Fixed, 1), grd(grd.Rows.Fixed, 3), "player A is the winner")
         Assert.AreEqual(1D, Convert.ToDecimal(grd(grd.Rows.Fixed, 4)), "the winner's points")
         Assert.AreEqual(0D, Convert.ToDecimal(grd(grd.Rows.Fixed, 5)), "the loser's points")
-        frm.Close()
-      End Using
-    Finally
-      objPlugIn.Close()
-    End Try
-  End Sub
-
-  <Test>
-  Public Sub RoundRobinWinnerTypedAsADigitIsKept()
-    Dim objPlugIn As New GARMEREX.TPP.Plugins.Scoring.LeagueRR.TPPLeagueRRScoring()
-
-    objPlugIn.Initialize(New CTPPPlugInHost())
-    Try
-      Using frm As New GARMEREX.TPP.Plugins.Scoring.LeagueRR.frmRoundRobinScoring(objPlugIn)
-        Dim grd As C1FlexGrid = CType(Member(frm, "grdScoring"), C1FlexGrid)
-        frm.Show()
-        CType(Member(frm, "cboRound"), ComboBox).SelectedIndex = 2
-        ' "2" typed on the second match's Winner cell (the form's own key) gives it to player B.
-        grd.Select(grd.Rows.Fixed + 1, 3)
-        GetType(Control).GetMethod("OnKeyPress", mc_nFlags).Invoke(grd, New Object() {New KeyPressEventArgs("2"c)})
-        grd.FinishEditing()
-        CallPrivate(frm, "cmdOK_Click", frm, EventArgs.Empty)
-        frm.Close()
-      End Using
-
-      Using frm As New GARMEREX.TPP.Plugins.Scoring.LeagueRR.frmRoundRobinScoring(objPlugIn)
-        Dim grd As C1FlexGrid = CType(Member(frm, "grdScoring"), C1FlexGrid)
-        frm.Show()
-        CType(Member(frm, "cboRound"), ComboBox).SelectedIndex = 2
-        Assert.AreEqual(grd(grd.Rows.Fixed + 1, 2), grd(grd.Rows.Fixed + 1, 3), "player B is the winner")
-        Assert.AreEqual(1D, Convert.ToDecimal(grd(grd.Rows.Fixed + 1, 5)), "the winner's points")
+        Assert.AreEqual(grd(grd.Rows.Fixed + 1, 2), grd(grd.Rows.Fixed + 1, 3), "player B is the winner typed")
+        Assert.AreEqual(1D, Convert.ToDecimal(grd(grd.Rows.Fixed + 1, 5)), "the typed winner's points")
         frm.Close()
       End Using
     Finally

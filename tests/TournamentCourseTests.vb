@@ -131,10 +131,11 @@ Public Class TournamentCourseTests
   ''' <summary>
   ''' Course > Management with a tee chosen: focus leaving the emptied 18-hole slope box for Apply answers once, and
   ''' the box validated again unchanged (as Mono does each time a message box closes and the window is reactivated)
-  ''' answers no more; a click on Cancel moves the focus there without validating, and Cancel closes the form.
+  ''' answers no more; a click on Cancel moves the focus there without validating, and Cancel closes the form. OK on
+  ''' the tee, whose nine-hole slopes and ratings are 0, saves and closes without a question.
   ''' </summary>
   <Test, Timeout(30000)>
-  Public Sub EmptiedSlopeAnswersOnceAndCancelCloses()
+  Public Sub EmptiedSlopeAnswersOnceAndCancelOrOKCloses()
     Dim alShown As New ArrayList
     Dim objTee As CCourseTee = m_objTPP.CourseClubs().Add("Slope Club").Courses().Add("Slope").Tees().Add("Red", TPPGender.Male, 70.5D, 120)
     GetType(GARMEREX.TPP.UI.ctlWave).Assembly.GetType("GARMEREX.TPP.UI.modGlobals", True).GetField("g_objTPP", BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic).SetValue(Nothing, m_objTPP)
@@ -157,14 +158,6 @@ Public Class TournamentCourseTests
       Assert.IsTrue(frm.IsDisposed)
     End Using
     Assert.AreEqual(1, alShown.Count)
-  End Sub
-
-  ''' <summary>Course > Management OK on a tee whose nine-hole slopes and ratings are 0: saved and closed without a question.</summary>
-  <Test, Timeout(30000)>
-  Public Sub OKClosesWithoutAskingOfBoxesNotLeft()
-    Dim alShown As New ArrayList
-    Dim objTee As CCourseTee = m_objTPP.CourseClubs().Add("Nine Club").Courses().Add("Nine").Tees().Add("Red", TPPGender.Male, 70.5D, 120)
-    GetType(GARMEREX.TPP.UI.ctlWave).Assembly.GetType("GARMEREX.TPP.UI.modGlobals", True).GetField("g_objTPP", BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic).SetValue(Nothing, m_objTPP)
 
     Using frm As New GARMEREX.TPP.UI.frmCourseManagement(), tmr As Timer = AnswerMessageBoxes(DialogResult.Yes, alShown)
       frm.Show()
@@ -173,7 +166,7 @@ Public Class TournamentCourseTests
       frm.cmdOK.PerformClick()
       Assert.IsTrue(frm.IsDisposed)
     End Using
-    Assert.AreEqual(0, alShown.Count)
+    Assert.AreEqual(1, alShown.Count, "OK asks nothing of the nine-hole boxes (0) that were never left")
   End Sub
 
   ''' <summary>Tournament > Exit answered No: the main window stays, not disposed.</summary>
