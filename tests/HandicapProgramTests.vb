@@ -183,20 +183,19 @@ Public Class HandicapProgramTests
   ''' </summary>
   <Test>
   Public Sub SubstituteListsEveryClubMemberOutsideTheTournament()
-    Dim objGlobals As Type = GetType(frmTPlayerSubstitute).Assembly.GetType("GARMEREX.TPP.UI.modGlobals", True)
     Dim objDatabase As New TPPTestDatabase("HandicapSubstitute")
     Try
       Using objTPP As New CTPPEngine()
-        objGlobals.GetField("g_objTPP").SetValue(Nothing, objTPP)
-        objGlobals.GetField("g_objTournament").SetValue(Nothing, objTPP.Tournaments().Add("Club Day", TPPGender.Male))
+        SetGlobal("g_objTPP", objTPP)
+        SetGlobal("g_objTournament", objTPP.Tournaments().Add("Club Day", TPPGender.Male))
         Using frm As New frmTPlayerSubstitute()
           Dim grdSub As C1.Win.C1FlexGrid.C1FlexGrid = CType(GetType(frmTPlayerSubstitute).GetProperty("grdSub", BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(frm, Nothing), C1.Win.C1FlexGrid.C1FlexGrid)
           Assert.AreEqual(2, grdSub.Rows.Count - grdSub.Rows.Fixed)
         End Using
       End Using
     Finally
-      objGlobals.GetField("g_objTournament").SetValue(Nothing, Nothing)
-      objGlobals.GetField("g_objTPP").SetValue(Nothing, Nothing)
+      SetGlobal("g_objTournament", Nothing)
+      SetGlobal("g_objTPP", Nothing)
       objDatabase.Restore()
     End Try
   End Sub

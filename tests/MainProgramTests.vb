@@ -24,16 +24,6 @@ Public Class MainProgramTests
     Return tp.GetMethod(szName, mc_nFlags, Nothing, tpArgs, Nothing)
   End Function
 
-  Private Shared Sub SetGlobal(ByVal szName As String, ByVal objValue As Object)
-    s_asmUI.GetType("GARMEREX.TPP.UI.modGlobals", True).GetField(szName, mc_nFlags).SetValue(Nothing, objValue)
-  End Sub
-
-  Private Shared Function Member(ByVal obj As Object, ByVal szName As String) As Object
-    Dim pi As PropertyInfo = obj.GetType().GetProperty(szName, mc_nFlags)
-    If pi IsNot Nothing Then Return pi.GetValue(obj, Nothing)
-    Return obj.GetType().GetField(szName, mc_nFlags).GetValue(obj)
-  End Function
-
 #Region " Waves: groups, times and tees (ctlWave) "
 
   Private Const mc_nColMethod As Integer = 9

@@ -118,10 +118,6 @@ Public Class MakerServersTests
     Return m_objTPP
   End Function
 
-  Private Shared Sub Invoke(ByVal obj As Object, ByVal szMethod As String, ByVal ParamArray aobjArgs() As Object)
-    obj.GetType().GetMethod(szMethod, mc_nFlags).Invoke(obj, aobjArgs)
-  End Sub
-
   Private Shared Function Selection(ByVal frm As Form) As GARMEREXSelection
     Return CType(frm.Controls.Find("gsReport", True)(0), GARMEREXSelection)
   End Function
@@ -172,7 +168,7 @@ Public Class MakerServersTests
         Assert.AreEqual(2, Selection(frm).Available.Count)
         Selection(frm).MoveToSelected(True)
         CType(frm.Controls.Find("chkImportName", True)(0), CheckBox).Checked = True
-        Invoke(frm, "cmdOK_Click", frm, EventArgs.Empty)
+        CallPrivate(frm, "cmdOK_Click", frm, EventArgs.Empty)
       End Using
       Assert.AreEqual(2, objEngine.ReportGroups.Find(1).Reports.Count)
       Assert.IsNotNull(objEngine.ReportGroups.Find(1).Reports.Find("Scores"))
@@ -211,7 +207,7 @@ Public Class MakerServersTests
       Using frm As New GARMEREX.TPP.ScoreCards.frmImportExport(New GARMEREX.TPP.ScoreCards.CTppScoreCardEngine(objTPP), GARMEREX.TPP.ScoreCards.ImportExportModes.Export)
         Selection(frm).MoveToSelected(True)
         frm.Controls.Find("txtFile", True)(0).Text = Path.Combine(m_szData, "scorecards/Cards.zip")
-        Invoke(frm, "Export")
+        CallPrivate(frm, "Export")
       End Using
 
       TPPGenericFunctions.ReportDatabasePath = szTo
@@ -220,7 +216,7 @@ Public Class MakerServersTests
         Assert.IsTrue(frm.LoadedOK)
         Assert.AreEqual(1, Selection(frm).Available.Count)
         Selection(frm).MoveToSelected(True)
-        Invoke(frm, "cmdOK_Click", frm, EventArgs.Empty)
+        CallPrivate(frm, "cmdOK_Click", frm, EventArgs.Empty)
       End Using
     Finally
       Using objKey As RegistryKey = Registry.LocalMachine.CreateSubKey(TPPGenericFunctions.SettingsKey)
@@ -303,7 +299,6 @@ Public Class MakerServersTests
   <Test, Timeout(60000)>
   Public Sub ExportedTournamentArrivesOnTheUploadServer()
     Dim szFtp As String = Path.Combine(m_szData, "ftp")
-    Dim tpGlobals As Type = GetType(GARMEREX.TPP.UI.frmMain).Assembly.GetType("GARMEREX.TPP.UI.modGlobals", True)
     Dim alOther As New ArrayList
     Dim objAnswers As New Dictionary(Of String, Action(Of Form))
     Directory.CreateDirectory(Path.Combine(szFtp, "TPP2004"))
@@ -322,16 +317,16 @@ Public Class MakerServersTests
           Threading.Thread.Sleep(100)
         End Try
       Next
-      tpGlobals.GetField("g_objTPP", mc_nFlags Or BindingFlags.Static).SetValue(Nothing, TPP())
-      tpGlobals.GetField("g_objTournament", mc_nFlags Or BindingFlags.Static).SetValue(Nothing, TPP().Tournaments().Add("Export Cup", TPPGender.Male))
-      tpGlobals.GetField("g_objHelp", mc_nFlags Or BindingFlags.Static).SetValue(Nothing, New GARMEREX.TPP.UI.CContextSensitiveHelp())
+      SetGlobal("g_objTPP", TPP())
+      SetGlobal("g_objTournament", TPP().Tournaments().Add("Export Cup", TPPGender.Male))
+      SetGlobal("g_objHelp", New GARMEREX.TPP.UI.CContextSensitiveHelp())
       Using frmMainWindow As New GARMEREX.TPP.UI.frmMain(), tmr As Timer = AnswerDialogs(objAnswers, alOther)
-        tpGlobals.GetField("g_frmMain", mc_nFlags Or BindingFlags.Static).SetValue(Nothing, frmMainWindow)
+        SetGlobal("g_frmMain", frmMainWindow)
         GARMEREX.TPP.UI.CTournamentImportExport.TournamentExport(GARMEREX.TPP.UI.CTournamentImportExport.ExportMode.ToGARMEREX)
       End Using
     Finally
       For Each szGlobal As String In New String() {"g_frmMain", "g_objTournament", "g_objTPP"}
-        tpGlobals.GetField(szGlobal, mc_nFlags Or BindingFlags.Static).SetValue(Nothing, Nothing)
+        SetGlobal(szGlobal, Nothing)
       Next
       If Not objFtp.HasExited Then objFtp.Kill()
     End Try

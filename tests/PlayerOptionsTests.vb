@@ -27,16 +27,6 @@ Public Class PlayerOptionsTests
   Private m_frmMain As frmMain
   Private m_objHost As CTPPPlugInHost
 
-  Private Shared Sub SetGlobal(ByVal szName As String, ByVal objValue As Object)
-    GetType(CTPPPlugInHost).Assembly.GetType("GARMEREX.TPP.UI.modGlobals", True).GetField(szName, mc_nFlags).SetValue(Nothing, objValue)
-  End Sub
-
-  Private Shared Function Member(ByVal obj As Object, ByVal szName As String) As Object
-    Dim pi As PropertyInfo = obj.GetType().GetProperty(szName, mc_nFlags)
-    If pi IsNot Nothing Then Return pi.GetValue(obj, Nothing)
-    Return obj.GetType().GetField(szName, mc_nFlags).GetValue(obj)
-  End Function
-
   ''' <summary>The OK button's handler, in the form's own class or the one it inherits from.</summary>
   Private Shared Sub ClickOK(ByVal frm As Form)
     Dim tp As Type = frm.GetType()

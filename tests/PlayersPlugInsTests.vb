@@ -23,10 +23,6 @@ Public Class PlayersPlugInsTests
   Private m_frmMain As frmMain
   Private m_objHost As CTPPPlugInHost
 
-  Private Shared Sub SetGlobal(ByVal szName As String, ByVal objValue As Object)
-    GetType(frmMain).Assembly.GetType("GARMEREX.TPP.UI.modGlobals", True).GetField(szName, mc_nFlags).SetValue(Nothing, objValue)
-  End Sub
-
   <OneTimeSetUp>
   Public Sub MakeTournaments()
     m_objDatabase = New TPPTestDatabase("GarmerexPlayersPlugInsTests")

@@ -10,14 +10,6 @@ Imports GARMEREX.TPP.Infrastructure.PlugIn
 <TestFixture>
 Public Class PlugInsATests
 
-  ''' <summary>
-  ''' The plug-ins' modules are Friend, so their functions are called through reflection.
-  ''' </summary>
-  Private Shared Function CallModule(ByVal tpPlugIn As Type, ByVal szModule As String, ByVal szFunction As String, ByVal ParamArray objArgs() As Object) As Object
-    Dim tpModule As Type = tpPlugIn.Assembly.GetType(tpPlugIn.Namespace & "." & szModule, True)
-    Return tpModule.GetMethod(szFunction, BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic).Invoke(Nothing, objArgs)
-  End Function
-
   <Test>
   Public Sub FindPluginsListsThePlugInsBesideTheProgram()
     Dim szPath As String = IO.Path.GetDirectoryName(GetType(GARMEREX.TPP.Plugins.Scoring.LeagueRR.TPPLeagueRRScoring).Assembly.Location)

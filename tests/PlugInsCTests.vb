@@ -13,14 +13,6 @@ Imports GARMEREX.TPP.PlugIns.ImportExport
 <TestFixture>
 Public Class PlugInsCTests
 
-  ''' <summary>
-  ''' The plug-ins' modules are Friend, so their functions are called through reflection.
-  ''' </summary>
-  Private Shared Function CallModule(ByVal tpPlugIn As Type, ByVal szModule As String, ByVal szFunction As String, ByVal ParamArray objArgs() As Object) As Object
-    Dim tpModule As Type = tpPlugIn.Assembly.GetType(tpPlugIn.Namespace & "." & szModule, True)
-    Return tpModule.GetMethod(szFunction, BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic).Invoke(Nothing, objArgs)
-  End Function
-
   <Test>
   Public Sub FindPluginsListsThePlugInsBesideTheProgram()
     Dim szPath As String = Path.GetDirectoryName(GetType(TPPPlayerImportExport).Assembly.Location)

@@ -81,10 +81,6 @@ Public MustInherit Class ProgramSettingsFixture
     Return CType(frm.GetType().GetProperty(szControl, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm, Nothing), Control)
   End Function
 
-  Friend Shared Function CallPrivate(ByVal obj As Object, ByVal szMethod As String) As Object
-    Return obj.GetType().GetMethod(szMethod, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(obj, Nothing)
-  End Function
-
 End Class
 
 ''' <summary>
@@ -360,8 +356,8 @@ Public Class TPPCopyTests
   Private Shared Function Run(ByVal frm As frmTPPDBCopy, ByVal nMode As CopyOptions, ByVal szFile As String) As Boolean
     CType(ProgramSettingsFixture.FormControl(frm, "cboCopyMode"), GARMEREX.Infrastructure.Controls.GARMEREXComboBox).Value = nMode.ToString()
     ProgramSettingsFixture.FormControl(frm, "txtFile").Text = szFile
-    ProgramSettingsFixture.CallPrivate(frm, "KeepSettings")
-    Return CBool(ProgramSettingsFixture.CallPrivate(frm, "RunCopy"))
+    CallPrivate(frm, "KeepSettings")
+    Return CBool(CallPrivate(frm, "RunCopy"))
   End Function
 
   <Test>

@@ -21,10 +21,6 @@ Public Class ReportRunTests
   Private m_szINIPath As String
   Private m_objSaved As New Dictionary(Of String, Object)
 
-  Private Shared Function GlobalField(ByVal szName As String) As FieldInfo
-    Return GetType(rptHoleLocation).Assembly.GetType("GARMEREX.TPP.UI.modGlobals", True).GetField(szName, mc_nFlags)
-  End Function
-
   Private Sub SetGlobal(ByVal szName As String, ByVal objValue As Object)
     If Not m_objSaved.ContainsKey(szName) Then m_objSaved(szName) = GlobalField(szName).GetValue(Nothing)
     GlobalField(szName).SetValue(Nothing, objValue)

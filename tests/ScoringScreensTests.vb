@@ -24,23 +24,9 @@ Public Class ScoringScreensTests
   Private m_objTournament As CTournament
   Private m_objSaved As New Dictionary(Of String, Object)
 
-  Private Shared Function GlobalField(ByVal szName As String) As FieldInfo
-    Return GetType(frmScoring).Assembly.GetType("GARMEREX.TPP.UI.modGlobals", True).GetField(szName, mc_nFlags)
-  End Function
-
   Private Sub SetGlobal(ByVal szName As String, ByVal objValue As Object)
     If Not m_objSaved.ContainsKey(szName) Then m_objSaved(szName) = GlobalField(szName).GetValue(Nothing)
     GlobalField(szName).SetValue(Nothing, objValue)
-  End Sub
-
-  Private Shared Function Member(ByVal obj As Object, ByVal szName As String) As Object
-    Dim pi As PropertyInfo = obj.GetType().GetProperty(szName, mc_nFlags)
-    If pi IsNot Nothing Then Return pi.GetValue(obj, Nothing)
-    Return obj.GetType().GetField(szName, mc_nFlags).GetValue(obj)
-  End Function
-
-  Private Shared Sub CallPrivate(ByVal obj As Object, ByVal szName As String, ByVal ParamArray aobjArgs() As Object)
-    obj.GetType().GetMethod(szName, mc_nFlags).Invoke(obj, aobjArgs)
   End Sub
 
   <OneTimeSetUp>

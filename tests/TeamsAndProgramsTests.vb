@@ -50,10 +50,6 @@ Public Class TeamsTests
     If m_objDatabase IsNot Nothing Then m_objDatabase.Restore()
   End Sub
 
-  Private Shared Function GlobalField(ByVal szName As String) As FieldInfo
-    Return GetType(frmTeamSkins).Assembly.GetType("GARMEREX.TPP.UI.modGlobals", True).GetField(szName, mc_nFlags)
-  End Function
-
   Private Sub SetGlobal(ByVal szName As String, ByVal objValue As Object)
     If Not m_objSaved.ContainsKey(szName) Then m_objSaved(szName) = GlobalField(szName).GetValue(Nothing)
     GlobalField(szName).SetValue(Nothing, objValue)
@@ -173,10 +169,6 @@ End Class
 Public Class HelpMessagesTests
 
   Private Const mc_nFlags As BindingFlags = BindingFlags.Static Or BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
-
-  Private Shared Function GlobalField(ByVal szName As String) As FieldInfo
-    Return GetType(frmMain).Assembly.GetType("GARMEREX.TPP.UI.modGlobals", True).GetField(szName, mc_nFlags)
-  End Function
 
   <Test>
   Public Sub TheMenuOffersToHideHelpMessagesWhileTheyAreOnFromTheStart()

@@ -76,7 +76,7 @@ Public Class TournamentCourseTests
   <Test>
   Public Sub CopyTeeHandsBackTheTeeChosenAtOK()
     Dim objTee As CCourseTee = m_objTPP.CourseClubs().Add("Copy Club").Courses().Add("Copy").Tees().Add("Gold", TPPGender.Male, 73.5D, 131)
-    GetType(GARMEREX.TPP.UI.ctlWave).Assembly.GetType("GARMEREX.TPP.UI.modGlobals", True).GetField("g_objTPP", BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic).SetValue(Nothing, m_objTPP)
+    SetGlobal("g_objTPP", m_objTPP)
 
     Using frm As New GARMEREX.TPP.UI.frmCourseManagementCopy()
       AddHandler frm.Shown, Sub()
@@ -113,7 +113,7 @@ Public Class TournamentCourseTests
   Public Sub CancelWithNoTeeChosenIsNotStoppedByTheEmptyDisabledBoxes()
     Dim alShown As New ArrayList
     m_objTPP.CourseClubs().Add("Cancel Club")
-    GetType(GARMEREX.TPP.UI.ctlWave).Assembly.GetType("GARMEREX.TPP.UI.modGlobals", True).GetField("g_objTPP", BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic).SetValue(Nothing, m_objTPP)
+    SetGlobal("g_objTPP", m_objTPP)
 
     Using frm As New GARMEREX.TPP.UI.frmCourseManagement(), tmr As Timer = AnswerMessageBoxes(DialogResult.OK, alShown)
       For Each aszBox As String() In New String()() {New String() {"txtSlope18", "Slope_Validating"}, New String() {"txtRating18", "Rating_Validating"}}
@@ -138,7 +138,7 @@ Public Class TournamentCourseTests
   Public Sub EmptiedSlopeAnswersOnceAndCancelOrOKCloses()
     Dim alShown As New ArrayList
     Dim objTee As CCourseTee = m_objTPP.CourseClubs().Add("Slope Club").Courses().Add("Slope").Tees().Add("Red", TPPGender.Male, 70.5D, 120)
-    GetType(GARMEREX.TPP.UI.ctlWave).Assembly.GetType("GARMEREX.TPP.UI.modGlobals", True).GetField("g_objTPP", BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic).SetValue(Nothing, m_objTPP)
+    SetGlobal("g_objTPP", m_objTPP)
 
     Using frm As New GARMEREX.TPP.UI.frmCourseManagement(), tmr As Timer = AnswerMessageBoxes(DialogResult.OK, alShown)
       frm.Show()
@@ -173,8 +173,7 @@ Public Class TournamentCourseTests
   <Test, Timeout(30000)>
   Public Sub ExitAnsweredNoKeepsTheMainWindow()
     Dim alShown As New ArrayList
-    Dim asmUI As Assembly = GetType(GARMEREX.TPP.UI.ctlWave).Assembly
-    asmUI.GetType("GARMEREX.TPP.UI.modGlobals", True).GetField("g_objHelp", BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic).SetValue(Nothing, New GARMEREX.TPP.UI.CContextSensitiveHelp())
+    SetGlobal("g_objHelp", New GARMEREX.TPP.UI.CContextSensitiveHelp())
 
     Using frm As New GARMEREX.TPP.UI.frmMain(), tmr As Timer = AnswerMessageBoxes(DialogResult.No, alShown)
       Assert.AreNotEqual(IntPtr.Zero, frm.Handle)
