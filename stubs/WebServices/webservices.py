@@ -328,14 +328,14 @@ def report_file(name):
         return open(path('reports', held), 'rb').read()
     with zipfile.ZipFile(path('reports', held)) as f:
         doc = xml.dom.minidom.parseString(f.read('GARMEREX_Report_Export.XML'))
-    data = [e for e in doc.documentElement.childNodes if e.nodeType == e.ELEMENT_NODE and e.localName != 'schema']
     columns = lambda e: {c.localName: ''.join(t.data for t in c.childNodes if t.nodeType == t.TEXT_NODE).strip()
                          for c in e.childNodes if c.nodeType == c.ELEMENT_NODE}
+    data = [(e, columns(e)) for e in doc.documentElement.childNodes if e.nodeType == e.ELEMENT_NODE and e.localName != 'schema']
     keep = {'ReportID': {report}, 'SectionID': set(), 'SectionFieldID': set()}
     for table, key, parent in (('ReportSection', 'SectionID', 'ReportID'), ('ReportSectionField', 'SectionFieldID', 'SectionID')):
-        keep[key] |= {columns(e)[key] for e in data if e.localName == table and columns(e).get(parent) in keep[parent]}
-    for e in data:
-        if any(value not in keep[column] for column, value in columns(e).items() if column in keep):
+        keep[key] |= {row[key] for e, row in data if e.localName == table and row.get(parent) in keep[parent]}
+    for e, row in data:
+        if any(value not in keep[column] for column, value in row.items() if column in keep):
             if e.previousSibling is not None and e.previousSibling.nodeType == e.TEXT_NODE:
                 doc.documentElement.removeChild(e.previousSibling)
             doc.documentElement.removeChild(e)
