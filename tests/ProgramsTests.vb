@@ -204,7 +204,7 @@ End Class
 ''' 005 Updates.Start: started from bin/ with no arguments, it reads the configuration shipped beside
 ''' it and starts the program that the configuration names (how it applies updates is in
 ''' InternetTests), and the configuration's folders send an update's data files into the data path
-''' setting. The program it starts is stopped again at once.
+''' setting and its logos into the program's Logos folder. The program it starts is stopped again at once.
 ''' </summary>
 <TestFixture>
 Public Class StarterProgramTests
@@ -265,6 +265,7 @@ Public Class StarterProgramTests
     Assert.AreEqual("/srv/TPPNUnitStarter", objConfig.GetVariableValue("DATA"))
     Assert.AreEqual(Path.Combine("/srv/TPPNUnitStarter", "SQLProcessed"), objConfig.GetVariableValue("SQLPROCESSED"))
     Assert.AreEqual(ProgramFolder(), objConfig.GetVariableValue("BIN"))
+    Assert.AreEqual(Path.Combine(ProgramFolder(), "Logos"), objConfig.GetVariableValue("LOGOS"))
   End Sub
 
 End Class
