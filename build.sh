@@ -12,7 +12,8 @@ if [ -n "$need" ]; then
   apt-get update -q
   DEBIAN_FRONTEND=noninteractive apt-get install -y -q $need
 fi
-# The family named Arial that the report designers choose (fonts/60-garmerex-arial.conf).
+# The machine's fonts (fonts/60-garmerex-arial.conf): a family named Arial, which the report designers
+# choose, and Liberation Sans first for sans-serif, which the forms are laid out in.
 cmp -s fonts/60-garmerex-arial.conf /etc/fonts/conf.d/60-garmerex-arial.conf || { cp fonts/60-garmerex-arial.conf /etc/fonts/conf.d/; fc-cache -f; }
 dotnet build build.proj -m -nologo -clp:ErrorsOnly
 dotnet build tests/GARMEREX.Tests.vbproj -nologo -clp:ErrorsOnly
