@@ -539,7 +539,9 @@ Partial Public Class Scorecard
       bIsX = True
       nScore = -1
     Else
-      nScore = Convert.ToInt32(objHole.Text)
+      If Not Integer.TryParse(objHole.Text, nScore) Then
+        nScore = 0
+      End If
     End If
 
     If bIsX Then
