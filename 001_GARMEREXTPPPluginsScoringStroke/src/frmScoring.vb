@@ -103,9 +103,7 @@ Public Class frmScoring
                 nDiff = dtX.CompareTo(dtY)
                 If m_bAscending = False Then nDiff *= -1
                 If nDiff = 0 Then
-                    nOrderX = System.Convert.ToInt32(rowX(GARMEREXGridColumns.TeeSort))
-                    nOrderY = System.Convert.ToInt32(rowY(GARMEREXGridColumns.TeeSort))
-                    nDiff = nOrderX.CompareTo(nOrderY)
+                    nDiff = String.CompareOrdinal(System.Convert.ToString(rowX(GARMEREXGridColumns.TeeSort)), System.Convert.ToString(rowY(GARMEREXGridColumns.TeeSort)))
                     If m_bAscending = False Then nDiff *= -1
                     If nDiff = 0 Then
                         nOrderX = System.Convert.ToInt32(rowX(GARMEREXGridColumns.PositionSort))
@@ -800,7 +798,7 @@ Public Class frmScoring
                 Dim nRow As Integer
                 For nRow = .Rows.Fixed To .Rows.Count - 1
                     .Item(nRow, GARMEREXGridColumns.Done) = False
-                    If nFirstEmpty >= .Rows.Fixed AndAlso (.Item(nRow, GARMEREXGridColumns.ID) Is Nothing OrElse System.Convert.ToInt32(.Item(nRow, GARMEREXGridColumns.ID)) <= 0) Then
+                    If nFirstEmpty < .Rows.Fixed AndAlso (.Item(nRow, GARMEREXGridColumns.ID) Is Nothing OrElse System.Convert.ToInt32(.Item(nRow, GARMEREXGridColumns.ID)) <= 0) Then
                         nFirstEmpty = nRow
                     End If
                 Next
@@ -816,6 +814,10 @@ Public Class frmScoring
                     Else
                         nRowNew = .FindRow(nID, .Rows.Fixed, GARMEREXGridColumns.ID, False)
                         If nRowNew < .Rows.Fixed Then
+                            If nFirstEmpty < .Rows.Fixed OrElse nFirstEmpty >= .Rows.Count Then
+                                nFirstEmpty = .Rows.Count
+                                .Rows.Count += 1
+                            End If
                             nRowNew = nFirstEmpty
                             nFirstEmpty += 1
                         End If
