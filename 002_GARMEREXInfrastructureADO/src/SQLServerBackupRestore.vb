@@ -76,6 +76,7 @@ Public Class SQLServerBackupRestore
 		' When szFile is missing, nothing is restored and the function still returns True.
 		If (File.Exists(szFile) = True) Then
 			zipFile.Open(szFile)
+			Try
 			zipEntry = zipFile.Entries(szBackupFilename)
 			If (zipEntry Is Nothing) Then
 				Return False
@@ -209,6 +210,10 @@ Public Class SQLServerBackupRestore
 			If (delProgress IsNot Nothing) Then
 				delProgress(100)
 			End If
+
+			Finally
+				zipFile.Close()
+			End Try
 
 		End If
 
