@@ -34,7 +34,12 @@ Friend Class TppAccess
         Me.m_strConnectionString = Global.GARMEREX.Infrastructure.ADO.OLEDB.BuildAccessConnectString(OldDatabasePath, Path.Combine(g_strNewDatabasePath, gc_strSecurity), gc_strUsername, gc_strPassword)
         Me.m_Conn = New OleDbConnection(Me.m_strConnectionString)
         Me.m_Conn.Open()
-        Me.LoadClubsCourses()
+        Try
+            Me.LoadClubsCourses()
+        Catch
+            Me.m_Conn.Close()
+            Throw
+        End Try
 
     End Sub
 
