@@ -139,6 +139,7 @@ Friend Class TppBusinessLayerWrapper
                 m_frmAlertTpp = New frmAlertStructures(Course("CourseName.Name").ToString)
                 m_Result = m_frmAlertTpp.ShowDialog()
                 m_bApplyToAll = m_frmAlertTpp.chkApply.Checked
+                m_frmAlertTpp.Dispose()
             End If
             ' When "apply to all" was checked, no dialog is shown and m_Result keeps the earlier
             ' answer, so every later duplicate course gets the same choice.
@@ -182,6 +183,7 @@ Friend Class TppBusinessLayerWrapper
                 m_frmAlertStructures = New frmAlertStructures(CourseStructure.FullName)
                 m_Result = m_frmAlertStructures.ShowDialog()
                 m_bApplyToAll = m_frmAlertStructures.chkApply.Checked
+                m_frmAlertStructures.Dispose()
             End If
             ' Lets the form repaint after the dialog closes, before the import work continues.
             Application.DoEvents()
