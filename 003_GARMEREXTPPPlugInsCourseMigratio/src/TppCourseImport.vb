@@ -9,6 +9,7 @@ Public Class TppCourseImport
 
     Private m_objMenuRoot As System.Windows.Forms.MenuItem
     Private m_objMenuItem As System.Windows.Forms.MenuItem
+    Private m_objMenuItems As New System.Collections.ArrayList
 
     Public Sub Initialize(ByVal objHost As GARMEREX.TPP.Infrastructure.PlugIn.ITPPHost) Implements GARMEREX.TPP.Infrastructure.PlugIn.ITPPPlugIn.Initialize
 
@@ -20,17 +21,22 @@ Public Class TppCourseImport
         m_objMenuRoot = Variables.g_objHost.FindMenu(TPPHostMenu.OtherPlugins)
 
         ' Add a separator between our plugins and the base menu (If we are the first)
-        m_objMenuRoot.MenuItems.Add(New System.Windows.Forms.MenuItem("-"))
+        m_objMenuItem = New System.Windows.Forms.MenuItem("-")
+        m_objMenuRoot.MenuItems.Add(m_objMenuItem)
+        m_objMenuItems.Add(m_objMenuItem)
 
         m_objMenuItem = New System.Windows.Forms.MenuItem("Import Courses from TPP 2002", New System.EventHandler(AddressOf Me.mnuImportTpp2002_Click))
         m_objMenuRoot.MenuItems.Add(m_objMenuItem)
+        m_objMenuItems.Add(m_objMenuItem)
 
         ' Changes #8 localized from TPPPlugIn_2002
         m_objMenuItem = New System.Windows.Forms.MenuItem("Import Courses from Association Course Rating and Slope Database", New System.EventHandler(AddressOf Me.mnuImportAreaCourseRatings_Click))
         m_objMenuRoot.MenuItems.Add(m_objMenuItem)
+        m_objMenuItems.Add(m_objMenuItem)
 
         m_objMenuItem = New System.Windows.Forms.MenuItem("Import Courses from GARMEREX Handicap Program", New System.EventHandler(AddressOf Me.mnuImportGarmerexHandicap_Click))
         m_objMenuRoot.MenuItems.Add(m_objMenuItem)
+        m_objMenuItems.Add(m_objMenuItem)
 
         ' TPP Changes #2
         FindTpp2002()
@@ -44,7 +50,10 @@ Public Class TppCourseImport
     Public Function Close() As Boolean Implements GARMEREX.TPP.Infrastructure.PlugIn.ITPPPlugIn.Close
 
         ' Remove our menu
-        m_objMenuRoot.MenuItems.Remove(m_objMenuItem)
+        For Each objItem As System.Windows.Forms.MenuItem In m_objMenuItems
+            m_objMenuRoot.MenuItems.Remove(objItem)
+        Next
+        m_objMenuItems.Clear()
         m_objMenuItem = Nothing
 
         Variables.g_objHost = Nothing
