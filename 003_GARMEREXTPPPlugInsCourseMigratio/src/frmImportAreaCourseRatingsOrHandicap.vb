@@ -136,6 +136,7 @@ Friend Class frmImportAreaCourseRatingsOrHandicap
             If objCourseBL IsNot Nothing Then
                 ' Create 2nd sort list for tees
                 slTees.Clear()
+                intTeeID = 0
                 ' Tees are imported in ascending TeeID order; a duplicate TeeID within one course
                 ' makes Add throw.
                 aryTees = Me.m_StructureData.Tees(objCourse.CourseClubID, objCourse.CourseID)
