@@ -113,6 +113,7 @@ Friend Class frmImportTpp2002
 
                 GARMEREX.TPP.Infrastructure.TPPGlobalPreferences.PreferenceGlobal(GARMEREX.TPP.Infrastructure.TPPGlobalStringPreferences.CourseMigrationDB) = g_strOldDatabasePath
 
+                If m_TppAccess IsNot Nothing Then m_TppAccess.Dispose()
                 m_TppAccess = Nothing
                 m_TppAccess = New TppAccess(dlgOpen.FileName)
 
