@@ -352,10 +352,10 @@ Public Class CGHINFTPWindows : Implements IDisposable
         ' does not keep the old one open.
         CloseConnection()
 
-        ' Port is narrowed with CShort, so values above 32767 throw OverflowException. The
+        ' Port is passed as its 16-bit pattern, so values up to 65535 are accepted. The
         ' PassiveMode value goes in as the connection flags, so changing PassiveMode only
         ' takes effect at the next OpenConnection.
-        m_hConnection = InternetConnect(m_hOpen, Server, CShort(Port), User, Password, _
+        m_hConnection = InternetConnect(m_hOpen, Server, CShort(If(Port > 32767 AndAlso Port <= 65535, Port - 65536, Port)), User, Password, _
             INTERNET_SERVICE_FTP, CInt(m_nPassive), IntPtr.Zero)
 
         If m_hConnection.Equals(IntPtr.Zero) Then
@@ -539,6 +539,7 @@ Public Class CGHINFTPWindows : Implements IDisposable
         Dim nTotalBytesRead As Integer
         Dim nBytesRead As Integer
         Dim nWritten As Integer
+        Dim dwError As Integer
         Dim objEvent As GHINFTPTransferProgressArgs
 
         ' Null names, and names that are blank after trimming, end in an exception rather than
@@ -548,16 +549,19 @@ Public Class CGHINFTPWindows : Implements IDisposable
             RemoteFile = RemoteFile.Trim
 
             If LocalFile.Length > 0 AndAlso RemoteFile.Length > 0 Then
+                ' FileMode.Open requires the local file to exist. It is opened before the
+                ' remote file.
+                Dim objLocal As New System.IO.FileStream(LocalFile, System.IO.FileMode.Open, System.IO.FileAccess.Read)
                 m_hFile = FtpOpenFile(m_hConnection, RemoteFile, CInt(GENERIC_WRITE),
                                     CInt(m_nType), 0)
                 If m_hFile.Equals(IntPtr.Zero) Then
-                    RaiseError(Marshal.GetLastWin32Error())
+                    dwError = Marshal.GetLastWin32Error()
+                    objLocal.Close()
+                    RaiseError(dwError)
                     Return False
                 End If
 
-                ' FileMode.Open requires the local file to exist. The remote file is already
-                ' open at this point.
-                With New System.IO.FileStream(LocalFile, System.IO.FileMode.Open)
+                With objLocal
                     nTotalBytesRead = 0
                     objEvent = New GHINFTPTransferProgressArgs(LocalFile, CInt(.Length))
                     ' The loop also exits on a zero-byte read, so it ends even if the file is
@@ -565,7 +569,13 @@ Public Class CGHINFTPWindows : Implements IDisposable
                     Do Until (nTotalBytesRead >= .Length)
                         nBytesRead = .Read(bytFBuffer, 0, BUFFERSIZE)
                         If nBytesRead > 0 Then
-                            InternetWriteFile(m_hFile, bytFBuffer(0), nBytesRead, nWritten)
+                            If InternetWriteFile(m_hFile, bytFBuffer(0), nBytesRead, nWritten) = 0 OrElse nWritten <> nBytesRead Then
+                                dwError = Marshal.GetLastWin32Error()
+                                .Close()
+                                InternetCloseHandle(m_hFile)
+                                RaiseError(dwError)
+                                Return False
+                            End If
                             nTotalBytesRead = nTotalBytesRead + nBytesRead
                             objEvent.SetCompleted(nTotalBytesRead)
                             RaiseEvent TransferProgress(Me, objEvent)
@@ -651,7 +661,7 @@ Public Class CGHINFTPWindows : Implements IDisposable
                     ' The search handle is closed before throwing so the error path does not
                     ' leave it open.
                     InternetCloseHandle(hFind)
-                    RaiseError(Marshal.GetLastWin32Error())
+                    RaiseError(dwError)
                     Exit Function
                 End If
             End If
@@ -691,6 +701,7 @@ Public Class CGHINFTPWindows : Implements IDisposable
         Dim nSize As Integer
         Dim nBytesRead As Integer
         Dim nWritten As Integer
+        Dim dwError As Integer
         Dim bytFBuffer(BUFFERSIZE - 1) As Byte
         Dim objEvent As GHINFTPTransferProgressArgs
 
@@ -719,6 +730,7 @@ Public Class CGHINFTPWindows : Implements IDisposable
                         ' the count actually read, which may be smaller.
                         lReturn = (InternetReadFile(m_hFile, bytFBuffer(0), BUFFERSIZE, nWritten) <> 0)
                         If lReturn Then
+                            If nWritten = 0 Then Exit Do
                             nBytesRead = nBytesRead + nWritten
                             .Write(bytFBuffer, 0, nWritten)
                             objEvent.SetCompleted(nBytesRead)
@@ -726,8 +738,10 @@ Public Class CGHINFTPWindows : Implements IDisposable
                         Else
                             ' The local stream is closed before throwing so the partial file
                             ' is not held open. The partial file stays on disk.
+                            dwError = Marshal.GetLastWin32Error()
                             .Close()
-                            RaiseError(Marshal.GetLastWin32Error())
+                            InternetCloseHandle(m_hFile)
+                            RaiseError(dwError)
                             Exit Function
                         End If
                     Loop
@@ -775,6 +789,10 @@ Public Class CGHINFTPWindows : Implements IDisposable
     Friend Sub Dispose() Implements IDisposable.Dispose
 
         CloseConnection()
+        If Not m_hOpen.Equals(IntPtr.Zero) Then
+            InternetCloseHandle(m_hOpen)
+            m_hOpen = IntPtr.Zero
+        End If
 
     End Sub
 
