@@ -310,9 +310,10 @@ Public Class CGHINWeb
         Dim objStream As Stream = GetPageToStream(bClearPayload)
         ' Decoded as UTF-8 whatever charset the response declares. Closing the reader also
         ' closes the response stream.
-        Dim objReader As New StreamReader(objStream, System.Text.Encoding.GetEncoding("utf-8"))
-        GetPage = objReader.ReadToEnd()
-        objReader.Close()
+        Using objReader As New StreamReader(objStream, System.Text.Encoding.GetEncoding("utf-8"))
+            GetPage = objReader.ReadToEnd()
+            objReader.Close()
+        End Using
     End Function
 
     ''' <summary>
