@@ -144,7 +144,7 @@ Public Class CDUNConnection
        ByVal cBufSize As Integer) As Integer
     Private Declare Auto Function RasSetEntryDialParams Lib "rasapi32.dll" _
     (<MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpszPhonebook As String, _
-     ByVal lpRasDialParams As RASDIALPARAMS, _
+     ByRef lpRasDialParams As RASDIALPARAMS, _
      ByVal blnRemovePassword As Integer) As Integer
 
     Private Declare Auto Function InternetDial Lib "WININET.DLL" _
@@ -236,10 +236,12 @@ Public Class CDUNConnection
 
         ' With no notifier, RasDial is synchronous and blocks the calling thread until the
         ' line is up or the dial fails.
-        nReturn = RasDial(0, Nothing, dp, 0, 0, m_nConnectionID)
+        nReturn = RasDial(0, Phonebook, dp, 0, 0, m_nConnectionID)
         If nReturn = 0 Then
             m_bConnectViaInterface = False
         Else
+            If m_nConnectionID <> 0 Then RasHangUp(m_nConnectionID)
+            m_nConnectionID = 0
             ' RaiseError always throws, so the Return below is reached only on success and
             ' never yields False.
             RaiseError(nReturn)
@@ -268,7 +270,7 @@ Public Class CDUNConnection
             ' written back unchanged with the new credentials.
             Dim objDUN As DUNProperties = GetDUNEntry(Connection, Phonebook)
             objDUN.Username = Username
-            objDUN.Password = Password
+            If Password IsNot Nothing AndAlso Password.Length > 0 Then objDUN.Password = Password
             SaveDUNEntry(objDUN, Phonebook)
             objDUN = Nothing
         End If
@@ -302,12 +304,12 @@ Public Class CDUNConnection
     Public Function HangUp() As Boolean
 
         If m_nConnectionID Then
-            RasHangUp(m_nConnectionID)
+            Dim nHangUpResult As Integer = RasHangUp(m_nConnectionID)
             ' The handle is cleared before ConnectionClosed is raised, so handlers calling
             ' IsConnected see the line as down.
             m_nConnectionID = 0
             RaiseEvent ConnectionClosed()
-            Return RasHangUp(m_nConnectionID) = 0
+            Return nHangUpResult = 0
         End If
 
     End Function
@@ -467,6 +469,7 @@ Public Class CDUNConnection
         nRtn = 32 * nSizeRASCONN
         nNumConns = 0
         pnDUN = Marshal.AllocHGlobal(nRtn)
+        Try
         ' Only the first structure's dwSize is written. RAS reads the version from it.
         Marshal.WriteInt32(pnDUN, 0, nSizeRASCONN)
 
@@ -497,7 +500,9 @@ Public Class CDUNConnection
             Next i
         End If
 
-        Marshal.FreeHGlobal(pnDUN)
+        Finally
+            Marshal.FreeHGlobal(pnDUN)
+        End Try
 
         Return arr
     End Function
