@@ -360,8 +360,14 @@ Public Class CAppStartConfig
                 Dim rkValue As RegistryKey = rkSettings.OpenSubKey(szRegKey, False)
 
                 If Not rkValue Is Nothing Then
-                    szPath = Convert.ToString(rkValue.GetValue(szRegValue, szPath))
-                    szPath = Path.Combine(szPath, mc_szUpdatesFolder)
+                    Try
+                        Dim objRegPath As Object = rkValue.GetValue(szRegValue)
+                        If Not objRegPath Is Nothing Then
+                            szPath = Path.Combine(Convert.ToString(objRegPath), mc_szUpdatesFolder)
+                        End If
+                    Finally
+                        rkValue.Close()
+                    End Try
                 End If
             End If
         End If
@@ -414,11 +420,15 @@ Public Class CAppStartConfig
                             If Not rkVariables Is Nothing Then
                                 ' A missing registry value falls back to the config folder, and
                                 ' ValueAppend is still added to it.
-                                szVariablePath = Convert.ToString(rkVariables.GetValue(szVariableRegValue, szDefaultPath))
+                                Try
+                                    szVariablePath = Convert.ToString(rkVariables.GetValue(szVariableRegValue, szDefaultPath))
 
-                                If Not szVariablePath Is Nothing AndAlso szVariablePath.Length > 0 AndAlso Not szAppend Is Nothing AndAlso szAppend.Length > 0 Then
-                                    szVariablePath = Path.Combine(szVariablePath, szAppend)
-                                End If
+                                    If Not szVariablePath Is Nothing AndAlso szVariablePath.Length > 0 AndAlso Not szAppend Is Nothing AndAlso szAppend.Length > 0 Then
+                                        szVariablePath = Path.Combine(szVariablePath, szAppend)
+                                    End If
+                                Finally
+                                    rkVariables.Close()
+                                End Try
                             End If
                         End If
                     End With
