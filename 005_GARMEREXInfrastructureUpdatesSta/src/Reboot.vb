@@ -15,6 +15,10 @@ Public Class Reboot
   Private Shared Function GetCurrentProcess() As IntPtr
   End Function
 
+  <Runtime.InteropServices.DllImport("kernel32.dll", ExactSpelling:=True, SetLastError:=True)> _
+  Private Shared Function CloseHandle(ByVal h As IntPtr) As Boolean
+  End Function
+
   <Runtime.InteropServices.DllImport("advapi32.dll", ExactSpelling:=True, SetLastError:=True)> _
   Private Shared Function OpenProcessToken(ByVal h As IntPtr, ByVal acc As Int32, ByRef phtok As IntPtr) As Boolean
   End Function
@@ -117,6 +121,7 @@ Public Class Reboot
       tok.Attr = SE_PRIVILEGE_ENABLED
       bResult = LookupPrivilegeValue(Nothing, SE_SHUTDOWN_NAME, tok.Luid)
       bResult = AdjustTokenPrivileges(htok, False, tok, 0, IntPtr.Zero, IntPtr.Zero)
+      If htok <> IntPtr.Zero Then CloseHandle(htok)
     End If
     If bResult = True Then bResult = ExitWindowsEx(nRebootStyle, 0)
     If bResult = False Then Throw New ApplicationException("Shutdown Failed")
