@@ -35,9 +35,9 @@ Public Structure UpdateFileInformation
             System.IO.Directory.CreateDirectory(szDirectory)
         End If
 
-        ' The existing destination is removed in both modes, because File.Copy without overwrite
-        ' throws when the target exists.
-        If File.Exists(DestinationFile) Then
+        ' The existing destination is removed when deleting, or when a source is there to replace it,
+        ' because File.Copy without overwrite throws when the target exists.
+        If File.Exists(DestinationFile) AndAlso (Delete OrElse File.Exists(SourceFile)) Then
             ' Always reset the readonly flag, otherwise if it is set, the file deletion and copying won't work
             File.SetAttributes(DestinationFile, FileAttributes.Normal)
 
@@ -50,7 +50,7 @@ Public Structure UpdateFileInformation
             ' process won't do anything because it won't be able to save a readonly file
             Dim diAttrib As New DirectoryInfo(Path.GetDirectoryName(DestinationFile)) With {.Attributes = FileAttributes.Normal}
 
-            ' If the source is missing, nothing is copied and the destination stays deleted.
+            ' If the source is missing, nothing is copied and the destination is left as it was.
             If System.IO.File.Exists(SourceFile) Then
                 System.IO.File.Copy(SourceFile, DestinationFile)
             End If
