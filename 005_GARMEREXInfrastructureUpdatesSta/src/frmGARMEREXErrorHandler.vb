@@ -93,6 +93,7 @@ Friend Class frmGARMEREXErrorHandler
         Dim pd As New Printing.PrintDocument()
         AddHandler pd.PrintPage, AddressOf pd_PrintPage
         pd.Print()
+        pd.Dispose()
 
     End Sub
 
@@ -146,6 +147,9 @@ Friend Class frmGARMEREXErrorHandler
 
         ' determine if more pages need to be printed
         ev.HasMorePages = False
+        printFont.Dispose()
+        printFontHeader.Dispose()
+        sf.Dispose()
 
     End Sub
     
