@@ -87,6 +87,14 @@ Public Class frmMessagebox
         End If
     End Sub
 
+    Private Sub frmMessagebox_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
+        If Not (Me.m_objTimer Is Nothing) Then
+            Me.m_objTimer.Stop()
+            Me.m_objTimer.Dispose()
+            Me.m_objTimer = Nothing
+        End If
+    End Sub
+
     Private Sub m_objTimer_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles m_objTimer.Tick
         m_nTimeout -= 1
         If (m_nTimeout = 0) Then
