@@ -167,7 +167,7 @@ Module modBelleMex
         Dim objPaths As New Hashtable
         Dim arlMoveFilenow As New ArrayList()
         Dim arlMoveFileslater As New ArrayList()
-        Dim blnModify As Boolean = True
+        Dim blnModify As Boolean = False
         If dtbUpdateInformation.Columns.Contains("IgnoreAppVersion") Then
           blnModify = Convert.ToBoolean(drwUpdateInformation(2))
         End If
