@@ -53,7 +53,8 @@ Module modCalraRia
           eCurStatus = CheckFileStatus.Outdated
         End If
       Else
-        Dim objPresent As New Version(szPresentVersion)
+        Dim objPresent As New Version(objFileVersion.FileMajorPart, objFileVersion.FileMinorPart, _
+                                      objFileVersion.FileBuildPart, objFileVersion.FilePrivatePart)
         Dim objRequired As New Version(szVersion)
 
         If objRequired.CompareTo(objPresent) > 0 Then
