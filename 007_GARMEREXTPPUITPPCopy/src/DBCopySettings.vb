@@ -36,10 +36,14 @@ Public Class DBCopySettings
 
             ' Deserialize the hashtable from the file and 
             ' assign the reference to the local variable.
-            Dim hash As Hashtable = DirectCast(formatter.Deserialize(fsRead), Hashtable)
-            fsRead.Close()
+            Dim hash As Hashtable = Nothing
+            Try
+                hash = DirectCast(formatter.Deserialize(fsRead), Hashtable)
+            Finally
+                fsRead.Close()
 
-            sToStore.Close()
+                sToStore.Close()
+            End Try
 
             If Not hash Is Nothing Then
                 Dim obj As New DBCopySettings
