@@ -17,6 +17,7 @@ Public Class TPPeClubhouse
 
     Private m_objMenuRoot As MenuItem
     Private m_objMenuImport As MenuItem
+    Private m_objMenuSeparator As MenuItem
 
     Private Const mc_szMenuText As String = "Import Players from eClubhouse Event (Tournament)"
 
@@ -45,8 +46,10 @@ Public Class TPPeClubhouse
         'remove form from main menu start
         RemoveHandler m_objMenuImport.Click, AddressOf MenuItemImport_Click
 
-        m_objHost.MainMenu.Remove(m_objMenuRoot)
-        If Not m_objMenuRoot Is Nothing Then m_objMenuRoot.Dispose()
+        coll.Remove(m_objMenuSeparator)
+        coll.Remove(m_objMenuImport)
+        m_objMenuSeparator.Dispose()
+        m_objMenuImport.Dispose()
         m_objMenuRoot = Nothing
 
         'release reference to host
@@ -82,6 +85,7 @@ Public Class TPPeClubhouse
 
         'add a "-" item after the Import Players menu item
         Dim myMenuItem As MenuItem = New Windows.Forms.MenuItem("-")
+        m_objMenuSeparator = myMenuItem
         m_objMenuRoot.MenuItems.Add(nIndex + 1, myMenuItem)
 
         'Event handlers
