@@ -111,7 +111,7 @@ Public Class CeClubhouseSettings
       ElseIf fi.FieldType Is GetType(Decimal) Then
         decValue = Convert.ToDecimal(objValue)
       Else
-        If Not objValue Is Nothing Then
+        If Not objValue Is Nothing AndAlso (Remember OrElse fi.Name <> "Password") Then
           szValue = objValue.ToString
         End If
       End If
