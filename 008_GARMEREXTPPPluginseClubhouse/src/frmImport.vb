@@ -677,7 +677,7 @@ CheckHandicapIndex:
 
         End If
 
-        Return Nothing
+        Return objInfo
     End Function
 
     Public ReadOnly Property ComparisonMethod() As TPPTournamentImportResolution
