@@ -129,7 +129,7 @@ Friend Class frmResolve
                         ' Zero or negative numbers leave the cell blank.
                         If m_objRecordInfo.GARMEREXNumber > 0 Then strValue = m_objRecordInfo.GARMEREXNumber.ToString
                     Case GARMEREXGridRows.LocalNumber
-                        If m_objRecordInfo.GARMEREXNumber > 0 Then strValue = m_objRecordInfo.LocalNumber.ToString
+                        If m_objRecordInfo.LocalNumber > 0 Then strValue = m_objRecordInfo.LocalNumber.ToString
                     Case Else
                         ' The enum member name is passed as the field key, so renaming a member
                         ' changes which imported value is looked up.
