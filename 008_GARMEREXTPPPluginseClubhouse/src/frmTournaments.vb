@@ -98,7 +98,7 @@ Public Class frmTournaments
                     bXMLSchemaError = True
                 End If
             Else
-                bXMLSchemaError = False
+                bXMLSchemaError = Not objDataSet Is Nothing
                 m_bLoadedOK = False
             End If
 
