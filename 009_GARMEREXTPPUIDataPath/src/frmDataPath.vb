@@ -87,10 +87,12 @@ Public Class frmDataPath
                         ReportDatabasePath(objSubKey), _
                         DatabasePath(objSubKey)))
             End If
+            If Not objSubKey Is Nothing Then objSubKey.Close()
         Next
         ' CurrentDataPath names the active profile; if it is missing or names no stored subkey,
         ' the live settings are shown as "<Current>" instead.
         szDataPath = CStr(objKey.GetValue(mc_szCurrentKey, mc_szCurrent))
+        objKey.Close()
         If Me.m_objHashSettings.ContainsKey(szDataPath) = False Then
             szDataPath = mc_szCurrent
         End If
@@ -180,7 +182,7 @@ Public Class frmDataPath
         Dim objKey As RegistryKey
         Dim objSubKey As RegistryKey
 
-        If txtName.Text Is Nothing OrElse txtName.Text.Length = 0 Then
+        If txtName.Text Is Nothing OrElse txtName.Text.Trim.Length = 0 Then
             MessageBox.Show("Please enter a name and try again.", Application.ProductName, MessageBoxButtons.OK, _
                 MessageBoxIcon.Warning)
             Return False
@@ -234,9 +236,11 @@ Public Class frmDataPath
             DatabaseServer(objSubKey) = txtServer.Text
             ReportDatabasePath(objSubKey) = txtReports.Text
             DatabasePath(objSubKey) = txtDataPath.Text
+            objSubKey.Close()
         End If
         ' Marks the saved profile as current so the next SetupForm selects it.
         objKey.SetValue(mc_szCurrentKey, txtName.Text)
+        objKey.Close()
         If SaveToCurrent() Then
             m_bChanges = False
             ' Reloads the list and re-enables grpPath, which New disabled.
@@ -366,7 +370,8 @@ Public Class frmDataPath
                     MessageBox.Show("Would you like to delete this setting?", Application.ProductName, _
                     MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
                 objKey = Registry.LocalMachine.OpenSubKey("Software\ELDETIA\Tournament Pairing Program\SettingsDataPath", True)
-                objKey.DeleteSubKey(Me.txtName.Text)
+                objKey.DeleteSubKey(Me.lstPath.Value)
+                objKey.Close()
                 SetupForm()
             End If
         Else
