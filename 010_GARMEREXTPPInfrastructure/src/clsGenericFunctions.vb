@@ -82,10 +82,15 @@ Public Class TPPDatabase
             objConnection.ConnectionString = GetConnectionString()
             objConnection.Open()
         Catch ex As SqlException
-            If HandleSQLException(ex) = True Then
-                objConnection.ConnectionString = GetConnectionString()
-                objConnection.Open()
-            End If
+            Try
+                If HandleSQLException(ex) = True Then
+                    objConnection.ConnectionString = GetConnectionString()
+                    objConnection.Open()
+                End If
+            Catch
+                objConnection.Dispose()
+                Throw
+            End Try
         End Try
 
         Return objConnection
@@ -304,14 +309,14 @@ Public Class TPPGenericFunctions
 
     ''' <summary>
     ''' A key passed in is returned unchanged. Otherwise the HKLM settings key is opened, and
-    ''' created if it is missing.
+    ''' created if it is missing and a writeable key is requested.
     ''' </summary>
     Private Shared Function GetSettingsKey(ByVal reg As RegistryKey, ByVal bWriteable As Boolean) As RegistryKey
         If reg Is Nothing Then
             reg = Registry.LocalMachine.OpenSubKey(SettingsKey, bWriteable)
         End If
 
-        If reg Is Nothing Then
+        If reg Is Nothing AndAlso bWriteable = True Then
             reg = Registry.LocalMachine.CreateSubKey(SettingsKey)
         End If
 
@@ -339,6 +344,9 @@ Public Class TPPGenericFunctions
             bCloseAfterReading = reg Is Nothing
 
             reg = GetSettingsKey(reg, False)
+            If reg Is Nothing Then
+                Return objDefault
+            End If
 
             objValue = reg.GetValue(szKey, objDefault)
             If bCloseAfterReading = True Then
