@@ -32,6 +32,7 @@ Partial Friend Class frmOpenConnectionDialog
 		Dim objConnection As SqlConnection
 
 		System.Windows.Forms.Application.DoEvents()
+		If m_objTimer Is Nothing Then Exit Sub
 
 		Try
 			' Stopped during each attempt so that DoEvents cannot run another tick while this one
@@ -41,6 +42,7 @@ Partial Friend Class frmOpenConnectionDialog
 
 
 			System.Windows.Forms.Application.DoEvents()
+			If m_objTimer Is Nothing Then Exit Sub
 
 			objConnection = New SqlConnection
 
@@ -57,7 +59,7 @@ Partial Friend Class frmOpenConnectionDialog
 
 		Catch ex As Exception
 			' A failed attempt restarts the timer for the next try.
-			m_objTimer.Enabled = True
+			If m_objTimer IsNot Nothing Then m_objTimer.Enabled = True
 		Finally
 			If objConnection Is Nothing = False Then
 				If objConnection.State = ConnectionState.Open Then
