@@ -98,7 +98,7 @@ Public Class GARMEREXTextboxNumeric
     Case Not m_bNegative And m_bDecimal
 
       szPasses = New String() {m_objNFI.NumberDecimalSeparator, ""}
-      nsStyle = NumberStyles.Float
+      nsStyle = NumberStyles.Float And Not NumberStyles.AllowLeadingSign
 
     Case Not m_bNegative And Not m_bDecimal
 
@@ -460,8 +460,11 @@ Public Class GARMEREXProgressPanel
       End With
 
       objGraphics.DrawString(szText, Me.Parent.Font, objBrush, objBoundsF, m_objStringFormat)
+      m_objStringFormat.Dispose()
 
     End If
+
+    objBrush.Dispose()
 
     ' DoEvents runs queued messages before returning, so other event handlers can run in the
     ' middle of a caller's work.
