@@ -304,6 +304,8 @@ Partial Public Class GARMEREXColorComboBox
 
             fntBuffer = New Font(e.Font, FontStyle.Bold)
             e.Graphics.DrawString(citm.Text, fntBuffer, brushForeColor, e.Bounds.Left, e.Bounds.Top + 2)
+            fntBuffer.Dispose()
+            brushForeColor.Dispose()
 
             Return
 
@@ -318,6 +320,9 @@ Partial Public Class GARMEREXColorComboBox
         brushColor = New SolidBrush(colorDraw)
         e.Graphics.FillRectangle(brushColor, rectColor)
         e.Graphics.DrawString(citm.Text, fnt, brushForeColor, nTextLeft, rectColor.Top)
+        brushColor.Dispose()
+        fnt.Dispose()
+        brushForeColor.Dispose()
     End Sub
 
     Protected Overrides Sub ResizeDropDownWidth()
@@ -336,6 +341,7 @@ Partial Public Class GARMEREXColorComboBox
                     nNewWidth = CInt(sizeItem.Width)
                 End If
             Next
+            gCombo.Dispose()
             ' Adds 40 px to leave room for the swatch drawn before each text.
             nNewWidth = nNewWidth + 40
             If nNewWidth > Me.Width Then
