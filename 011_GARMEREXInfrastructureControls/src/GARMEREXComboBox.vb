@@ -92,12 +92,16 @@ Partial Public Class GARMEREXComboBox
             objItem = MyBase.Items.Item(Index)
             If TypeOf (objItem) Is CItem Then
                 MyBase.BeginUpdate()
+                Dim bSelected As Boolean = (MyBase.SelectedIndex = Index)
                 itm = objItem
                 itm.Text = NewText
                 ' The item is removed and reinserted at the same index so the list shows the new
                 ' text. The list keeps the text it was given when the item was added.
                 MyBase.Items.RemoveAt(Index)
                 MyBase.Items.Insert(Index, itm)
+                If bSelected Then
+                    MyBase.SelectedIndex = Index
+                End If
                 MyBase.EndUpdate()
             End If
         End If
@@ -351,7 +355,7 @@ Partial Public Class GARMEREXComboBox
                 Else
                     objDataSource = Me.DataSource
                 End If
-                If (objDataSource Is GetType(CItems)) Or (Not Me.DataSource Is Nothing) Then
+                If TypeOf objDataSource Is CItems Then
 
                     cbo = objDataSource
                     For Each citm In cbo
@@ -424,6 +428,7 @@ Partial Public Class GARMEREXComboBox
                 nNewWidth = CInt(sizeItem.Width)
             End If
         Next
+        gCombo.Dispose()
         If nNewWidth > Me.Width Then
             'if item width is longer than combobox width, resize dropdown width
             Me.DropDownWidth = nNewWidth
