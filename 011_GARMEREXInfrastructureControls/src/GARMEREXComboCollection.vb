@@ -136,7 +136,10 @@ Public Class GARMEREXComboCollection
         Do While Controls.Count > m_nCount
             ' Extra rows are removed from the end, so the first m_nCount rows keep their
             ' selections and handlers.
+            cboTemp = CType(Controls(m_nCount), GARMEREXComboBox)
+            RemoveHandler cboTemp.SelectedIndexChanged, AddressOf Me.GarmerexComboBox_SelectedIndexChanged
             Controls.RemoveAt(m_nCount)
+            cboTemp.Dispose()
         Loop
         ' Now, let's modify or add any other blighters
         For nCount = 1 To m_nCount
