@@ -69,6 +69,7 @@ Public Class GARMEREXOptionGroup
         m_bDrawing = True
         SuspendLayout()
         ' Dispose of all the checkboxes for now - we'll redo them
+        DisposeButtons()
         Controls.Clear()
 
 
@@ -135,6 +136,13 @@ Public Class GARMEREXOptionGroup
 
         ResumeLayout(True)
         m_bDrawing = False
+    End Sub
+
+    Private Sub DisposeButtons()
+        Dim i As Integer
+        For i = Controls.Count - 1 To 0 Step -1
+            Controls(i).Dispose()
+        Next i
     End Sub
 
 #End Region
@@ -285,6 +293,7 @@ Public Class GARMEREXOptionGroup
     ''' </summary>
     Private Sub m_optItems_OnDeleteAll() Handles m_optItems.OnAddRange, m_optItems.OnDeleteAll
         ' Clear the items collection
+        DisposeButtons()
         Controls.Clear()
         DrawControl()
     End Sub
