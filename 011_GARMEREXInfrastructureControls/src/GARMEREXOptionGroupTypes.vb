@@ -45,8 +45,8 @@ Friend Class CItemConverter
             ' The type array must match the New(String, String) signature, or GetConstructor
             ' returns Nothing.
             ci = GetType(CItem).GetConstructor(New Type() {GetType(String), GetType(String)})
-            ' A Key or Text left as Nothing, as after New(), makes ToString throw here.
-            args = New Object() {obj.Key.ToString, obj.Text.ToString}
+            ' A Key or Text left as Nothing, as after New(), is passed on as Nothing.
+            args = New Object() {obj.Key, obj.Text}
             Return New InstanceDescriptor(ci, args)
         End If
 
@@ -96,11 +96,9 @@ End Class
             Return Me.m_szKey
         End Get
         Set(ByVal value As String)
-            MsgBox(Me.m_optRadio Is Nothing)
             Me.m_szKey = value
             ' The button's Tag mirrors the key.
             If Not Me.m_optRadio Is Nothing Then Me.m_optRadio.Tag = value
-            If Not Me.m_optRadio Is Nothing Then MsgBox(Me.m_optRadio.Tag.ToString)
         End Set
     End Property
 
