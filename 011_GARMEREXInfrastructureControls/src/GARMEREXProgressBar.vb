@@ -42,6 +42,8 @@ Public Class GARMEREXProgressBar
   ''' </summary>
   Private Sub DrawScreen(Optional ByVal objGraphics As Graphics = Nothing)
 
+    Dim bOwnGraphics As Boolean = (objGraphics Is Nothing)
+
     If objGraphics Is Nothing Then
 
       objGraphics = Me.CreateGraphics()
@@ -112,6 +114,7 @@ Public Class GARMEREXProgressBar
       ' Width 480 and LabelWidth 100 leave 380 pixels; at 25% the bar fills 95 of them.
       nDemarc = CInt(m_nValue * nDemarc / 100)
 
+      objBrush.Dispose()
       objBrush = New SolidBrush(m_objBarBackColor)
       objGraphics.FillRectangle(objBrush, nLeft, 0, nDemarc, Me.Height)
 
@@ -130,6 +133,7 @@ Public Class GARMEREXProgressBar
 
         End If
 
+        m_objStringFormat.Dispose()
         m_objStringFormat = New StringFormat()
 
         szText = Me.m_nValue & "%"
@@ -175,6 +179,15 @@ Public Class GARMEREXProgressBar
         objGraphics.DrawString(szText, Me.Font, objBrush, objBoundsF, m_objStringFormat)
 
       End If
+
+    End If
+
+    objBrush.Dispose()
+    m_objStringFormat.Dispose()
+
+    If bOwnGraphics Then
+
+      objGraphics.Dispose()
 
     End If
 
