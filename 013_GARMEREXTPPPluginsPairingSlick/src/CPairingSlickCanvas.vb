@@ -253,8 +253,8 @@ Public Class CPairingSlickCanvas
 
         objTPP.SetProgressBar("Building Report", 0)
 
-        ' bSameCourse feeds the bMultipleCourse parameter of SlickReportPairings. The club
-        ' lookup in SlickProduceHeader therefore runs only when both course numbers are equal.
+        ' Not bSameCourse feeds the bMultipleCourse parameter of SlickReportPairings. The club
+        ' lookup in SlickProduceHeader therefore runs only when the course numbers differ.
         Dim bSameRound As Boolean = (nRound1 = nRound2)
         Dim bSameCourse As Boolean = (nCourse1 = nCourse2)
 
@@ -273,7 +273,7 @@ Public Class CPairingSlickCanvas
         SlickReportPairings(objLogo1, objLogo2, rpt, objResults, nName, nDisplay, nNumber, _
                             bSameRound, _
                             szHeader1, szHeader2, szHeader3, szHeader4, szHeader5, szHeader6, szHeader7, szHeader8, _
-                            bSameCourse, bMarkAmateur)
+                            Not bSameCourse, bMarkAmateur)
         objTPP.SetProgressBar("Building Report", 75)
 
         'ALPHA
@@ -1124,7 +1124,7 @@ Public Class CPairingSlickCanvas
         Dim nIncr As Integer
         Dim szLastLetter As String
 
-        ' The listing always draws on the first page. Its four columns at x = 360, 2280, 4200
+        ' The listing starts on the first page. Its four columns at x = 360, 2280, 4200
         ' and 6120 are each 360 + 1560 = 1920 wide and end at 8040, where the pairing column
         ' that SlickReportPairings312 puts on page 0 starts.
         Dim objPage As DataDynamics.ActiveReports.Document.Page = rpt.Document.Pages.Item(0)
@@ -1158,10 +1158,24 @@ Public Class CPairingSlickCanvas
             nH += nIncr
 
             'check for end of page
-            If nH + mc_nPairingHeight > mc_nAlphaEnd Then
-                ' A column ends once y plus 225 would pass 14760. The next column starts 1920
-                ' twips to the right, back at y = 900. No new page is made.
+            If nH + mc_nPairing312Height > mc_nAlphaEnd312 Then
+                ' A column ends once y plus 210 would pass 15480. The next column starts 1920
+                ' twips to the right, back at y = 900. After the fourth column the listing
+                ' continues on a new page.
                 nNumCols += 1
+                If nNumCols >= mc_nAlpha312Cols Then
+                    nNumCols = 0
+                    objPage = New DataDynamics.ActiveReports.Document.Page
+                    rpt.Document.Pages.Add(objPage)
+                    With objPage
+                        .Margins.Left = TwipsToInches(mc_nMargin312Left)
+                        .Margins.Right = TwipsToInches(mc_nMargin312Right)
+                        .Margins.Bottom = TwipsToInches(mc_nMargin312Bottom)
+                        .Margins.Top = TwipsToInches(mc_nMargin312Top)
+                        .Width = TwipsToInches(mc_nPageWidth312) + .Margins.Left + .Margins.Right
+                    End With
+                    SetFont(objPage, 6, False, False, False)
+                End If
                 nV = System.Convert.ToInt32(360 + (nNumCols * 1920.0))
                 nH = 900
             End If
