@@ -314,9 +314,9 @@ Partial Public Class frmPairingSlick
         Select Case cboFirst156Round.Items.Count
             Case Is >= 2
                 cboFirst156Round.SelectedIndex = 0
-                cboSecond156Round.SelectedIndex = 1
-                cboFirst312Round.SelectedIndex = 0
-                cboSecond312Round.SelectedIndex = 1
+                If cboSecond156Round.Items.Count > 1 Then cboSecond156Round.SelectedIndex = 1
+                If cboFirst312Round.Items.Count > 0 Then cboFirst312Round.SelectedIndex = 0
+                If cboSecond312Round.Items.Count > 1 Then cboSecond312Round.SelectedIndex = 1
         End Select
 
         txtLine1.Text = mc_szFreeTextLine1
