@@ -91,7 +91,7 @@ Partial Public Class GARMEREXFixedLengthSelector
             ' Create a brush
             Dim objBrushText As New System.Drawing.SolidBrush(Me.grd.Styles.Fixed.ForeColor)
             Dim objPen As New System.Drawing.Pen(Me.grd.Styles.Fixed.ForeColor)
-            Dim sStartBottom As Single
+            Dim sStartBottom As Single = (e.Bounds.Bottom - mc_nRulerBuffer)
 
             ' With nothing loaded, m_nMaxSize is 0 and no ticks are drawn.
             For nChar As Integer = 1 To (Me.m_nMaxSize) Step 1
@@ -117,6 +117,8 @@ Partial Public Class GARMEREXFixedLengthSelector
 
             ' Draw a line from the left to the right of the bottom row
             e.Graphics.DrawLine(objPen, e.Bounds.Left, sStartBottom, e.Bounds.Right, sStartBottom)
+            objPen.Dispose()
+            objBrushText.Dispose()
         End If
 
         ' We draw the symbol separately, because we want to keep these colors all the time
@@ -152,6 +154,10 @@ Partial Public Class GARMEREXFixedLengthSelector
                 End If
             Next
         End With
+
+        objBrushSymbol.Dispose()
+        objPenSymbol.Dispose()
+        objStringFormat.Dispose()
 
         ' Prevent the generic function from being called
         e.Handled = True
@@ -241,6 +247,7 @@ Partial Public Class GARMEREXFixedLengthSelector
         ' The padding that MeasureString adds to a single character (11 - 6 = 5 in the example
         ' above).
         Me.m_sCharBuffer = sSingleWidth - Me.m_sCharWidth
+        gfxComputePrintMargins.Dispose()
 
         ' Resize all the fixed rows based on the font
         With Me.grd
