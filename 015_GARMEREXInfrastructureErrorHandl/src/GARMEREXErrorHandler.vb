@@ -65,8 +65,9 @@ Public Class GARMEREXErrorHandler
             Exit Sub
         End If
 
+        Dim fsExceptionLog As FileStream = Nothing
         Try
-            Dim fsExceptionLog As FileStream = New FileStream(m_szLogFile, FileMode.OpenOrCreate)
+            fsExceptionLog = New FileStream(m_szLogFile, FileMode.OpenOrCreate)
             ' An empty file gets the root element written around its first record.
             Dim bLogFileIsNew As Boolean = (fsExceptionLog.Length = 0)
             If Not bLogFileIsNew Then
@@ -103,6 +104,10 @@ Public Class GARMEREXErrorHandler
 
         Catch
             ' do nothing :(
+        Finally
+            If Not fsExceptionLog Is Nothing Then
+                fsExceptionLog.Close()
+            End If
         End Try
     End Sub
 #End Region
