@@ -213,6 +213,10 @@ Partial Friend Class frmGARMEREXErrorHandler
         rf = New RectangleF(nLeft + 75, nLineHeight, ev.MarginBounds.Right - nLeft - 75, ev.MarginBounds.Bottom - nLineHeight)
         ev.Graphics.DrawString(Me.txtDetails.Text, fntText, fbrText, rf, sfText)
 
+        fntText.Dispose()
+        fntTitle.Dispose()
+        sfText.Dispose()
+
         ev.HasMorePages = False
 
     End Sub
@@ -230,12 +234,12 @@ Partial Friend Class frmGARMEREXErrorHandler
             .Append("mailto:?")
             .Append("subject=")
             .Append("System Error: ")
-            .Append(Me.lblApplication.Text)
+            .Append(Me.lblApplication.Text.Replace("%", "%25").Replace("&", "%26").Replace("#", "%23").Replace("?", "%3F"))
 
             .Append("&body=")
             ' Line feeds are replaced before carriage returns, so each CRLF becomes "%0D%0A"
             ' and the line breaks survive in the mailto body.
-            .Append(strText.Replace(ControlChars.Lf, "%0A").Replace(ControlChars.Cr, "%0D"))
+            .Append(strText.Replace("%", "%25").Replace("&", "%26").Replace("#", "%23").Replace("?", "%3F").Replace(ControlChars.Lf, "%0A").Replace(ControlChars.Cr, "%0D"))
 
             Process.Start(.ToString)
 
