@@ -24,7 +24,9 @@ Public Class TPPFlightJunior
     Public Function Close() As Boolean Implements ITPPPlugIn.Close
 
         ' Removes the item from the same root it was added to in Initialize.
-        m_objMenuRoot.MenuItems.Remove(m_objMenuItem)
+        If Not m_objMenuRoot Is Nothing Then
+            m_objMenuRoot.MenuItems.Remove(m_objMenuItem)
+        End If
         m_objMenuItem = Nothing
         m_objHost = Nothing
         Return True
