@@ -213,6 +213,16 @@ Public Class frmFlightJunior
                 End If
                 .Add(szName)
             Next
+            If bOK Then
+                For i As Integer = 1 To fgaWomen.FlightCount
+                    szName = fgaWomen.NameValue(i).ToUpper
+                    If .Contains(szName) Then
+                        bOK = False
+                        Exit For
+                    End If
+                    .Add(szName)
+                Next
+            End If
         End With
         If Not bOK Then
             MessageBox.Show("One or more flights entered have the same name.  Please enter unique flight names and try again.", m_objTPP.Host.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
