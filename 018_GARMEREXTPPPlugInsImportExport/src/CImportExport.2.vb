@@ -762,6 +762,7 @@ Public Class CImportExport
         Dim dtTempDate As Date
         Dim nLength As Integer
         Dim nReturnType As ReturnTypes
+        Dim bFirstField As Boolean = True
 
 
         For Each ciCurrent As ExportData In objData
@@ -816,16 +817,17 @@ Public Class CImportExport
             Select Case nFormat
                 Case FormatTypes.CommaDelimited, FormatTypes.TabDelimited
                     If nFormat = FormatTypes.CommaDelimited Then
-                        ' A separator is added only once the buffer holds something, so the
+                        ' A separator is added before every field except the first, so the
                         ' line has no leading separator.
-                        If sbBuffer.Length > 0 Then
+                        If Not bFirstField Then
                             sbBuffer.Append(","c)
                         End If
                     Else
-                        If sbBuffer.Length > 0 Then
+                        If Not bFirstField Then
                             sbBuffer.Append(vbTab)
                         End If
                     End If
+                    bFirstField = False
 
                     Select Case nReturnType
                         Case ReturnTypes.NumericValue, ReturnTypes.DateValue
