@@ -183,6 +183,7 @@ Friend Structure ImportLine
                     ' at 0, 10 and 15.
                     Do While nField < m_objFields.Count AndAlso nStart <= szRecord.Length
                         objInfo = m_objFields.Item(nField)
+                        If nStart + objInfo.Size > szRecord.Length Then Exit Do
                         szValue = szRecord.Substring(nStart, objInfo.Size)
                         szAry(nField) = szValue
                         nField = nField + 1
