@@ -125,7 +125,11 @@ Public Class TPPPlayerImportExport
         m_objMenuSep = New System.Windows.Forms.MenuItem("-")
         ' The separator is inserted last at that position, which gives the order separator,
         ' Import, Export.
-        m_objMenuRoot.MenuItems.Add(menuRootMaster.Index + 1, m_objMenuSep)
+        If m_objMenuRoot.MenuItems.Count > menuRootMaster.Index + 1 Then
+            m_objMenuRoot.MenuItems.Add(menuRootMaster.Index + 1, m_objMenuSep)
+        Else
+            m_objMenuRoot.MenuItems.Add(m_objMenuSep)
+        End If
 
         '---- Master Menu
         Dim objPlayerCleanup As MenuItem
