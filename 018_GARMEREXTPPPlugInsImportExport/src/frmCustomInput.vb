@@ -451,8 +451,10 @@ Public Class frmCustomInput
                                 nErrors += 1
                                 objRow.Style = m_objCellStyleError
                                 nRowIndex += 1
-                            Case ImportLine.ImportLineStatus.ResolutionNeeded
-
+                            Case ImportLine.ImportLineStatus.ResolutionNeeded, ImportLine.ImportLineStatus.Skip, ImportLine.ImportLineStatus.Abort
+                                nErrors += 1
+                                objRow.Style = m_objCellStyleError
+                                nRowIndex += 1
                         End Select
                     Else
                         ' Rows never edited are dropped as well.
@@ -650,7 +652,7 @@ Public Class frmCustomInput
     End Sub
 
     Private Sub grdinput_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles grdinput.KeyPress
-        If Me.grdInput.Cols(Me.grdInput.Col).GetType Is GetType(DateTime) Then
+        If Me.grdInput.Cols(Me.grdInput.Col).DataType Is GetType(DateTime) Then
             m_objEditor.SetPendingKey(e.KeyChar)
         End If
     End Sub
