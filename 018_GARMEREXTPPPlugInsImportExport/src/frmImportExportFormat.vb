@@ -210,7 +210,7 @@ Public Class frmImportExportFormat
         Dim szFreeText As String
         ' A stored row with an empty or null FieldName is a free text row.
         If szFieldName Is Nothing OrElse szFieldName.Length = 0 Then
-            szFieldName = "<Free Text>"
+            szFieldName = Nothing
             szFreeText = dr("FreeText").ToString
         Else
             szFreeText = Nothing
@@ -375,6 +375,7 @@ Public Class frmImportExportFormat
             With grdFormat
                 If .Rows.Count = .Rows.Fixed Then
                     MessageBox.Show("Please enter at least one field and try again.", m_objTPP.Host.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    SetWaitCursor(False)
                     Return False
                 End If
 
@@ -506,8 +507,8 @@ Public Class frmImportExportFormat
                 'only allow editing on free text fields
                 e.Cancel = Not IsFreeTextField(e.Row)
             Case GARMEREXGridColumns.ColumnSize
-                ' A Size cell that is empty or 0 cannot be edited.
-                e.Cancel = GetFieldColumnSize(e.Row) = 0
+                ' A Size cell stays editable even when it is empty or 0, so a size can be entered.
+                e.Cancel = False
         End Select
 
     End Sub
