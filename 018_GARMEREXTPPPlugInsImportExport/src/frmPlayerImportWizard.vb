@@ -301,14 +301,14 @@ Public Class frmPlayerImportWizard
             Next
         End With
 
-        ' When editing an existing format, its original entry is removed first so a rename leaves
-        ' no copy under the old name.
-        If Not m_szNameInitial Is Nothing Then
+        Save = m_objIE.SaveFormat(szName, ds)
+
+        ' When editing an existing format, its original entry is removed once the new one is
+        ' saved, so a rename leaves no copy under the old name.
+        If Save AndAlso Not m_szNameInitial Is Nothing AndAlso String.Compare(szName, m_szNameInitial, True) <> 0 Then
             'if renaming delete the original
             m_objIE.Remove(m_szNameInitial)
         End If
-
-        Save = m_objIE.SaveFormat(szName, ds)
 
         SetWaitCursor(False)
 
