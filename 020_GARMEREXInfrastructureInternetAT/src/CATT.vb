@@ -61,6 +61,7 @@ Friend Class CATT : Implements IDisposable
     Private m_nStatus As Integer
     Private m_bStarted As Boolean
     Private m_bPhoneBook As Boolean
+    Private ReadOnly m_objPhoneBookLock As New Object
     Private m_objStatus As TeldaDexStatusChanges
     Private m_nLibraryPointer As Integer
     Friend Const RegistryATTKey As String = "Software\ELDETIA\GARMEREX Communications"
@@ -181,6 +182,9 @@ Friend Class CATT : Implements IDisposable
             FreeLibrary(m_nLibraryPointer)
         End If
         m_nLibraryPointer = 0
+        If (m_objTimerAsync IsNot Nothing) Then
+            m_objTimerAsync.Dispose()
+        End If
         m_objTimerAsync = Nothing
     End Sub
     Public Sub GetPhoneList()
@@ -608,8 +612,14 @@ Friend Class CATT : Implements IDisposable
     Private Sub m_objTimerAsync_Elapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles m_objTimerAsync.Elapsed
         ' m_bPhoneBook is set once a download starts, and this class never clears it. After that,
         ' the timer only raises StatusChanged.
-        If (Not m_bPhoneBook) Then
-            GetNewPhoneList()
+        If (Not m_bPhoneBook) AndAlso Threading.Monitor.TryEnter(m_objPhoneBookLock) Then
+            Try
+                If (Not m_bPhoneBook) Then
+                    GetNewPhoneList()
+                End If
+            Finally
+                Threading.Monitor.Exit(m_objPhoneBookLock)
+            End Try
         End If
 
         RaiseEvent StatusChanged(Me, m_objStatus)
@@ -617,7 +627,7 @@ Friend Class CATT : Implements IDisposable
 
     Friend Sub GetNewPhoneList()
         Dim nItemCount As Integer
-        Dim nFileIndex As Integer
+        Dim nFileIndex As Integer = -1
         Dim nIndex As Integer
         Dim nResult As Integer
         Dim edInfo2 As CATT.API5_File
@@ -632,8 +642,7 @@ Friend Class CATT : Implements IDisposable
                 'Get information about the file
                 nResult = GetFileData(nIndex, edInfo2)
                 ' The match is case-insensitive and takes the first file whose name contains the
-                ' phone list name. If none matches, nFileIndex stays 0 and edInfo2 holds the last
-                ' file read.
+                ' phone list name. If none matches, nFileIndex stays -1 and no download starts.
                 If (compareinfo.IndexOf(edInfo2.FileName, mc_szPhoneList, CompareOptions.IgnoreCase) >= 0) Then
                     nFileIndex = nIndex
                     Exit For
@@ -642,7 +651,7 @@ Friend Class CATT : Implements IDisposable
 
             ' Fewer than 7 days left before expiry starts a download. For example, 6 days triggers
             ' it and 7 does not.
-            If (edInfo2.DaysLeft < 7) Then
+            If (nFileIndex >= 0 AndAlso edInfo2.DaysLeft < 7) Then
                 m_bPhoneBook = True
                 'Set the update status delegate
                 nResult = UpdateStatus(m_delUpdate)
@@ -731,7 +740,7 @@ Friend Class CATT : Implements IDisposable
 
     Private Declare Function LoadLibrary Lib "kernel32" Alias "LoadLibraryA" (ByVal lpLibFileName As String) As Integer
 
-    Private Declare Function FreeLibrary Lib "kernel32" (ByVal hLibModule As Long) As Long
+    Private Declare Function FreeLibrary Lib "kernel32" (ByVal hLibModule As Integer) As Integer
 
     Private Sub GetLoginInfo(ByRef szAccount As String, ByRef szUser As String, ByRef szPassword As String, ByRef szIP As String, ByRef szPort As String)
         Dim nChar As Integer
@@ -807,7 +816,7 @@ Friend Class CATT : Implements IDisposable
             m_szInstallPath = Convert.ToString(key.GetValue(mc_szRegistryATTValue, Nothing))
         End If
 
-        If m_szInstallPath Is Nothing Then
+        If String.IsNullOrEmpty(m_szInstallPath) Then
             m_szInstallPath = System.IO.Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly.Location)
         End If
 
