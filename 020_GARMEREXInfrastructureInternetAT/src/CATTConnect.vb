@@ -208,6 +208,10 @@ Public Class CATTConnect
         End If
         '***** Destroy ATT object
         [m_objATT] = Nothing
+        '***** Release the registry key opened in the constructor
+        If m_objRegKey IsNot Nothing Then
+            m_objRegKey.Close()
+        End If
     End Sub
     '***** Initialize the object
     Public Sub New()
@@ -261,6 +265,10 @@ Public Class CATTConnect
         ' Nothing converts to False for this Boolean function.
         If PhoneNumber Is Nothing AndAlso SetupPhoneNumbers() = False Then
             Return Nothing
+        End If
+        '***** Use the number the user just selected
+        If PhoneNumber Is Nothing Then
+            PhoneNumber = [Number]
         End If
 
         '***** Create the number to dial
