@@ -312,6 +312,8 @@ Public Class frmDial
         If bDial Then
             Me.cmdOK.Text = "Cancel"
             Me.lblStatus.Text = "Initializing..."
+        ElseIf Me.m_bSettingsOnly Then
+            Me.cmdOK.Text = "OK"
         Else
             Me.cmdOK.Text = "Connect"
         End If
@@ -371,7 +373,9 @@ Public Class frmDial
         'This is important that the dial automatically is executed after the form loads and not
         'during the load process.  The lblStatus is used to indicate the current pocess
         'status and setting it while the form is still loading an unexpected instance is shown.
-        If Me.m_bDialAutomatically Then
+        'm_bDialAuto is cleared so the automatic dial starts only once.
+        If Me.m_bDialAutomatically AndAlso Me.m_bDialAuto Then
+            Me.m_bDialAuto = False
             Me.DialConnection()
         End If
     End Sub
