@@ -50,6 +50,7 @@ Public Class frmSelectNumber
         m_objATT = objATT
         m_szNumber = szNumber
         m_pbPhone = m_objATT.PhoneList
+        If m_pbPhone Is Nothing Then m_pbPhone = New GHINATTPhoneNumber() {}
 
         SetupGrid()
 
