@@ -357,6 +357,7 @@ Public Class GARMEREXEnumConverter : Inherits EnumConverter
     Dim Attr() As ComponentModel.DescriptionAttribute
 
     Dim fi As FieldInfo = value.GetType().GetField(value.ToString())
+    If fi Is Nothing Then Return value.ToString()
     Attr = CType(fi.GetCustomAttributes(GetType(DescriptionAttribute), False), DescriptionAttribute())
 
     If Attr.Length > 0 Then
