@@ -309,6 +309,7 @@ Public MustInherit Class GARMEREXCollection
         Dim Idx2 As Integer
         ' Snapshot of the pre-sort order, used to carry each key to its item's new position.
         Dim objSave As Array = MyBase.InnerList.ToArray(System.Type.GetType("System.Object"))
+        Dim used(objSave.GetUpperBound(0)) As Boolean
         Dim listKeys As ArrayList
 
         'save keys
@@ -323,9 +324,11 @@ Public MustInherit Class GARMEREXCollection
             For uboundIdx = 0 To objSave.GetUpperBound(0)
                 ' Items are matched by reference. An item that was at position 2 and sorts to
                 ' position 0 takes the key that was at position 2.
-                If MyBase.InnerList.Item(Idx2) Is objSave.GetValue(uboundIdx) Then
+                If Not used(uboundIdx) AndAlso MyBase.InnerList.Item(Idx2) Is objSave.GetValue(uboundIdx) Then
                     'add keys to correspond to order of collection
                     m_colKey.Add(listKeys.Item(uboundIdx))
+                    used(uboundIdx) = True
+                    Exit For
                 End If
             Next
         Next
