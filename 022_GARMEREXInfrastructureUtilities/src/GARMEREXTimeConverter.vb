@@ -49,7 +49,7 @@ Public Class GARMEREXTimeConverter
 	''' </summary>
 	Public Overrides Function CanConvertTo(ByVal context As ITypeDescriptorContext, ByVal objType As Type) As Boolean
 		'-- date/times can be converted to a string. that's pretty cool.
-		If objType Is GetType(DateTime) Then Return True
+		If objType Is GetType(String) Then Return True
 		
 		Return MyBase.CanConvertTo(context, objType)
 	End Function
