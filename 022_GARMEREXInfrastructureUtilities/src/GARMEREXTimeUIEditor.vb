@@ -48,6 +48,7 @@ Public Class GARMEREXTimeUIEditor
 				' Set the object value to the current selection of
 				' the DateTimePicker.
 				value = lst.Value
+				lst.Dispose()
 
 			End If
 
