@@ -12,7 +12,6 @@ Public Class Windows
   Private Const KEYEVENTF_KEYUP As Integer = &H2
   Private Const KEYEVENTF_EXTENDEDKEY As Integer = &H1
   Private Declare Function GetKeyboardState Lib "user32" (ByVal kbArray As Byte()) As Int32
-  Private Declare Function SetKeyboardState Lib "user32" (ByVal kbArray As Byte()) As Int32
   Private Declare Sub keybd_event Lib "user32" (ByVal bVk As Byte, ByVal bScan As Byte, ByVal dwFlags As Int32, ByVal dwExtraInfo As Int32)
   Private Declare Function MapVirtualKey Lib "user32" Alias "MapVirtualKeyA" (ByVal wCode As Int32, ByVal wMapType As Int32) As Int32
 
@@ -31,36 +30,22 @@ Public Class Windows
       Return b(nKey) = 1
     End Get
     Set(ByVal Value As Boolean)
-      ' On NT the thread's keyboard state table is written directly. Elsewhere a synthesized
-      ' press and release flips the lock key.
-      If Environment.OSVersion.Platform = PlatformID.Win32NT Then
-        Dim b(255) As Byte
+      ' A synthesized press and release flips the lock key, on NT as elsewhere: writing the
+      ' thread's keyboard state table would change neither the real lock state nor its light.
+      Dim bOn As Boolean = ActivateKey(nKey)
+      Dim nVK As Integer = CInt(nKey)
 
-        GetKeyboardState(b)
-
-        If Value Then
-          b(nKey) = 1
-        Else
-          b(nKey) = 0
+      ' Each press and release pair toggles the key, so the pair is sent only when the state
+      ' must change.
+      If Value <> bOn Then
+        ' The PrintScreen enum value is not the key that gets sent; VK_SNAPSHOT is.
+        If nKey = ActivateKeyList.PrintScreen Then
+          nVK = VK_SNAPSHOT
         End If
 
-        SetKeyboardState(b)
-      Else
-        Dim bOn As Boolean = ActivateKey(nKey)
-        Dim nVK As Integer = CInt(nKey)
-
-        ' Each press and release pair toggles the key, so the pair is sent only when the state
-        ' must change.
-        If Value <> bOn Then
-          ' The PrintScreen enum value is not the key that gets sent; VK_SNAPSHOT is.
-          If nKey = ActivateKeyList.PrintScreen Then
-            nVK = VK_SNAPSHOT
-          End If
-
-          ' MapVirtualKey with map type 0 turns the virtual key into its scan code.
-          keybd_event(Convert.ToByte(nVK), Convert.ToByte(MapVirtualKey(nVK, 0)), KEYEVENTF_EXTENDEDKEY, 0)
-          keybd_event(Convert.ToByte(nVK), Convert.ToByte(MapVirtualKey(nVK, 0)), KEYEVENTF_EXTENDEDKEY Or KEYEVENTF_KEYUP, 0)
-        End If
+        ' MapVirtualKey with map type 0 turns the virtual key into its scan code.
+        keybd_event(Convert.ToByte(nVK), Convert.ToByte(MapVirtualKey(nVK, 0)), KEYEVENTF_EXTENDEDKEY, 0)
+        keybd_event(Convert.ToByte(nVK), Convert.ToByte(MapVirtualKey(nVK, 0)), KEYEVENTF_EXTENDEDKEY Or KEYEVENTF_KEYUP, 0)
       End If
     End Set
   End Property
@@ -489,10 +474,13 @@ Public Class XML
       Dim bWasFixed As Boolean
 
       objFile = New FileStream(szFile, FileMode.Open)
-      objStream = Repair(objFile)
+      Try
+        objStream = Repair(objFile)
+      Finally
+        objFile.Close()
+      End Try
 
       bWasFixed = (objStream IsNot objFile)
-      objFile.Close()
 
       If bWasFixed AndAlso Not objStream Is Nothing Then
         Dim szNewFile As String
@@ -525,15 +513,20 @@ Public Class XML
       Dim objChars() As Char
       Dim szChar As String
       Dim objChar As Char
+      Dim nIndex As Int32
 
       objChars = szLine.ToCharArray()
+      nIndex = -1
 
       For Each objChar In objChars
+        nIndex += 1
         szChar = objChar
 
         Select Case objChar
           Case "&"c
-            szChar = "&amp;"
+            If Not IsEntityReference(szLine, nIndex) Then
+              szChar = "&amp;"
+            End If
 
           Case "<"c
             If bOpen Then
@@ -565,6 +558,10 @@ Public Class XML
     End If
   End Sub
 
+  Private Shared Function IsEntityReference(ByVal szLine As String, ByVal nIndex As Int32) As Boolean
+    Return System.Text.RegularExpressions.Regex.IsMatch(szLine.Substring(nIndex), "^&(#[0-9]+|#x[0-9A-Fa-f]+|[A-Za-z_][A-Za-z0-9_.-]*);")
+  End Function
+
   ''' <summary>
   ''' Works line by line. CDATA sections are copied unchanged, and only the text around them is
   ''' escaped. Every line, the last included, is ended by WriteLine.
@@ -587,9 +584,18 @@ Public Class XML
         XMLRepairSpecialCharactersCheck(objWriter, szLine.Substring(0, nCDATAIndex), bOpen)
         szLine = szLine.Substring(nCDATAIndex)
 
-        ' A CDATA section is expected to close on the line where it opens. The + 3 is the length
-        ' of "]]>".
+        ' A CDATA section may run over several lines, which are joined until its end is found.
+        ' The + 3 is the length of "]]>".
         Dim nEndOfCDATAIndex As Int32 = Globalization.CultureInfo.CurrentCulture.CompareInfo.IndexOf(szLine, mc_szXMLCheckerCDATAEnd)
+
+        Do While nEndOfCDATAIndex < 0 AndAlso objReader.Peek >= 0
+          szLine = szLine & Environment.NewLine & objReader.ReadLine()
+          nEndOfCDATAIndex = Globalization.CultureInfo.CurrentCulture.CompareInfo.IndexOf(szLine, mc_szXMLCheckerCDATAEnd)
+        Loop
+
+        If nEndOfCDATAIndex < 0 Then
+          nEndOfCDATAIndex = szLine.Length - 3
+        End If
 
         objWriter.Write(szLine.Substring(0, nEndOfCDATAIndex + 3))
         szLine = szLine.Substring(nEndOfCDATAIndex + 3)
