@@ -74,6 +74,7 @@ Public Class Drawing
 		graphicsObj.DrawImage(objSource, rectDest, _
 				nSourceLeft, nSourceTop, nSourceWidth, nSourceHeight, _
 				GraphicsUnit.Pixel)
+		graphicsObj.Dispose()
 		
 		Return newBmp
 		
@@ -169,6 +170,18 @@ Public Class Drawing
 					bStrikeout = False
 				End If
 				
+				If Drawing.GetFontStyle(bBold, bUnderline, bItalic, bStrikeout) = fs Then
+					If bBold Then
+						bBold = False
+					ElseIf bUnderline Then
+						bUnderline = False
+					ElseIf bItalic Then
+						bItalic = False
+					Else
+						bStrikeout = False
+					End If
+				End If
+				
 				'-- recurse
 				fnt = CreateFont(szFontFamily, sFontSize, bBold, bUnderline, bItalic, bStrikeout)
 			End If
@@ -223,6 +236,7 @@ Public Class Drawing
 				'bummer...image wasn't a bitmap. sloppy history, clean it up
 				objMStream = New MemoryStream()
 				objImage.Save(objMStream, System.Drawing.Imaging.ImageFormat.Bmp)
+				objMStream.Position = 0
 				objBmp = CType(Bitmap.FromStream(objMStream), Bitmap)
 			End If
 			
