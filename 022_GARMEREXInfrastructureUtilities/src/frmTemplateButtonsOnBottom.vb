@@ -114,7 +114,7 @@ Partial Public Class frmTemplateButtonsOnBottom
         ' With no buttons this is an empty array, and CenterButtons does nothing.
         Dim lst(ctrls.Count - 1) As System.Windows.Forms.Control
         ctrls.Values.CopyTo(lst, 0)
-        CenterButtons(Me.Width, lst)
+        CenterButtons(pnlButtons.ClientSize.Width, lst)
 
     End Sub
 
