@@ -109,6 +109,7 @@ Public Class frmRoundRobinScoring
 
     ''' <summary>
     ''' Opens the point value dialog modally, then closes and disposes it before returning.
+    ''' With automatic scoring on, OK rescores every match from its winner with the new points.
     ''' </summary>
     Private Sub ScoreBasedOnWinner()
 
@@ -120,6 +121,7 @@ Public Class frmRoundRobinScoring
         objForm.Dispose()
         'Close the Modeless Progress Dialog
         Application.DoEvents()
+        If bOK AndAlso m_objScoringInfo.ScoreAutomatic Then ScoreAllMatchesByWinner()
 
     End Sub
 
