@@ -68,10 +68,16 @@ Public Class frmScoreWinner
             Exit Sub
         End If
 
+        Dim decWinner, decLoser, decTied As Decimal
+        If Not Decimal.TryParse(txtWinner.Text, decWinner) OrElse Not Decimal.TryParse(txtLoser.Text, decLoser) OrElse Not Decimal.TryParse(txtTied.Text, decTied) Then
+            MessageBox.Show("Please enter a numeric value for each point box and try again.", m_objTPP.Host.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Exit Sub
+        End If
+
         'Set all the point values in the CScoringDefaults object and update them.  Then return from the form.
-        m_objScoring.Winner = Convert.ToDecimal(txtWinner.Text)
-        m_objScoring.Loser = Convert.ToDecimal(txtLoser.Text)
-        m_objScoring.Halved = Convert.ToDecimal(txtTied.Text)
+        m_objScoring.Winner = decWinner
+        m_objScoring.Loser = decLoser
+        m_objScoring.Halved = decTied
         m_objScoring.Update()
         DialogResult = DialogResult.OK
 
