@@ -58,7 +58,7 @@ Public Class DataTableFunctions
                 ' The new column name is the value column name followed by the heading text.
                 ' For example, Qty with heading East gives QtyEast. Columns appear in the
                 ' order their headings are first met.
-                sColName = dc.ColumnName & CStr(dr(dcColumnHeading.ColumnName))
+                sColName = dc.ColumnName & dr(dcColumnHeading.ColumnName).ToString
                 dcNew = dtPivot.Columns(sColName)
                 If dcNew Is Nothing Then
                     dcNew = New DataColumn(sColName, dc.DataType)
@@ -154,6 +154,7 @@ Public Class DataTableFunctions
 
 
             dtJoined = BuildJoinedDataTable(dtLeft, dtRight, bAppendTableToColumnNameLeft, bAppendTableToColumnNameRight)
+            dtJoined.PrimaryKey = Nothing
 
             ' -1 means the search for the current left row starts from the first right row.
             ' After each match is written, the search resumes just past it. The left row only
