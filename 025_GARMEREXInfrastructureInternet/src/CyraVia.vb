@@ -45,6 +45,9 @@ Public Class CCyraVia
 
             ' Both values are read before the dialog is disposed below. For any method but
             ' DUN, DUNConnection is Nothing, so the stored name is cleared.
+            If m_nMethod <> dialog.ConnectMethod OrElse Not String.Equals(m_szDUN, dialog.DUNConnection) Then
+                m_bConnected = False
+            End If
             m_nMethod = dialog.ConnectMethod
             m_szDUN = dialog.DUNConnection
         End If
