@@ -27,7 +27,7 @@ Public Class TPPOnCourseSetup
    <Description("Score Verification Management")> Verification = 3
    <Description("Select Primary Course")> Primary = 5
    <Description("Stroke Player Leaderboard Display")> StrokeLeaderboard = 7
-   <Description("Match Play Leaderboard Display")> MatchLeaderboard = 9
+   <Description("Match Play Leaderboard Display")> MatchLeaderboard = 8
    <Description("Get Tournament ID for Dynamic Results Pages")> TournamentID = 10
  End Enum
 #End Region
