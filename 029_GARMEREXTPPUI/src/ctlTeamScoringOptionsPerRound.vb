@@ -30,7 +30,7 @@ Public Class ctlTeamScoringOptionsPerRound
     End Sub
 
     '''''''''''''''''''''''''''''''''''''''''''''''''''''''''
-    Public Function ValidateControl(Optional ByVal szPrompt As String = Nothing) As Boolean
+    Public Function ValidateControl(Optional ByRef szPrompt As String = Nothing) As Boolean
 
         'make sure that # balls within team size
         'validate balls relative to team size
@@ -130,6 +130,9 @@ Public Class ctlTeamScoringOptionsPerRound
     Public Sub SetupForm(ByVal objRounds As CTournamentRounds, ByVal nTournamentRounds() As Integer, ByVal objTeamGroup As CTeamGroup, Optional ByVal bHBHOnly As Boolean = False)
         Dim i As Integer, objRound As CTournamentRound, objParams(2) As Object
         m_bHBHOnly = bHBHOnly
+        If m_bHBHOnly Then
+            SetupGrid()
+        End If
         m_objTG = objTeamGroup
         m_nTR = nTournamentRounds
         Dim szRound As String
@@ -150,7 +153,7 @@ Public Class ctlTeamScoringOptionsPerRound
                 .Item(i + .Rows.Fixed, GARMEREXGridColumns.Round) = szRound
                 ' Each row starts as Best Score with 1 ball and no pro until RoundsObject is
                 ' assigned.
-                .Item(i + .Rows.Fixed, GARMEREXGridColumns.ScoringMethod) = TPPScoringMethod.BestScore
+                .Item(i + .Rows.Fixed, GARMEREXGridColumns.ScoringMethod) = If(m_bHBHOnly, TPPScoringMethod.BestBall, TPPScoringMethod.BestScore)
                 .Item(i + .Rows.Fixed, GARMEREXGridColumns.Balls) = 1
                 .Item(i + .Rows.Fixed, GARMEREXGridColumns.UsePro) = False
             Next
