@@ -212,15 +212,14 @@ Module modTPPClientControls
     ''' <returns>bool isValid</returns>
     Public Function ScoringValidateBalls(ByVal nMaxSize As Integer, ByVal szValue As String) As Boolean
         Dim fBallValueOK As Boolean = True
-        Dim fBall As Double
+        Dim fBall As Integer
 
         ' NumberStyles.Integer allows surrounding whitespace and a leading sign but no decimal
         ' point, so "2.5" fails. Nothing or empty text returns False.
-        fBallValueOK = Double.TryParse(szValue, NumberStyles.Integer, _
+        fBallValueOK = Integer.TryParse(szValue, NumberStyles.Integer, _
             NumberFormatInfo.CurrentInfo, fBall)
         If fBallValueOK Then
-            ' Text beyond the Int32 range still parses as a Double, and the conversion then throws
-            ' OverflowException instead of returning False.
+            ' Text beyond the Int32 range fails to parse, so it returns False before this point.
             Dim nBall As Integer = Convert.ToInt32(fBall)
             ' Zero and negative counts are rejected, and nMaxSize itself is accepted. With
             ' nMaxSize 4, "4" passes and "0" fails.
