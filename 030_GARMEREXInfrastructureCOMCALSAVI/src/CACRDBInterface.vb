@@ -74,6 +74,7 @@ Public Class CACRDBInterface
             Dim bCheck As Boolean = Convert.ToBoolean(Common.CallObjectMethod(m_objACRDB, m_objType, "IsLoadedOK"))
             ' m_b2004 keeps the detected version even when the load check fails.
             If Not bCheck Then
+                Common.CallObjectClose(m_objACRDB)
                 m_objACRDB = Nothing
                 m_objType = Nothing
             End If
@@ -151,12 +152,12 @@ Public Class CACRDBInterface
                         ' When the club is not found, ClubName and CourseName stay Nothing.
                         If Not (objClub Is Nothing) Then
                             .ClubName = Convert.ToString(Common.CallObjectProperty(objClub, "ClubName"))
-                            If .FullName.Length > .ClubName.Length Then
+                            If .FullName.Length >= .ClubName.Length + 3 Then
                                 ' The club name plus three separator characters is cut off.
                                 ' "Pine Hill - North" with club "Pine Hill" (9 characters)
                                 ' gives Substring(12), which is "North". A full name only one
-                                ' or two characters longer than the club name makes Substring
-                                ' throw.
+                                ' or two characters longer than the club name gives a
+                                ' CourseName of Nothing.
                                 .CourseName = CStr(.FullName.Substring(.ClubName.Length + 3))
                             Else
                                 .CourseName = Nothing
