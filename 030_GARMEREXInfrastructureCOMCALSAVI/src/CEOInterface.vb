@@ -114,6 +114,7 @@ Public Class CEOInterface
             If bLoadedOK Then
                 m_objEO = objEO
             Else
+                Common.CallObjectClose(objEO, m_objEOType)
                 m_objEO = Nothing
                 m_objEOType = Nothing
             End If
