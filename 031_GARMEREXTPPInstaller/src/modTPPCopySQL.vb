@@ -52,20 +52,23 @@ Module modTPPCopySQL
                         If (strCurrentDBPath.EndsWith(Path.DirectorySeparatorChar)) Then strCurrentDBPath = strCurrentDBPath.Substring(0, strCurrentDBPath.Length - 1)
                         If (Not alDBPaths.Contains(strCurrentDBPath)) Then alDBPaths.Add(strCurrentDBPath)
                     End If
+                    If (Not rkeyTPP Is Nothing) Then rkeyTPP.Close()
                 Next
 
                 Dim fiSourceSQL As FileInfo
                 For Each s As String In alDBPaths
                     For Each fiSourceSQL In afiSourceSQL
-                        ' CopyTo does not overwrite, so an existing file of the same name throws.
+                        ' CopyTo overwrites an existing file of the same name.
                         ' The only catch is outside both loops, so the first failure stops every
                         ' copy still to come.
-                        fiSourceSQL.CopyTo(Path.Combine(s, fiSourceSQL.Name))
+                        fiSourceSQL.CopyTo(Path.Combine(s, fiSourceSQL.Name), True)
                     Next
                 Next s
             End If
+            rkeyTPPSubs.Close()
         Catch ex As Exception
             Console.WriteLine(ex.ToString)
+            Environment.ExitCode = 1
         End Try
     End Sub
 
