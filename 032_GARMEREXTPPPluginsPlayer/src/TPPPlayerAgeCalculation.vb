@@ -101,7 +101,7 @@ Public Class TPPPlayerAgeCalculation
     Public Sub TournamentChange() Implements ITPPPlugIn.TournamentChange
         ' The form reads the tournament's rounds and players as it opens, so the command is only
         ' enabled while a tournament is loaded.
-        Dim bEnable As Boolean = Not m_objHost.Tournament Is Nothing
+        Dim bEnable As Boolean = Not m_objHost Is Nothing AndAlso Not m_objHost.Tournament Is Nothing
 
 
         ' Close sets the item to Nothing, so a tournament change after closing must not touch it.
