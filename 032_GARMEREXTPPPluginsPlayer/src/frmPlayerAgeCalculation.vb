@@ -88,8 +88,8 @@ Public Class frmPlayerAgeCalculation
             Case CalculationMethods.StartDate
                 Dim dtmStart As Date
 
-                ' At least one round is needed here.
-                dtmStart = m_objRounds(0).DatePlayedBegin
+                ' With no rounds, the date is left as it is.
+                dtmStart = Date.MaxValue
 
                 For Each objRound As CTournamentRound In m_objRounds
                     If dtmStart > objRound.DatePlayedBegin Then
@@ -97,7 +97,9 @@ Public Class frmPlayerAgeCalculation
                     End If 'If dtmStart > objRound.DatePlayedBegin Then
                 Next objRound
 
-                dteCalc.Value = dtmStart
+                If dtmStart < Date.MaxValue Then
+                    dteCalc.Value = dtmStart
+                End If
 
             Case CalculationMethods.EndDate
                 Dim dtmStart As Date
