@@ -262,7 +262,7 @@ Public Class frmErrors
             objCol = .Cols(GARMEREXGridColumns.Score)
             With objCol
                 .Caption = "Score"
-                .DataType = GetType(System.Int32)
+                .DataType = GetType(System.String)
                 .Width = 40
                 .StyleDisplay.WordWrap = True
                 .AllowEditing = False
