@@ -357,6 +357,9 @@ Public Class frmScoringPost
                             If nRoundLengthN <> TPPRoundLengths.Holes9 Then
                                 GetScoreValues(TPPSide.Front, drScore, nFrontScore, bFrontX)
                                 GetScoreValues(TPPSide.Back, drScore, nBackScore, bBackX)
+                            Else
+                                bFrontX = True
+                                bBackX = True
                             End If
 
                         End If
@@ -485,8 +488,7 @@ Public Class frmScoringPost
                                         If decFrontRating > 0 AndAlso nFrontSlope > 0 AndAlso decBackRating > 0 AndAlso nBackSlope > 0 Then
                                             'if both the front and back scores are valid
                                             If bFrontX = False AndAlso bBackX = False Then
-                                                bPostedOK = True
-                                                m_objEO.PostScore( _
+                                                bPostedOK = m_objEO.PostScore( _
                                                     objPlayer.GARMEREXNumber, _
                                                     nFrontScore, _
                                                     decFrontRating, _
@@ -499,7 +501,7 @@ Public Class frmScoringPost
                                                     szCourseName _
                                                     )
 
-                                                m_objEO.PostScore( _
+                                                If bPostedOK Then bPostedOK = m_objEO.PostScore( _
                                                     objPlayer.GARMEREXNumber, _
                                                     nBackScore, _
                                                     decBackRating, _
@@ -511,6 +513,7 @@ Public Class frmScoringPost
                                                     nEOGender, _
                                                     szCourseName _
                                                     )
+                                                If bPostedOK = False Then nErrorType = PostError.ErrorTypes.Webservice
                                             Else 'we have no score
                                                 nErrorType = PostError.ErrorTypes.NoScore
                                             End If
