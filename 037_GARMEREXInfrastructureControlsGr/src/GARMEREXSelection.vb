@@ -105,7 +105,6 @@ Public Class GARMEREXSelection
         'ensure the grid is nowhere near invisible
         Me.SuspendLayout()
         If Me.Width < nMinWidth Then Me.Width = nMinWidth
-        If Me.Height < nButtonAreaSpaceAdd Then Me.Height = nButtonAreaSpaceAdd
         ' Height of the button stack: 21 for move, 2 + 21 for move all, 4 + 42 for up and down, so
         ' 90 with all shown.
         If (Me.m_bShowMove = True) Then nButtonAreaSpaceAdd = mc_nButtonAreaHeight
@@ -123,6 +122,7 @@ Public Class GARMEREXSelection
         End If
         Me.cmdUp.Visible = Me.m_bShowUpDown
         Me.cmdDown.Visible = Me.m_bShowUpDown
+        If Me.Height < nButtonAreaSpaceAdd Then Me.Height = nButtonAreaSpaceAdd
         'button area is in center with two grids at each side
         nGridWidth = (Me.Width - (mc_nButtonAreaWidth + (mc_nButtonAreaSpace * 2))) \ 2
         ' Each grid gets half of what is left after the button area and its two gaps; at width 552
@@ -239,6 +239,7 @@ Public Class GARMEREXSelection
         End Get
         Set(ByVal Value As Font)
             Me.lblAvailable.Font = Value
+            Me.lblSelected.Font = Value
         End Set
     End Property
 
@@ -498,7 +499,7 @@ Public Class GARMEREXSelection
             Dim i As Integer
             ' Clears any earlier selection in the target so that afterwards only the rows just
             ' moved are selected.
-            For i = 1 To objTarget.Rows.Count - 1
+            For i = objTarget.Rows.Fixed To objTarget.Rows.Count - 1
                 objTarget.Rows(i).Selected = False
             Next i
 
@@ -534,7 +535,7 @@ Public Class GARMEREXSelection
 
             End While
 
-            If bAll = True Then
+            If bAll = True AndAlso rc.Count = objSource.Rows.Count - objSource.Rows.Fixed Then
                 ' Move all truncates the source down to its fixed rows instead of removing rows
                 ' one at a time.
                 objSource.Rows.Count = objSource.Rows.Fixed
@@ -564,6 +565,8 @@ Public Class GARMEREXSelection
         End If
 
         'return the original visual aspects
+        objSource.AutoResize = bAutoRedraw
+        objTarget.AutoResize = bAutoRedraw
         objSource.Redraw = bRedraw
         ' Both grids get back the source grid's earlier Redraw value, also when nothing moved.
         objTarget.Redraw = bRedraw
