@@ -588,6 +588,7 @@ Public Class SelectionItems
             If nRowIndex < 0 Then Return -1
             Return RelativeRowIndex(nRowIndex)
         End If
+        Return -1
     End Function
 
     ''' <summary>
