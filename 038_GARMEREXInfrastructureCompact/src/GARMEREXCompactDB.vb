@@ -21,7 +21,7 @@ Module GARMEREXCompactDB
                 szAppPath = asArgs(0).Replace("""", Nothing)
                 szAppPath = Path.GetDirectoryName(szAppPath)
 
-                szTempFile = Path.Combine(szAppPath, Path.GetTempFileName)
+                szTempFile = Path.Combine(szAppPath, Path.GetRandomFileName)
 
                 szFile = asArgs(1).Replace("""", Nothing)
             End If
@@ -43,7 +43,8 @@ Module GARMEREXCompactDB
 
             CompactDatabase(szFile, szSystemDB, szUsername, szPassword, szBackup)
         Catch ex As Exception
-
+            Console.Error.WriteLine(ex.Message)
+            Environment.ExitCode = 1
         End Try
 
     End Sub
