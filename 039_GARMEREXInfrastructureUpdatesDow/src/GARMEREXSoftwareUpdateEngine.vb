@@ -291,7 +291,7 @@ Public Class CGHINSoftwareUpdateEngine
                             End If
                             nStatus = UpdateStatus.UpdateNoOptionalComponents
                         End If
-                        Cursor.Current = Cursors.Default
+                        Cursor.Current = cCurrent
                         frmChooser.Close()
                         frmChooser.Dispose()
                         If nStatus = UpdateStatus.UpToDate Then
@@ -307,13 +307,15 @@ Public Class CGHINSoftwareUpdateEngine
                         bDownloaded = DownloadFiles(frmProgress, szUpdateFile, dsInfo)
                         'Save the Updates File
                         dsInfo.WriteXml(szUpdateFile)
-                        If bDownloaded AndAlso Not bForceDownload Then
+                        If m_bDownloadIncomplete Then
+                            nStatus = UpdateStatus.UpdateDownloadNotCompleted
+                        ElseIf bDownloaded AndAlso Not bForceDownload Then
                             nStatus = UpdateStatus.UpToDate
                         Else
                             nStatus = UpdateStatus.UpdateDownloaded
                         End If
 
-                        If nStatus <> UpdateStatus.UpToDate And _
+                        If nStatus = UpdateStatus.UpdateDownloaded And _
                            m_bShowDefaultUI Then
                             frmProgress.Hide()
                             Application.DoEvents()
@@ -324,7 +326,7 @@ Public Class CGHINSoftwareUpdateEngine
                             Application.DoEvents()
                         End If
 
-                        bSuccessful = True
+                        bSuccessful = (nStatus <> UpdateStatus.UpdateDownloadNotCompleted)
                     End If
                 End If
             End If
@@ -515,6 +517,7 @@ Public Class CGHINSoftwareUpdateEngine
     '
     Private m_objFileUpdate As UpdateFileCheckInformation
     Private m_frmProgressDownloadFiles As frmProgress
+    Private m_bDownloadIncomplete As Boolean
     Private Sub DownloadFilesProgress(ByVal sender As Object, ByVal e As CGHINWeb.ProgressEventArgs)
         Dim szMessage As String
         szMessage = String.Format("{0} ({1})", m_objFileUpdate.File, e.Display)
@@ -583,6 +586,7 @@ Public Class CGHINSoftwareUpdateEngine
 
         frm.SetProgressOverall("Downloading Updates", 0)
         bDownloaded = True
+        m_bDownloadIncomplete = False
 
         szPath = GetUpdatePath()
         dtFiles = ds.Tables(UpdateFileTables.Files.ToString)
@@ -663,6 +667,8 @@ Public Class CGHINSoftwareUpdateEngine
                             If File.Exists(szZipFilePath) Then
                                 File.Delete(szZipFilePath)
                             End If
+                        Else
+                            m_bDownloadIncomplete = True
                         End If
                     End If
                 Else
