@@ -840,13 +840,22 @@ Public Class frmDistributionMultiple
                 ' Cancelling the manual dialog for any one tournament abandons the whole run,
                 ' and ValidateForm then returns False.
                 If Not bContinue Then
+                    RemoveHandler objScore.ProgressChanged, AddressOf ScoringProgressChanged
+                    RemoveHandler m_objTPP.TPPPrizeEngine.Progress, AddressOf DistributionProgressChanged
                     m_objTPP.SetProgressBar(Nothing, 0)
+                    SetWaitCursor(False)
                     Return Nothing
                 End If
 
-                ' Each result table is named after its tournament, and a DataSet rejects a
-                ' second table whose name is already present.
+                ' Each result table is named after its tournament. A DataSet rejects a
+                ' second table whose name is already present, so a repeated name gets a
+                ' numbered suffix.
                 objTournamentPoints.TableName = objTournament.Name
+                Dim nSuffix As Integer = 1
+                Do While objReturn.Tables.Contains(objTournamentPoints.TableName)
+                    nSuffix += 1
+                    objTournamentPoints.TableName = String.Format("{0} ({1})", objTournament.Name, nSuffix)
+                Loop
                 objReturn.Tables.Add(objTournamentPoints)
 
                 m_dblProgressStartPct += m_dblProgressPctSize
@@ -937,8 +946,15 @@ Public Class frmDistributionMultiple
     Private Sub cboSetup_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboSetup.SelectedIndexChanged
         Dim objSetup As CSeasonPointsSetup
         objSetup = GetSeasonPointsSetup()
+        Dim szPicked As String = Me.cboSetup.Value
 
         If PromptChanges() Then
+            ' Saving a new setup selects it in the combo, so the picked entry is restored.
+            If Me.cboSetup.Value <> szPicked Then
+                m_bLoading = True
+                Me.cboSetup.Value = szPicked
+                m_bLoading = False
+            End If
             ' Choosing <New> only detaches from the saved setup. The grid and options stay as
             ' they are, and the next save asks for a new name.
             If objSetup Is Nothing Then
@@ -1188,6 +1204,9 @@ Public Class frmDistributionMultiple
             m_dtBonus = objManual.Bonus
             SetChangesFlag(True)
         End If
+        objManual.Close()
+        objManual.Dispose()
+        objManual = Nothing
     End Sub
     Private Sub cmdClear_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdUndo.Click
         If MessageBox.Show("This will undo any changes you have made.  Do you wish to continue?", m_objTPP.Host.ApplicationName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
