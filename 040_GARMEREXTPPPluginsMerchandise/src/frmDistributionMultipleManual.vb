@@ -214,14 +214,14 @@ Partial Public Class frmDistributionMultipleManual : Inherits GARMEREX.Infrastru
           .Redraw = True
         End With
         StartEditing()
-        fSelect.Close()
-        fSelect.Dispose()
-        fSelect = Nothing
       Else
         ' Confirming with nothing selected clears every data row and keeps the header.
         grdPoints.Rows.Count = grdPoints.Rows.Fixed
       End If
     End If
+    fSelect.Close()
+    fSelect.Dispose()
+    fSelect = Nothing
   End Sub
   Private Function Save() As Boolean
     modTPPMerchandise.SetWaitCursor(True)
