@@ -433,7 +433,7 @@ Partial Public Class frmDistributionRun
                 szFlights = objPref.ValueString
                 objFlights = objFG.Flights
 
-                iFlights = szFlights.Split(","c)
+                iFlights = szFlights.Split(New Char() {","c}, System.StringSplitOptions.RemoveEmptyEntries)
                 For Each szFlightID In iFlights
                     objFlight = objFlights.Find(Convert.ToInt32(szFlightID))
                     If objFlight IsNot Nothing Then objFL.Add(objFlight)
