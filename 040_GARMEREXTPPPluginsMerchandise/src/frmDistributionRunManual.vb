@@ -155,14 +155,16 @@ Public Class frmDistributionRunManual
             End If
         End If
 
-        ' The trim and AcceptChanges run whether or not the checks above passed.
-        If m_dtGross Is Nothing = False Then
-            ReduceResultsSize(m_objDistGross, m_dtGross)
-            m_dtGross.AcceptChanges()
-        End If
-        If m_dtNet Is Nothing = False Then
-            ReduceResultsSize(m_objDistNet, m_dtNet)
-            m_dtNet.AcceptChanges()
+        ' The trim and AcceptChanges run only when the checks above passed.
+        If bOK = True Then
+            If m_dtGross Is Nothing = False Then
+                ReduceResultsSize(m_objDistGross, m_dtGross)
+                m_dtGross.AcceptChanges()
+            End If
+            If m_dtNet Is Nothing = False Then
+                ReduceResultsSize(m_objDistNet, m_dtNet)
+                m_dtNet.AcceptChanges()
+            End If
         End If
 
         Return bOK
@@ -1082,7 +1084,7 @@ Public Class frmDistributionRunManual
             mnuRCAvailConfirmations.Visible = True
             mnuRCAvailConfirmations.Checked = m_bConfirm
 
-            objPoint.Offset(grpAvailable.Left, grdAvailable.Top)
+            objPoint.Offset(grpAvailable.Left, grpAvailable.Top)
             mnuRCAvailable.Show(Me, objPoint)
         End If
 
@@ -1455,10 +1457,16 @@ Public Class frmDistributionRunManual
             ' selected flight's.
             m_dsDistribution.Tables.Remove(m_dtGross)
             m_dtGross = m_dtGrossDefault.Copy
+            If m_bGC = True Then
+                AddGCColumn(m_dtGross)
+            End If
             m_dsDistribution.Tables.Add(m_dtGross)
         Else
             m_dsDistribution.Tables.Remove(m_dtNet)
             m_dtNet = m_dtNetDefault.Copy
+            If m_bGC = True Then
+                AddGCColumn(m_dtNet)
+            End If
             m_dsDistribution.Tables.Add(m_dtNet)
         End If
         ' RightClickPlaceDataTable is read after the swap, so it returns the new table.
@@ -1609,7 +1617,7 @@ Public Class frmDistributionRunManual
                             For Each drRC In dtRC.Rows
                                 nRankExisting = CInt(drRC("Rank"))
                                 If nFlightID = -1 OrElse nFlightID = CInt(drRC("FlightID")) Then
-                                    If nRankExisting >= nRank Then
+                                    If nRankExisting >= nRank AndAlso nRankExisting <> Int32.MaxValue Then
                                         nRankExisting += 1
                                         drRC("Rank") = nRankExisting
                                     End If
