@@ -56,6 +56,7 @@ Public Class frmDistributionSelectTournaments
                 .Available.Count = objTournaments.Count
                 .Selected.Count = objTournaments.Count
                 'determine which tournaments are currently distributing
+                If nIDs Is Nothing Then nIDs = New Integer() {}
                 For Each nLoop In nIDs
                     ' IDs with no matching tournament are skipped. Found ones go to Selected
                     ' whatever their round types.
