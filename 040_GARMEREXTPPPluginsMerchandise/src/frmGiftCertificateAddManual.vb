@@ -161,8 +161,11 @@ Public Class frmGiftCertificateAddManual
 		If chkAutoNumber.Checked = True Then
 			iNumber = 0
 		ElseIf txtNumber.Text.Length > 0 Then
-			' Text beyond the Int32 range makes Convert.ToInt32 throw.
-			iNumber = Convert.ToInt32(txtNumber.Text)
+			' Text that is not a whole number within the Int32 range is turned back with a message.
+			If Integer.TryParse(txtNumber.Text, iNumber) = False Then
+				MessageBox.Show("Please enter a valid Gift Certificate Number and try again.", m_objTPP.Host.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+				Return False
+			End If
 		End If
 
 		strAward = txtAward.Text
