@@ -45,7 +45,7 @@ Public Class frmSettingsName
         Dim bEnableOK As Boolean
         Dim szName As String = txtSetting.Text
         If Not szName Is Nothing AndAlso szName.Trim.Length > 0 Then
-            Dim objSettingCheck As CSeasonPointsSetup = m_objSettings.Find(szName)
+            Dim objSettingCheck As CSeasonPointsSetup = m_objSettings.Find(szName.Trim)
             If objSettingCheck Is Nothing Then
                 bEnableOK = True
             ElseIf m_objSetting Is Nothing Then
