@@ -294,6 +294,7 @@ Public Class frmTPlayerHIUpdateInquiry
             End If
             Return bOK
         Else
+            objConnect.Dispose()
             MessageBox.Show("A connection to the internet could not be established.  Please try again later.", m_objTPP.Host.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return False
         End If
