@@ -79,7 +79,10 @@ Public Class frmTPlayerInquiryAccept
 				row = .Rows(nRow)
 				' Find Player for GARMEREX Number
 				objPlayer = m_objPlayers.Find(objInquiry.GARMEREXNumber, TPPTournamentPlayerFind.GARMEREXNumber)
-				objPlayerRound = objRoundPlayers.Find(objPlayer.TournamentPlayerID, TPPTournamentPlayerRoundFind.TournamentPlayerID)
+				objPlayerRound = Nothing
+				If Not objPlayer Is Nothing Then
+					objPlayerRound = objRoundPlayers.Find(objPlayer.TournamentPlayerID, TPPTournamentPlayerRoundFind.TournamentPlayerID)
+				End If
 				' Common columns
 				With row
 					If Not objPlayer Is Nothing Then
@@ -87,8 +90,10 @@ Public Class frmTPlayerInquiryAccept
 					End If
 					.Item(InquiryAcceptGridColumns.GARMEREXNumber) = objInquiry.GARMEREXNumber.ToString
 					' Current Index
-					.Item(InquiryAcceptGridColumns.OldHandicapIndexSort) = HandicapIndexFormat(objPlayerRound.HandicapIndex, Nothing)
-					.Item(InquiryAcceptGridColumns.OldHandicapIndex) = objPlayerRound.HandicapIndex
+					If Not objPlayerRound Is Nothing Then
+						.Item(InquiryAcceptGridColumns.OldHandicapIndexSort) = HandicapIndexFormat(objPlayerRound.HandicapIndex, Nothing)
+						.Item(InquiryAcceptGridColumns.OldHandicapIndex) = objPlayerRound.HandicapIndex
+					End If
 					If objInquiry.Status = CGHINInquiryItem.GolferStatus.OK Then
 						' Inquiry result columns
 						.Item(InquiryAcceptGridColumns.Club) = objInquiry.Club
@@ -294,12 +299,12 @@ Public Class frmTPlayerInquiryAccept
 		End If
 		m_nSortCol = nCol
 		' If handicap index or old handicap index, perform sort ourselves and cancel
-		e.Cancel = nCol = InquiryAcceptGridColumns.HandicapIndex Or nCol = InquiryAcceptGridColumns.OldHandicapIndex
+		e.Cancel = nCol = InquiryAcceptGridColumns.HandicapIndexSort Or nCol = InquiryAcceptGridColumns.OldHandicapIndexSort
 		If e.Cancel Then
-			If nCol = InquiryAcceptGridColumns.HandicapIndex Then
-				nColSort = InquiryAcceptGridColumns.HandicapIndexSort
+			If nCol = InquiryAcceptGridColumns.HandicapIndexSort Then
+				nColSort = InquiryAcceptGridColumns.HandicapIndex
 			Else
-				nColSort = InquiryAcceptGridColumns.OldHandicapIndexSort
+				nColSort = InquiryAcceptGridColumns.OldHandicapIndex
 			End If
 			' The comparer gets both the decimal value column and its formatted string column, so
 			' it can order by either one.
