@@ -297,6 +297,7 @@ Partial Public Class frmChelseaImport
 
                             If objTeamInfo Is Nothing Then
                                 objTeamInfo = New CTeamInfo
+                                objTeamInfo.TeamID = nTeamID
                                 objListing.Add(objTeamInfo, nTeamID)
                             End If
                             objTeamInfo.Players.Add(New CPlayerInfo(objTournamentPlayer, nPosition))
