@@ -117,6 +117,7 @@ Public Class CyteVex
 			If (objReg IsNot Nothing) Then
 
 				m_szCALSAVIA2005Path = System.Convert.ToString(objReg.GetValue(mc_szCALSAVIA2005DataPathInstall))
+				objReg.Close()
 
 				If (m_szCALSAVIA2005Path IsNot Nothing AndAlso m_szCALSAVIA2005Path.Length > 0) Then
 
