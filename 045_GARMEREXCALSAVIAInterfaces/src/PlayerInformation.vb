@@ -781,6 +781,21 @@ Public Class PlayerInformation
                 m_nIGNAssociation = 0
             End If
         End If
+        ' The index display marks a nine-hole index, so the member's holes are read first.
+        m_nHoles = Convert.ToInt32(CallObjectProperty(objPlayer, _l_type, FieldHoles))
+        Dim _l_drIndex As DataRow = BuildDataTable().NewRow
+        Dim _l_szGender As String = "F"
+        If m_nGender = CALSAVIAGender.Male Then _l_szGender = "M"
+        SetIndexValues(objInterface, _l_drIndex, _l_szGender, m_nHoles, m_nID, FieldIndexCurrent, FieldIndexCurrentRaw, FieldTotalDiffCurrent, FieldIndexCurrentSuffix, dtCurrent)
+        SetIndexValues(objInterface, _l_drIndex, _l_szGender, m_nHoles, m_nID, FieldIndexNext, FieldIndexNextRaw, FieldTotalDiffNext, FieldIndexNextSuffix, dtNext)
+        m_szIndexCurrent = _l_drIndex(FieldIndexCurrent).ToString
+        m_szIndexCurrentSuffix = _l_drIndex(FieldIndexCurrentSuffix).ToString
+        If Not _l_drIndex.IsNull(FieldIndexCurrentRaw) Then m_decIndexCurrent = Convert.ToDecimal(_l_drIndex(FieldIndexCurrentRaw))
+        If Not _l_drIndex.IsNull(FieldTotalDiffCurrent) Then m_decTDCurrent = Convert.ToDecimal(_l_drIndex(FieldTotalDiffCurrent))
+        m_szIndexNext = _l_drIndex(FieldIndexNext).ToString
+        m_szIndexNextSuffix = _l_drIndex(FieldIndexNextSuffix).ToString
+        If Not _l_drIndex.IsNull(FieldIndexNextRaw) Then m_decIndexNext = Convert.ToDecimal(_l_drIndex(FieldIndexNextRaw))
+        If Not _l_drIndex.IsNull(FieldTotalDiffNext) Then m_decTDNext = Convert.ToDecimal(_l_drIndex(FieldTotalDiffNext))
         objPlayer = Nothing
     End Sub
 
