@@ -70,6 +70,7 @@ Public Class DatabaseUpgrade
       sqlCn.Open()
       sqlTd = sqlCn.BeginTransaction()
     End If
+    Try
     If frmP IsNot Nothing Then
       ' Steps before the batches report fixed fractions of the range: 10%, 15%, 25%, 40%, then
       ' 50%.
@@ -116,11 +117,15 @@ Public Class DatabaseUpgrade
       Dim szGo As String
 
       bOK = True
-      ' Batches split on a newline followed by GO, matched case-insensitively. GO itself is never
+      ' Batches split on a line that starts with the word GO, matched case-insensitively. GO itself is never
       ' sent.
       szGo = vbNewLine & "GO"
       nNext = mws.IndexOf(szFileContent, szGo, System.Globalization.CompareOptions.IgnoreCase)
       While nNext >= 0
+        If nNext + 4 < szFileContent.Length AndAlso Not Char.IsWhiteSpace(szFileContent, nNext + 4) Then
+          nNext = mws.IndexOf(szFileContent, szGo, nNext + 4, System.Globalization.CompareOptions.IgnoreCase)
+          Continue While
+        End If
         nIndexStart = nNext
         szScript = szFileContent.Substring(nIndex, nIndexStart - nIndex)
         arrStatements.Add(szScript)
@@ -129,6 +134,9 @@ Public Class DatabaseUpgrade
         nIndex = nIndexStart + 4
         nNext = mws.IndexOf(szFileContent, szGo, nIndex, System.Globalization.CompareOptions.IgnoreCase)
       End While
+      If szFileContent.Substring(nIndex).Trim().Length > 0 Then
+        arrStatements.Add(szFileContent.Substring(nIndex))
+      End If
 
       If frmP IsNot Nothing Then
         nStart = nPctStart + Convert.ToInt32(0.5 * nRange)
@@ -208,6 +216,16 @@ Public Class DatabaseUpgrade
       sqlCn.Close()
       sqlCn = Nothing
     End If
+    Catch
+      Try
+        If td IsNot Nothing Then td.Rollback()
+        If sqlTd IsNot Nothing Then sqlTd.Rollback()
+      Catch
+      End Try
+      If cn IsNot Nothing Then cn.Close()
+      If sqlCn IsNot Nothing Then sqlCn.Close()
+      Throw
+    End Try
 
     If frmP IsNot Nothing Then
       frmP.ProgressPct = nPctEnd
@@ -307,7 +325,7 @@ Public Class DatabaseUpgrade
                 ' 66-100.
                 nNextPct = (nCurFile * 100) \ nFiles
               End If
-              szUpgradeFilePath = System.IO.Path.Combine(UpgradeScriptPath, szFile)
+              szUpgradeFilePath = szFile
               If System.IO.File.Exists(szUpgradeFilePath) Then
                 bRv = ProcessFile(DatabaseType, ConnectionString, szUpgradeFilePath, frmP, nCurPct, nNextPct, szErrorFile)
               End If
