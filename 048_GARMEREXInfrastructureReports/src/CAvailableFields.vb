@@ -572,7 +572,7 @@ Friend Class CAvailableFieldTypeConverter
         ' is an array, the function checks to see if all of the objects in the array are the same
         ' type. If so, the function returns true, otherwise, returns false.
 
-        If objInstance.GetType Is GetType(Array) Then
+        If TypeOf objInstance Is Array Then
 
             Dim objArray As Array = CType(objInstance, Array)
             Dim object0 As Object = objArray.GetValue(0)
@@ -608,7 +608,7 @@ Friend Class CAvailableFieldTypeConverter
 
         ' This returns a single object for either a single object or an array of objects.
 
-        If objInstance.GetType Is GetType(Array) Then
+        If TypeOf objInstance Is Array Then
             If ContextInstanceSame(objInstance) Then
                 Return CType(objInstance, Array).GetValue(0)
             Else
