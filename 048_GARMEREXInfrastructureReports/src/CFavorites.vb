@@ -146,7 +146,7 @@ Public Class CFavorites
         For Each objItem In Me
             If objItem.GetType Is GetType(CFavoriteItemReport) Then
                 objItemReport = DirectCast(objItem, CFavoriteItemReport)
-                If (objItemReport.Report.ID = ID) Then
+                If (objItemReport.Report IsNot Nothing AndAlso objItemReport.Report.ID = ID) Then
                     Return objItemReport
                 End If
             End If
@@ -183,6 +183,7 @@ Public Class CFavorites
     ''' Removes by the item's ID key, so an item looked up by name is removed by its ID.
     ''' </summary>
     Private Overloads Sub Remove(ByVal obj As CFavoriteItem)
+        If obj Is Nothing Then Return
         Dim nID As Integer = obj.ID
         obj = Nothing
         MyBase.Remove(nID)
