@@ -264,6 +264,7 @@ Public Class CFieldConcat
         With info
 
             .AddValue("HideDuplicates", m_bHideDups)
+            .AddValue("RTF", m_bRTF)
             .AddValue("Items", m_objItems, GetType(CFieldConcatItems))
 
         End With
@@ -281,6 +282,11 @@ Public Class CFieldConcat
 
             m_bHideDups = .GetBoolean("HideDuplicates")
             m_objItems = CType(.GetValue("Items", GetType(CFieldConcatItems)), CFieldConcatItems)
+
+            ' Data written before RTF was stored has no RTF entry and keeps False.
+            For Each objEntry As SerializationEntry In Info
+                If objEntry.Name = "RTF" Then m_bRTF = CBool(objEntry.Value)
+            Next
 
         End With
 
