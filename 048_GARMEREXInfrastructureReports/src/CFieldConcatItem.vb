@@ -36,6 +36,7 @@ Public Class CFieldConcatItem
   Private m_nDecimalPlaces As Integer
   Private m_nFormat As MelviLorFormats
   Private m_decCharOffset As Decimal
+  Private m_nPendingFieldID As Integer
 
   '====================================================================
   Protected Overrides Function GetBrowseable(ByVal objProp As PropertyDescriptor) As Boolean
@@ -183,6 +184,10 @@ Public Class CFieldConcatItem
   Friend Sub SetParent(ByVal objConcat As CFieldConcat)
 
     m_objParent = objConcat
+    If m_nPendingFieldID <> 0 AndAlso Not m_objParent Is Nothing Then
+      m_objField = m_objParent.Parent.Parent.Parent.AvailableFields.Find(m_nPendingFieldID)
+      m_nPendingFieldID = 0
+    End If
 
   End Sub
 
@@ -590,21 +595,21 @@ Public Class CFieldConcatItem
               .Item("szCustomFormat").Value = m_szFormatCustom
             End If
           End If
-          '-----------------------------
-          'Set Parameter Formatting Data
-          '-----------------------------
-          If m_objParent.Parent.Parent.Parent.Parent.RTFFieldsExist Then
-            .Item("szFontName").Value = m_objFont.FontFamily.Name
-            .Item("nFontSize").Value = m_objFont.Size
-            .Item("bFontUnderline").Value = m_objFont.Underline
-            .Item("bFontBold").Value = m_objFont.Bold
-            .Item("bFontItalic").Value = m_objFont.Italic
-            .Item("bFontStrikeout").Value = m_objFont.Strikeout
-            ' The colour is stored as an integer through Drawing.FromColor, and LoadData reverses
-            ' it with Drawing.ToColor.
-            .Item("nForeColor").Value = Drawing.FromColor(m_objForeColor)
-            .Item("nCharOffset").Value = m_decCharOffset
-          End If
+        End If
+        '-----------------------------
+        'Set Parameter Formatting Data
+        '-----------------------------
+        If m_objParent.Parent.Parent.Parent.Parent.RTFFieldsExist Then
+          .Item("szFontName").Value = m_objFont.FontFamily.Name
+          .Item("nFontSize").Value = m_objFont.Size
+          .Item("bFontUnderline").Value = m_objFont.Underline
+          .Item("bFontBold").Value = m_objFont.Bold
+          .Item("bFontItalic").Value = m_objFont.Italic
+          .Item("bFontStrikeout").Value = m_objFont.Strikeout
+          ' The colour is stored as an integer through Drawing.FromColor, and LoadData reverses
+          ' it with Drawing.ToColor.
+          .Item("nForeColor").Value = Drawing.FromColor(m_objForeColor)
+          .Item("nCharOffset").Value = m_decCharOffset
         End If
       End With
     End With
@@ -798,6 +803,8 @@ Public Class CFieldConcatItem
           oValue = (Convert.ToInt32(szValue))
         Case "System.String"
           oValue = szValue
+        Case "System.Decimal"
+          oValue = Convert.ToDecimal(szValue)
         Case "GARMEREX.Infrastructure.Reports.CAvailableField"
           oValue = m_objParent.Parent.Parent.Parent.AvailableFields.Find(Convert.ToInt32(szValue))
         Case "GARMEREX.Infrastructure.Reports.MelviLorConcatFieldType", _
@@ -1027,8 +1034,8 @@ Public Class CFieldConcatItem
 
     With Info
       m_objFont = CType(.GetValue("Font", GetType(Font)), Font)
-      nAvailableFieldID = CInt(.GetInt32("AvailableFieldID"))
-      m_objField = m_objParent.Parent.Parent.Parent.AvailableFields.Find(nAvailableFieldID)
+      nAvailableFieldID = CInt(.GetInt32("AvailableField"))
+      m_nPendingFieldID = nAvailableFieldID
       m_objForeColor = CType(.GetValue("ForeColor", GetType(System.Drawing.Color)), System.Drawing.Color)
       m_szPivotValue = .GetString("PivotValue")
       m_szFreeText = .GetString("FreeText")
