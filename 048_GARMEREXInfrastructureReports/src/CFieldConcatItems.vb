@@ -151,7 +151,8 @@ Public Class CFieldConcatItems
 
                         objRichText.SelectionStart = nPosition
                         objRichText.SelectionLength = rtfItems(i).Length
-                        objRichText.Font = CType(oConcatItem.Font, System.Drawing.Font)
+                        If Not bFound Then objRichText.Font = CType(oConcatItem.Font, System.Drawing.Font)
+                        bFound = True
                         objRichText.SelectionFont = CType(oConcatItem.Font, System.Drawing.Font)
                         objRichText.SelectionColor = oConcatItem.ForeColor
                         objRichText.SelectionCharOffset = oConcatItem.CharOffset
