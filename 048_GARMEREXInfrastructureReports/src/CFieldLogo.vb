@@ -39,6 +39,7 @@ Imports GARMEREX.Infrastructure.ADO.OLEDB
         MyClass.New(Parent)
         Size = New SizeF(Width, Height)
         Location = New PointF(X, Y)
+        m_nLogo = CType(Logo, MelviLorLogoField)
     End Sub
 
     ''' <summary>
