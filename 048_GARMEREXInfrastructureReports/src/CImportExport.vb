@@ -980,31 +980,39 @@ Friend Class CImportExport
             'Copies the file to the temp file
             '--------------------------------
             szTemp = System.IO.Path.GetTempFileName
-            ss2 = New System.IO.FileStream(szTemp, System.IO.FileMode.Create)
-            ss1.WriteTo(ss2)
-            ss2.Close()
-            ss1.Close()
+            Try
+                ss2 = New System.IO.FileStream(szTemp, System.IO.FileMode.Create)
+                ss1.WriteTo(ss2)
+                ss2.Close()
+                ss1.Close()
 
-            z = New C1ZipFile
-            z.Open(szTemp)
+                z = New C1ZipFile
+                z.Open(szTemp)
 
-            'Extract the entry for the file
-            ze = z.Entries("GARMEREX_Report_Export.XML")
+                'Extract the entry for the file
+                ze = z.Entries("GARMEREX_Report_Export.XML")
 
-            'Open a reader for the entry.
-            sr = ze.OpenReader()
+                'Open a reader for the entry.
+                sr = ze.OpenReader()
 
-            'Import the stream to the DataSet object
-            '---------------------------------------
-            ds = REReadXML(sr, XmlReadMode.Auto)
+                'Import the stream to the DataSet object
+                '---------------------------------------
+                ds = REReadXML(sr, XmlReadMode.Auto)
 
-            'Close the reader and discard it's contents
-            sr.Close()
-            sr = Nothing
+                'Close the reader and discard it's contents
+                sr.Close()
+                sr = Nothing
 
-            'Close the C1ZipFile and discard the object when completed
-            z.Close()
-            z = Nothing
+                'Close the C1ZipFile and discard the object when completed
+                z.Close()
+                z = Nothing
+            Finally
+                If sr IsNot Nothing Then sr.Close()
+                If z IsNot Nothing Then z.Close()
+                If ss2 IsNot Nothing Then ss2.Close()
+                ss1.Close()
+                System.IO.File.Delete(szTemp)
+            End Try
 
             'Do the import
             '--------------------
