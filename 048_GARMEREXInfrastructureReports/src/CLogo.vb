@@ -283,6 +283,8 @@ Public Class CLogo : Implements IDisposable
                     m_szLogo(nLogo) = szFileName
 
                     ' Allocate a image object for the logo
+                    If m_objLogo(nLogo) IsNot Nothing Then m_objLogo(nLogo).Dispose()
+                    m_objLogo(nLogo) = Nothing
                     m_objLogo(nLogo) = Utilities.Drawing.ImageFromFile(szDestinationFilePath)
 
                     ' Likewise, pass the transparency property
@@ -331,16 +333,18 @@ Public Class CLogo : Implements IDisposable
 
         ' Every LogoList row is deleted first, then one row is inserted per position that has
         ' a file name. Empty positions get no row, which LoadLogos reads back as empty.
+        Dim objCommand As OleDb.OleDbCommand = Nothing
+        Dim objLogo As OleDb.OleDbCommand = Nothing
         Try
 
             ' Remove any existing logo assignments, first
-            Dim objCommand As New OleDb.OleDbCommand("LogoDelete")
+            objCommand = New OleDb.OleDbCommand("LogoDelete")
             ADO.OLEDB.ExecuteStoredProc(objCommand, Me.Parent.ReportDatabaseConnectionString)
             objCommand.Dispose()
             objCommand = Nothing
 
             ' Create the command object to insert the record
-            Dim objLogo As New OleDb.OleDbCommand("LogoInsert")
+            objLogo = New OleDb.OleDbCommand("LogoInsert")
             ' One command serves all four inserts, and only the values change. OLE DB passes
             ' parameters by position, so the order of these Add calls must match LogoInsert.
             With objLogo.Parameters
@@ -372,6 +376,11 @@ Public Class CLogo : Implements IDisposable
         Catch exError As Exception
 
             Throw New MelviLorException(exError)
+
+        Finally
+
+            If objCommand IsNot Nothing Then objCommand.Dispose()
+            If objLogo IsNot Nothing Then objLogo.Dispose()
 
         End Try
 
