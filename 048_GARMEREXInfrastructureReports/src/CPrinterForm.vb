@@ -270,14 +270,15 @@ Public Class CPrinterForm
                     ' AddForm refuses a name that already exists on the printer, so a form
                     ' DeleteForm could not remove ends up in this exception.
                     If Not AddForm(hPrinter, 1, fi1) Then
-                        Throw New ApplicationException(String.Format("Failed to add the custom paper size to printer {0}, System Error Number: {1}", PaperName, GetLastError))
+                        Throw New ApplicationException(String.Format("Failed to add the custom paper size to printer {0}, System Error Number: {1}", PaperName, Marshal.GetLastWin32Error()))
                     End If
 
                     ' Set the form - this command won't work if the printer is not the 
                     ' form that you want to set
                     Dim ptrForm As IntPtr = Marshal.AllocHGlobal(Marshal.SizeOf(fi1))
-                    Marshal.StructureToPtr(fi1, ptrForm, True)
+                    Marshal.StructureToPtr(fi1, ptrForm, False)
                     SetForm(hPrinter, PaperName, 1, ptrForm)
+                    Marshal.DestroyStructure(ptrForm, GetType(structFormInfo1))
                     Marshal.FreeHGlobal(ptrForm)
 
                     ' Set the new form as the default
@@ -288,13 +289,13 @@ Public Class CPrinterForm
                     objPrinter.PrinterName = PrinterName
                     ' Find the location in the collection of paper sizes for the new paper size name
                     iLocation = 1 ' 1st location got default 1
-                    ' iLocation is the 1-based position of the matching entry in PaperSizes
-                    ' and is passed on as the PaperSize argument. If nothing matches,
+                    ' iLocation is the 1-based position of the matching entry in PaperSizes,
+                    ' and the entry's RawKind is passed on as the PaperSize argument. If nothing matches,
                     ' SetPaperSize is never called and the default paper stays as it was.
                     For Each foundPaper As System.Drawing.Printing.PaperSize In objPrinter.PaperSizes
                         ' Names are compared case-insensitively, and the first match wins.
                         If String.Compare(foundPaper.PaperName, PaperName, True) = 0 Then
-                            SetPaperSize(hPrinter, PrinterName, DM_DUPLEX, iLocation)
+                            SetPaperSize(hPrinter, PrinterName, DMDUP_SIMPLEX, foundPaper.RawKind)
                             Exit For
                         End If
                         'duplex, off=1, On=2, On=3
@@ -311,7 +312,7 @@ Public Class CPrinterForm
                 End Try
             Else
                 ' Couldn't open the printer.
-                Throw New ApplicationException(String.Format("Failed to open the {0} printer, System Error Number: {1}", PrinterName, GetLastError))
+                Throw New ApplicationException(String.Format("Failed to open the {0} printer, System Error Number: {1}", PrinterName, Marshal.GetLastWin32Error()))
             End If
         Else
             ' Windows 98 routine
@@ -322,13 +323,16 @@ Public Class CPrinterForm
             hDevMode = CreateDC(Nothing, PrinterName, Nothing, devMode)
 
             If hDevMode <> IntPtr.Zero Then
-                devMode.dmFields = 14
-                devMode.dmPaperSize = &H100 '256
-                devMode.dmPaperWidth = System.Convert.ToInt16(((Width) * 2.54) * 10000)
-                devMode.dmPaperLength = System.Convert.ToInt16(((Height) * 2.54) * 10000)
-                ResetDC(hDevMode, devMode)
-                ' Releases the device context created above.
-                DeleteDC(hDevMode)
+                Try
+                    devMode.dmFields = 14
+                    devMode.dmPaperSize = &H100 '256
+                    devMode.dmPaperWidth = System.Convert.ToInt16(((Width) * 2.54) * 100)
+                    devMode.dmPaperLength = System.Convert.ToInt16(((Height) * 2.54) * 100)
+                    ResetDC(hDevMode, devMode)
+                Finally
+                    ' Releases the device context created above.
+                    DeleteDC(hDevMode)
+                End Try
             End If
         End If
     End Sub
