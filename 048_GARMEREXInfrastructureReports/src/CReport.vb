@@ -748,9 +748,9 @@ Public Class CReport
                           Optional ByVal dtField As DataTable = Nothing, _
                           Optional ByVal dtConcat As DataTable = Nothing, _
                           Optional ByVal bComplete As Boolean = False)
+     Dim objCnn As OleDb.OleDbConnection
      Try
         Dim dr As DataRow, dsSection As DataSet
-        Dim objCnn As OleDb.OleDbConnection
         Dim objCmd As OleDb.OleDbCommand
         Dim objSection As CSection
         Dim objField As CField
@@ -806,7 +806,7 @@ Public Class CReport
               End Select
               objSection.LoadData(dr)
            Next
-           dsSection.Dispose()
+           If Not dsSection Is Nothing Then dsSection.Dispose()
            dsSection = Nothing
 
            ' If ReportSectionField Data Table was not passed to routine,
@@ -892,9 +892,13 @@ Public Class CReport
                  Next
               End If
            End If
-           dsSection.Dispose()
+           If Not dsSection Is Nothing Then dsSection.Dispose()
            dsSection = Nothing
 
+           If objCnn Is Nothing Then
+              objCnn = New OleDb.OleDbConnection(m_objParent.Parent().ReportDatabaseConnectionString)
+              objCnn.Open()
+           End If
            objCmd = New OleDb.OleDbCommand("ReportSortList")
            objCmd.CommandType = CommandType.StoredProcedure
            objCmd.Parameters.Add("nReportID", m_nID)
@@ -935,6 +939,12 @@ Public Class CReport
         End If
      Catch ex As Exception
         Throw New MelviLorException(ex)
+     Finally
+        If Not objCnn Is Nothing Then
+           objCnn.Close()
+           objCnn.Dispose()
+           objCnn = Nothing
+        End If
      End Try
   End Sub
 
@@ -1700,6 +1710,7 @@ Public Class CReport
                           Case CGHINReportField.FieldDataType.Time
                              ' Only increment Time by 5 minutes, add to preview value just to show that the values change!
                              dtTime = TimeSerial(dtTime.Hour, dtTime.Minute + (nSortIncrement * 5), dtTime.Second)
+                             szValue = dtTime.ToLongTimeString()
                        End Select
                     End If
                  End If
@@ -1761,6 +1772,9 @@ Public Class CReport
            Dim stringSize As New System.Drawing.SizeF
            stringSize = image.MeasureString(szString, myFontArial, New System.Drawing.SizeF(nWidth, nHeight), myStringFormat)
            image.DrawString(szString, myFontArial, myBrushText, (nWidth - stringSize.Width) / 2, (nHeight - stringSize.Height) / 2, myStringFormat)
+           myBrushText.Dispose()
+           myFontArial.Dispose()
+           myStringFormat.Dispose()
         End If
      Finally
         If Not image Is Nothing Then image.Dispose()
@@ -2057,7 +2071,7 @@ Public Class CReport
         Get
            If SortFunction Is Nothing OrElse SortFunction.Length = Nothing Then
               If SortCriteria Is Nothing OrElse SortCriteria.Length = Nothing Then
-                 Return [Function]
+                 Return FieldClause
               End If
               Return SortCriteria
            End If
@@ -2076,7 +2090,7 @@ Public Class CReport
         Get
            Dim szName As String = FullName
            If Database Then
-              If String.Compare(FieldName, SortCriteria, True) <> 0 Then
+              If String.Compare(FieldClause, SortClause, True) <> 0 Then
                  szName = String.Format("Sort_{0}", szName)
               End If
            Else
