@@ -107,9 +107,12 @@ Public Class CReportEngine
 					m_bUseFormattingFields = ReportDataTypeFieldExists(m_szReportDBCS)
 					m_bUseRTFFields = ReportRTFExists(m_szReportDBCS)
 				End If
-				UpgradeDatabase()
-				CompactDatabase()
-				DBLockRemove()
+				Try
+					UpgradeDatabase()
+					CompactDatabase()
+				Finally
+					DBLockRemove()
+				End Try
 			End If
 		End If
 
@@ -280,6 +283,7 @@ Public Class CReportEngine
 
 		If m_objFileStreamLock IsNot Nothing Then
 			m_objFileStreamLock.Close()
+			m_objFileStreamLock = Nothing
 
 			If File.Exists(m_szDBLock) Then
 				File.Delete(m_szDBLock)
@@ -446,6 +450,7 @@ Public Class CReportEngine
 			' Always points back at the original path, even when a step threw. File.Exists returns
 			' False for Nothing, so this cleanup does nothing when no temporary file was made.
 			m_szReportDB = szOldReportDB
+			BuildConnectionString()
 			If File.Exists(szNewDB) Then File.Delete(szNewDB)
 			' bRet stays False only when an upgrade started and did not finish. Cached objects may
 			' then refer to the temporary copy, so they are dropped. Exceptions are not caught
