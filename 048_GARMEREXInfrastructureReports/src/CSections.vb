@@ -161,6 +161,7 @@ Public Class CSections
             Dim nIndex As Integer, objSection As CSection
 
             nIndex = IndexOf(SectionType, Position)
+            If nIndex = -1 Then Return Nothing
 
             objSection = Item(nIndex)
             If objSection.Section = SectionType Then
@@ -216,6 +217,8 @@ Public Class CSections
                 nIndex = Count - 1
 
         End Select
+
+        If nIndex < 0 OrElse nIndex >= Count Then Return -1
 
         ' Check that the correct section is at the given index
         objSection = Item(nIndex)
