@@ -47,19 +47,20 @@ Friend Class CFieldConcatItemsEditor
                 Dim objConcatField As CFieldConcat = CType(context.Instance, CFieldConcat)
 
                 Dim edSvc As IWindowsFormsEditorService = CType(provider.GetService(GetType(IWindowsFormsEditorService)), IWindowsFormsEditorService)
-                Dim gtyEditor As New frmFieldConcatEditor(objConcatField)
+                Using gtyEditor As New frmFieldConcatEditor(objConcatField)
 
-                If edSvc.ShowDialog(gtyEditor) = System.Windows.Forms.DialogResult.OK Then
-                    Dim objConcatItems As CFieldConcatItems = gtyEditor.ConcatItems
-                    ' Writing through the property descriptor, not only returning the value,
-                    ' makes the Items setter run on the field itself.
-                    context.PropertyDescriptor.SetValue(objConcatField, objConcatItems)
-                    Return objConcatItems
-                Else
+                    If edSvc.ShowDialog(gtyEditor) = System.Windows.Forms.DialogResult.OK Then
+                        Dim objConcatItems As CFieldConcatItems = gtyEditor.ConcatItems
+                        ' Writing through the property descriptor, not only returning the value,
+                        ' makes the Items setter run on the field itself.
+                        context.PropertyDescriptor.SetValue(objConcatField, objConcatItems)
+                        Return objConcatItems
+                    Else
 
-                    'Must return the original value!
-                    Return objConcatField.Items
-                End If
+                        'Must return the original value!
+                        Return objConcatField.Items
+                    End If
+                End Using
             Else
                 Return MyBase.EditValue(context, provider, value)
             End If
