@@ -377,8 +377,8 @@ DefaultProperty("AvailableField")> Public Class CFieldDatabase
             If .Parameters.Contains("szCustomFormat") Then
 
                 ' The custom format is saved only when the type allows it, Format is Custom,
-                ' the text is non-empty and it differs from the field's default ignoring case.
-                ' For example, 'mm/dd' against a default of 'MM/DD' saves an empty string.
+                ' the text is non-empty and it differs from the field's default, case included.
+                ' For example, 'mm/dd' against a default of 'MM/DD' is saved as 'mm/dd'.
                 Select Case m_objField.DataType()
                     Case MelviLorDataTypes.Fixed, MelviLorDataTypes.String
                         bAllowCustomFormat = False
@@ -388,7 +388,7 @@ DefaultProperty("AvailableField")> Public Class CFieldDatabase
 
                 'Only save the custom format value is custom formatting is allowed
                 If bAllowCustomFormat AndAlso Not StringEmpty(m_szFormatCustom) AndAlso _
-                    String.Compare(m_objField.FormatCustom(), m_szFormatCustom, True) <> 0 Then
+                    String.Compare(m_objField.FormatCustom(), m_szFormatCustom, False) <> 0 Then
                     .Parameters("szCustomFormat").Value() = m_szFormatCustom
                 Else
                     .Parameters("szCustomFormat").Value() = ""
