@@ -43,14 +43,16 @@ Friend Class ReportMenuSettings
         ' Load and Save must use the same store scope and FileName, or saved settings are
         ' never found. Any failure, such as a missing file on first run, falls through to the
         ' defaults.
+        Dim isoFile As IsolatedStorageFile = Nothing
+        Dim stream As IsolatedStorageFileStream = Nothing
         Try
             ' Get the isolated storage object.
-            Dim isoFile As IsolatedStorageFile = IsolatedStorageFile.GetStore( _
+            isoFile = IsolatedStorageFile.GetStore( _
               IsolatedStorageScope.Assembly Or IsolatedStorageScope.Domain Or _
               IsolatedStorageScope.User, Nothing, Nothing)
 
             ' Create the input stream for the file.
-            Dim stream As New IsolatedStorageFileStream(FileName(), _
+            stream = New IsolatedStorageFileStream(FileName(), _
               FileMode.Open, FileAccess.Read, isoFile)
             ' A name-to-value table is stored instead of the class itself, so a file from a
             ' class with more or fewer fields still loads.
@@ -86,6 +88,9 @@ Friend Class ReportMenuSettings
             ' Any settings already read are discarded here; the caller gets a fresh default
             ' object.
             Return New ReportMenuSettings()
+        Finally
+            If stream IsNot Nothing Then stream.Close()
+            If isoFile IsNot Nothing Then isoFile.Close()
         End Try
     End Function
 
@@ -96,10 +101,12 @@ Friend Class ReportMenuSettings
           IsolatedStorageScope.Assembly Or IsolatedStorageScope.Domain Or _
           IsolatedStorageScope.User, Nothing, Nothing)
 
+        Dim stream As IsolatedStorageFileStream = Nothing
+        Try
         Dim serializer As New DataContractSerializer(GetType(Hashtable))
         ' FileMode.Create truncates any older file, so a shorter table leaves no stale bytes
         ' behind.
-        Dim stream As New IsolatedStorageFileStream(FileName(), _
+        stream = New IsolatedStorageFileStream(FileName(), _
             FileMode.Create, FileAccess.Write, isoFile)
         Dim table As New Hashtable()
 
@@ -117,6 +124,10 @@ Friend Class ReportMenuSettings
         ' Close the streams.
         stream.Close()
         isoFile.Close()
+        Finally
+            If stream IsNot Nothing Then stream.Close()
+            isoFile.Close()
+        End Try
     End Sub
 #End Region
 
