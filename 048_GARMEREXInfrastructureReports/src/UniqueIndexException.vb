@@ -17,10 +17,10 @@ Public Class UniqueIndexException
     End Sub
 
     ''' <summary>
-    ''' This shadows the base property, so code reading Message through an Exception reference gets
-    ''' the base text instead.
+    ''' This overrides the base property, so code reading Message through an Exception reference gets
+    ''' this text as well.
     ''' </summary>
-    Public Overloads ReadOnly Property Message() As String
+    Public Overrides ReadOnly Property Message() As String
         Get
             Return m_szMessage
         End Get
