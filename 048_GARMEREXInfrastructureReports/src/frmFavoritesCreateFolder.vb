@@ -75,7 +75,7 @@ Public Class frmFavoritesCreateFolder
 #Region " Ok Button "
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
         'Save Data
-        m_objFolder = New CFavoriteItemFolder(Me.txtName.Text)
+        m_objFolder = New CFavoriteItemFolder(Me.txtName.Text.Trim)
         ' The parent collection changes here, so a later Cancel in the calling dialog does not
         ' undo it.
         m_objFolderParent.Items.Add(m_objFolder)
