@@ -187,6 +187,8 @@ Friend Class frmFieldConcatEditor
         If nSelectedRow >= grdItem.Rows.Count Then
             If grdItem.Rows.Count > 0 Then
                 SelectRow(grdItem.Rows.Count - 1)
+            Else
+                pgProperty.SelectedObject = Nothing
             End If
         Else
             SelectRow(nSelectedRow)
