@@ -217,6 +217,7 @@ Public Class frmImportExport
                     Return False
                 End Try
                 md = dsRet.Tables("Report")
+                If Not md Is Nothing Then
                 For Each dr In md.Rows
                     ' Rows whose group ID is not known to the engine are skipped silently.
                     objReportGroup = m_objEngine.ReportGroups.Find(Convert.ToInt32(dr.Item("GroupID")))
@@ -228,6 +229,7 @@ Public Class frmImportExport
                         End If
                     End If
                 Next
+                End If
                 oGrid.Available.AutoResize()
                 ' Destroy the dataset, too
                 If Not dsRet Is Nothing Then
@@ -452,7 +454,6 @@ Public Class frmImportExport
                             Me.DialogResult = DialogResult.OK
                         End If
                         Me.EnablePanels(True)
-                        Me.DialogResult = DialogResult.OK
                     End If
                 End If
             Case ImportExportModes.ImportFromWeb
@@ -468,7 +469,6 @@ Public Class frmImportExport
                             Me.DialogResult = DialogResult.OK
                         End If
                         Me.EnablePanels(True)
-                        Me.DialogResult = DialogResult.OK
                     End If
                 End If
         End Select
