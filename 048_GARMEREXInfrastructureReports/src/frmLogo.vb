@@ -109,7 +109,9 @@ Public Class frmLogo
 
   Private Sub cboLogo_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboLogo.SelectedIndexChanged
     ' Draws at once outside Paint. picLogo_Paint redraws the same slot later.
-    PaintLogo(picLogo.CreateGraphics)
+    Using objGraphics As System.Drawing.Graphics = picLogo.CreateGraphics
+      PaintLogo(objGraphics)
+    End Using
     ' Setting Checked raises CheckedChanged, which stores the same value back and repaints.
     chkMakeTransparent.Checked = m_objLogoItem(cboLogo.SelectedIndex).MakeTransparent
   End Sub
@@ -155,9 +157,9 @@ Public Class frmLogo
       iLogo = cboLogo.SelectedIndex
       ' Transparency here only affects the preview. The flag itself is passed to SetLogo on OK.
       If m_objLogoItem(iLogo).MakeTransparent Then
-        objGraphics.DrawImage( _
-                   Utilities.Drawing.TransparentImage(m_objLogoItem(iLogo).Logo), _
-                   picLogo.ClientRectangle)
+        Using objTransparent As Image = Utilities.Drawing.TransparentImage(m_objLogoItem(iLogo).Logo)
+          objGraphics.DrawImage(objTransparent, picLogo.ClientRectangle)
+        End Using
       Else
         objGraphics.DrawImage(m_objLogoItem(iLogo).Logo, picLogo.ClientRectangle)
       End If
