@@ -214,12 +214,13 @@ Partial Public Class frmReportDesigner : Inherits GARMEREX.Infrastructure.Utilit
             ' saving the report
             Select Case dlgresult
                 Case DialogResult.Yes
-                    ' Returns True whether or not the save succeeded. DialogResult becomes OK
-                    ' only on success.
+                    ' Returns True only when the save succeeded, and DialogResult then becomes
+                    ' OK. A failed save keeps the form open.
                     If SaveReport() Then
                         Me.DialogResult = DialogResult.OK
+                        Return True
                     End If
-                    Return True
+                    Return False
                 Case DialogResult.No
                     ' If the report mave been modified, then reload it
                     ' from the database
