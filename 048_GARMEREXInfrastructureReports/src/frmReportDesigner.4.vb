@@ -12,6 +12,9 @@ Partial Public Class frmReportDesigner
 
 #Region " Report Toolbar Selection Changed Code "
 
+    ' True while the font and size boxes are being filled from the selection.
+    Private m_bSettingFontBoxes As Boolean
+
     ''' <summary>
     ''' Brings the font, style, delete and remove-group buttons in line with the designer selection.
     ''' Only text-type fields add to the font and size lists.
@@ -117,6 +120,7 @@ Partial Public Class frmReportDesigner
 
 
             'fonts
+            m_bSettingFontBoxes = True
             If aFonts.Count > 1 Then
                 ' Mixed fonts blank the box. GetFontFromToolbar then returns Nothing, so setFont
                 ' leaves fonts alone until one is picked.
@@ -142,6 +146,8 @@ Partial Public Class frmReportDesigner
 
         Catch oEx As Exception
             Throw New MelviLorException(oEx)
+        Finally
+            m_bSettingFontBoxes = False
         End Try
     End Sub
 
@@ -157,6 +163,8 @@ Partial Public Class frmReportDesigner
         ElseIf intSelectionCount = 1 AndAlso (dsgnAR.Selection.Item(0).GetType.BaseType.ToString <> "DataDynamics.ActiveReports.Section") AndAlso _
          (dsgnAR.Selection.Item(0).GetType.BaseType.ToString <> "System.Object") Then
             setModes(GARMEREXToolbarModes.singleControl)
+        ElseIf intSelectionCount = 1 Then
+            setModes(GARMEREXToolbarModes.noControls)
         ElseIf intSelectionCount = 2 Then
             setModes(GARMEREXToolbarModes.twoControls)
         ElseIf intSelectionCount > 2 Then
@@ -500,11 +508,11 @@ Partial Public Class frmReportDesigner
 
 
     Private Sub cboFont_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboFont.SelectedIndexChanged
-        setFont()
+        If Not m_bSettingFontBoxes Then setFont()
     End Sub
 
     Private Sub cboFontSize_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboSize.SelectedIndexChanged
-        setFont()
+        If Not m_bSettingFontBoxes Then setFont()
     End Sub
 
     Private Function GetFontFromToolbar() As System.Drawing.Font
@@ -693,13 +701,8 @@ Partial Public Class frmReportDesigner
                 mnuARControlSep1.Visible = eArgs.MenuType = ContextMenuTypes.Control
                 mnuARControlFront.Visible = eArgs.MenuType = ContextMenuTypes.Control
                 mnuARControlBack.Visible = eArgs.MenuType = ContextMenuTypes.Control
-                Dim loc As Point = Cursor.Position
-                ' Turns the cursor's screen position into a point near the designer. It takes off
-                ' the panel top and the window frame. For example, a 600 high window with a 570
-                ' high client area moves the point up 30.
-                loc.Y = loc.Y - Me.pnlDesigner.Top
-                loc.Y = loc.Y - (Me.Height - Me.ClientSize.Height)
-                loc.X = loc.X - (Me.Width() - Me.ClientSize.Width())
+                ' Turns the cursor's screen position into a point in the designer's client area.
+                Dim loc As Point = Me.dsgnAR.PointToClient(Cursor.Position)
                 mnuARControl.Show(Me.dsgnAR, loc)
         End Select
 
