@@ -490,9 +490,11 @@ Partial Public Class frmReportDesigner
                                     Case MelviLorFieldTypes.Database, MelviLorFieldTypes.FreeText, MelviLorFieldTypes.Specialty, MelviLorFieldTypes.Concatenation
                                         objTextField = CType(objField, CFieldText)
                                         objTextField.Size = ctlAR.Size
+                                        objTextField.Location = ctlAR.Location
                                     Case MelviLorFieldTypes.Logo, MelviLorFieldTypes.Shape
                                         objGraphic = CType(objField, CFieldGraphicSize)
                                         objGraphic.Size = ctlAR.Size
+                                        objGraphic.Location = ctlAR.Location
                                     Case MelviLorFieldTypes.Line
                                         objSizeLine = CType(objField, CFieldLine)
                                         ctlSizeLine = CType(ctlAR, DataDynamics.ActiveReports.Line)
