@@ -212,7 +212,7 @@ Public Class frmReportMenuBase
 
                     ' The copy may belong to a different group than the one selected, so the tree
                     ' selection moves to the copy's parent group first.
-                    tvGroup.SelectedNode = TreeviewFindNode(tvGroup, ReportGroupKey(objNew.Parent.ID), tvGroup.Nodes(1))
+                    tvGroup.SelectedNode = TreeviewFindNode(tvGroup, ReportGroupKey(objNew.Parent.ID), tvGroup.Nodes(tvGroup.Nodes.Count - 1))
                     tvGroup.SelectedNode.EnsureVisible()
 
                     PopulateReports(objNew.Parent)
