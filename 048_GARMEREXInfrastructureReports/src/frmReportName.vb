@@ -36,8 +36,8 @@ Partial Friend Class frmReportName
 
 	Private Function EnableOK() As Boolean
 		' Empty text disables OK without a database lookup.
-		If txtReport.Text IsNot Nothing AndAlso txtReport.Text.Length > 0 Then
-			cmdOK.Enabled = ReportIsUnique(Convert.ToString(txtReport.Text), 0, m_nID, m_szConnection)
+		If txtReport.Text IsNot Nothing AndAlso Trim(txtReport.Text).Length > 0 Then
+			cmdOK.Enabled = ReportIsUnique(Convert.ToString(Trim(txtReport.Text)), 0, m_nID, m_szConnection)
 		Else
 			cmdOK.Enabled = False
 		End If
