@@ -138,7 +138,7 @@ Partial Friend Class frmSelectDBField
             lblPivot.Text = lblPivot.Text & ":"
             lblPivot.AutoSize = True
             txtPivot.Left = lblPivot.Left + lblPivot.Width + 2
-            txtPivot.Width = Me.Width - txtPivot.Left - 2
+            txtPivot.Width = pnlPivot.ClientSize.Width - txtPivot.Left - 2
 
             lblPivot.Enabled = blnPivotEnabled
             txtPivot.Enabled = blnPivotEnabled
