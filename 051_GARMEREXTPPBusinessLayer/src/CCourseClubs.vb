@@ -427,6 +427,7 @@ Public Class CCourseClub
                         m_nID = CInt(.Parameters("@nCourseClubID").Value)
 
                     Catch ex As Exception
+                        Throw
 
                     End Try
 
