@@ -188,6 +188,8 @@ Public Class CCourseHoleLocations
         Dim cmClear As New SqlCommand(ClearStoredProcedure)
         Dim objLocation As CCourseHoleLocation
 
+        Try
+
         ' Clear existing list first
         cmClear.Parameters.Add(IDParameterName, IDValue)
         ' Every stored row for the course is deleted first, then the list is written back in full.
@@ -219,6 +221,11 @@ Public Class CCourseHoleLocations
             .Dispose()
 
         End With
+
+        Finally
+            cmClear.Dispose()
+            cmInsert.Dispose()
+        End Try
 
         cmInsert = Nothing
 
