@@ -142,6 +142,7 @@ Public Class CCourseHoleNames
 
         cmd = New SqlCommand(UpdateStoredProcedure)
         cmdDelete = New SqlCommand(ClearStoredProcedure)
+        Try
 
         ' The delete must run before the inserts. Otherwise removed holes would stay stored.
         cmdDelete.Parameters.Add(IDParameterName, IDValue)
@@ -171,8 +172,11 @@ Public Class CCourseHoleNames
             End With
         Next
 
-        cmd.Dispose()
-        cmd = Nothing
+        Finally
+            cmdDelete.Dispose()
+            cmd.Dispose()
+            cmd = Nothing
+        End Try
     End Sub
 
     Protected Overrides ReadOnly Property TableName() As String
