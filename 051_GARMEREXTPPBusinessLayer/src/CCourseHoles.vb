@@ -226,7 +226,9 @@ Public Class CCourseHoles
     Public Overloads Sub Remove(ByVal shHole As Short)
         'Based on Hole property, locates item in collection and removes it.
         Dim objCourseHole As CCourseHole = FindByProperty(shHole, "Hole", CallType.Get)
-        Remove(objCourseHole.ID)
+        If Not (objCourseHole Is Nothing) Then
+            Remove(objCourseHole.ID)
+        End If
     End Sub
 
     ''' <summary>
