@@ -180,6 +180,7 @@ Public Class CCourses
     Public Overloads Sub Remove(ByVal szName As String)
         'Based on key property, locates item in collection and removes it.
         Dim objCourse As CCourse = Find(szName)
+        If objCourse Is Nothing Then Exit Sub
         Dim nID As Integer = objCourse.ID
         objCourse = Nothing
         Remove(nID)
