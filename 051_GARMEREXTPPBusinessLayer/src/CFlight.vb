@@ -273,7 +273,8 @@ Public Class CFlight
                 Dim nSide As TPPSide = CType(.Parameters("@nSide").Value, TPPSide)
                 Dim objSide As New CourseSideInfo(nTournamentCourseID, nSide)
                 Return objSide
-            Catch
+            Catch ex As Exception
+                Throw New TPPBusinessLayerException(ex)
             Finally
                 ' The command is disposed whether or not the read succeeds.
                 .Dispose()
