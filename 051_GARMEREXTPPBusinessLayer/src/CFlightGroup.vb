@@ -186,7 +186,7 @@ Public Class CFlightMember
                 End With
                 Dim objMatchGroups As CMatchGroups = m_objFlight.FlightGroup.Tournament.MatchGroups
                 For Each objMG As CMatchGroup In objMatchGroups
-                    If objMG.FlightID = m_nID Then
+                    If objMG.FlightID = m_objFlight.ID Then
                         Dim objRds As CMatchGroupRounds = objMG.Rounds
                         For Each objRd As CMatchGroupRound In objRds
                             Dim objMatches As CMatches = objRd.Matches
