@@ -137,10 +137,10 @@ Public Class CFlightGroupFlightSetups
     ''' </summary>
     Public Overloads Sub Update()
         Dim objSQLCommand As New SqlCommand(UpdateStoredProcedure)
-        Dim objSQLCommandClear As New SqlCommand(ClearStoredProcedure)
-
-        objSQLCommandClear.Parameters.Add(IDParameterName, IDValue)
-        TPPDatabase.ExecuteStoredProc(objSQLCommandClear)
+        Using objSQLCommandClear As New SqlCommand(ClearStoredProcedure)
+            objSQLCommandClear.Parameters.Add(IDParameterName, IDValue)
+            TPPDatabase.ExecuteStoredProc(objSQLCommandClear)
+        End Using
 
         With objSQLCommand
             With .Parameters
