@@ -168,6 +168,7 @@ Public Class CFlights : Inherits GARMEREXDataCollection
     Public Overloads Sub Remove(ByVal FlightName As String)
         Dim nID As Integer
         Dim objFlight As CFlight = Find(FlightName)
+        If objFlight Is Nothing Then Exit Sub
 
         nID = objFlight.ID
         objFlight = Nothing
