@@ -55,8 +55,8 @@ Public Class CMatchGroup
     Public ReadOnly Property Players() As Boolean
         Get
             ' Without a flight, this is True.
-            If m_objFlight Is Nothing Then Return True
-            Return m_objFlight.FlightGroup().Players
+            If Me.Flight Is Nothing Then Return True
+            Return Me.Flight.FlightGroup().Players
         End Get
     End Property
     Public Property UseTBD() As Boolean
