@@ -96,6 +96,11 @@ Public Class CMatchGroupRound
         Me.m_nTournamentRoundID = objTournamentRound.ID
         m_szDescription = szDescription
         Me.m_objMatchGroupConsolation = objMatchGroupConsolation
+        If objMatchGroupConsolation Is Nothing Then
+            m_nConsolationMatchID = 0
+        Else
+            m_nConsolationMatchID = objMatchGroupConsolation.ID
+        End If
     End Sub
     Friend Sub New(ByVal objMatchGroup As CMatchGroup)
         Me.m_objMatchGroup = objMatchGroup
