@@ -224,7 +224,7 @@ Public Class CPairingWaves
  		objPairingWave = Find(nID, nMethod)
 
  		If Not objPairingWave Is Nothing Then
-       nID = objPairingWave.ID
+       nID = objPairingWave.Wave
        objPairingWave = Nothing
 
        MyBase.Remove(CStr(nID))
@@ -531,6 +531,8 @@ Public Class CPairingWave
 
      Catch objException As Exception
        Throw New TPPBusinessLayerException(objException)
+     Finally
+       If Not sqlCommand Is Nothing Then sqlCommand.Dispose()
      End Try
 
    End Function
