@@ -48,7 +48,7 @@ Public Class CPlayer : Implements IDisposable
     ''' #12/31/1899# serves throughout this class as "no birthdate": LoadValues and the
     ''' constructor default to it, and UpdatePlayerRecord treats it as absent.
     ''' </summary>
-    Private m_dtBirthdate As Date           'Member's birthdate
+    Private m_dtBirthdate As Date = #12/31/1899#           'Member's birthdate
     Private m_Photo As Object             'Member's photo
 
     ''' <summary>
@@ -536,7 +536,7 @@ Public Class CPlayer : Implements IDisposable
     ''' depending on if the primary key (ID) is set to zero.
     ''' </summary>
     Public Sub Update()
-        Dim clsCommand As SqlClient.SqlCommand
+        Dim clsCommand As SqlClient.SqlCommand = Nothing
 
         'Wrapped in try/catch
         Try
@@ -619,6 +619,8 @@ Public Class CPlayer : Implements IDisposable
         Catch exError As Exception
             'Throw the error
             Throw New TPPBusinessLayerException(exError)
+        Finally
+            If Not clsCommand Is Nothing Then clsCommand.Dispose()
         End Try
     End Sub
 
@@ -629,7 +631,7 @@ Public Class CPlayer : Implements IDisposable
     ''' </summary>
     ''' <returns>Boolean indicating success deleting the player</returns>
     Public Function Remove() As Boolean
-        Dim clsCommand As SqlClient.SqlCommand
+        Dim clsCommand As SqlClient.SqlCommand = Nothing
         Dim bResult As Boolean
 
         'Wrapped in a try/catch
@@ -664,6 +666,8 @@ Public Class CPlayer : Implements IDisposable
         Catch exError As Exception
             'Throw it
             Throw New TPPBusinessLayerException(exError)
+        Finally
+            If Not clsCommand Is Nothing Then clsCommand.Dispose()
         End Try
 
     End Function
