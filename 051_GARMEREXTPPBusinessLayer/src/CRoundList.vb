@@ -151,6 +151,8 @@ Public MustInherit Class CRoundList : Inherits TPPList
         objUpdate = New SqlCommand(Me.UpdateStoredProcedure)
         objClear = New SqlCommand(ClearStoredProcedure)
 
+        Try
+
         objClear.Parameters.Add(IDParameterName, IDValue)
         TPPDatabase.ExecuteStoredProc(objClear)
 
@@ -174,6 +176,11 @@ Public MustInherit Class CRoundList : Inherits TPPList
 
             .Dispose()
         End With
+
+        Finally
+            objClear.Dispose()
+            objUpdate.Dispose()
+        End Try
 
         objUpdate = Nothing
 
