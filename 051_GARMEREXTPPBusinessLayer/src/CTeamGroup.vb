@@ -658,6 +658,8 @@ Public Class CTeamGroup
             m_objDistributionFoursome.Dispose()
         End If
         m_objDistributionFoursome = Nothing
+
+        m_objTeams = Nothing
     End Sub
 
     ''' <summary>
