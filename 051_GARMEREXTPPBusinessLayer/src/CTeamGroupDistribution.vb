@@ -141,6 +141,7 @@ Public Class CTeamGroupDistributions
                 ' The new entry is written to the database at once through its own Update.
                 objTeamDistribution.LoadValues(Round, Position, nGender, Distribution)
                 objTeamDistribution.Update()
+                Add(objTeamDistribution)
                 Return objTeamDistribution
             Else
                 Throw New UniqueIndexException(TableName)
@@ -209,14 +210,17 @@ Public Class CTeamGroupDistributions
             ' Gender is not passed, so the delete procedure gets only the group, round and
             ' position.
             cmd = New SqlClient.SqlCommand("TeamGroupDistributionDelete")
-            With cmd
-                .Parameters.Add("@nTeamGroupID", m_objTeamGroup.ID)
-                .Parameters.Add("@nTournamentRoundID", nTournamentRoundID)
-                .Parameters.Add("@nPosition", nPosition)
+            Try
+                With cmd
+                    .Parameters.Add("@nTeamGroupID", m_objTeamGroup.ID)
+                    .Parameters.Add("@nTournamentRoundID", nTournamentRoundID)
+                    .Parameters.Add("@nPosition", nPosition)
 
-                TPPDatabase.ExecuteStoredProc(cmd)
-            End With
-            cmd.Dispose()
+                    TPPDatabase.ExecuteStoredProc(cmd)
+                End With
+            Finally
+                cmd.Dispose()
+            End Try
         End If
     End Sub
 
