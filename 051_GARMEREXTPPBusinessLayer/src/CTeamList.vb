@@ -258,8 +258,8 @@ Public Class CTeamMemberRound
 	''' Resolved from m_nTeamID through TeamGroup().Teams, then cached.
 	''' </summary>
 	Public Function Team() As CTeam
-		If m_objTeam Is Nothing Then
-			m_objTeam = TeamGroup.Teams.Find(m_nTeamID)
+		If m_objTeam Is Nothing AndAlso m_objTeamGroup Is Nothing = False Then
+			m_objTeam = m_objTeamGroup.Teams.Find(m_nTeamID)
 		End If
 
 		Return (m_objTeam)
@@ -288,8 +288,8 @@ Public Class CTeamMemberRound
 	End Sub
 
 	Public Function TeamGroup() As CTeamGroup
-		If m_objTeamGroup Is Nothing = True Then
-			m_objTeamGroup = Team.TeamGroup
+		If m_objTeamGroup Is Nothing = True AndAlso m_objTeam Is Nothing = False Then
+			m_objTeamGroup = m_objTeam.TeamGroup
 		End If
 
 		Return (m_objTeamGroup)
