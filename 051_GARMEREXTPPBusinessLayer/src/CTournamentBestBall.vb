@@ -81,6 +81,7 @@ Public Class CTournamentBestBall
         Dim Command As New SqlClient.SqlCommand("TournamentBestBallUpdate")
 
         With Command
+            Try
 
             With .Parameters
 
@@ -102,8 +103,10 @@ Public Class CTournamentBestBall
 
             Next nH
 
+            Finally
             ' Clean memory
             .Dispose()
+            End Try
 
         End With
 
