@@ -437,8 +437,8 @@ Public Class CTournamentImportExport
             objCourse = objClubCourses.Add(drCourseName)
           End If
           drCourseName("CourseID") = objCourse.CourseID
+          hashCourseID.Add(objCourse.CourseID, objCourse)
         End If
-        hashCourseID.Add(objCourse.CourseID, objCourse)
       Next
 
       ' Update progress to 16%
@@ -462,8 +462,8 @@ Public Class CTournamentImportExport
             objTee = objTees.Add(drCourseTee)
           End If
           drCourseTee("CourseTeeID") = objTee.CourseTeeID
+          hashTees.Add(objTee.CourseTeeID, objTee)
         End If
-        hashTees.Add(objTee.CourseTeeID, objTee)
       Next
 
       ' Update progress to 18%
@@ -857,7 +857,6 @@ Public Class CTournamentImportExport
           objCourseShotgunHoles = CType(hashShotgun(nKey), CTournamentCourseShotgunHoles)
         Else
           objCourseShotgun = objCourses.Find(Convert.ToInt32(drShotgunStart("TournamentCourseID")), TPPTournamentCourseFind.ID)
-          objCourseShotgunHoles = objCourseShotgun.ShotgunHoles()
           If Not objCourseShotgun Is Nothing Then
             objCourseShotgunHoles = objCourseShotgun.ShotgunHoles()
             nKey = objCourseShotgun.TournamentCourseID
@@ -1286,9 +1285,12 @@ Public Class CTournamentImportExport
 
     ' Get the connection
     Dim cnTPP As SqlConnection = TPPDatabase.GetOpenConnection()
+    Dim cmdTournament As SqlCommand = Nothing
+    Dim dsTournament As DataSet
+    Try
 
     Dim objParameters As SqlParameterCollection
-    Dim cmdTournament As New SqlCommand("TournamentExport", cnTPP)
+    cmdTournament = New SqlCommand("TournamentExport", cnTPP)
     With cmdTournament
       .CommandType = CommandType.StoredProcedure
       objParameters = .Parameters
@@ -1299,7 +1301,6 @@ Public Class CTournamentImportExport
     ' Construct the result set
     Dim daTournament As New SqlDataAdapter()
     daTournament.SelectCommand = cmdTournament
-    Dim dsTournament As DataSet
     dsTournament = New DataSet("Tournament")
 
     ' Get the database version
@@ -1369,13 +1370,17 @@ Public Class CTournamentImportExport
       End If
     Loop
 
+    Finally
     ' Cleanup database objects
     cnTPP.Close()
     cnTPP.Dispose()
     cnTPP = Nothing
 
-    cmdTournament.Dispose()
+    If Not cmdTournament Is Nothing Then
+      cmdTournament.Dispose()
+    End If
     cmdTournament = Nothing
+    End Try
 
     ' Build the relationships in the schema
     BuildSchemaRelationships(dsTournament)
