@@ -418,7 +418,7 @@ Public Class CTournamentPlayerRound
             ' The 36-hole tee is stored only when the round is longer than 18 holes. Otherwise
             ' the assignment is dropped without notice and the change flag is not set. This
             ' needs TournamentRound to resolve.
-            If Me.TournamentRound.RoundLength > 18 Then
+            If Not Value Is Nothing AndAlso Me.TournamentRound.RoundLength > 18 Then
                 m_bChanges = True
                 m_objTournamentTee36 = Value
                 m_nTee36ID = Value.ID
