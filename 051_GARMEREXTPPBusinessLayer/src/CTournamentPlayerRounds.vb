@@ -153,7 +153,7 @@ Public Class CTournamentPlayerRounds : Inherits GARMEREX.Infrastructure.Utilitie
             ' Marker values leave their column null: 0 for tee 36 and ReturnSequence, 999 for
             ' handicap index, Scheid and the override value, and 9999 for differential and scores.
             If .TournamentTeeID36 > 0 Then
-              objRow.Item("TournamentTeeID36") = .TournamentTee36
+              objRow.Item("TournamentTeeID36") = .TournamentTeeID36
             End If
             objRow.Item("Side") = .Side
             If .ReturnSequence <> 0 Then objRow.Item("ReturnSequence") = .ReturnSequence
