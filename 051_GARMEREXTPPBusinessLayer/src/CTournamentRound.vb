@@ -509,6 +509,7 @@ Public Class CTournamentRound
                         CreateParameter(objParameters, "@decCupMatchPointsLoss", SqlDbType.Decimal, m_decCupMatchPointsLoss, ParameterDirection.Input, 0, 10, 5)
                         TPPDatabase.ExecuteStoredProc(objCommand)
                     Catch ex As Exception
+                        Throw
                     End Try
 
                     .Dispose()
