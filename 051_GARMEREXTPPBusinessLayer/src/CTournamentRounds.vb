@@ -474,6 +474,8 @@ Public Class CTournamentRounds : Inherits GARMEREXDataCollection
 
 		Catch ex As Exception
 			Throw New TPPBusinessLayerException(ex)
+		Finally
+			If Not objCommand Is Nothing Then objCommand.Dispose()
 		End Try
 
 	End Sub
