@@ -52,6 +52,10 @@ Public Class CTournamentWaitingListPlayer
     ''' </summary>
     Friend Sub SetPlayerObject(ByVal Value As CPlayer)
         If Value Is Nothing = False Then
+            If m_bBuilt = True And m_objPlayer Is Nothing = False And m_objPlayer IsNot Value Then
+                m_objPlayer.Dispose()
+            End If
+            m_bBuilt = False
             m_objPlayer = Value
             m_nPlayerID = m_objPlayer.ID
         End If
@@ -107,7 +111,7 @@ Public Class CTournamentWaitingListPlayer
     End Sub
 
     Public Function IsUnique() As Boolean
-        Dim cmdStoredProcedure As SqlClient.SqlCommand
+        Dim cmdStoredProcedure As SqlClient.SqlCommand = Nothing
         Dim bUnique As Boolean
 
         Try
@@ -130,6 +134,10 @@ Public Class CTournamentWaitingListPlayer
             Return (bUnique)
         Catch ex As Exception
             Throw New TPPBusinessLayerException(ex)
+        Finally
+            If cmdStoredProcedure IsNot Nothing Then
+                cmdStoredProcedure.Dispose()
+            End If
         End Try
     End Function
 
