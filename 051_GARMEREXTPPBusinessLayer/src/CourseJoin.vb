@@ -79,7 +79,7 @@ Public Class CCourseTees
                    0, 0, _
                    decRating18, nSlope18, _
                    decRatingFront9, nSlopeFront9, _
-                   decRatingBack9, nSlopeBack9, nACRDBID, True)
+                   decRatingBack9, nSlopeBack9, nACRDBID, CreateUniqueName)
     End Function
 
     Public Function Add(ByVal szName As String, ByVal nGender As TPPGender, _
@@ -97,7 +97,7 @@ Public Class CCourseTees
                    0, 0, _
                    decRating18, nSlope18, _
                    decRatingFront9, nSlopeFront9, _
-                   decRatingBack9, nSlopeBack9, nACRDBID, True)
+                   decRatingBack9, nSlopeBack9, nACRDBID, CreateUniqueName)
     End Function
 
     ''' <summary>
@@ -844,6 +844,7 @@ Public Class CCourseTeeMap
                         TPPDatabase.ExecuteStoredProc(cmd)
                         m_nID = CInt(.Parameters("@nCourseTeeMapID").Value)
                     Catch ex As Exception
+                        Throw
                     End Try
 
                     .Dispose()
