@@ -47,8 +47,8 @@ Public MustInherit Class CShotgunHoles
         objHole = New CShotgunHole
         objHole.LoadValues(Priority, Groups, Hole)
         MyBase.Add(objHole, CStr(Hole))
-        Return objHole
       End If
+      Return objHole
     Catch ex As Exception
       Throw New TPPBusinessLayerException(ex)
     End Try
@@ -118,6 +118,7 @@ Public MustInherit Class CShotgunHoles
     ' the database.
     Dim cmdUpdate As New SqlCommand(UpdateStoredProcedure)
     Dim cmdClear As New SqlCommand(ClearStoredProcedure)
+    Try
     cmdClear.Parameters.Add(IDParameterName, IDValue)
     TPPDatabase.ExecuteStoredProc(cmdClear)
 
@@ -137,8 +138,11 @@ Public MustInherit Class CShotgunHoles
       TPPDatabase.ExecuteStoredProc(cmdUpdate)
     Next
 
-    cmdUpdate.Dispose()
-    cmdUpdate = Nothing
+    Finally
+      cmdClear.Dispose()
+      cmdUpdate.Dispose()
+      cmdUpdate = Nothing
+    End Try
   End Sub
 
 End Class
