@@ -200,6 +200,7 @@ Public Class CCourse
                   ' after the call.
                   m_nID = CInt(.Parameters("@nCourseID").Value)
                Catch oError
+                  Throw
                End Try
                .Dispose()
             End With
