@@ -479,10 +479,10 @@ Public Class CTournament
                         .Add("@curEntryFeePro", m_decEntryFeePro)
                         .Add("@curEntryFeeamateur", m_decEntryFeeAmateur)
                         .Add("@nChicagoQuota", m_nChicagoQuota)
-                        ' The tee ID is taken from the held tee object. 0 is passed when no
-                        ' object is held.
+                        ' The tee ID is taken from the held tee object. The stored ID is passed
+                        ' when no object is held.
                         If m_objTournamentTeeSection35 Is Nothing Then
-                            nSQLCS = 0
+                            nSQLCS = m_nSection35TeeID
                         Else
                             nSQLCS = m_objTournamentTeeSection35.ID
                         End If
@@ -635,9 +635,9 @@ Public Class CTournament
         With sb
 
             ' The function is chosen by which of the team and flight IDs are above 0 and by
-            ' ReturnMembers. Only these seven combinations are handled.
+            ' ReturnMembers. With neither ID set, ReturnMembers makes no difference.
             Select Case True
-                Case TeamGroupID = 0 AndAlso FlightGroupID = 0 AndAlso Not ReturnMembers
+                Case TeamGroupID = 0 AndAlso FlightGroupID = 0
                     szFunction = "ReassignTeesMLPlayers"
                 Case TeamGroupID = 0 AndAlso FlightGroupID > 0 AndAlso Not ReturnMembers
                     szFunction = "ReassignTeesMLPlayerFlights"
