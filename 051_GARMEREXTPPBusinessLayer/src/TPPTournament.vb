@@ -139,11 +139,11 @@ Public Class CTournamentWaitingList
 
         nPlayerID = Convert.ToInt32(dr("PlayerID"))
         ' If the player is already listed, that entry is returned and nothing is written.
-        ' Otherwise a copy of the row is saved with ID reset to 0.
+        ' Otherwise a copy of the row is saved for the same player in this tournament.
         objTeam = Find(nPlayerID, TPPTournamentWLFind.PlayerID)
         If objTeam Is Nothing Then
             objTeam = DirectCast(LoadDataObject(Nothing, dr), CTournamentWaitingListPlayer)
-            objTeam.ID = 0
+            objTeam.ID = nPlayerID
             objTeam.Update()
             'Do not add it to the table; don't want to preload it
         End If
