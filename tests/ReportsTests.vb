@@ -159,6 +159,30 @@ Public Class ReportsTests
     Assert.IsNull(CField.FromStringProperty("Width", szStored))
   End Sub
 
+  ''' <summary>A concatenation field copied in the designer is rebuilt from its text with its items.</summary>
+  <Test>
+  Public Sub ACopiedConcatenationFieldIsRebuiltWithItsItems()
+    Dim objDetail As CSection
+    Dim objConcat, objCopy As CFieldConcat
+    Dim objItem As CFieldConcatItem
+
+    StartEngine()
+    objDetail = New CReport(Players()).Sections.Find(MelviLorSection.Detail)
+    objConcat = New CFieldConcat(objDetail)
+    objItem = New CFieldConcatItem(objConcat)
+    objItem.AvailableField = Players().AvailableFields.Find("LastName", False)
+    objConcat.Items.Add(objItem)
+    objItem = New CFieldConcatItem(objConcat)
+    objItem.FreeText = "Pat"
+    objConcat.Items.Add(objItem)
+
+    objCopy = CType(CField.FromString(objConcat.ToString(), objDetail), CFieldConcat)
+
+    Assert.AreEqual(2, objCopy.Items.Count)
+    Assert.AreEqual("LastName", objCopy.Items(0).AvailableField.Name)
+    Assert.AreEqual("Pat", objCopy.Items(1).FreeText)
+  End Sub
+
   ''' <summary>
   ''' The designer shown for a new report settles: its toolbars stop resizing in their panels, so it is drawn.
   ''' Save then keeps the report with its field in its group.
