@@ -140,7 +140,9 @@ Public Class frmLogo
       m_objLogoItem(iLogo).Logo.Dispose()
     End If
     m_objLogoItem(iLogo).Logo = Nothing
-    PaintLogo(picLogo.CreateGraphics)
+    Using objGraphics As System.Drawing.Graphics = picLogo.CreateGraphics
+      PaintLogo(objGraphics)
+    End Using
 
   End Sub
 
@@ -169,7 +171,9 @@ Public Class frmLogo
 
   Private Sub chkMakeTransparent_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkMakeTransparent.CheckedChanged
     m_objLogoItem(cboLogo.SelectedIndex).MakeTransparent = chkMakeTransparent.Checked
-    PaintLogo(picLogo.CreateGraphics)
+    Using objGraphics As System.Drawing.Graphics = picLogo.CreateGraphics
+      PaintLogo(objGraphics)
+    End Using
   End Sub
 
 End Class
