@@ -71,7 +71,9 @@ Friend Class frmLogo
     Private Sub cboLogo_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboLogo.SelectedIndexChanged
         ' The checkbox is set after painting. Changing it raises CheckedChanged, which stores the
         ' same value back and repaints.
-        PaintLogo(picLogo.CreateGraphics())
+        Using objGraphics As Graphics = picLogo.CreateGraphics()
+            PaintLogo(objGraphics)
+        End Using
         chkMakeTransparent.Checked = m_objLogoItem( _
          cboLogo.SelectedIndex).MakeTransparent
     End Sub
@@ -104,7 +106,9 @@ Friend Class frmLogo
         End If
         m_objLogoItem(iIndex).Logo = Nothing
         m_objLogoItem(iIndex).MakeTransparent = False
-        PaintLogo(picLogo.CreateGraphics())
+        Using objGraphics As Graphics = picLogo.CreateGraphics()
+            PaintLogo(objGraphics)
+        End Using
     End Sub
 
     ''' <summary>
@@ -121,7 +125,9 @@ Friend Class frmLogo
         If Not m_objLogoItem(cboLogo.SelectedIndex).Logo Is Nothing Then
             With m_objLogoItem(cboLogo.SelectedIndex)
                 If .MakeTransparent Then
-                    objGraphics.DrawImage(TransparentImage(.Logo), picLogo.ClientRectangle)
+                    Using objTransparent As Image = TransparentImage(.Logo)
+                        objGraphics.DrawImage(objTransparent, picLogo.ClientRectangle)
+                    End Using
                 Else
                     ' Drawn stretched to the 288x288 client area, so the aspect ratio is not kept.
                     objGraphics.DrawImage(.Logo, picLogo.ClientRectangle)
@@ -133,7 +139,9 @@ Friend Class frmLogo
 
     Private Sub chkMakeTransparent_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkMakeTransparent.CheckedChanged
         m_objLogoItem(cboLogo.SelectedIndex).MakeTransparent = chkMakeTransparent.Checked
-        PaintLogo(picLogo.CreateGraphics())
+        Using objGraphics As Graphics = picLogo.CreateGraphics()
+            PaintLogo(objGraphics)
+        End Using
     End Sub
 
 #End Region
