@@ -19,14 +19,15 @@ Friend Class ScorecardMenuSettings
     End Function
 
     Public Shared Function Load() As ScorecardMenuSettings
+        Dim iso As IsolatedStorageFile = Nothing
+        Dim sr As IsolatedStorageFileStream = Nothing
         Try
-            Dim iso As IsolatedStorageFile
             ' Get the application store for this user.
             iso = IsolatedStorageFile.GetStore(IsolatedStorageScope.User Or IsolatedStorageScope.Assembly Or IsolatedStorageScope.Domain, Nothing, Nothing)
 
             ' FileMode.Open throws when nothing has been saved yet, which lands in the Catch and
             ' yields defaults.
-            Dim sr = New IsolatedStorageFileStream(FileName(), FileMode.Open, FileAccess.Read, iso)
+            sr = New IsolatedStorageFileStream(FileName(), FileMode.Open, FileAccess.Read, iso)
             Dim ser = New DataContractSerializer(GetType(Hashtable))
             Dim ht As Hashtable
             ht = CType(ser.ReadObject(sr), Hashtable)
@@ -51,6 +52,9 @@ Friend Class ScorecardMenuSettings
         Catch ex As Exception
             ' Ignore exceptions here. If we could not get user settings, just use defaults
             Return New ScorecardMenuSettings()
+        Finally
+            If sr IsNot Nothing Then sr.Close()
+            If iso IsNot Nothing Then iso.Close()
         End Try
     End Function
 
@@ -63,20 +67,23 @@ Friend Class ScorecardMenuSettings
         ' Get the application store for this user.
         iso = IsolatedStorageFile.GetStore(IsolatedStorageScope.User Or IsolatedStorageScope.Assembly Or IsolatedStorageScope.Domain, Nothing, Nothing)
 
-        ' FileMode.Create replaces any earlier settings file.
-        Dim sw = New IsolatedStorageFileStream(FileName(), FileMode.Create, FileAccess.Write, iso)
-        Dim ser = New DataContractSerializer(GetType(Hashtable))
-        Dim ht As Hashtable
+        Dim sw As IsolatedStorageFileStream = Nothing
+        Try
+            ' FileMode.Create replaces any earlier settings file.
+            sw = New IsolatedStorageFileStream(FileName(), FileMode.Create, FileAccess.Write, iso)
+            Dim ser = New DataContractSerializer(GetType(Hashtable))
+            Dim ht As Hashtable
 
-        ht = New Hashtable
-        For Each f As System.Reflection.FieldInfo In GetType(ScorecardMenuSettings).GetFields()
-            ht.Add(f.Name, f.GetValue(Me))
-        Next
+            ht = New Hashtable
+            For Each f As System.Reflection.FieldInfo In GetType(ScorecardMenuSettings).GetFields()
+                ht.Add(f.Name, f.GetValue(Me))
+            Next
 
-        ser.WriteObject(sw, ht)
-
-        sw.Close()
-        iso.Close()
+            ser.WriteObject(sw, ht)
+        Finally
+            If sw IsNot Nothing Then sw.Close()
+            iso.Close()
+        End Try
     End Sub
 
 End Class
