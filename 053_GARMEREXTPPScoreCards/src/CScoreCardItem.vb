@@ -55,7 +55,7 @@ Friend Class CScorecardRowItemEditor
             objScorecardRowItem = CType(objScorecardRowItem.Clone(), ScorecardRowItem)
             ' Edit it
             Dim f As New frmScorecardRowItemEditor(objScorecardRowItem, blnMultiple)
-            If GARMEREX.Infrastructure.Utilities.Forms.SetupModalDialog(f, False, Nothing) = DialogResult.OK Then
+            If GARMEREX.Infrastructure.Utilities.Forms.SetupModalDialog(f, True, Nothing) = DialogResult.OK Then
                 objScorecardRowItem = f.RowItem
                 ' Raised before the rows are written, so the designer records the change even
                 ' though multiple rows are set through reflection instead of the returned
