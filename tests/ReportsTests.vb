@@ -119,6 +119,44 @@ Public Class ReportsTests
     End With
   End Sub
 
+  ''' <summary>A report without groups has no group header or footer to find, and removing group 0 leaves it as it was.</summary>
+  <Test>
+  Public Sub AReportWithoutGroupsFindsNoGroupSection()
+    Dim objReport As CReport
+
+    StartEngine()
+    objReport = New CReport(Players())
+    With objReport.Sections
+      Assert.IsNull(.Find(MelviLorSection.GroupHeader, 0))
+      Assert.AreEqual(-1, .IndexOf(MelviLorSection.GroupFooter, 0))
+      .Remove(0)
+      Assert.AreEqual(5, .Count)
+    End With
+  End Sub
+
+  ''' <summary>A custom format that differs from its field's default only in case, 24-hour HH against hh, is saved as typed.</summary>
+  <Test>
+  Public Sub ACustomFormatDifferingFromTheDefaultOnlyInCaseIsKept()
+    Dim objReport As CReport
+    Dim objDetail As CSection
+    Dim objField As CFieldDatabase
+
+    Execute(m_szTemplate, "INSERT INTO AvailableFields (GroupID, Name, [Column], [Database], DataTable, DataType, [Format], CustomFormat) VALUES (?, ?, ?, ?, ?, ?, ?, ?)", _
+      1, "TeeTime", "TeeTime", True, "Players", CInt(MelviLorDataTypes.Time), CInt(MelviLorFormats.Custom), "hh:mm")
+    StartEngine()
+    objReport = New CReport(Players())
+    objReport.Name = "Tee times"
+    objDetail = objReport.Sections.Find(MelviLorSection.Detail)
+    objField = New CFieldDatabase(objDetail, Players().AvailableFields.Find("TeeTime", False))
+    objField.FormatCustom = "HH:mm"
+    objDetail.Fields.Add(objField)
+    Players().Reports.Add(objReport)
+
+    StartEngine()
+    objField = CType(Players().Reports.Find("Tee times").Sections.Find(MelviLorSection.Detail).Fields(0), CFieldDatabase)
+    Assert.AreEqual("HH:mm", objField.FormatCustom)
+  End Sub
+
   <Test>
   Public Sub AReportNameTakenInItsGroupGetsTheNextFreeCounter()
     Dim objReport As CReport
