@@ -199,9 +199,9 @@ Public Class CCourseClubs
         Dim nID As Integer
         Dim objObject As CCourseClub
 
-        ' The name must be present. Find returns Nothing otherwise, and reading its ID then
-        ' throws.
+        ' A name that is not in the collection is ignored.
         objObject = Find(szName)
+        If objObject Is Nothing Then Exit Sub
         nID = objObject.ID
         objObject = Nothing
 
