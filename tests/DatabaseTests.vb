@@ -135,6 +135,22 @@ Public Class DatabaseTests
     End Using
   End Sub
 
+  <Test>
+  Public Sub RemovingAWaveByItsNumberRemovesThatWave()
+    Dim objPairing As CPairing = m_objTournament.Pairings().Add(4, #6/7/2024#, False, Round(7), m_objCourse, TPPPairingTypes.Players, _
+                                                                 TPPPairingMethod.HandicapIndex)
+    ' The afternoon wave is entered first, so neither wave's number is its ID.
+    objPairing.Waves().Add(2, 10, 10, 0, 1, TPPPairingWaveTee.Tee1, #1:00:00 PM#)
+    objPairing.Waves().Add(1, 10, 10, 0, 1, TPPPairingWaveTee.Tee1, #8:00:00 AM#)
+    objPairing.Waves().Remove(1, TPPPairingWaveFind.Wave)
+
+    Using objRead As New CTPPEngine(False)
+      Dim objWaves As CPairingWaves = objRead.Tournaments().Find(m_objTournament.TournamentID).Pairings().Find(objPairing.PairingID).Waves()
+      Assert.AreEqual(1, objWaves.Count)
+      Assert.AreEqual(2, objWaves(0).Wave)
+    End Using
+  End Sub
+
 #End Region
 
 #Region " Match play and round robin "
