@@ -72,6 +72,16 @@ Public Class TeamsTests
     End Using
   End Sub
 
+  ''' <summary>A handicap percentage just added to a team group is found in that group's list.</summary>
+  <Test>
+  Public Sub AddedHandicapPercentageIsFoundInTheGroupsList()
+    Dim objDistribution As CTeamGroupDistributions = m_objGroup.Distribution()
+    objDistribution.Add(Round(m_objTournament), 3, TPPGender.Male, 70D)
+    Dim objFound As CTeamGroupDistribution = objDistribution.Find(Round(m_objTournament), 3, TPPGender.Male)
+    Assert.IsNotNull(objFound)
+    Assert.AreEqual(70D, objFound.Distribution)
+  End Sub
+
   ''' <summary>
   ''' Before any score the screen has nothing to load (frmMain then gives its message); once the round
   ''' has scores, OK saves the ticked skins and lets the screen close.

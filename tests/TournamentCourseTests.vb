@@ -58,6 +58,27 @@ Public Class TournamentCourseTests
     Assert.AreEqual(1, New TPPPreferences(nNewID, 0, "frmTournamentBasic", "chkOption", Nothing, False).Count)
   End Sub
 
+  ''' <summary>Tournament > Section 35 tee, saved; the tournament read back and saved again keeps that tee.</summary>
+  <Test>
+  Public Sub Section35TeeStaysWhenTheReadTournamentIsSavedAgain()
+    Dim objTee As CCourseTee = m_objTPP.CourseClubs().Add("Oak Club").Courses().Add("Oak").Tees().Add("White", TPPGender.Male, 69.8D, 118)
+    Dim objTournament As CTournament = m_objTPP.Tournaments().Add("Oak Open", TPPGender.Male)
+    objTournament.Rounds().Add(1, GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Stroke, TPPRoundLengths.Holes18, objTee, CType(Nothing, CCourseTee), #7/13/2024#)
+    objTournament.SetSection35(objTee, TPPSide.Side18)
+    objTournament.Update()
+
+    Using objRead As New CTPPEngine(False)
+      Dim objSaved As CTournament = objRead.Tournaments().Find(objTournament.TournamentID)
+      objSaved.Description = "Saved again"
+      objSaved.Update()
+    End Using
+    Using objRead As New CTPPEngine(False)
+      Dim objSection35 As CTournamentTee = objRead.Tournaments().Find(objTournament.TournamentID).Section35TournamentTee
+      Assert.IsNotNull(objSection35)
+      Assert.AreEqual("White", objSection35.TeeObject.Name)
+    End Using
+  End Sub
+
   <Test>
   Public Sub NoDateValuesComeBackAsSent()
     Dim nPlayerID As Integer = m_objTPP.Players().Add(Nothing, "Nat", Nothing, "Nodate", Nothing, TPPGender.Male, True).PlayerID
