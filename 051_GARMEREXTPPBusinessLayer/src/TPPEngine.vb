@@ -997,6 +997,7 @@ Public MustInherit Class CTieBreakRanges
         Dim objCommand As New SqlClient.SqlCommand(UpdateStoredProcedure)
         ' The clear step uses its own stored procedure, named by the derived class.
         Dim objClearCommand As New SqlClient.SqlCommand(ClearStoredProcedure)
+        Try
         ' The owner ID comes from the derived class, so only that owner's ranges are cleared.
         objClearCommand.Parameters.Add(IDParameterName, IDValue)
         TPP.Infrastructure.TPPDatabase.ExecuteStoredProc(objClearCommand)
@@ -1021,9 +1022,11 @@ Public MustInherit Class CTieBreakRanges
                 ' from each range.
                 TPP.Infrastructure.TPPDatabase.ExecuteStoredProc(objCommand)
             Next
-            ' The command is disposed once all ranges have been written.
-            .Dispose()
         End With
+        Finally
+            objClearCommand.Dispose()
+            objCommand.Dispose()
+        End Try
         objCommand = Nothing
 
     End Sub
