@@ -262,11 +262,14 @@ Public Class CCourseTees
 
                 ' now delete item from database
                 Dim cmd As New SqlClient.SqlCommand("CourseTeeDelete")
-                With cmd.Parameters
-                    .Add("@nCourseTeeID", nCourseTeeID)
-                End With
-                TPPDatabase.ExecuteStoredProc(cmd)
-                cmd.Dispose()
+                Try
+                    With cmd.Parameters
+                        .Add("@nCourseTeeID", nCourseTeeID)
+                    End With
+                    TPPDatabase.ExecuteStoredProc(cmd)
+                Finally
+                    cmd.Dispose()
+                End Try
                 cmd = Nothing
             End If
         Catch ex As Exception
@@ -511,14 +514,17 @@ Public Class CCourseTeeMapTees
             If objCourseTee IsNot Nothing Then
                 Dim nID As Integer = objCourseTee.ID
                 Dim cmd As New SqlCommand("CourseTeeMapTeeDelete")
-                With cmd.Parameters
-                    .Add("@nCourseTeeMapID", m_objCCourseTeeMap.CourseTeeMapID)
-                    .Add("@nCourseTeeID", nID)
-                End With 'Parameters
+                Try
+                    With cmd.Parameters
+                        .Add("@nCourseTeeMapID", m_objCCourseTeeMap.CourseTeeMapID)
+                        .Add("@nCourseTeeID", nID)
+                    End With 'Parameters
 
-                TPPDatabase.ExecuteStoredProc(cmd)
+                    TPPDatabase.ExecuteStoredProc(cmd)
+                Finally
+                    cmd.Dispose()
+                End Try
                 objCourseTee = Nothing
-                cmd.Dispose()
                 cmd = Nothing
                 MyBase.Remove(nID)
             End If
@@ -685,14 +691,15 @@ Public Class CCourseTeeMaps
 
                 ' now delete item from database
                 Dim cmd As New SqlClient.SqlCommand("CourseTeeMapDelete")
-                With cmd.Parameters
-                    .Add("@nCourseTeeMapID", nCourseTeeMapID)
-                End With
-                TPPDatabase.ExecuteStoredProc(cmd)
+                Try
+                    With cmd.Parameters
+                        .Add("@nCourseTeeMapID", nCourseTeeMapID)
+                    End With
+                    TPPDatabase.ExecuteStoredProc(cmd)
+                Finally
+                    cmd.Dispose()
+                End Try
                 objCourseTeeMap.Dispose()
-
-                ' finally, dispose of the objects
-                cmd.Dispose()
                 cmd = Nothing
             End If
         Catch ex As Exception
