@@ -227,12 +227,15 @@ Public Class CTournamentWaitingList
                 objWLP = Nothing
 
                 cmd = New SqlCommand("TournamentPlayerWaitingDelete")
-                With cmd
-                    .Parameters.Add("@nTournamentID", m_objTournament.ID)
-                    .Parameters.Add("@nPlayerID", nPlayerID)
-                    TPPDatabase.ExecuteStoredProc(cmd)
-                End With
-                cmd.Dispose()
+                Try
+                    With cmd
+                        .Parameters.Add("@nTournamentID", m_objTournament.ID)
+                        .Parameters.Add("@nPlayerID", nPlayerID)
+                        TPPDatabase.ExecuteStoredProc(cmd)
+                    End With
+                Finally
+                    cmd.Dispose()
+                End Try
                 cmd = Nothing
 
             End If
@@ -431,16 +434,19 @@ Public Class CTournamentTees
                 nID = objTourneyTee.ID
 
                 cmd = New SqlCommand("TournamentTeeDelete")
-                With cmd
-                    .Parameters.Add("@nTournamentTeeID", nID)
-                    ' A CommandTimeout of 0 lets the delete run with no time limit.
-                    .CommandTimeout = 0
-                    TPPDatabase.ExecuteStoredProc(cmd)
-                End With
+                Try
+                    With cmd
+                        .Parameters.Add("@nTournamentTeeID", nID)
+                        ' A CommandTimeout of 0 lets the delete run with no time limit.
+                        .CommandTimeout = 0
+                        TPPDatabase.ExecuteStoredProc(cmd)
+                    End With
+                Finally
+                    cmd.Dispose()
+                End Try
                 ' Disposed only after the delete succeeds. If the procedure throws, the object
                 ' is left as it was.
                 objTourneyTee.Dispose()
-                cmd.Dispose()
                 cmd = Nothing
             End If
         Catch objException
@@ -934,17 +940,19 @@ Public Class CTournaments
                 objTournament = Nothing
 
                 cmd = New SqlCommand("TournamentDelete")
-                With cmd
-                    .Parameters.Add("@nTournamentID", nID)
-                    ' This is whatever the last Remove overload stored. It stays False until
-                    ' some Remove call passes True.
-                    .Parameters.Add("@bDeleteMaster", m_bDeletePlayers)
-                    ' A CommandTimeout of 0 lets the delete run with no time limit.
-                    .CommandTimeout = 0
-                    TPPDatabase.ExecuteStoredProc(cmd)
-                End With
-
-                cmd.Dispose()
+                Try
+                    With cmd
+                        .Parameters.Add("@nTournamentID", nID)
+                        ' This is whatever the last Remove overload stored. It stays False until
+                        ' some Remove call passes True.
+                        .Parameters.Add("@bDeleteMaster", m_bDeletePlayers)
+                        ' A CommandTimeout of 0 lets the delete run with no time limit.
+                        .CommandTimeout = 0
+                        TPPDatabase.ExecuteStoredProc(cmd)
+                    End With
+                Finally
+                    cmd.Dispose()
+                End Try
                 cmd = Nothing
 
             End If
