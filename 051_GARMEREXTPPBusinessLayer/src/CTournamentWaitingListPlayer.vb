@@ -91,7 +91,7 @@ Public Class CTournamentWaitingListPlayer
     ''' TPPBusinessLayerException.
     ''' </summary>
     Public Sub Update()
-        Dim cmdStoredProcedure As SqlClient.SqlCommand
+        Dim cmdStoredProcedure As SqlClient.SqlCommand = Nothing
 
         Try
             cmdStoredProcedure = New SqlClient.SqlCommand("TournamentPlayerWaitingUpdate")
@@ -102,11 +102,13 @@ Public Class CTournamentWaitingListPlayer
                     .Add("@nPosition", m_nPosition)
                 End With
                 TPPDatabase.ExecuteStoredProc(cmdStoredProcedure)
-                .Dispose()
             End With
-            cmdStoredProcedure = Nothing
         Catch ex As Exception
             Throw New TPPBusinessLayerException(ex)
+        Finally
+            If cmdStoredProcedure IsNot Nothing Then
+                cmdStoredProcedure.Dispose()
+            End If
         End Try
     End Sub
 
