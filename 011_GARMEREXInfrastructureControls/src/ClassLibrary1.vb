@@ -383,7 +383,9 @@ Public Class GARMEREXProgressPanel
 
     ' Only the panel is cleared: Mono hands owner-drawn panels the whole status bar's Graphics,
     ' which Clear would wipe along with the other panels' text.
-    objGraphics.FillRectangle(New SolidBrush(Me.Parent.BackColor), objBounds)
+    Dim objClearBrush As New SolidBrush(Me.Parent.BackColor)
+    objGraphics.FillRectangle(objClearBrush, objBounds)
+    objClearBrush.Dispose()
 
     Dim nDemarc As Integer
     Dim nLeft As Integer = objBounds.Left
