@@ -89,8 +89,9 @@ Public Class Win32StandInTests
       frm.pnlButtons.Controls.Add(cmdHelp)
 
       frm.Width = 500
-      ' OK then Cancel, in TabIndex order, 8 pixels apart; the Skip button stays where it is.
-      Dim nLeft As Integer = (500 - frm.cmdOK.Width - 8 - frm.cmdCancel.Width) \ 2
+      ' OK then Cancel, in TabIndex order, 8 pixels apart and centred in the button panel (inside
+      ' the form's borders); the Skip button stays where it is.
+      Dim nLeft As Integer = (frm.pnlButtons.ClientSize.Width - frm.cmdOK.Width - 8 - frm.cmdCancel.Width) \ 2
       Assert.AreEqual(nLeft, frm.cmdOK.Left)
       Assert.AreEqual(nLeft + frm.cmdOK.Width + 8, frm.cmdCancel.Left)
       Assert.AreEqual(10, cmdHelp.Left)
@@ -98,7 +99,7 @@ Public Class Win32StandInTests
       ' A hidden button leaves the row.
       frm.cmdCancel.Visible = False
       frm.Width = 400
-      Assert.AreEqual((400 - frm.cmdOK.Width) \ 2, frm.cmdOK.Left)
+      Assert.AreEqual((frm.pnlButtons.ClientSize.Width - frm.cmdOK.Width) \ 2, frm.cmdOK.Left)
     End Using
   End Sub
 
