@@ -104,6 +104,24 @@ Public Class HandicapProgramTests
   End Sub
 
   ''' <summary>
+  ''' 045 read one member in full (by number, by ID): his current and next indexes and differential
+  ''' come with him, and a nine-hole member's index carries its N.
+  ''' </summary>
+  <Test>
+  Public Sub AMemberReadInFullCarriesHisIndexes()
+    Using objCyteVex As GARMEREX.CALSAVIA.Interfaces.CyteVex = GARMEREX.CALSAVIA.Interfaces.CyteVex.CreateInstance()
+      Dim objPlayer As GARMEREX.CALSAVIA.Interfaces.PlayerInformation = GARMEREX.CALSAVIA.Interfaces.PlayerInformation.LoadByGARMEREXNumber(objCyteVex, 1234567)
+      Assert.AreEqual("12.4", objPlayer.IndexCurrent)
+      Assert.AreEqual(12.4D, objPlayer.IndexCurrentRaw)
+      Assert.AreEqual(150.2D, objPlayer.TotalDiffCurrent)
+      Assert.AreEqual(11.9D, objPlayer.IndexNextRaw)
+      Dim objNine As GARMEREX.CALSAVIA.Interfaces.PlayerInformation = GARMEREX.CALSAVIA.Interfaces.PlayerInformation.LoadByID(objCyteVex, 2)
+      Assert.AreEqual("8.1N", objNine.IndexCurrent)
+      Assert.AreEqual("N", objNine.IndexCurrentSuffix)
+    End Using
+  End Sub
+
+  ''' <summary>
   ''' Update Handicap Indexes via the handicap program: an index changed in the store reaches the
   ''' next interface.
   ''' </summary>

@@ -69,6 +69,31 @@ Public Class UtilitiesGeneralTests
     Assert.AreEqual(14, General.CourseHandicapCalculate(12.4D, 130))
   End Sub
 
+  <Test>
+  Public Sub EnumValueWithoutAMemberShowsItsNumber()
+    Assert.AreEqual("99", GARMEREXEnumConverter.GetEnumDescription(CType(99, DayOfWeek)))
+  End Sub
+
+  <Test>
+  Public Sub RepairKeepsEscapedEntitiesAndCDataOverSeveralLines()
+    Dim szFile As String = Path.GetTempFileName()
+    Try
+      File.WriteAllText(szFile, "<Root>" & vbCrLf & _
+        "<Row><Name>Smith &amp; Sons</Name><Note>A & B</Note><Text><![CDATA[first line" & vbCrLf & _
+        "x < y & z]]></Text></Row>" & vbCrLf & "</Root>" & vbCrLf)
+      GARMEREX.Infrastructure.Utilities.XML.Repair(szFile)
+      Dim objDS As New DataSet()
+      objDS.ReadXml(szFile)
+      Dim dr As DataRow = objDS.Tables("Row").Rows(0)
+      Assert.AreEqual("Smith & Sons", dr("Name"))
+      Assert.AreEqual("A & B", dr("Note"))
+      StringAssert.StartsWith("first line", CStr(dr("Text")))
+      StringAssert.EndsWith("x < y & z", CStr(dr("Text")))
+    Finally
+      File.Delete(szFile)
+    End Try
+  End Sub
+
 End Class
 
 ''' <summary>
@@ -230,6 +255,35 @@ Public Class DatabaseUpgradeStandInTests
     Assert.IsTrue(DatabaseUpgrade.UpgradeFromDirectory(DatabaseUpgradeType.TPP, m_szConnect, m_szDir, False))
     Assert.AreEqual(0, RowCount())
     Assert.IsTrue(File.Exists(Path.Combine(m_szDir, DatabaseUpgrade.ProcessedDirectory, "TPP_0001.sql")))
+  End Sub
+
+  <Test>
+  Public Sub BatchAfterTheLastGoStillRuns()
+    File.WriteAllText(Path.Combine(m_szDir, "TPP_0001.sql"), "INSERT INTO UpgradeTest VALUES (1)" & vbCrLf & "GO" & vbCrLf & "INSERT INTO UpgradeTest VALUES (2)" & vbCrLf)
+
+    Assert.IsTrue(DatabaseUpgrade.UpgradeFromDirectory(DatabaseUpgradeType.TPP, m_szConnect, m_szDir, False))
+    Assert.AreEqual(2, RowCount())
+  End Sub
+
+  <Test>
+  Public Sub LineStartingWithAWordThatBeginsWithGoStaysInItsBatch()
+    WriteScript("INSERT INTO UpgradeTest (N)" & vbCrLf & "SELECT N FROM (SELECT 1 AS N) AS" & vbCrLf & "gone")
+
+    Assert.IsTrue(DatabaseUpgrade.UpgradeFromDirectory(DatabaseUpgradeType.TPP, m_szConnect, m_szDir, False))
+    Assert.AreEqual(1, RowCount())
+  End Sub
+
+  <Test>
+  Public Sub RelativeScriptDirectoryIsFound()
+    Dim szCurrent As String = Environment.CurrentDirectory
+    WriteScript("INSERT INTO UpgradeTest VALUES (1)")
+    Try
+      Environment.CurrentDirectory = Path.GetDirectoryName(m_szDir)
+      Assert.IsTrue(DatabaseUpgrade.UpgradeFromDirectory(DatabaseUpgradeType.TPP, m_szConnect, Path.GetFileName(m_szDir), False))
+    Finally
+      Environment.CurrentDirectory = szCurrent
+    End Try
+    Assert.AreEqual(1, RowCount())
   End Sub
 
   <Test>
