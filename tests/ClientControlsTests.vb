@@ -133,4 +133,15 @@ Public Class ClientControlsTests
     End Using
   End Sub
 
+  <Test>
+  Public Sub NumberBoxWithoutNegativesRefusesAMinusSignAlsoWithDecimals()
+    Using txt As New GARMEREXTextboxNumeric()
+      txt.AllowNegative = False
+      txt.AllowDecimal = True
+      txt.Text = "2.5"
+      txt.Text = "-2.5"
+      Assert.AreEqual("2.5", txt.Text)
+    End Using
+  End Sub
+
 End Class
