@@ -74,6 +74,18 @@ Public Class UpdatesStartTests
   End Sub
 
   <Test>
+  Public Sub RegistryKeyWithoutTheValueMeansTheConfigFolder()
+    Dim szKey As String = "Software\GARMEREXTests\" & Path.GetFileName(m_szFolder)
+    Registry.CurrentUser.CreateSubKey(szKey).Close()
+    Try
+      Dim objConfig As New CAppStartConfig(WriteConfig("<UpdatesHive>currentuser</UpdatesHive><UpdatesKey>" & szKey & "</UpdatesKey><UpdatesValue>DataPath</UpdatesValue>"))
+      Assert.AreEqual(m_szFolder, objConfig.AppUpdatePath())
+    Finally
+      Registry.CurrentUser.DeleteSubKeyTree(szKey)
+    End Try
+  End Sub
+
+  <Test>
   Public Sub UpdatesPathSettingWinsAndNoSettingMeansTheConfigFolder()
     Assert.AreEqual(m_szFolder, New CAppStartConfig(WriteConfig("<EXEName>x.exe</EXEName>")).AppUpdatePath())
     Assert.AreEqual("/srv/updates", New CAppStartConfig(WriteConfig("<UpdatesPath>/srv/updates</UpdatesPath><UpdatesKey>k</UpdatesKey><UpdatesValue>v</UpdatesValue>")).AppUpdatePath())
@@ -122,6 +134,15 @@ Public Class UpdatesStartTests
     Dim objDelete As New UpdateFileInformation(szTarget)
     objDelete.ProcessFile()
     Assert.IsFalse(File.Exists(szTarget))
+  End Sub
+
+  <Test>
+  Public Sub CopyEntryWithoutItsSourceKeepsTheInstalledFile()
+    Dim szTarget As String = Path.Combine(m_szFolder, "data.txt")
+    File.WriteAllText(szTarget, "old")
+    Dim objCopy As New UpdateFileInformation(Path.Combine(m_szFolder, "Updates", "data.txt"), szTarget)
+    objCopy.ProcessFile()
+    Assert.AreEqual("old", File.ReadAllText(szTarget))
   End Sub
 
 End Class
