@@ -179,6 +179,24 @@ Public Class InstallerTests
     End Try
   End Sub
 
+  <Test>
+  Public Sub RunningAgainReplacesTheScripts()
+    Dim szCurrent As String = NewFolder("Installer")
+    Try
+      TPPGenericFunctions.DatabasePath = szCurrent
+      Dim szScript As String = Directory.GetFiles(ProgramFolder(), "*.sql")(0)
+      File.WriteAllText(Path.Combine(szCurrent, Path.GetFileName(szScript)), "-- an older script")
+
+      Using objRun As Process = StartProgram("GARMEREXTPPInstaller.exe", """" & Path.GetFileName(szScript) & """")
+        Assert.IsTrue(objRun.WaitForExit(60000), "the installer did not finish")
+      End Using
+
+      FileAssert.AreEqual(szScript, Path.Combine(szCurrent, Path.GetFileName(szScript)))
+    Finally
+      Directory.Delete(szCurrent, True)
+    End Try
+  End Sub
+
   ''' <summary>start.sh copies the score card files (053) as it copies the scripts; the engine then lists the Standard card.</summary>
   <Test>
   Public Sub ScoreCardFilesGoIntoTheDataPath()
@@ -408,7 +426,7 @@ Public Class TPPCopyTests
     Dim nPort As Integer
     Dim objServer As Process
 
-    ' A free port below 32768 (OpenConnection narrows it to a Short).
+    ' A free port.
     Do
       nPort = 20000 + New Random().Next(10000)
       objPort = New TcpListener(IPAddress.Loopback, nPort)
