@@ -19,8 +19,8 @@ Public Class Win32FtpTests
   Public Sub StartServer()
     m_szRoot = Path.Combine(Path.GetTempPath(), "GARMEREXFtp" & Guid.NewGuid().ToString("N"))
     Directory.CreateDirectory(m_szRoot)
-    ' OpenConnection narrows the port to a Short, so the server gets a free one below 32768.
-    m_nPort = 20000 + Process.GetCurrentProcess().Id Mod 10000
+    ' A free port above 32767: OpenConnection takes any port up to 65535.
+    m_nPort = 40000 + Process.GetCurrentProcess().Id Mod 10000
     Do
       Try
         Dim objPort As New TcpListener(IPAddress.Loopback, m_nPort)
