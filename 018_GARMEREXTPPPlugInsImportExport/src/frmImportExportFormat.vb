@@ -411,12 +411,12 @@ Public Class frmImportExportFormat
                     dt.Rows.Add(dr)
                 Next
                 If bIsOK Then
-                    ' Removes the layout under its previous name, so a rename replaces it instead
-                    ' of leaving both.
-                    If m_szFileName IsNot Nothing Then
+                    bIsOK = m_objImportExport.SaveFormat(szName, ds)
+                    ' Removes the layout under its previous name once the new one is saved, so a
+                    ' rename replaces it instead of leaving both.
+                    If bIsOK AndAlso m_szFileName IsNot Nothing AndAlso String.Compare(szName, m_szFileName, True) <> 0 Then
                         m_objImportExport.Remove(m_szFileName)
                     End If
-                    bIsOK = m_objImportExport.SaveFormat(szName, ds)
                 End If
             End With
         End If
