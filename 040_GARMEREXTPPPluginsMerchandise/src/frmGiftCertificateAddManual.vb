@@ -180,7 +180,7 @@ Public Class frmGiftCertificateAddManual
 		strScore = txtScore.Text
 		' Only an optionally signed whole number parses, e.g. "-3" gives -3. Anything else saves a
 		' score of 0, and the text is kept as ScoreDisplay.
-		If Double.TryParse(strScore, Globalization.NumberStyles.Integer, Globalization.CultureInfo.CurrentCulture, dblScore) = True Then
+		If Double.TryParse(strScore, Globalization.NumberStyles.Integer, Globalization.CultureInfo.CurrentCulture, dblScore) = True AndAlso dblScore >= Integer.MinValue AndAlso dblScore <= Integer.MaxValue Then
 			iScore = Convert.ToInt32(dblScore)
 		Else
 			iScore = 0
