@@ -46,6 +46,33 @@ Public Class PlugInsCTests
     Assert.AreEqual(New String() {"AAAAA", "BBBBB", "CCCC"}, aszColumns)
   End Sub
 
+  <Test>
+  Public Sub EClubhouseCloseLeavesTheHostsTournamentMenuInPlace()
+    Dim objHost As New PlugInsBTests.CTestHost()
+    Dim objPlugIn As New GARMEREX.TPP.Plugins.eClubhouse.TPPeClubhouse()
+
+    objHost.PlugInMenu.MenuItems.Add("Start Tournament")
+    objPlugIn.Initialize(objHost)
+    Assert.AreEqual(3, objHost.PlugInMenu.MenuItems.Count)
+    objPlugIn.Close()
+    Assert.IsTrue(objHost.MainMenu.Contains(objHost.PlugInMenu))
+    Assert.AreEqual(1, objHost.PlugInMenu.MenuItems.Count)
+    Assert.AreEqual("Start Tournament", objHost.PlugInMenu.MenuItems(0).Text)
+  End Sub
+
+  <Test>
+  Public Sub FixedLengthImportLineShorterThanItsFieldsKeepsTheWholeFields()
+    Dim tpLine As Type = GetType(CImportExport).Assembly.GetType("GARMEREX.TPP.PlugIns.ImportExport.ImportLine", True)
+    Dim objFields As New ArrayList()
+    For Each nSize As Integer In New Integer() {5, 5, 4}
+      Dim objField As New PlayerImportExportField()
+      objField.Size = nSize
+      objFields.Add(objField)
+    Next
+    Dim objLine As Object = Activator.CreateInstance(tpLine, New Object() {objFields, CImportExport.FormatTypes.FixedLength, New String() {"AAAAABBB"}})
+    Assert.AreEqual(New String() {"AAAAA"}, tpLine.GetMethod("GetData").Invoke(objLine, New Object() {0}))
+  End Sub
+
   ''' <summary>
   ''' The import formats live in the data path's PlayerImport folder beside the master field list that
   ''' the build ships; the test points the data path at a folder of its own through a settings file
@@ -80,6 +107,18 @@ Public Class PlugInsCTests
                    Assert.AreEqual(New String() {"First Name", "Last Name", "Gender", "GARMEREX Number"}, aszNames.ToArray())
                    Assert.AreEqual(PlayerImportExportField.CallingObjectTypes.Root, DirectCast(objFields(0), PlayerImportExportField).CallingObject)
                    Assert.AreEqual(PlayerImportExportField.CallingObjectTypes.Player, DirectCast(objFields(2), PlayerImportExportField).CallingObject)
+                 End Sub)
+  End Sub
+
+  <Test>
+  Public Sub DelimitedExportKeepsTheSeparatorAfterAnEmptyFirstField()
+    WithDataPath(Sub(objIE)
+                   Dim objData As New ArrayList()
+                   objData.Add(New ExportData(Nothing, 7, "GARMEREX Number", CImportExport.ReturnTypes.NumericValue))
+                   objData.Add(New ExportData("Smith", 20, "Last Name", CImportExport.ReturnTypes.StringValue))
+                   objData.Add(New ExportData("72", 3, "Score", CImportExport.ReturnTypes.NumericValue))
+                   Assert.AreEqual(",""Smith"",72", objIE.ExportGetLine(CImportExport.FormatTypes.CommaDelimited, objData))
+                   Assert.AreEqual(vbTab & """Smith""" & vbTab & "72", objIE.ExportGetLine(CImportExport.FormatTypes.TabDelimited, objData))
                  End Sub)
   End Sub
 
