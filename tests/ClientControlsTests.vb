@@ -100,6 +100,12 @@ Public Class ClientControlsTests
   End Sub
 
   <Test>
+  Public Sub BallCountBeyondTheIntegerRangeIsRejected()
+    Assert.IsFalse(CBool(CallModule(GetType(ctlTeamScoringOptionsPerRound), "modTPPClientControls", "ScoringValidateBalls", 4, "99999999999")))
+    Assert.IsTrue(CBool(CallModule(GetType(ctlTeamScoringOptionsPerRound), "modTPPClientControls", "ScoringValidateBalls", 4, "4")))
+  End Sub
+
+  <Test>
   Public Sub AddressWithOnlySpacesIsNotEmpty()
     Using ctl As New ctlAddress()
       Assert.IsTrue(ctl.IsEmpty())
