@@ -99,6 +99,17 @@ Public Class PlayersPlugInsTests
   End Sub
 
   <Test>
+  Public Sub EClubhouseEventWithoutAPlayerTableStillGivesItsCounts()
+    Dim objPlugIn As New GARMEREX.TPP.Plugins.eClubhouse.TPPeClubhouse()
+
+    objPlugIn.Initialize(m_objHost)
+    Using frm As New GARMEREX.TPP.Plugins.eClubhouse.frmImport(objPlugIn)
+      Assert.IsNotNull(GetType(GARMEREX.TPP.Plugins.eClubhouse.frmImport).GetMethod("LoadPlayers", mc_nFlags).Invoke(frm, New Object() {New DataSet()}))
+    End Using
+    objPlugIn.Close()
+  End Sub
+
+  <Test>
   Public Sub RealTimePairingReportsAreBuiltForTheRoundsOfTheSecondTournament()
     Dim objPlugIn As New GARMEREX.TPP.PlugIns.RealTime.TPPRealTime()
 
