@@ -90,7 +90,7 @@ Public Class TPPPostScoresCALSAVIA
   ''' </summary>
   Public Sub TournamentChange() Implements ITPPPlugIn.TournamentChange
     Dim bEnabled As Boolean
-    bEnabled = Not (Me.m_objHost.Tournament Is Nothing)
+    bEnabled = Not (Me.m_objHost Is Nothing) AndAlso Not (Me.m_objHost.Tournament Is Nothing)
     If (Not (m_objMenuItemCALSAVIA Is Nothing)) Then
       m_objMenuItemCALSAVIA.Enabled = bEnabled
     End If
