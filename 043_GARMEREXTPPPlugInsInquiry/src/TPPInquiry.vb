@@ -89,7 +89,7 @@ Public Class TPPInquiry
     End Function
 
     Public Sub TournamentChange() Implements ITPPPlugIn.TournamentChange
-        If m_objMenuItemInquiry IsNot Nothing Then
+        If m_objMenuItemInquiry IsNot Nothing AndAlso m_objHost IsNot Nothing Then
             ' Kept disabled while no tournament is open, so the form never opens without one.
             m_objMenuItemInquiry.Enabled = (m_objHost.Tournament IsNot Nothing)
         End If
