@@ -88,7 +88,7 @@ Public Class TPPChelsea
     ''' The menu is enabled only while the host has a tournament loaded.
     ''' </summary>
     Public Sub TournamentChange() Implements ITPPPlugIn.TournamentChange
-        Dim bLoaded As Boolean = (Not m_objHost.Tournament Is Nothing)
+        Dim bLoaded As Boolean = (Not m_objHost Is Nothing AndAlso Not m_objHost.Tournament Is Nothing)
 
         If Not m_objMenuRoot Is Nothing Then
             m_objMenuRoot.Enabled = bLoaded
