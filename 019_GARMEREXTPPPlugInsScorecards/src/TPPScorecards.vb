@@ -158,7 +158,7 @@ Public Class TPPScorecards
     End Function
 
     Public Sub TournamentChange() Implements GARMEREX.TPP.Infrastructure.PlugIn.ITPPPlugIn.TournamentChange
-        If Not m_objMenuRoot Is Nothing Then
+        If Not m_objMenuRoot Is Nothing AndAlso Not m_objHost Is Nothing Then
             ' The menu is enabled only while the host has a tournament open.
             m_objMenuRoot.Enabled = Not (m_objHost.Tournament Is Nothing)
         End If
