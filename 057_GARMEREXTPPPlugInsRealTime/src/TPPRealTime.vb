@@ -18,13 +18,13 @@ Public Class TPPRealTime
         <System.ComponentModel.Description("Setup Real Time Connection")> FTP = 0
         <System.ComponentModel.Description("Start/Stop Real Time Connection")> Start = 1
         <System.ComponentModel.Description("Suspend Automatic Sending of Reports for this Tournament")> PushSuspend = 2
-        <System.ComponentModel.Description("Specify Tournament Options")> Tournament = 3
-        <System.ComponentModel.Description("Select HTML Report Options")> SelectReports = 4
-        <System.ComponentModel.Description("Select Rounds")> Rounds = 6
-        <System.ComponentModel.Description("Build Real Time Reports to Local PC")> Reports = 8
-        <System.ComponentModel.Description("Build/Send Real Time Reports from Local PC")> Send = 9
-        <System.ComponentModel.Description("Build Pairing Reports to Local PC")> ReportsPost = 11
-        <System.ComponentModel.Description("Set Suspended Play and Message")> Suspended = 13
+        <System.ComponentModel.Description("Specify Tournament Options")> Tournament = 4
+        <System.ComponentModel.Description("Select HTML Report Options")> SelectReports = 5
+        <System.ComponentModel.Description("Select Rounds")> Rounds = 7
+        <System.ComponentModel.Description("Build Real Time Reports to Local PC")> Reports = 9
+        <System.ComponentModel.Description("Build/Send Real Time Reports from Local PC")> Send = 10
+        <System.ComponentModel.Description("Build Pairing Reports to Local PC")> ReportsPost = 12
+        <System.ComponentModel.Description("Set Suspended Play and Message")> Suspended = 14
     End Enum
 
 #End Region
