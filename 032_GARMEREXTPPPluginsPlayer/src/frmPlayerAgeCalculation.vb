@@ -105,7 +105,7 @@ Public Class frmPlayerAgeCalculation
                 Dim dtmStart As Date
 
                 ' The end date is the latest round's DatePlayedBegin, not a separate end date.
-                dtmStart = m_objRounds(0).DatePlayedBegin
+                dtmStart = Date.MinValue
 
                 For Each objRound As CTournamentRound In m_objRounds
                     If dtmStart < objRound.DatePlayedBegin Then
@@ -113,7 +113,9 @@ Public Class frmPlayerAgeCalculation
                     End If 'If dtmStart < objRound.DatePlayedBegin Then
                 Next objRound
 
-                dteCalc.Value = dtmStart
+                If dtmStart > Date.MinValue Then
+                    dteCalc.Value = dtmStart
+                End If
 
             Case CalculationMethods.Today
                 dteCalc.Value = Date.Today
