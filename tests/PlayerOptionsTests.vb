@@ -97,6 +97,27 @@ Public Class PlayerOptionsTests
   End Sub
 
   <Test>
+  Public Sub AgesOpenForATournamentWithoutRounds()
+    Dim objPlugIn As New GARMEREX.TPP.Plugins.Player.TPPPlayerAgeCalculation()
+
+    GlobalField("g_objTournament").SetValue(Nothing, m_objTPP.Tournaments().Add("Winter Open", TPPGender.Male))
+    objPlugIn.Initialize(m_objHost)
+    Try
+      Using frm As New GARMEREX.TPP.Plugins.Player.frmPlayerAgeCalculation(objPlugIn)
+        Dim cbo As GARMEREXComboBox = CType(Member(frm, "cboAgeMethod"), GARMEREXComboBox)
+        ' Each date method finds no round to take its date from.
+        For Each szMethod As String In New String() {"EndDate", "StartDate"}
+          cbo.Value = szMethod
+          Assert.AreEqual(szMethod, cbo.Value)
+        Next
+      End Using
+    Finally
+      objPlugIn.Close()
+      GlobalField("g_objTournament").SetValue(Nothing, m_objTournament)
+    End Try
+  End Sub
+
+  <Test>
   Public Sub ExportOffersEveryMasterPlayer()
     Dim objPlugIn As New TPPPlayerImportExport()
 
