@@ -40,6 +40,14 @@ Public Class PlugInsATests
   End Sub
 
   <Test>
+  Public Sub JuniorFlightsClosesOnAHostWithoutAFlightsMenu()
+    Dim objPlugIn As New GARMEREX.TPP.Plugins.Flights.Junior.TPPFlightJunior()
+
+    objPlugIn.Initialize(New PlugInsBTests.CTestHost() With {.NoMenu = True})
+    Assert.IsTrue(objPlugIn.Close())
+  End Sub
+
+  <Test>
   Public Sub GenderCodeIsReadInAnyCase()
     Dim tp As Type = GetType(GARMEREX.TPP.PlugIns.ESInterface.TPPInterfaceES)
     Assert.AreEqual(TPPGender.Female, CallModule(tp, "modInterfaceES", "ConvertGender", "f"))

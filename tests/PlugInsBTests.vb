@@ -22,8 +22,11 @@ Public Class PlugInsBTests
     Public ReadOnly PlugInMenu As MenuItem = m_objMenu.MenuItems.Add("Host")
     Public Tournament As Object
     Public Engine As Object
+    ''' <summary>Set, FindMenu finds no menu, as a host without the menu asked for.</summary>
+    Public NoMenu As Boolean
 
     Public Function FindMenu(ByVal nItem As TPPHostMenu) As MenuItem Implements ITPPHost.FindMenu
+      If NoMenu Then Return Nothing
       Return PlugInMenu
     End Function
 
@@ -137,6 +140,18 @@ Public Class PlugInsBTests
 
     objPlugIn.Initialize(objHost)
     Assert.AreEqual("Assign Players|Assign Players for Skins|Calculate Player Ages|Assign Teams", Captions(objMenu))
+  End Sub
+
+  <Test>
+  Public Sub ATournamentChangeAfterCloseLeavesTheHostMenuAlone()
+    For Each objPlugIn As ITPPPlugIn In New ITPPPlugIn() {New GARMEREX.TPP.Plugins.Player.TPPPlayerAgeCalculation(), _
+        New GARMEREX.TPP.PlugIns.PostScores.TPPPostScoresCALSAVIA(), New GARMEREX.TPP.Plugins.Chelsea.TPPChelsea()}
+      Dim objHost As New CTestHost()
+      objPlugIn.Initialize(objHost)
+      Assert.IsTrue(objPlugIn.Close(), objPlugIn.Name)
+      objPlugIn.TournamentChange()
+      Assert.AreEqual("", Captions(objHost.PlugInMenu), objPlugIn.Name)
+    Next
   End Sub
 
   <Test>
