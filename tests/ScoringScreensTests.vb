@@ -220,6 +220,31 @@ Public Class ScoringScreensTests
   End Sub
 
   <Test, Timeout(60000)>
+  Public Sub RoundRobinPointValuesThatAreNoNumberAreRefused()
+    Dim objPlugIn As New GARMEREX.TPP.Plugins.Scoring.LeagueRR.TPPLeagueRRScoring()
+    Dim alShown As New ArrayList
+
+    objPlugIn.Initialize(New CTPPPlugInHost())
+    Try
+      Dim objScoring As New GARMEREX.TPP.Plugins.Scoring.LeagueRR.CScoringDefaults(m_objTournament.TournamentID)
+      Dim decLoser As Decimal = objScoring.Loser
+      Using frm As New GARMEREX.TPP.Plugins.Scoring.LeagueRR.frmScoreWinner(objPlugIn, objScoring), _
+            tmr As System.Windows.Forms.Timer = TournamentCourseTests.AnswerMessageBoxes(DialogResult.OK, alShown)
+        frm.Show()
+        CType(Member(frm, "txtLoser"), Control).Text = "7"
+        CType(Member(frm, "txtTied"), Control).Text = "."
+        CallPrivate(frm, "cmdOK_Click", frm, EventArgs.Empty)
+        Assert.AreEqual(1, alShown.Count, "the message that asks for numbers")
+        Assert.AreEqual(DialogResult.None, frm.DialogResult)
+        frm.Close()
+      End Using
+      Assert.AreEqual(decLoser, objScoring.Loser)
+    Finally
+      objPlugIn.Close()
+    End Try
+  End Sub
+
+  <Test, Timeout(60000)>
   Public Sub CreateStrokePairingsInALaterTournamentOnTheSameCourse()
     ' A second tournament on the course: its tournament course ID is no longer the course's ID.
     Dim alShown As New ArrayList
