@@ -102,6 +102,21 @@ Public Class MakerServersTests
     Assert.AreEqual(CGHINInquiryItem.GolferStatus.Invalid, objResult.InquiryList(1).Status)
   End Sub
 
+  ''' <summary>The inquiry's answers are listed for acceptance also for a golfer whom no tournament player carries.</summary>
+  <Test>
+  Public Sub InquiryAnswerForAGolferOutsideTheTournamentIsListed()
+    Dim objTee As CCourseTee = TPP().CourseClubs().Add("Hillside").Courses().Add("Hillside").Tees().Add("Blue", TPPGender.Male, 70.4D, 121)
+    Dim objTournament As CTournament = TPP().Tournaments().Add("Inquiry Cup", TPPGender.Male)
+    Dim objRound As CTournamentRound = objTournament.Rounds().Add(1, GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Stroke, TPPRoundLengths.Holes18, objTee, CType(Nothing, CCourseTee), #9/6/2026#)
+    Dim objList As CGHINInquiryList = New CGHINInquiry(12, 345, "demo").MultipleGolfers(New Integer() {1000001}, InquiryMultipleSelector.LowestHI).InquiryList
+
+    Using frm As New GARMEREX.TPP.PlugIns.Inquiry.frmTPlayerInquiryAccept(New GARMEREX.TPP.PlugIns.Inquiry.TPPInquiry(), objTournament.Players(), objList, objRound)
+      Dim grd As C1.Win.C1FlexGrid.C1FlexGrid = CType(frm.Controls.Find("grdPlayer", True)(0), C1.Win.C1FlexGrid.C1FlexGrid)
+      Assert.AreEqual(grd.Rows.Fixed + 1, grd.Rows.Count)
+      Assert.AreEqual("1000001", Convert.ToString(grd(grd.Rows.Fixed, GARMEREX.TPP.PlugIns.Inquiry.InquiryAcceptGridColumns.GARMEREXNumber)))
+    End Using
+  End Sub
+
   ''' <summary>The engine over the fixture's database, its club number that of the stand-in's club, on a LAN.</summary>
   Private Function TPP() As CTPPEngine
     If m_objTPP Is Nothing Then
