@@ -1,6 +1,6 @@
 ''' <summary>
-''' Message hides the base property. Code holding this object as an Exception sees the base
-''' default message, not m_szMessage.
+''' Message overrides the base property, so code holding this object as an Exception sees
+''' m_szMessage as well.
 ''' </summary>
 Public Class UniqueIndexException
     Inherits ApplicationException
@@ -22,7 +22,7 @@ Public Class UniqueIndexException
         m_szTable = Table
     End Sub
 
-    Public ReadOnly Property Message() As String
+    Public Overrides ReadOnly Property Message() As String
         Get
             Return m_szMessage
         End Get
