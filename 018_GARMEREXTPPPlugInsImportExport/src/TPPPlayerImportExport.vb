@@ -175,7 +175,7 @@ Public Class TPPPlayerImportExport
             Dim bEnable As Boolean
             ' Only the tournament entries depend on a loaded tournament. The master and custom
             ' entries stay enabled.
-            bEnable = m_objHost.Tournament IsNot Nothing
+            bEnable = m_objHost IsNot Nothing AndAlso m_objHost.Tournament IsNot Nothing
             m_objMenuExport.Enabled = bEnable
             m_objMenuImport.Enabled = bEnable
         End If
