@@ -76,20 +76,24 @@ Public Class DBCopySettings
         Dim sToStore As IsolatedStorageFile = System.IO.IsolatedStorage.IsolatedStorageFile.GetStore(IsolatedStorageScope.User Or IsolatedStorageScope.Domain Or IsolatedStorageScope.Assembly, Nothing, Nothing)
         Dim formatter As New BinaryFormatter
 
-        ' FileMode.Create replaces any earlier settings file.
-        Dim fsWrite As New IsolatedStorageFileStream("CALSAVIADownload.dat", FileMode.Create, FileAccess.Write, sToStore)
-        Dim hash As New Hashtable
-        For Each fi As FieldInfo In GetType(DBCopySettings).GetFields()
-            Dim value As Object = fi.GetValue(Me)
-            ' A Nothing password is stored as Nothing, not protected.
-            If fi.Name = "FTPPassword" AndAlso value IsNot Nothing Then
-                value = ProtectedData.Protect(Encoding.UTF8.GetBytes(DirectCast(value, String)), Nothing, DataProtectionScope.CurrentUser)
-            End If
-            hash.Add(fi.Name, value)
-        Next
-        formatter.Serialize(fsWrite, hash)
-        fsWrite.Close()
-        sToStore.Close()
+        Dim fsWrite As IsolatedStorageFileStream = Nothing
+        Try
+            ' FileMode.Create replaces any earlier settings file.
+            fsWrite = New IsolatedStorageFileStream("CALSAVIADownload.dat", FileMode.Create, FileAccess.Write, sToStore)
+            Dim hash As New Hashtable
+            For Each fi As FieldInfo In GetType(DBCopySettings).GetFields()
+                Dim value As Object = fi.GetValue(Me)
+                ' A Nothing password is stored as Nothing, not protected.
+                If fi.Name = "FTPPassword" AndAlso value IsNot Nothing Then
+                    value = ProtectedData.Protect(Encoding.UTF8.GetBytes(DirectCast(value, String)), Nothing, DataProtectionScope.CurrentUser)
+                End If
+                hash.Add(fi.Name, value)
+            Next
+            formatter.Serialize(fsWrite, hash)
+        Finally
+            If fsWrite IsNot Nothing Then fsWrite.Close()
+            sToStore.Close()
+        End Try
 
     End Sub
 End Class
