@@ -314,7 +314,6 @@ Public Class CPairingSlickCanvas
 
 
         Dim rpt As New DataDynamics.ActiveReports.ActiveReport
-        Dim objPage As DataDynamics.ActiveReports.Document.Page
         Dim objResults1 As CPairingSlickPlayers
         Dim objResults2 As CPairingSlickPlayers
         Dim objSort As CPairingSlickPlayerSort
@@ -335,31 +334,12 @@ Public Class CPairingSlickCanvas
         '/// Build Pages
         ''******************************************************************************
 
-        objPage = New DataDynamics.ActiveReports.Document.Page
         ' Both pages must exist before any drawing. The header, pairing and alphabetical
         ' passes address them by index 0 and 1 and add none.
-        rpt.Document.Pages.Add(objPage)
-        With objPage
-            .Margins.Left = TwipsToInches(mc_nMargin312Left)
-            .Margins.Right = TwipsToInches(mc_nMargin312Right)
-            .Margins.Bottom = TwipsToInches(mc_nMargin312Bottom)
-            .Margins.Top = TwipsToInches(mc_nMargin312Top)
-
-            ' 8 in plus two 0.25 in margins gives 8.5 in.
-            .Width = TwipsToInches(mc_nPageWidth312) + .Margins.Left + .Margins.Right
-        End With
+        AddPage312(rpt)
         SlickReportHeader312(rpt, objLogo1, objLogo2, 0, szHeader1, szHeader2)
 
-        objPage = New DataDynamics.ActiveReports.Document.Page
-        rpt.Document.Pages.Add(objPage)
-        With objPage
-            .Margins.Left = TwipsToInches(mc_nMargin312Left)
-            .Margins.Right = TwipsToInches(mc_nMargin312Right)
-            .Margins.Bottom = TwipsToInches(mc_nMargin312Bottom)
-            .Margins.Top = TwipsToInches(mc_nMargin312Top)
-
-            .Width = TwipsToInches(mc_nPageWidth312) + .Margins.Left + .Margins.Right
-        End With
+        AddPage312(rpt)
 
         SlickReportHeader312(rpt, objLogo1, objLogo2, 1, szHeader3, szHeader4)
 
@@ -1110,6 +1090,23 @@ Public Class CPairingSlickCanvas
 #Region "Report Slick 4 Page"
 
     ''' <summary>
+    ''' Adds a page with the 312 layout's margins to the report. Its width is the print width plus
+    ''' both margins: 8 in plus two 0.25 in margins gives 8.5 in.
+    ''' </summary>
+    Private Function AddPage312(ByVal rpt As DataDynamics.ActiveReports.ActiveReport) As DataDynamics.ActiveReports.Document.Page
+        Dim objPage As New DataDynamics.ActiveReports.Document.Page
+        rpt.Document.Pages.Add(objPage)
+        With objPage
+            .Margins.Left = TwipsToInches(mc_nMargin312Left)
+            .Margins.Right = TwipsToInches(mc_nMargin312Right)
+            .Margins.Bottom = TwipsToInches(mc_nMargin312Bottom)
+            .Margins.Top = TwipsToInches(mc_nMargin312Top)
+            .Width = TwipsToInches(mc_nPageWidth312) + .Margins.Left + .Margins.Right
+        End With
+        Return objPage
+    End Function
+
+    ''' <summary>
     ''' Alphabetical report for Slick 2-rounds-per-pair or 312 option
     ''' </summary>
     Private Sub SlickReportAlpha312(ByVal rpt As DataDynamics.ActiveReports.ActiveReport, _
@@ -1165,15 +1162,7 @@ Public Class CPairingSlickCanvas
                 nNumCols += 1
                 If nNumCols >= mc_nAlpha312Cols Then
                     nNumCols = 0
-                    objPage = New DataDynamics.ActiveReports.Document.Page
-                    rpt.Document.Pages.Add(objPage)
-                    With objPage
-                        .Margins.Left = TwipsToInches(mc_nMargin312Left)
-                        .Margins.Right = TwipsToInches(mc_nMargin312Right)
-                        .Margins.Bottom = TwipsToInches(mc_nMargin312Bottom)
-                        .Margins.Top = TwipsToInches(mc_nMargin312Top)
-                        .Width = TwipsToInches(mc_nPageWidth312) + .Margins.Left + .Margins.Right
-                    End With
+                    objPage = AddPage312(rpt)
                     SetFont(objPage, 6, False, False, False)
                 End If
                 nV = System.Convert.ToInt32(360 + (nNumCols * 1920.0))
