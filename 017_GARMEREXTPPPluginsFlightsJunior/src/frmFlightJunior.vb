@@ -205,24 +205,18 @@ Public Class frmFlightJunior
         ' Names compare case-insensitively: "Boys A" and "BOYS A" are duplicates. The scan
         ' stops at the first repeat.
         With New ArrayList
-            For i As Integer = 1 To fgaMen.FlightCount
-                szName = fgaMen.NameValue(i).ToUpper
-                If .Contains(szName) Then
-                    bOK = False
-                    Exit For
-                End If
-                .Add(szName)
-            Next
-            If bOK Then
-                For i As Integer = 1 To fgaWomen.FlightCount
-                    szName = fgaWomen.NameValue(i).ToUpper
+            ' Men's and women's flights go into one flight group, so their names are checked together.
+            For Each fga As ctlFlightGenderAge In New ctlFlightGenderAge() {fgaMen, fgaWomen}
+                For i As Integer = 1 To fga.FlightCount
+                    szName = fga.NameValue(i).ToUpper
                     If .Contains(szName) Then
                         bOK = False
                         Exit For
                     End If
                     .Add(szName)
                 Next
-            End If
+                If Not bOK Then Exit For
+            Next
         End With
         If Not bOK Then
             MessageBox.Show("One or more flights entered have the same name.  Please enter unique flight names and try again.", m_objTPP.Host.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
