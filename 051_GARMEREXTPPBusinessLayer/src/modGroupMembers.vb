@@ -641,7 +641,11 @@ Friend Module modGroupMembers
                 nRound = objRoundList.GetMaximumRound
                 For Each drEntry In dtEntries.Rows
                     ' Assign stat values prior to sort
-                    drEntry(gc_szGroupingStat) = Integer.MaxValue
+                    If bPrimary Then
+                        drEntry(gc_szGroupingStat) = Integer.MaxValue
+                    Else
+                        drEntry(gc_szGroupingSubStat) = Integer.MaxValue
+                    End If
                     ' Members are looked up by (MemberID, highest round in the list), the key
                     ' GetScoringResultsDataTable sets; with no row for that round the value
                     ' assigned above stays.
@@ -736,7 +740,7 @@ Friend Module modGroupMembers
                                 ' Each run is sized on its own: five members of one club at size 4
                                 ' get groups of 3 and 2 in even mode.
                                 For nLoop = 1 To nGroups
-                                    nSizesList.Add(GetCurrentGroupSize(nCurrentSize, bEvenGroups, bSmallOnTop, nLoop, nShortGroups, nGroups, nItems))
+                                    nSizesList.Add(GetCurrentGroupSize(nCurrentSize, bEvenGroups, bSmallOnTop, nLoop, nShortGroups, nGroups, nPosition - nMaxValue + 1))
                                 Next
                                 nMaxValue = (nPosition + 1)
                             End If
@@ -752,7 +756,7 @@ Friend Module modGroupMembers
                         nCurrentSize = nSize
                         GetGroupSizes(bEvenGroups, nPosition - nMaxValue + 1, nCurrentSize, nShortGroups, nGroups)
                         For nLoop = 1 To nGroups
-                            nSizesList.Add(GetCurrentGroupSize(nCurrentSize, bEvenGroups, bSmallOnTop, nLoop, nShortGroups, nGroups, nItems))
+                            nSizesList.Add(GetCurrentGroupSize(nCurrentSize, bEvenGroups, bSmallOnTop, nLoop, nShortGroups, nGroups, nPosition - nMaxValue + 1))
                         Next
                     End If
                 Case Else
@@ -881,9 +885,9 @@ Friend Module modGroupMembers
             ' nGroupMethod here is the ranking method, since CreateGroupBuild passes its
             ' sub-method; the count uses the same round, course, flight, gender and side filters
             ' as the row query.
-            nEntries = GetMemberCount(bTeams, nGroupingMethod, nGroupMethod, nTournamentID, bOnlyPopulated, _
-                                      objTournamentRound, objTournamentCourse, objTeamGroup, _
-                                      nFlightGroupID, nFlightID, nFlightGroupMethod, nGender, nSide)
+            nEntries = CInt(TPPDatabase.ExecuteScalar(GetGroupingSQL(False, bTeams, nGroupingMethod, nTournamentID, nGroupMethod, TPPGroupingTypes.EntryNumber, nGender, _
+                                                                     bOnlyPopulated, False, objTournamentRound, objTournamentCourse, objTeamGroup, _
+                                                                     nFlightGroupID, nFlightID, nFlightGroupMethod, nSide, szIDExclude), CStr(0)))
             ' Determine sizes
             ' Creates approximately even groups using ABCD cost
             nEvenSizeGroups = nEntries \ nSize
@@ -906,7 +910,8 @@ Friend Module modGroupMembers
             If dv.Count > 0 Then
                 ' If applicable randomize by multiplying by random # between 0 and ABCD Randomization value
                 If nABCDRandomization > 0 Then
-                    ' Only these numeric methods are randomised: each GroupStat is multiplied by a
+                    ' Only these numeric methods are randomised: each GroupStat that is set and
+                    ' below Integer.MaxValue is multiplied by a
                     ' random value in [0, nABCDRandomization), so a stat of 0 stays 0 while the
                     ' others can change order inside their band.
                     Select Case nGroupMethod
@@ -916,9 +921,11 @@ Friend Module modGroupMembers
                             Randomize()
                             For Each drResult In dv
                                 ' Assign stat values to match # of items in subgroup
-                                nNumber = CDbl(drResult.Row(gc_szGroupingStat))
-                                nNumber *= Rnd(1) * nABCDRandomization
-                                drResult.Row(gc_szGroupingStat) = nNumber
+                                If Not IsDBNull(drResult.Row(gc_szGroupingStat)) AndAlso CDbl(drResult.Row(gc_szGroupingStat)) < Integer.MaxValue Then
+                                    nNumber = CDbl(drResult.Row(gc_szGroupingStat))
+                                    nNumber *= Rnd(1) * nABCDRandomization
+                                    drResult.Row(gc_szGroupingStat) = nNumber
+                                End If
                             Next
 
                             ' Resort based upon the randomized numbers to produce new order
@@ -1122,13 +1129,17 @@ Friend Module modGroupMembers
             nProgressPctRange = (nProgressPctStart + nProgressPctRange) - nLoop
 
             ' Men's rows are appended to the women's table. By gender, each men's group gets a new
-            ' number after the group number on the last row of the women's table. Mixed, men keep
+            ' number after the highest group number in the women's view. Mixed, men keep
             ' their group numbers and their Positions move up by nFemaleSize so women fill the
             ' front of each group; with one woman per group a man at Position 1 becomes 2.
             dvGroup = dvGroupFemale
             Dim nNewValue As Integer, nLowerLimit As Integer, nLast As Integer
             nNewValue = 0
-            nLowerLimit = CInt(dvGroup.Table.Rows(dvGroup.Count - 1)(gc_szGroupingGroupNumber))
+            If dvGroup.Count = 0 Then
+                nLowerLimit = 0
+            Else
+                nLowerLimit = CInt(dvGroup(dvGroup.Count - 1)(gc_szGroupingGroupNumber))
+            End If
 
             nLast = 0
             For Each drResult In dvGroupMale
@@ -1870,7 +1881,7 @@ Friend Module modGroupMembers
             nStartGroups = nGroup
 
             ReDim adblMembers(nSize - 1)
-            nTotalGroups = nEnd - nStart + 1
+            nTotalGroups = (nEnd - nStart) \ nStep + 1
 
             For nLoop = nStart To nEnd Step nStep
                 ' The first group keeps dtTime and each later one advances from the one before.
@@ -1903,7 +1914,7 @@ Friend Module modGroupMembers
                 End If
                 oPG.SetAllMembers(adblMembers)
 
-                Dim nFinalCount As Integer = nLoop - nStart + 1
+                Dim nFinalCount As Integer = (nLoop - nStart) \ nStep + 1
                 m_objProgress.Changed(Nothing, nPctStart + Convert.ToInt32((nPctRange * nFinalCount) / nTotalGroups))
             Next
         Catch ex As Exception
