@@ -478,6 +478,7 @@ Friend Class CPrizeDistributionCalculation
                 nCurrentRound = nRound
             End If
             drv.Row("Prize") = decValue
+            drv.Row("PrizeDisplay") = szValue
         Next
 
     End Sub
@@ -592,7 +593,7 @@ Friend Class CPrizeDistributionCalculation
 
             ' add the pricing information back to the result table
             nCurrent = 0
-            nTotal = dtResult.Rows.Count
+            nTotal = dv.Count
             For Each drv In dv
                 nRank = Convert.ToInt32(drv.Item(szRankColumn))
                 decPrize = Decimal.Zero
