@@ -80,9 +80,11 @@ Public Class CPrizeDistributionDetail
     End Function
     Public Shadows Function ValueFormatted(ByVal Index As Integer) As String
         If Index < m_alDistribution.Count Then
-            ' Needs an attached distribution for DecimalPlaces. A detail built from a prize type
-            ' alone has none.
-            Return ValueFormatted(m_alDistribution(Index), GetPrizeType(), m_objPD.DecimalPlaces)
+            ' DecimalPlaces comes from an attached distribution. A detail built from a prize type
+            ' alone has none and uses 0.
+            Dim nDecimal As Integer = 0
+            If Not m_objPD Is Nothing Then nDecimal = m_objPD.DecimalPlaces
+            Return ValueFormatted(m_alDistribution(Index), GetPrizeType(), nDecimal)
         End If
         Return Nothing
     End Function
@@ -170,7 +172,8 @@ Public Class CPrizeDistributionDetail
 
         ' Populate Information
         nType = GetPrizeType()
-        ' A row that fails to convert is skipped, so later values move up one place.
+        ' A row that fails to convert, such as a null DecimalValue, keeps its place with 0, so
+        ' later values stay at their own places.
         For Each dr As System.Data.DataRow In dt.Rows
             Try
                 Select Case nType
@@ -181,6 +184,7 @@ Public Class CPrizeDistributionDetail
                         m_alDistribution.Add(Convert.ToDecimal(dr("DecimalValue")))
                 End Select
             Catch exp As System.Exception
+                m_alDistribution.Add(Decimal.Zero)
             End Try
         Next dr
     End Sub
