@@ -177,8 +177,9 @@ Public Class CSeasonPointsSetupTournament
                     TPPDatabase.ExecuteStoredProc(cmd)
                 Catch e As Exception
                     Throw New TPPBusinessLayerException(e)
+                Finally
+                    .Dispose()
                 End Try
-                .Dispose()
             End With
             cmd = Nothing
         Catch e As Exception
