@@ -125,11 +125,12 @@ Public Class CTPPPrizeEngine
                 dtGrossResult = objDistGross.GetDistributionPerFlight(nFlightID, objBuild, bTeams, True, _
                     dsScoring, bMultiple)
                 ' StartPercentage is moved past the gross half before net is computed, and it
-                ' is not moved back. Only PercentageSize is restored below, so the caller's
-                ' own advance is added on top of this half.
+                ' is moved back afterwards. PercentageSize is then restored below, so only the
+                ' caller's own advance moves StartPercentage to the next flight.
                 objBuild.StartPercentage += objBuild.PercentageSize
                 dtNetResult = objDistNet.GetDistributionPerFlight(nFlightID, objBuild, bTeams, False, _
                     dsScoring, bMultiple)
+                objBuild.StartPercentage -= objBuild.PercentageSize
                 ' The full slice is restored so that the caller's loop keeps using the
                 ' per-flight size that GetDualDistribution computed.
                 objBuild.PercentageSize = dblPercentage
@@ -408,7 +409,7 @@ Public Class CTPPPrizeEngine
             For Each dr In dv
                 nValue += 1
                 decValue = CDec(dr("Value"))
-                If decValue <> decDifference Then
+                If nValue = 1 OrElse decValue <> decDifference Then
                     nRank = nValue
                     decDifference = decValue
                 End If
