@@ -77,7 +77,11 @@ Public Class CLogoItem
     ''' </summary>
     Public Sub SetLogo(ByVal szFile As String, ByVal bMakeTransparent As Boolean)
         If System.IO.File.Exists(szFile) Then
+            Dim objOld As Image = Logo
             Logo = GARMEREX.Infrastructure.Utilities.Drawing.ImageFromFile(szFile)
+            If objOld Is Nothing = False AndAlso Not objOld Is Logo Then
+                objOld.Dispose()
+            End If
             MakeTransparent = bMakeTransparent
         End If
     End Sub
