@@ -1246,9 +1246,13 @@ Class CScoreCardGroup
         Dim objTournamentPlayer1 As CTournamentPlayer
 
         If Not m_objScorecardGroupMembers Is Nothing Then
-            nTournamentRoundID = m_objGroup.Wave.Pairing.TournamentRound.TournamentRoundID()
+            If Not m_objGroup Is Nothing Then
+                nTournamentRoundID = m_objGroup.Wave.Pairing.TournamentRound.TournamentRoundID()
+            End If
             If bTeam Then
-                objTeamGroupDistributionFoursome = m_objTeamRounds.TeamGroup.DistributionFoursome.Find(m_objGroup.Wave.Pairing.TournamentRound)
+                If Not m_objGroup Is Nothing Then
+                    objTeamGroupDistributionFoursome = m_objTeamRounds.TeamGroup.DistributionFoursome.Find(m_objGroup.Wave.Pairing.TournamentRound)
+                End If
 
                 ' With no foursome distribution for this round, or with it turned off, each
                 ' member's own team-member round handicap counts.
