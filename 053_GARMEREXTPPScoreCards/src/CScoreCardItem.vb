@@ -57,10 +57,10 @@ Friend Class CScorecardRowItemEditor
             Dim f As New frmScorecardRowItemEditor(objScorecardRowItem, blnMultiple)
             If GARMEREX.Infrastructure.Utilities.Forms.SetupModalDialog(f, True, Nothing) = DialogResult.OK Then
                 objScorecardRowItem = f.RowItem
-                ' Raised before the rows are written, so the designer records the change even
-                ' though multiple rows are set through reflection instead of the returned
-                ' value.
-                context.OnComponentChanged()
+                ' Changing is raised before the rows are written and Changed after, so the
+                ' designer records the change even though multiple rows are set through
+                ' reflection instead of the returned value.
+                context.OnComponentChanging()
                 If blnMultiple Then
                     ' For multiple selections, loop through intersection of selected
                     ' itmes and change the styles of all
@@ -74,12 +74,14 @@ Friend Class CScorecardRowItemEditor
                         objDestScorecardRowItem.Text = objSrcScorecardRowItem.Text
                         objPropertyInfo.SetValue(objScorecardRow, objDestScorecardRowItem, Nothing)
                     Next
+                    context.OnComponentChanged()
                     ' Set to ignore in propertygrid
                     objScorecardRowItem.Ignore = True
                     ' The rows already hold their new items at this point. The returned item
                     ' is only the grid's value and is flagged so it is not applied again.
                     Return objScorecardRowItem
                 Else
+                    context.OnComponentChanged()
                     Return objScorecardRowItem
                 End If
             End If
@@ -87,6 +89,7 @@ Friend Class CScorecardRowItemEditor
             Return MyBase.EditValue(context, provider, value)
         End If
 
+        objReturn = value
         Return objReturn
     End Function
 
@@ -235,9 +238,9 @@ Friend Class CScoreCardGroupsSort
                     If objScoreCardGroupY.Group Is Nothing Then
                         nCompare = -1
                     Else
-                        ' Only X's pairing group is checked. When X has none, the pair counts
-                        ' as equal.
-                        If objScoreCardGroupX.PairingGroup IsNot Nothing Then
+                        ' Both pairing groups are checked. When either has none, the pair
+                        ' counts as equal.
+                        If objScoreCardGroupX.PairingGroup IsNot Nothing AndAlso objScoreCardGroupY.PairingGroup IsNot Nothing Then
                             ' Course
                             nCompare = String.Compare(objScoreCardGroupX.Course.FullName, objScoreCardGroupY.Course.FullName, True)
                             If nCompare = 0 Then
