@@ -29,7 +29,7 @@ Friend Class CScorecardRowTypeConverter
 
     Public Overloads Overrides Function ConvertTo(ByVal context As ITypeDescriptorContext, ByVal culture As System.Globalization.CultureInfo, ByVal value As Object, ByVal destType As System.Type) As Object
         ' The type check is exact, so subclasses of ScorecardRowItem go to the base conversion.
-        If destType Is GetType(String) AndAlso value.GetType() Is GetType(ScorecardRowItem) Then
+        If destType Is GetType(String) AndAlso value IsNot Nothing AndAlso value.GetType() Is GetType(ScorecardRowItem) Then
             Dim objRow As ScorecardRowItem = CType(value, ScorecardRowItem)
             Return objRow.Description()
         Else
