@@ -1349,11 +1349,11 @@ Public Class CTppScoreCardEngine
                                         bFinal36 = Me.Is36HoleFinal(objMatch)
                                         If Not objMatch Is Nothing Then
                                             If objMatch.MatchGroupRound.MatchGroup.Flight.FlightGroup.Players = True Then
-                                                Me.GetScoreCardGroupsTeamByPlayer(objMatch.ATournamentPlayer, objTeams, objFlights, objArrayList, (objPairingGriupMember.Position - 1) * 2, bFinal36, False)
-                                                Me.GetScoreCardGroupsTeamByPlayer(objMatch.BTournamentPlayer, objTeams, objFlights, objArrayList, ((objPairingGriupMember.Position - 1) * 2) + 1, bFinal36, False)
+                                                Me.GetScoreCardGroupsTeamByPlayer(objMatch.ATournamentPlayer, objTeams, objFlights, objArrayList, ((objPairingGriupMember.Position - 1) * 2) + 1, bFinal36, False)
+                                                Me.GetScoreCardGroupsTeamByPlayer(objMatch.BTournamentPlayer, objTeams, objFlights, objArrayList, ((objPairingGriupMember.Position - 1) * 2) + 2, bFinal36, False)
                                             Else
-                                                Me.GetScoreCardGroupsTeamByTeam(objMatch.ATeam, objTeams, objFlights, objArrayList, (objPairingGriupMember.Position - 1) * 2, bFinal36)
-                                                Me.GetScoreCardGroupsTeamByTeam(objMatch.BTeam, objTeams, objFlights, objArrayList, ((objPairingGriupMember.Position - 1) * 2) + 1, bFinal36)
+                                                Me.GetScoreCardGroupsTeamByTeam(objMatch.ATeam, objTeams, objFlights, objArrayList, ((objPairingGriupMember.Position - 1) * 2) + 1, bFinal36)
+                                                Me.GetScoreCardGroupsTeamByTeam(objMatch.BTeam, objTeams, objFlights, objArrayList, ((objPairingGriupMember.Position - 1) * 2) + 2, bFinal36)
                                             End If
                                         End If
                                     Case GARMEREX.TPP.BusinessLayer.TPPPairingTypes.Teams
