@@ -616,6 +616,7 @@ Friend MustInherit Class ScoreCardRow
 
         m_objRIESC.Width = sExtra
         m_objRINet.Width = sExtra
+        m_objRIHCP.Width = sExtra
         m_objRITotal.Width = sExtra
         m_objRIOut.Width = sExtra
         m_objRIIn.Width = sExtra
@@ -707,6 +708,9 @@ Friend MustInherit Class ScoreCardRow
 
             m_objRIOut.Visible = True
             m_objRIIn.Visible = True
+            For i As Int32 = 10 To 18
+                m_objRIHoles(i).Visible = True
+            Next
         Else
             ' On a nine-hole card, the total cells are reset to the nine-hole cell width before any extra is
             ' added, so 18-hole widths do not carry over.
@@ -858,8 +862,9 @@ Friend MustInherit Class ScoreCardRow
         ' The preview is always 10 inches (960 pixels) wide, enough for the 18-hole layout. A Height
         ' of zero gives a zero-height Bitmap, which throws ArgumentException.
         Dim bmp As New Bitmap(InchesToPixels(ShowWidthInFrontNine), InchesToPixels(m_sHeight))
-        Dim g As Graphics = Graphics.FromImage(bmp)
-        Print(g)
+        Using g As Graphics = Graphics.FromImage(bmp)
+            Print(g)
+        End Using
         Return bmp
     End Function
 
@@ -984,6 +989,7 @@ Friend MustInherit Class ScoreCardRow
                 nPen.DashStyle = CType([Enum].Parse(GetType(Drawing2D.DashStyle), nPenStyle.ToString), Drawing2D.DashStyle)
 
                 objGraphics.DrawRectangle(nPen, nRectangle)
+                nPen.Dispose()
             End If
 
             ' The fill is drawn after the border and is inset by LineWidth on the left and top.
@@ -1039,6 +1045,10 @@ Friend MustInherit Class ScoreCardRow
 
             objGraphics.DrawString(.Text, objF, nTextBrush, _
                 nRectangleF, nFormat)
+
+            nBrush.Dispose()
+            nTextBrush.Dispose()
+            nFormat.Dispose()
 
         End With
     End Sub
