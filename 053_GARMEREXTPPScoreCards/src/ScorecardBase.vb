@@ -126,8 +126,8 @@ Friend MustInherit Class ScorecardBase
                     szDefault = vDefault.ToString()
                 End If
                 ' A nonzero Compare result converts to True, so this writes when the strings
-                ' differ. Differences in case alone are treated as equal and are not written.
-                If String.Compare(szVal, szDefault, True) Then
+                ' differ. Differences in case alone count as differences and are written.
+                If String.Compare(szVal, szDefault, False) Then
                     objXML.WriteElementString(szName, szVal)
                 End If
 
