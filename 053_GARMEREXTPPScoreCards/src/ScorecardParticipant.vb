@@ -652,7 +652,7 @@ Friend Class ScorecardParticipant
             Else
 
                 If (nOffset = 9) Then
-                    objHoleHCP(nHoleIndex).HCP = CType((nHoleIndex - nOffset) * 2, Integer)
+                    objHoleHCP(nHoleIndex).HCP = CType(nHoleIndex * 2, Integer)
                 Else
                     objHoleHCP(nHoleIndex).HCP = CType((nHoleIndex * 2) - 1, Integer)
                 End If
