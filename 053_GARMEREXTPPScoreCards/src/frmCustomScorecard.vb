@@ -314,7 +314,7 @@ Public Class frmCustomScorecard
 				Call .LoadFromEnum(GetType(ScoreCardScoreCardGroup), True)
 				If Not objRound Is Nothing Then If objRound.RoundType <> BusinessLayer.TPPRoundTypes.Match Then Call .RemoveItem(ScoreCardScoreCardGroup.Match.ToString())
 				objTeamGroup = m_objTeamGroups.Find(Convert.ToInt32(Me.cboTeamGroup.Value))
-				If objTeamGroup Is Nothing Then Call .RemoveItem(ScoreCardScoreCardGroup.Team)
+				If objTeamGroup Is Nothing Then Call .RemoveItem(ScoreCardScoreCardGroup.Team.ToString())
 			End If
 			If .FindItem(strWasSelected) Is Nothing Then .SelectedIndex = 0 Else .Value = strWasSelected
 
@@ -436,7 +436,9 @@ Public Class frmCustomScorecard
 				.DiagonalMarker = Me.chkDiagMarker.Checked
 			End With
 			Dim objBitmap As Bitmap = m_objTppScoreCardEngine.GetScorecardPreview(objScorecard, Me.picPreview.Width, Me.picPreview.Height)
+			Dim objOldImage As Image = Me.picPreview.Image
 			Me.picPreview.Image = objBitmap
+			If Not objOldImage Is Nothing AndAlso Not objOldImage Is objBitmap Then objOldImage.Dispose()
 			Call SetWaitCursor(False)
 		Else
 			Me.picPreview.Image = Nothing
@@ -528,7 +530,8 @@ Public Class frmCustomScorecard
 		' tournament uses the 18 hole handicap for 9 hole rounds.
 		Select Case objDotOptions
 			Case ScoreCardDotOptions.Half, ScoreCardDotOptions.HalfDrop, ScoreCardDotOptions.HalfRoundUp, ScoreCardDotOptions.HalfOffLow, ScoreCardDotOptions.HalfDropOffLow, ScoreCardDotOptions.HalfRoundUpOffLow
-				If objRound.RoundLength >= 18 Then
+				If objRound Is Nothing Then
+				ElseIf objRound.RoundLength >= 18 Then
 					MessageBox.Show("Scorecards can not be half dotted for 18 hole rounds.  Please try again.", "Tournament Pairing Program", MessageBoxButtons.OK, MessageBoxIcon.Warning)
 					Return False
 				ElseIf Not objRound.Tournament.Use18 Then
@@ -539,7 +542,8 @@ Public Class frmCustomScorecard
 		' Team dotting follows the same half-dot rules as player dotting.
 		Select Case objDotTeamOptions
 			Case ScoreCardDotOptions.Half, ScoreCardDotOptions.HalfDrop, ScoreCardDotOptions.HalfRoundUp, ScoreCardDotOptions.HalfOffLow, ScoreCardDotOptions.HalfDropOffLow, ScoreCardDotOptions.HalfRoundUpOffLow
-				If objRound.RoundLength >= 18 Then
+				If objRound Is Nothing Then
+				ElseIf objRound.RoundLength >= 18 Then
 					MessageBox.Show("Scorecards can not be half dotted for 18 hole rounds.  Please try again.", "Tournament Pairing Program", MessageBoxButtons.OK, MessageBoxIcon.Warning)
 					Return False
 				ElseIf Not objRound.Tournament.Use18 Then
