@@ -201,6 +201,7 @@ Public Class frmImportExport
         objZip = Nothing
 
         m_objEngine.SetProgressBar(Nothing, 0)
+        SetWaitCursor(False)
 
         Return True
 	End Function
@@ -258,8 +259,14 @@ Public Class frmImportExport
             Dim objZip As New C1ZipFile()
             objZip.Open(txtFile.Text)
 
-            Dim objStream As MemoryStream = GetStreamFromZip(objZip, "Scorecards.xml")
-            Return New CScorecardTypes(objStream)
+            Try
+                Dim objStream As MemoryStream = GetStreamFromZip(objZip, "Scorecards.xml")
+                If Not objStream Is Nothing Then
+                    Return New CScorecardTypes(objStream)
+                End If
+            Finally
+                objZip.Close()
+            End Try
         End If
     End Function
 
@@ -334,76 +341,84 @@ Public Class frmImportExport
 			End If
 
 			If bOK Then
-				Dim objStreamTo As New MemoryStream
-				Dim objScorecardsUpdate As CScorecardTypes = m_objEngine.ScorecardTypes
-                Dim nTotal As Integer = gsReport.Selected.Count
-                Dim nCount As Integer
-				Dim objSelection As SelectionItem
-                For Each objSelection In gsReport.Selected
-                    Dim szName As String = objSelection.Item(0).ToString
-                    m_objEngine.SetProgressBar(String.Format("Importing {0}...", szName), -1)
+				Try
+					Dim objStreamTo As New MemoryStream
+					Dim objScorecardsUpdate As CScorecardTypes = m_objEngine.ScorecardTypes
+                    Dim nTotal As Integer = gsReport.Selected.Count
+                    Dim nCount As Integer
+					Dim objSelection As SelectionItem
+                    For Each objSelection In gsReport.Selected
+                        Dim szName As String = objSelection.Item(0).ToString
+                        m_objEngine.SetProgressBar(String.Format("Importing {0}...", szName), -1)
 
-                    Dim objImportType As CScorecardType = m_objImportTypes.Item(szName)
-					If Not objImportType Is Nothing Then
-						Dim objScorecardUpdate As CScorecardType = CType(objImportType.Clone, CScorecardType)
-						' Point the clone at the local scorecard folder so its File resolves there
-						' and not in the source location.
-						objScorecardUpdate.SetPath(objScorecardsUpdate.Path)
-						Dim szName2 As String = objScorecardUpdate.Name
-						Dim nNumber As Integer = 2
-						' True when the name is free, meaning no rename is needed.
-						Dim bUpdate As Boolean = objScorecardsUpdate.Item(szName2) Is Nothing
-						If Not bUpdate Then
-                            If chkImportName.Checked Then
-                                bUpdate = True
-                                ' Numbers are always appended to the original name szName2, so
-                                ' they never pile up. For example, "Par 3" becomes "Par 3 - 2",
-                                ' then "Par 3 - 3", never "Par 3 - 2 - 3".
-                                While Not objScorecardsUpdate.Item(objScorecardUpdate.Name) Is Nothing
-                                    objScorecardUpdate.Name = String.Format("{0} - {1}", szName2, nNumber)
-                                    nNumber += 1
-                                End While
-                            Else
-                                Dim objDlg As New frmScorecardName(objScorecardsUpdate, objScorecardUpdate.Name)
-                                ' Cancelling the name dialog skips only this card. The rest of the
-                                ' selection is still imported.
-                                bUpdate = (SetupModalDialog(objDlg, False, Me) = DialogResult.OK)
-                                If bUpdate Then
-                                    objScorecardUpdate.Name = objDlg.ReportName
+                        Dim objImportType As CScorecardType = m_objImportTypes.Item(szName)
+						If Not objImportType Is Nothing Then
+							Dim objScorecardUpdate As CScorecardType = CType(objImportType.Clone, CScorecardType)
+							' Point the clone at the local scorecard folder so its File resolves there
+							' and not in the source location.
+							objScorecardUpdate.SetPath(objScorecardsUpdate.Path)
+							Dim szName2 As String = objScorecardUpdate.Name
+							Dim nNumber As Integer = 2
+							' True when the name is free, meaning no rename is needed.
+							Dim bUpdate As Boolean = objScorecardsUpdate.Item(szName2) Is Nothing
+							If Not bUpdate Then
+                                If chkImportName.Checked Then
+                                    bUpdate = True
+                                    ' Numbers are always appended to the original name szName2, so
+                                    ' they never pile up. For example, "Par 3" becomes "Par 3 - 2",
+                                    ' then "Par 3 - 3", never "Par 3 - 2 - 3".
+                                    While Not objScorecardsUpdate.Item(objScorecardUpdate.Name) Is Nothing
+                                        objScorecardUpdate.Name = String.Format("{0} - {1}", szName2, nNumber)
+                                        nNumber += 1
+                                    End While
+                                Else
+                                    Dim objDlg As New frmScorecardName(objScorecardsUpdate, objScorecardUpdate.Name)
+                                    ' Cancelling the name dialog skips only this card. The rest of the
+                                    ' selection is still imported.
+                                    bUpdate = (SetupModalDialog(objDlg, False, Me) = DialogResult.OK)
+                                    If bUpdate Then
+                                        objScorecardUpdate.Name = objDlg.ReportName
+                                    End If
+                                    objDlg.Close()
+                                    objDlg.Dispose()
                                 End If
-                                objDlg.Close()
-                                objDlg.Dispose()
-                            End If
-                        End If
-
-                        ' Only write the file when its resolved path stays inside the local
-                        ' scorecard folder. A File value such as "..\x" or a rooted path is
-                        ' skipped silently, and that card is not added to the collection.
-                        If bUpdate AndAlso IsPathInFolder(objScorecardsUpdate.Path, IO.Path.Combine(objScorecardsUpdate.Path, objScorecardUpdate.File)) Then
-                            If m_nMode = ImportExportModes.Import Then
-                                objStreamTo = GetStreamFromZip(objZip, objImportType.File)
-                            Else
-                                objStreamTo = GetStreamFromWeb(objImportType.File)
                             End If
 
-                            ' Append is False, so any existing file of that name is overwritten.
-                            ' Only BaseStream is used, so the content is copied byte for byte.
-                            Dim objWrite As New StreamWriter(IO.Path.Combine(objScorecardsUpdate.Path, objScorecardUpdate.File), False)
-                            StreamCopy(objWrite.BaseStream, objStreamTo)
-                            objWrite.Close()
-                            objStreamTo.Close()
-                            objScorecardsUpdate.Add(objScorecardUpdate)
+                            ' Only write the file when its resolved path stays inside the local
+                            ' scorecard folder. A File value such as "..\x" or a rooted path is
+                            ' skipped silently, and that card is not added to the collection.
+                            If bUpdate AndAlso IsPathInFolder(objScorecardsUpdate.Path, IO.Path.Combine(objScorecardsUpdate.Path, objScorecardUpdate.File)) Then
+                                If m_nMode = ImportExportModes.Import Then
+                                    objStreamTo = GetStreamFromZip(objZip, objImportType.File)
+                                Else
+                                    objStreamTo = GetStreamFromWeb(objImportType.File)
+                                End If
+
+                                If Not objStreamTo Is Nothing Then
+                                    ' Append is False, so any existing file of that name is overwritten.
+                                    ' Only BaseStream is used, so the content is copied byte for byte.
+                                    Dim objWrite As New StreamWriter(IO.Path.Combine(objScorecardsUpdate.Path, objScorecardUpdate.File), False)
+                                    Try
+                                        StreamCopy(objWrite.BaseStream, objStreamTo)
+                                    Finally
+                                        objWrite.Close()
+                                        objStreamTo.Close()
+                                    End Try
+                                    objScorecardsUpdate.Add(objScorecardUpdate)
+                                End If
+                            End If
                         End If
-                    End If
-                    nCount += 1
-                    m_objEngine.SetProgressBar(String.Format("Importing {0}...", szName), CInt(100 * nCount / nTotal))
-                Next
-				' The collection is saved once after the loop, even if no card was added.
-				objScorecardsUpdate.Update()
-				' A zip is only opened in file import mode.
-				If Not objZip Is Nothing Then
-					objZip.Close()
-				End If
+                        nCount += 1
+                        m_objEngine.SetProgressBar(String.Format("Importing {0}...", szName), CInt(100 * nCount / nTotal))
+                    Next
+					' The collection is saved once after the loop, even if no card was added.
+					objScorecardsUpdate.Update()
+				Finally
+					' A zip is only opened in file import mode.
+					If Not objZip Is Nothing Then
+						objZip.Close()
+					End If
+				End Try
                 m_objEngine.SetProgressBar(Nothing, 0)
 
                 ' Returns True only when the source could be opened. Otherwise the function falls
@@ -415,6 +430,9 @@ Public Class frmImportExport
 
     Private Function GetStreamFromZip(ByVal objZip As C1ZipFile, ByVal szEntry As String) As MemoryStream
         Dim objEntry As C1.C1Zip.C1ZipEntry = objZip.Entries.Item(szEntry)
+        If objEntry Is Nothing Then
+            Return Nothing
+        End If
         Dim objStreamTo As New MemoryStream
         Dim objStreamFrom As Stream = objEntry.OpenReader
         StreamCopy(objStreamTo, objStreamFrom)
