@@ -191,7 +191,7 @@ Partial Friend Class frmScorecardRowItemEditor
 
             .Visible = chkVisible.Checked
 
-            .Text = txtText.Text
+            If Not m_bMultiple Then .Text = txtText.Text
             .TextAlignment = CType([Enum].Parse( _
                 GetType(TextAlignment), _
                 cboAlignment.Value), TextAlignment)
