@@ -61,7 +61,7 @@ Public Class frmScorecardTees
                 Dim nTees As CScoreCardTees = New CScoreCardTees()
                 Dim nTeeNumber As Integer = 1
                 ' Gaps are padded with the first tee in the sorted course list.
-                Dim objTee As CCourseTee = m_objTees.Item(0)
+                Dim objTee As CCourseTee = If(m_objTees.Count > 0, m_objTees.Item(0), Nothing)
 
                 For nIndex As Integer = 0 To m_nTeeCount - 1
                     Dim nActualNumber As Integer = m_nTeeNumbers(nIndex)
@@ -108,9 +108,13 @@ Public Class frmScorecardTees
         If m_nTeeNumbers Is Nothing Then
             m_nTeeCount = 0
         Else
-            ' Never more positions than the course has tees.
-            If m_nTeeNumbers.Length > m_objTees.Count Then
-                m_nTeeCount = m_objTees.Count
+            ' Never more positions than the course has tees listed for this gender.
+            Dim nListedTees As Integer = 0
+            For Each objCountTee As CCourseTee In m_objTees
+                If objCountTee.Gender = nGender OrElse nGender = TPPGender.Mixed Then nListedTees += 1
+            Next
+            If m_nTeeNumbers.Length > nListedTees Then
+                m_nTeeCount = nListedTees
             Else
                 m_nTeeCount = m_nTeeNumbers.Length
             End If
@@ -170,9 +174,9 @@ Public Class frmScorecardTees
             ' Preassigned tees fill positions in order, and any beyond the position count are
             ' dropped.
             For Each objTee In objScorecardTees
+                If nStartNumber >= m_nTeeCount Then Exit For
                 m_cboTee(nStartNumber).Value = objTee.CourseTeeID.ToString
                 nStartNumber += 1
-                If nStartNumber >= m_nTeeCount Then Exit For
             Next
         End If
 
@@ -215,6 +219,7 @@ Public Class frmScorecardTees
     End Sub
     Private Sub MoveUpDown(ByVal bMoveUp As Boolean, Optional ByVal nIndex As Integer = -1)
 
+        If Me.m_cboTee.Length = 0 Then Exit Sub
         If nIndex = -1 Then nIndex = Me.m_nCombo
 
         ' Kept before the swap overwrites it.
