@@ -145,8 +145,8 @@ Module modScoreCardEngine
         Dim nFontSize As Integer
 
         With cbo
-            .Items.Clear()
             szFontSize = .Value
+            .Items.Clear()
             .BeginUpdate()
             For Each nFontSize In intFontSizes
                 .AddItem(nFontSize.ToString, nFontSize.ToString)
