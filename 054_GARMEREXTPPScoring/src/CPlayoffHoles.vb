@@ -43,12 +43,14 @@ Public Class CPlayoffHoles
 
         ' The key passed is the next 1-based position.
         MyBase.Add(objPlayoffHole, Me.Count + 1)
+        Return objPlayoffHole
 
     End Function
 
     Public Overloads Function Add(ByVal objPlayoffHole As CPlayoffHole) As CPlayoffHole
 
         MyBase.Add(objPlayoffHole, Me.Count + 1)
+        Return objPlayoffHole
 
     End Function
 
@@ -59,7 +61,6 @@ Public Class CPlayoffHoles
     End Function
 
     Public Sub Remove(ByVal Index As Integer)
-        List.RemoveAt(Index)
         RemoveAt(Index)
     End Sub
 
@@ -118,9 +119,9 @@ Public Class CPlayoffHoles
             'repeating series. I.E. we had 18 holes, playing five, now
             'playing 7 so we can add two to end.
             For nRepeatStart = nStartRepeat To (nPlayoffHole + nStartRepeat) - 1
-                ' Copies keep the PlayoffHole and CourseHole of their source but get
-                ' StartRepeat False, so GetStartRepeat still finds the original.
-                Add(Item(nRepeatStart).PlayoffHole, Item(nRepeatStart).CourseHole, _
+                ' Copies keep the CourseHole of their source, take the next PlayoffHole number
+                ' and get StartRepeat False, so GetStartRepeat still finds the original.
+                Add(Item(MyBase.Count - 1).PlayoffHole + 1, Item(nRepeatStart).CourseHole, _
                     False)
             Next
 
@@ -136,7 +137,7 @@ Public Class CPlayoffHoles
                 ' repeat start to the end as it was; e.g. 3 entries to 10 holes: the first
                 ' pass adds 3 giving 6, the second adds 4 and stops at 10.
                 For nRepeatStart = nStartRepeat To MyBase.Count - 1
-                    Add(Item(nRepeatStart).PlayoffHole, Item(nRepeatStart).CourseHole, _
+                    Add(Item(MyBase.Count - 1).PlayoffHole + 1, Item(nRepeatStart).CourseHole, _
                         False)
                     If MyBase.Count = Holes Then
 
