@@ -99,6 +99,7 @@ Public Class CScoredRounds
 
         ' The key is the round ID rather than the position, unlike the other collections here.
         MyBase.Add(objScoredRound, TournamentRoundID)
+        Return objScoredRound
 
     End Function
 
