@@ -56,8 +56,8 @@ Public Class CStablefordValues
             'Check that the number of values is less than or equal to 9,
             'must not be less than -4 or greater than 4.
             For nIndex = Value.GetLowerBound(0) To Value.GetUpperBound(0)
-                If nIndex >= -4 And nIndex <= 4 Then
-                    m_nStableford(nIndex + 4) = Value(nIndex + 4)
+                If nIndex - 4 >= -4 And nIndex - 4 <= 4 Then
+                    m_nStableford(nIndex) = Value(nIndex)
                 End If
             Next nIndex
         End Set
