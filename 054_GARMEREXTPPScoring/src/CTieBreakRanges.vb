@@ -31,6 +31,7 @@ Public Class CTieBreakRanges
         If RangeIsOk(objTieBreakRange) Then
             ' The key passed is the next 1-based position, not anything taken from the range.
             MyBase.Add(objTieBreakRange, Me.Count + 1)
+            Return objTieBreakRange
         Else
             Throw New TPPScoringException(mc_szOverlap)
         End If
@@ -54,7 +55,6 @@ Public Class CTieBreakRanges
     End Function
 
     Public Sub Remove(ByVal Index As Integer)
-        List.RemoveAt(Index)
         RemoveAt(Index)
     End Sub
 
@@ -66,6 +66,7 @@ Public Class CTieBreakRanges
         Dim nStartPosition As Integer
         Dim nEndPosition As Integer
         Dim nFlightID As Integer
+        Dim nRangeEnd As Integer
 
         nStartPosition = objTieBreak.StartPosition
         ' An EndPosition of 0 means open-ended, so the new range is tested as reaching
@@ -79,12 +80,14 @@ Public Class CTieBreakRanges
         'the positions of existing ranges
         For nPosition = 0 To List.Count - 1
             objRange = CType(List.Item(nPosition), CTieBreakRange)
+            nRangeEnd = CInt(IIf(objRange.EndPosition = 0, 9999999, _
+                objRange.EndPosition))
             With objRange
                 ' Bounds are inclusive: a new range starting at 10 collides with an existing 1
                 ' to 10 in the same flight.
                 If ((nStartPosition >= objRange.StartPosition And nStartPosition <= _
-                    objRange.EndPosition) Or (nEndPosition >= objRange.StartPosition _
-                    And nEndPosition <= objRange.EndPosition)) And (nFlightID = _
+                    nRangeEnd) Or (nEndPosition >= objRange.StartPosition _
+                    And nEndPosition <= nRangeEnd)) And (nFlightID = _
                     objRange.FlightID) Then
 
                     RangeIsOk = False
