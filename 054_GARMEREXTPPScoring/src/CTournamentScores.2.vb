@@ -322,6 +322,7 @@ Partial Public Class CTournamentScores
         Dim nRowCount As Integer
         Dim nESCRowCount As Integer
         Dim hsScore As HoleScore
+        Dim sc As ScoreCalculator = Nothing
 
         Try
             ' get the course handicap related informtion
@@ -353,6 +354,7 @@ Partial Public Class CTournamentScores
             If (dtScores.Rows.Count = 0) Then
                 dtScores.Dispose()
                 dtScores = Nothing
+                Return dsScores
             Else
                 ' There is no GrossScore column becuase in the view ScoringScoreList()
                 'we have only picked the score for the current round,
@@ -373,7 +375,7 @@ Partial Public Class CTournamentScores
             End If
 
             'Create the ScoreCalculator object
-            Dim sc As New ScoreCalculator(1, Me.m_nHoles, Me.m_bTeams)
+            sc = New ScoreCalculator(1, Me.m_nHoles, Me.m_bTeams)
             sc.ScoreType = Me.m_nScoreType
             ScoringProgressChanged(String.Concat("Calculating Scores ", m_szProgressMessage), m_nProgress)
 
@@ -384,8 +386,8 @@ Partial Public Class CTournamentScores
             End With
 
             sc.RoundInProgress = True
-            ' With no score rows dtScores was set to Nothing above, so this read throws; the Catch
-            ' below rethrows it as a TPPScoringException. The rows are assumed to share one round,
+            ' With no score rows the method has already returned above, so a first row exists
+            ' here. The rows are assumed to share one round,
             ' since only the first row's Round is given to the calculator.
             sc.Round = CInt(dtScores.Rows(0)("Round"))
             sc.RoundLength = Me.m_nRoundLength
@@ -625,7 +627,7 @@ Partial Public Class CTournamentScores
             Next i
 
             ' sc is created outside the loop and freed here only when the loop finishes; on an
-            ' exception it is not disposed here.
+            ' exception the Catch below disposes it.
             If Not sc Is Nothing Then
                 sc.Dispose()
                 sc = Nothing
@@ -638,6 +640,10 @@ Partial Public Class CTournamentScores
         Catch ex As Exception
             ' Every failure in this method, including database errors, leaves as a
             ' TPPScoringException wrapping the original exception.
+            If Not sc Is Nothing Then
+                sc.Dispose()
+                sc = Nothing
+            End If
             Throw New TPPScoringException(ex)
         End Try
     End Function
