@@ -391,6 +391,7 @@ Partial Public Class CTournamentScores
         For Each dt In ds.Tables
             szSortString = CreateSortString(dt.TableName, szTotal, bRankFlightsIndividually, objTieBreakRange.TieBreakMethod, _
                 nCardMatchMethod)
+            nStartRank = 0
             ' Current ranks are copied into the temporary column for every row, so rows outside
             ' the range keep their ranks when the column is copied back. The temporary column must
             ' already exist (see AddTempRankColumns).
@@ -410,7 +411,7 @@ Partial Public Class CTournamentScores
             ' StartPosition is 1-based. The rank held at that position becomes the lower bound, so
             ' a tie group that straddles the start is re-ranked whole. With ranks 1, 2, 2, 2, 5
             ' and StartPosition 3, the lower bound is 2 and numbering starts at 2.
-            If (objTieBreakRange.StartPosition > 0) AndAlso (objTieBreakRange.StartPosition <= dt.Rows.Count) Then
+            If (objTieBreakRange.StartPosition > 0) AndAlso (objTieBreakRange.StartPosition <= dv.Count) Then
                 nStartRank = CInt(dv(objTieBreakRange.StartPosition - 1)(szRankNumeric))
             End If
             If nStartRank > 0 Then
