@@ -101,7 +101,7 @@ Partial Public Class CTournamentScores
                     End If
                 End If
                 If Not tblMaxHoles Is Nothing Then
-                    tblRound.Dispose()
+                    tblMaxHoles.Dispose()
                 End If
                 tblMaxHoles = Nothing
 
