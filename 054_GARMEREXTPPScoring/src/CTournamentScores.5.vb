@@ -495,8 +495,8 @@ Partial Public Class CTournamentScores
                     ' Handicap5 and Par5.
                     For i = 19 To 36
                         If drHoles.GetUpperBound(0) >= 0 Then
-                            .HandicapAllocation(nPlayer, i) = CInt(drCourseTees(0)("Handicap" & (i - 18).ToString))
-                            .Par(nPlayer, i) = CInt(drCourseTees(0)("Par" & (i - 18).ToString))
+                            .HandicapAllocation(nPlayer, i) = CInt(drHoles(0)("Handicap" & (i - 18).ToString))
+                            .Par(nPlayer, i) = CInt(drHoles(0)("Par" & (i - 18).ToString))
                         End If
                     Next
 
