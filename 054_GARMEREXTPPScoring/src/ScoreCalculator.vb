@@ -3308,8 +3308,8 @@ Public Class ScoreCalculator
         nLoopCount = m_nPlayers
 
         If m_bUsePro Then
-            nPlayerStart -= 1
-            nLoopCount += 1
+            nPlayerStart += 1
+            nLoopCount -= 1
         End If
 
         ReDim nPlayerSort(nLoopCount - 1)
@@ -3785,7 +3785,7 @@ Public Class ScoreCalculator
 
         ' Runs only when the pro was moved.
         If m_nProPosition > 1 Then
-            For i = m_nProPosition To m_nPlayers - 1
+            For i = 1 To m_nProPosition - 1
                 cTP = m_strucTeam(i)
                 m_strucTeam(i) = m_strucTeam(i + 1)
                 m_strucTeam(i + 1) = cTP
@@ -3863,8 +3863,7 @@ Public Class ScoreCalculator
     End Sub
 
     ''' <summary>
-    ''' For rounds posted as totals, each hole's gross Stableford is set to m_nStableford(0) and its
-    ''' net to the negative of that.
+    ''' For rounds posted as totals, each hole's gross and net Stableford is set to NoScore.
     ''' </summary>
     Private Sub SetStablefordNoScore(ByRef strucPlayer As TeamPlayer)
 
@@ -3874,8 +3873,8 @@ Public Class ScoreCalculator
         With strucPlayer
 
             For nHole = 1 To m_nHoles
-                .GrossStableford(nHole).Score = m_nStableford(0)
-                .NetStableford(nHole).Score = -m_nStableford(0)
+                .GrossStableford(nHole).Score = TPPConstants.NoScore
+                .NetStableford(nHole).Score = TPPConstants.NoScore
             Next
 
         End With
@@ -4011,6 +4010,13 @@ Public Class ScoreCalculator
         Dim nHole As Int32
 
         With m_strucTeam(mc_Team)
+            .GrossRelToParTotal = 0
+            .GrossRelToParFront = 0
+            .GrossRelToParBack = 0
+            .NetRelToParTotal = 0
+            .NetRelToParFront = 0
+            .NetRelToParBack = 0
+
             .GrossTotal.Score = 0
             .GrossTotal.X = False
 
@@ -4059,6 +4065,9 @@ Public Class ScoreCalculator
 
                 .NetStableford(nHole).Score = 0
                 .NetStableford(nHole).X = False
+
+                .GrossRelToPar(nHole) = 0
+                .NetRelToPar(nHole) = 0
 
             Next
 
