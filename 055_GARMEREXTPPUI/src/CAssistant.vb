@@ -73,11 +73,12 @@ Public Class CAssistant
                 '                locate file
                 Dim ds As New DataSet
                 ds.ReadXml(szPath)
-                m_dtInfo = ds.Tables(0)
+                Dim dt As DataTable = ds.Tables(0)
                 ' Keyed on Form and Ctl so SetControlInfo finds one row per form type and control
-                ' name. Duplicate pairs or missing columns make this throw, and all settings below
-                ' then keep their defaults.
-                m_dtInfo.PrimaryKey = New DataColumn() {m_dtInfo.Columns(mc_szXMLInfoFieldForm), m_dtInfo.Columns(mc_szXMLInfoFieldControl)}
+                ' name. Duplicate pairs or missing columns make this throw, the table is not kept,
+                ' and all settings below then keep their defaults.
+                dt.PrimaryKey = New DataColumn() {dt.Columns(mc_szXMLInfoFieldForm), dt.Columns(mc_szXMLInfoFieldControl)}
+                m_dtInfo = dt
 
             End If
 
