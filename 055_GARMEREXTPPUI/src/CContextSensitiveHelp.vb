@@ -114,7 +114,7 @@ Public Class CContextSensitiveHelp
 #Region "Public Methods"
 
     Public Sub ShowHelp(ByVal szFile As String)
-        HtmlHelp(IntPtr.Zero, szFile, &HB%, 0)
+        HtmlHelp(IntPtr.Zero, szFile, &H0%, 0)
     End Sub
 
     ''' <summary>
