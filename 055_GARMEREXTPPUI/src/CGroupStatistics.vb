@@ -603,6 +603,8 @@ Public Class CGroupStatistics
 
         ScoringPostUnhookProgressMessages(objPostProcess)
 
+        SetWaitCursor(False)
+
         Return nReturnValue
 
     End Function
@@ -1142,7 +1144,7 @@ Public Class CGroupStatistics
      ByVal objTieBreakRanges As Scoring.CTieBreakRanges, _
      ByVal objTeams As CTeams, ByVal objTeamGroup As CTeamGroup, ByVal objFlightGroup As CFlightGroup)
 
-        m_nScoreType = 0
+        m_nScoreType = nScoreType
         m_nTieBreakMethod = nTieBreakMethod
         m_objRoundList = objRoundList
         m_objTieBreakRanges = objTieBreakRanges
@@ -1150,9 +1152,9 @@ Public Class CGroupStatistics
         m_objTeams = objTeams
         m_objPlayers = Nothing
         m_nStat = nStat
+        m_objFlightGroup = objFlightGroup
         ' Built silently, so scoring with a round list present does not prompt the user.
         m_objHash = GetHashTable(m_nStat, True)
-        m_objFlightGroup = objFlightGroup
     End Sub
 
 
@@ -1162,7 +1164,7 @@ Public Class CGroupStatistics
      ByVal objTieBreakRanges As Scoring.CTieBreakRanges, _
      ByVal objPlayers As CTournamentPlayers, ByVal objFlightGroup As CFlightGroup)
 
-        m_nScoreType = 0
+        m_nScoreType = nScoreType
         m_nTieBreakMethod = nTieBreakMethod
         m_objRoundList = objRoundList
         m_objTieBreakRanges = objTieBreakRanges
@@ -1170,8 +1172,8 @@ Public Class CGroupStatistics
         m_objTeams = Nothing
         m_objPlayers = objPlayers
         m_nStat = nStat
-        m_objHash = GetHashTable(m_nStat, True)
         m_objFlightGroup = objFlightGroup
+        m_objHash = GetHashTable(m_nStat, True)
     End Sub
 
     Public Sub SetupObject(ByVal nStat As TPPGroupingTypes, _
