@@ -22,7 +22,13 @@ Public Class CLogos
     Private Const mc_szVariableAppPath As String = "%APPPATH%"
     Private Const mc_szDefaultAppPath As String = "%APPPATH%\Logos"
     Public Sub Dispose() Implements IDisposable.Dispose
+        If Not m_objImageCombined Is Nothing Then m_objImageCombined.Dispose()
         m_objImageCombined = Nothing
+        If Not m_objArrayLogos Is Nothing Then
+            For Each objLogo As Image In m_objArrayLogos
+                objLogo.Dispose()
+            Next
+        End If
         m_objArrayLogos = Nothing
     End Sub
     ''' <summary>
@@ -47,8 +53,11 @@ Public Class CLogos
             szImagePath = mc_szDefaultAppPath
         End If
         szImagePath = szImagePath.Replace(mc_szVariableAppPath, System.Windows.Forms.Application.StartupPath)
-        ' Collapses any doubled backslash left by the substitution.
+        ' Collapses any doubled backslash left by the substitution, keeping a leading network
+        ' share prefix.
+        Dim bNetworkPath As Boolean = szImagePath.StartsWith("\\")
         szImagePath = szImagePath.Replace("\\", "\")
+        If bNetworkPath Then szImagePath = "\" & szImagePath
         m_szImagePath = szImagePath
         Dim objClub As BusinessLayer.CClubNumber = g_objTPP.ClubNumber
         ' {0} in the file pattern is the association number. The default pads it to two
@@ -108,6 +117,7 @@ Public Class CLogos
         For Each objImage In objListImages
             objImageTransparent = GARMEREX.Infrastructure.Utilities.Drawing.TransparentImage(objImage)
             m_objArrayLogos.Add(objImageTransparent)
+            If Not objImageTransparent Is objImage Then objImage.Dispose()
         Next
 
         Dim nCount As Integer = m_objArrayLogos.Count
@@ -160,6 +170,11 @@ Public Class CLogos
                         objGraphic.DrawImage(objImage4, 60, 50)
                 End Select
             End With
+            objGraphic.Dispose()
+            If Not objImage1 Is m_objArrayLogos(0) Then objImage1.Dispose()
+            If Not objImage2 Is m_objArrayLogos(1) Then objImage2.Dispose()
+            If Not objImage3 Is Nothing AndAlso Not objImage3 Is m_objArrayLogos(2) Then objImage3.Dispose()
+            If Not objImage4 Is Nothing AndAlso Not objImage4 Is m_objArrayLogos(3) Then objImage4.Dispose()
         End If
     End Sub
     ''' <summary>
@@ -180,6 +195,7 @@ Public Class CLogos
         ' Now draw the image into the target
         Dim objRectangleTarget As New Rectangle(0, 0, nDestinationWidth, nDestinationHeight)
         g.DrawImage(objSource, objRectangleTarget, nSourceLeft, nSourceTop, nSourceWidth, nSourceHeight, GraphicsUnit.Pixel)
+        g.Dispose()
         Return objTarget
     End Function
     Public ReadOnly Property LogoWidth() As Integer
