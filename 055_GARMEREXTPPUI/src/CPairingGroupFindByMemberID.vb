@@ -30,9 +30,11 @@ Public Class CPairingGroupFindByMemberID
                     Else
                         nMemberID = objMember.TeamID
                     End If
-                    ' Hashtable.Add throws on a duplicate key. Two members that resolve to the
-                    ' same ID, such as two with TeamID 0, stop construction.
-                    m_objHashMember.Add(nMemberID, objMember)
+                    ' When two members resolve to the same ID, such as two with TeamID 0,
+                    ' the first one found keeps the ID.
+                    If Not m_objHashMember.ContainsKey(nMemberID) Then
+                        m_objHashMember.Add(nMemberID, objMember)
+                    End If
                 Next objMember
             Next objGroup
         Next objWave
