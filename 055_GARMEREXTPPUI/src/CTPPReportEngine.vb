@@ -31,7 +31,7 @@ Public Class CTPPReportEngine
 
     Public Const ScoringTablePlayerGrossRound As String = "PLAYERGROSSROUND"
     Public Const ScoringTablePlayerNetRound As String = "PLAYERNETROUND"
-    Public Const ScoringTableTeamGrossRound As String = "TEAMNETROUND"
+    Public Const ScoringTableTeamGrossRound As String = "TEAMGROSSROUND"
     Public Const ScoringTableTeamNetRound As String = "TEAMNETROUND"
 #End Region
 
@@ -71,7 +71,7 @@ Public Class CTPPReportEngine
         'Test to see if the reports have been optained yet.
         szZipFilename = System.IO.Path.Combine(szDatabase, "RPT_TPP2004.MDB")
 
-        m_objRE = New CReportEngine(szConnectionString, szZipFilename, System.IO.Path.Combine(szDatabase, "GARMEREX.SDB"), "Tournament Pairing Program", True, szTemplateDatabase)
+        m_objRE = New CReportEngine(szConnectionString, szZipFilename, szReportTemplateDatabase, "Tournament Pairing Program", True, szTemplateDatabase)
         ' The default update location is used only when the engine has none, meaning Nothing or
         ' empty.
         If m_objRE.UpdatePath Is Nothing OrElse m_objRE.UpdatePath.Length = 0 Then
@@ -97,7 +97,7 @@ Public Class CTPPReportEngine
     Private Function TeamScoringRequired(ByVal objAField As CAvailableField) As Boolean
         With objAField
             Select Case .DataTable.ToUpper
-                Case ScoringTableTeamGross, ScoringTableTeamNet, ScoringTableTeamHBH, ScoringTableTeamNetRound, ScoringTableTeamNetRound
+                Case ScoringTableTeamGross, ScoringTableTeamNet, ScoringTableTeamHBH, ScoringTableTeamGrossRound, ScoringTableTeamNetRound
                     Return True
             End Select
         End With
