@@ -258,7 +258,7 @@ Friend Module modMasterPlayer
                     ' If objMaster is already linked to a different tournament entry, bRet
                     ' stays False and no message is shown. objPlayerExist is only assigned
                     ' when objMaster is given, so otherwise this test passes.
-                    If objPlayerExist Is Nothing OrElse objPlayerExist.TournamentPlayerID = objPlayer.TournamentPlayerID Then
+                    If objPlayerExist Is Nothing OrElse (Not objPlayer Is Nothing AndAlso objPlayerExist.TournamentPlayerID = objPlayer.TournamentPlayerID) Then
                         szNameNew = CTournamentPlayer.BuildNameFull(szPrefix, szFirst, szMiddle, szLast, szSuffix)
                         objExist = objPlayers.Find(szNameNew)
                         ' With no tournament entry being edited, a matching name is accepted
@@ -464,6 +464,7 @@ Friend Module modMasterPlayer
         Dim objTP As CTournamentPlayer
 
         objPlayer = BuildMasterPlayerFromEO(objEO, objMasterPlayers, nArrayIndex, szClubName, objArray)
+        If objPlayer Is Nothing Then Return Nothing
 
         GetHandicapIndexesFromEO(nArrayIndex, objArray, decHI18, decHI9, decTD18, decTD9)
 

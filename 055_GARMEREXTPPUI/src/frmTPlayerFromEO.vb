@@ -571,8 +571,8 @@ Public Class frmTPlayerFromEO
 
                             objPlayer = AddPlayerFromEO(m_objEO, m_objMasterPlayers, m_objPlayers, nArrayIndex, szClubname, m_objEOArray)
                             ' Storing the new TPPID stops this row from being added again on the
-                            ' next save.
-                            .Item(nRow, GARMEREXGridColumns.TPPID) = objPlayer.TournamentPlayerID
+                            ' next save; a member whose record could not be loaded stays unadded.
+                            If Not objPlayer Is Nothing Then .Item(nRow, GARMEREXGridColumns.TPPID) = objPlayer.TournamentPlayerID
                         End If
                         nIndex += 1
                         SetProgressBar(szProgressMessage, CType(((nIndex * 100) / nTotalCount), Integer))

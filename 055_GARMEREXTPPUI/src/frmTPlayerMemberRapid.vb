@@ -333,9 +333,11 @@ Public Class frmTPlayerMemberRapid
                     nArrayIndex = Convert.ToInt32(.Item(nRow, CInt(GARMEREXGridColumns.ArrayIndex)).ToString)
                     tppPlayer = AddPlayerFromEO(m_objEO, pPlayers, tppPlayers, nArrayIndex, szClubName, m_objArray)
                     ' Writing back the new ID and Exists keeps a repeated save from adding the
-                    ' same player again.
-                    .Item(nRow, CInt(GARMEREXGridColumns.TPPID)) = tppPlayer.TournamentPlayerID
-                    .Item(nRow, CInt(GARMEREXGridColumns.Exists)) = True
+                    ' same player again; a member whose record could not be loaded stays unadded.
+                    If Not tppPlayer Is Nothing Then
+                        .Item(nRow, CInt(GARMEREXGridColumns.TPPID)) = tppPlayer.TournamentPlayerID
+                        .Item(nRow, CInt(GARMEREXGridColumns.Exists)) = True
+                    End If
                 End If
 
                 ' For example, with three data rows nTotalRows is 3, and row 2 gives CInt(200 / 3)
