@@ -438,16 +438,17 @@ Public Class CGroupCacheItemMembers : Inherits GARMEREXCollection
     End Sub
 
     Public Function DisplayEntryNumbers() As String
-        Dim objPlayer As CTournamentPlayer
+        Dim objPlayer As Object
         Dim i As Integer = 1
 
         For Each objPlayer In Me
             Debug.Write(i)
             Debug.Write(": ")
-            If Not objPlayer Is Nothing Then
-                Debug.Write(objPlayer.EntryNumber)
+            If TypeOf objPlayer Is CTournamentPlayer Then
+                Debug.Write(CType(objPlayer, CTournamentPlayer).EntryNumber)
             End If
             Debug.WriteLine("")
+            i += 1
         Next
 
     End Function
