@@ -865,8 +865,6 @@ Public Class ctlFlightManagement
                     End If
             End Select
 
-            RaiseEvent CacheChanged(Me, New System.EventArgs)
-
             ' The cache is rebuilt from the sorted grid so the member order matches what is
             ' shown.
             objItem = GetCurrentCacheItem()
@@ -888,6 +886,7 @@ Public Class ctlFlightManagement
             .Redraw = True
 
         End With
+        RaiseEvent CacheChanged(Me, New System.EventArgs)
     End Sub
 #End Region
 
@@ -944,6 +943,10 @@ Public Class ctlFlightManagement
     Private Sub lblFlightInsert_DragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lblFlightInsert.DragOver
         ' Every drag target here expects a CGHINDragDrop payload.
         Dim garmerexData As CGHINDragDrop = CType(e.Data.GetData(GetType(CGHINDragDrop)), CGHINDragDrop)
+        If garmerexData Is Nothing Then
+            e.Effect = System.Windows.Forms.DragDropEffects.None
+            Exit Sub
+        End If
 
         Select Case garmerexData.Source
             Case CGHINDragDrop.GARMEREXDragDropSource.Available
@@ -973,7 +976,7 @@ Public Class ctlFlightManagement
 
     Private Sub grdFlight_DragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles grdFlight.DragOver
         Dim garmerexData As CGHINDragDrop = CType(e.Data.GetData(GetType(CGHINDragDrop)), CGHINDragDrop)
-        If garmerexData.IsArray Then
+        If garmerexData Is Nothing OrElse garmerexData.IsArray Then
             ' A drop on the grid replaces one row, so multi-member drags must use the insert
             ' label, which appends.
             e.Effect = DragDropEffects.None
