@@ -420,7 +420,7 @@ Public Class ctlGenericPlayer
     ''' Programmatic writes through the properties also raise these events, so loading a player
     ''' marks the control as changed; callers reset Changes afterwards.
     ''' </summary>
-    Private Sub ItemChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtBirth.ValueChanged, txtSchool.TextChanged, txtClub.TextChanged, txtPhonic.TextChanged, cboCart.SelectedIndexChanged, txtLocker.TextChanged, txtHometown.TextChanged, chkPro.CheckedChanged, chkMember.CheckedChanged, txtLocal.TextChanged, cboGender.SelectedIndexChanged, txtGARMEREX.TextChanged, txtPhone.TextChanged, txtEmail.TextChanged, txtZip.TextChanged, txtState.TextChanged, txtCity.TextChanged, txtAddress.TextChanged, txtSuffix.TextChanged, txtLast.TextChanged, txtMiddle.TextChanged, txtFirst.TextChanged, txtPrefix.TextChanged, txtEntry.TextChanged
+    Private Sub ItemChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtBirth.ValueChanged, txtSchool.TextChanged, txtClub.TextChanged, txtPhonic.TextChanged, cboCart.SelectedIndexChanged, txtLocker.TextChanged, txtHometown.TextChanged, chkPro.CheckedChanged, chkMember.CheckedChanged, txtLocal.TextChanged, cboGender.SelectedIndexChanged, txtGARMEREX.TextChanged, txtPhone.TextChanged, txtFax.TextChanged, txtEmail.TextChanged, txtZip.TextChanged, txtState.TextChanged, txtCity.TextChanged, txtAddress.TextChanged, txtSuffix.TextChanged, txtLast.TextChanged, txtMiddle.TextChanged, txtFirst.TextChanged, txtPrefix.TextChanged, txtEntry.TextChanged
         m_bChanges = True
         RaiseEvent Change(Me, New System.EventArgs)
     End Sub
