@@ -529,7 +529,7 @@ Public Class ctlRRDistribution
                 If Double.TryParse(sNewValue, System.Globalization. _
                     NumberStyles.Integer, System.Globalization. _
                     NumberFormatInfo.CurrentInfo, dblNewValue) Then
-                    nNewValue = Convert.ToInt32(dblNewValue)
+                    nNewValue = Convert.ToInt32(Math.Max(Math.Min(dblNewValue, Integer.MaxValue), Integer.MinValue))
 
                     ' Integer style rejects fractions, and the range check rejects zero and
                     ' negatives. Duplicates within a round are only caught by ValidateControl.
@@ -641,7 +641,7 @@ Public Class ctlRRDistribution
         'Do the move
         If bUp And nStart > grdDistribution.Rows.Fixed Then
             MoveRows(nStart, nStart - 1)
-        ElseIf Not (bUp) And nStart < grdDistribution.Rows.Count - 1 Then
+        ElseIf Not (bUp) And nStart >= grdDistribution.Rows.Fixed And nStart < grdDistribution.Rows.Count - 1 Then
             MoveRows(nStart, nStart + 1)
         End If
 
@@ -698,6 +698,7 @@ Public Class ctlRRDistribution
     End Sub
 
     Private Sub grdDistribution_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grdDistribution.MouseDown
+        m_nRow = grdDistribution.MouseRow
 
     End Sub
 
