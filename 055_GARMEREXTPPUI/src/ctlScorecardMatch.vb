@@ -209,9 +209,9 @@ Public Class ctlScorecardMatch
             aPoints = objPlayoffHoles.PlayoffHoles
             i = 0
             ' Playoff holes repeat in list order to fill the card. Example: 16,17,18 fills slots 1
-            ' to 6 with 16,17,18,16,17,18. DisplayHoles here still holds the value from before
-            ' this call; it is reassigned below from the round length.
-            For nHoleCount As Integer = 1 To DisplayHoles
+            ' to 6 with 16,17,18,16,17,18. The card size comes from the round length, the same
+            ' rule that sets DisplayHoles below.
+            For nHoleCount As Integer = 1 To If(nLength < mc_nMaxHoles, MatchPlayCardHoles.MatchPlayCardHoles9, MatchPlayCardHoles.MatchPlayCardHoles18)
                 i += 1
                 nHoleIndex = (nHoleCount - 1) Mod aPoints.Length
 
