@@ -113,8 +113,19 @@ Public Class ctlTeamRapidEntry
                 End Select
                 ' LoadPlayerInfo overwrites m_objPlayer. In name mode it resets it to Nothing. In
                 ' number modes it replaces it with the club-list lookup of the number just
-                ' written, and a number of 0 or less leaves the box empty and the player Nothing.
-                LoadPlayerInfo()
+                ' written; a number of 0 or less leaves the box empty and keeps the assigned player.
+                If m_objPref.EntryMode = CPreferencesTeamRapidEntry.EntryModes.Name OrElse _
+                        Not General.StringEmpty(txtLocalGARMEREX.Text) Then
+                    LoadPlayerInfo()
+                Else
+                    m_nEOIndex = -1
+                    Prefix = m_objPlayer.Prefix
+                    FirstName = m_objPlayer.FirstName
+                    MiddleName = m_objPlayer.MiddleName
+                    LastName = m_objPlayer.LastName
+                    Suffix = m_objPlayer.Suffix
+                    Gender = m_objPlayer.Gender
+                End If
             End If
         End Set
     End Property
@@ -494,6 +505,7 @@ Public Class ctlTeamRapidEntry
         HI = 999D
         ' This also clears the number box through the Player setter.
         Player = Nothing
+        m_nEOIndex = -1
         'int gender should be moved to player object
         If g_objTournament.Gender = TPPGender.Female Then
             Gender = TPPGender.Female
@@ -711,8 +723,10 @@ Public Class ctlTeamRapidEntry
                     ' in number modes. This lets the user still see and correct a number that
                     ' found nobody.
                     bEmpty = txtLocalGARMEREX.Text
+                    Dim nEOKeep As Integer = m_nEOIndex
                     'Clear the control if we got this far
                     Clear()
+                    m_nEOIndex = nEOKeep
                     'WE SHOULD NEVER CLEAR THIS CONTROL UNLESS THE PLAYER IS CHANGE IN NAME EM
                     If m_objPref.EntryMode <> CPreferencesTeamRapidEntry.EntryModes.Name Then
                         txtLocalGARMEREX.Text = bEmpty
