@@ -71,8 +71,8 @@ Public Class ctlWave
             Return m_bLoading
         End Get
         Set(ByVal Value As Boolean)
-            ' Whatever is assigned, the flag ends up False.
-            m_bLoading = False 'Set to end of form load function
+            ' The flag takes whatever value is assigned.
+            m_bLoading = Value 'Set to end of form load function
         End Set
     End Property
 
@@ -785,7 +785,7 @@ Public Class ctlWave
 
                     ' NumberStyles.Integer rejects decimals and thousands separators.
                     ' Convert.ToInt32 throws on values beyond the Int32 range.
-                    If Double.TryParse(strValue, NumberStyles.Integer, NumberFormatInfo.CurrentInfo, nValue) Then
+                    If Double.TryParse(strValue, NumberStyles.Integer, NumberFormatInfo.CurrentInfo, nValue) AndAlso nValue >= Integer.MinValue AndAlso nValue <= Integer.MaxValue Then
                         nintValue = Convert.ToInt32(nValue)
                         Select Case nCol
                             Case GARMEREXGridColumns.Groups, _
