@@ -217,9 +217,9 @@ Public Class frmClubNumber
 
             If chkDual.Checked AndAlso Not ValidateClubNumber(txtAssociation2, txtClub2, Nothing, nAssoc2, nClub2) Then Return False
 
-            If chkTri.Checked AndAlso Not ValidateClubNumber(txtAssociation3, txtClub3, Nothing, nAssoc3, nClub3) Then Return False
+            If chkDual.Checked AndAlso chkTri.Checked AndAlso Not ValidateClubNumber(txtAssociation3, txtClub3, Nothing, nAssoc3, nClub3) Then Return False
 
-            If chkQuad.Checked AndAlso Not ValidateClubNumber(txtAssociation4, txtClub4, Nothing, nAssoc4, nClub4) Then Return False
+            If chkDual.Checked AndAlso chkTri.Checked AndAlso chkQuad.Checked AndAlso Not ValidateClubNumber(txtAssociation4, txtClub4, Nothing, nAssoc4, nClub4) Then Return False
 
             .AssociationNumber1 = nAssoc
             .ClubNumber1 = nClub
