@@ -311,7 +311,9 @@ Public Class frmCourseManagement
             Case CourseRows.Hcp, CourseRows.SGP
             Case CourseRows.Yards
                 Dim nYards As Integer
-                If GetGender() = TPPGender.Male Then
+                If fg.Item(nRow, nCol) Is Nothing OrElse Convert.ToString(fg.Item(nRow, nCol)).Length = 0 Then
+                    'no yardage, par is left as it is
+                ElseIf GetGender() = TPPGender.Male Then
                     'find par
                     nYards = Convert.ToInt32(fg.Item(nRow, e.Col))
                     If nYards <= 250 Then
@@ -350,7 +352,7 @@ Public Class frmCourseManagement
         If e.Row = CourseRows.Par Then
             Try
                 Dim sControl As String = e.Control.ToString
-                If sControl.Length > 0 Then
+                If e.KeyCode = Keys.Tab Then
                     If e.Col < 17 Then
                         fg.Col = e.Col + 1
                     End If
@@ -1094,6 +1096,13 @@ Public Class frmCourseManagement
                 fg.Focus()
                 GoTo GetOut
             End If
+            If CheckHoleEntry(CourseRows.SGP, nCol) <> HoleEntryErrors.OK Then
+                MessageBox.Show("Please enter a value for each hole's shotgun priority and try again", "Tournament Pairing Program", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                fg.Row = CourseRows.SGP
+                fg.Col = nCol
+                fg.Focus()
+                GoTo GetOut
+            End If
 
             If Not objClub Is Nothing Then
                 'update club info
@@ -1212,8 +1221,8 @@ Public Class frmCourseManagement
                 objLocations = objTee.Course.Locations
                 ' Priority and depth are saved only when their row is complete for all 18 holes;
                 ' otherwise the course's stored values are cleared after the loop. CheckHoleEntry
-                ' never checks the SGP row, so a partly filled priority row reaches this point and
-                ' is discarded.
+                ' has already refused a partly filled row, so an incomplete row here is an empty
+                ' one.
                 bSaveShotgunInfo = (IsTeeInfoEntered(CourseRows.SGP))
                 bSaveGreenDepth = (IsTeeInfoEntered(CourseRows.Depth))
                 objHoleNames = objTee.Course.HoleNames
@@ -1271,6 +1280,19 @@ Public Class frmCourseManagement
                 Else
                     'remove anything used for holes
                     If Not objHoles Is Nothing Then CType(objHoles, GARMEREX.Infrastructure.Utilities.GARMEREXCollection).Clear()
+
+                    If bSaveShotgunInfo Then
+                        For nHole = 1 To 18
+                            nCol = ColumnNumberFromHole(nHole)
+                            objShotgunHole = objShotgunHoles.Find(nHole)
+                            If objShotgunHole Is Nothing Then
+                                objShotgunHole = objTee.Course.ShotgunHoles.Add(nHole, 0, Convert.ToInt32(grid.Item(CourseRows.SGP, nCol)))
+                            Else
+                                objShotgunHole.Priority = Convert.ToInt32(grid.Item(CourseRows.SGP, nCol))
+                            End If
+                        Next
+                        objShotgunHoles.Update()
+                    End If
 
                     'tee not complete
                     'DO NOT update holes collection
