@@ -131,7 +131,7 @@ Public Class frmCutCreate
                         nTG = objPref.ValueInteger
                     Case "FlightGroup"
                         nFG = objPref.ValueInteger
-                    Case "Flight".ToUpper
+                    Case "Flight"
                         nFlight = objPref.ValueInteger
                     Case "IncludeLead"
                         chkIncludeLead.Checked = Convert.ToBoolean(objPref.ValueInteger)
@@ -459,6 +459,7 @@ Public Class frmCutCreate
             ReDim objStatArray(objHashStat.Count - 1)
             objHashStat.Values.CopyTo(objStatArray, 0)
         Else
+            ReDim objStatArray(-1)
             For Each objStat In objHashStat.Values
                 If (objFG Is Nothing) OrElse objArrayMembers.Contains(objStat.ID) Then
                     ReDim Preserve objStatArray(nCount)
@@ -541,8 +542,8 @@ Public Class frmCutCreate
                 End If
             Next
 
-            ' When this condition is false, nothing is loaded and False is returned. That covers
-            ' startup, and also a call with bPrompt False once statistics exist.
+            ' At startup nothing is loaded and False is returned. A call with bPrompt False once
+            ' statistics exist reloads the grid from them without prompting.
             If Not bStartup AndAlso (bPrompt OrElse m_objStats Is Nothing) Then
                 'if an object doesn't exist, then ALWAYS prompt for scoring information
                 If Not GroupGetScoringItems(byScoreType, _
@@ -577,7 +578,7 @@ Public Class frmCutCreate
                         m_objStats.SetupObject(byType, byScoreType, bySortType, objCutRounds, objTieBreakRanges, objTG.Teams(), objTG, objFG)
                     End If
                 End If
-            Else
+            ElseIf bStartup Then
                 bSuccess = False
             End If
 
@@ -1022,6 +1023,7 @@ Public Class frmCutCreate
                     Else
                         cboFlight.Value = objF.FlightID.ToString
                     End If
+                    Call PopulateRounds()
                     bSuccess = False
                 End If
                 m_bLoading = False
