@@ -952,7 +952,8 @@ Public Class frmFlightCreate
             Case GARMEREXGridColumns.Method
             Case GARMEREXGridColumns.Size
                 ' A Size cell must hold a positive whole number; otherwise the edit is rejected.
-                e.Cancel = Not (IsNumeric(grdFlight.Editor.Text) AndAlso (Integer.Parse(grdFlight.Editor.Text) > 0))
+                Dim nValue As Integer
+                e.Cancel = Not (Integer.TryParse(grdFlight.Editor.Text, nValue) AndAlso (nValue > 0))
         End Select
 
     End Sub
