@@ -201,6 +201,10 @@ Partial Public Class frmFlightManagement
 
         objCache = Cache
 
+        While objCache.Count > 0
+            objCache.RemoveAt(0)
+        End While
+
         'Create a blank list of flights
         For i = 1 To nFlights
             ' The cache is passed so each generated name differs from those already in it.
@@ -496,7 +500,7 @@ Partial Public Class frmFlightManagement
             'Go through the cache.  If the cache has any flights with no members, delete it from the cache
             i = 0
             nTotalFlights = objCache.Count
-            nCount = 1
+            nCount = 0
             If bNo Then
                 While i < objCache.Count
                     objItem = objCache(i)
