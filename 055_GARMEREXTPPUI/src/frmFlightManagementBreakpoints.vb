@@ -283,7 +283,7 @@ Public Class frmFlightManagementBreakpoints
                                         aryFlights(nCount - 1).Add(objStat)
                                     End If
                                 Else
-                                    If objStat.IntegerValue <= Integer.Parse(aryNextValue(i).ToString, System.Globalization.NumberStyles.AllowLeadingSign) Then
+                                    If objStat.IntegerValue <= Double.Parse(aryNextValue(i).ToString, NumberStyles.Integer, NumberFormatInfo.CurrentInfo) Then
                                         aryFlights(i).Add(objStat)
                                         Exit For
                                     End If
@@ -298,7 +298,7 @@ Public Class frmFlightManagementBreakpoints
                                 Else
                                     ' Index_Points limits are whole numbers compared against the
                                     ' decimal value.
-                                    If objStat.DecimalValue <= Integer.Parse(aryNextValue(i).ToString, System.Globalization.NumberStyles.AllowLeadingSign) Then
+                                    If objStat.DecimalValue <= Double.Parse(aryNextValue(i).ToString, NumberStyles.Integer, NumberFormatInfo.CurrentInfo) Then
                                         aryFlights(i).Add(objStat)
                                         Exit For
                                     End If
@@ -527,7 +527,7 @@ Public Class frmFlightManagementBreakpoints
     Private Sub grdInfo_BeforeEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles grdInfo.BeforeEdit
         Select Case CType(e.Col, GARMEREXGridColumns)
             Case GARMEREXGridColumns.Count
-                e.Cancel = False
+                e.Cancel = True
         End Select
     End Sub
 
