@@ -140,7 +140,7 @@ Public Class frmFlightRename
                                     strOtherName = Convert.ToString(.Item(nOtherRow, GARMEREXGridColumns.OldName))
                                 End If
 
-                                If String.Compare(strCheckName, strOtherName, True) = 0 Then
+                                If String.Compare(strCheckName.Trim, strOtherName.Trim, True) = 0 Then
                                     bOK = False
                                     Exit For
                                 End If
