@@ -412,22 +412,24 @@ ExitSub:
             ' The space right of the name column, less a scroll bar width and 4 pixels, is split
             ' evenly. For example, width 518, name column ending at 100, scroll bar 17 and 4
             ' columns give (518 - 100 - 17 - 4) / 4 = 99.
-            nData = .Width - (.Cols(.Cols.Fixed).Left)
+            If nColSize > 0 Then
+                nData = .Width - (.Cols(.Cols.Fixed).Left)
 
-            nData -= SystemInformation.VerticalScrollBarWidth
+                nData -= SystemInformation.VerticalScrollBarWidth
 
-            nData -= 4
+                nData -= 4
 
-            ' Flooring keeps the sum of the column widths within the available space.
-            nData = CInt(Math.Floor(nData / nColSize))
-            For nCol = .Cols.Fixed To (.Cols.Count - 1)
-                With .Cols(nCol)
-                    .StyleDisplay.WordWrap = True
-                    .TextAlign = TextAlignEnum.CenterCenter
-                    .Width = nData
-                    .WidthDisplay = nData
-                End With
-            Next
+                ' Flooring keeps the sum of the column widths within the available space.
+                nData = CInt(Math.Floor(nData / nColSize))
+                For nCol = .Cols.Fixed To (.Cols.Count - 1)
+                    With .Cols(nCol)
+                        .StyleDisplay.WordWrap = True
+                        .TextAlign = TextAlignEnum.CenterCenter
+                        .Width = nData
+                        .WidthDisplay = nData
+                    End With
+                Next
+            End If
 
             .AutoSizeRows()
             .Redraw = True
