@@ -96,6 +96,7 @@ Friend Class frmHelpAbout
         key = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Shared Tools\MSINFO")
         If Not key Is Nothing Then
             DefaultPath = Convert.ToString(key.GetValue("Path", ""))
+            key.Close()
         End If
 
         ' File.Exists is false for Nothing or an empty path, so a missing registry key or value
