@@ -102,6 +102,7 @@ Public Class frmHoleLocations
             Case Else
             'delete text in cell and move to right one cell
             fg.Item(fg.Row, fg.Col) = Nothing
+            If fg.Col = LocationColumns.GreenDepth OrElse fg.Col = LocationColumns.FromFront Then PopulatePlusMinus(fg.Row)
             ' After clearing, moves one cell to the right, wrapping to the next row and then from
             ' the last row back to the first data row.
             If fg.Col = fg.Cols.Count - 1 Then
