@@ -177,6 +177,7 @@ Public Class frmMatchQualifyingScore
                 ' bar is cleared.
                 pnlButtons.Enabled = True
                 modTPPFunctions.SetProgressBar(Nothing, 0)
+                modGenericFunctions.SetWaitCursor(False)
             End Try
         End If
     End Function
