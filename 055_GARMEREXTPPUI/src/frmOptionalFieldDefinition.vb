@@ -361,7 +361,7 @@ Public Class frmOptionalFieldDefinition
             End If
             objCALSAVIAInterface = Nothing
 
-            cmdOK.Enabled = True
+            EnableOK()
             cmdCancel.Enabled = True
             cmdPref.Enabled = True
 
