@@ -1320,7 +1320,7 @@ Public Class frmPairingCreateMatch
                     ' Each specific team should play on exactly one side of the 9-hole course.  
 
                     'Do not let User create round robin, A,B,C,etc..,(no side indicated) flights having members on bich sides of the same course in the same round
-                    If bOK Then
+                    If bOK AndAlso m_objHashFlightRoundCourse.ContainsKey(strKey) Then
                         If bSideAFront AndAlso objCourseSide.Side = GARMEREX.TPP.Infrastructure.TPPSide.Side18 Then
                             Dim sbMessage As New System.Text.StringBuilder
                             With sbMessage
@@ -2124,6 +2124,7 @@ Public Class frmPairingCreateMatch
                     ' ValidateFlightsSelected reads this map, so it has to be built first.
                     SetupFlightRoundCourses()
                     If Not ValidateFlightsSelected() Then
+                        SetWaitCursor(False)
                         Exit Sub
                     Else
                         m_wsStep = WizardSteps.Wave
@@ -2138,6 +2139,7 @@ Public Class frmPairingCreateMatch
                             m_nRoundPos += 1
                         End If
                     Else
+                        SetWaitCursor(False)
                         Exit Sub
                     End If
             End Select
