@@ -67,6 +67,7 @@ Public Class frmPairingCreateMatchFlight
         Next
         txtSize.Text = nPlayers.ToString
 
+        SetWaitCursor(False)
     End Sub
     Private Sub SetupScreenBasedOnTeamGroup()
         PopulateFlightMethodCombo(Me.cboMethod, GetTeamGroup, True)
@@ -332,6 +333,7 @@ NextFunction:
 
     Private Sub chkEmpty_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkEmpty.CheckedChanged
         Me.txtSize.Enabled = Not chkEmpty.Checked
+        EnableOK()
     End Sub
 #End Region
 
