@@ -1016,6 +1016,7 @@ SetSelection:
         Dim nGroupsSetup As Integer
         Dim objWaves As GARMEREX.TPP.BusinessLayer.CPairingWaves
         Dim nWave As Integer
+        Dim objProgress As CTPPEngineProgress
 
         'Get data for pairings creation
         nFlightMethod = GetFlightMethod()
@@ -1208,7 +1209,6 @@ SetSelection:
 
                 'Create the pairing progress dialog that will be shown to the end user
                 'which describes the pairing program going for the selected round
-                Dim objProgress As CTPPEngineProgress
                 objProgress = New CTPPEngineProgress(0, 100)
 
                 'Add the new pairing to the system
@@ -1328,6 +1328,10 @@ SetSelection:
                 Throw ex
 
             Finally
+                If Not objProgress Is Nothing Then
+                    objProgress.Dispose()
+                    objProgress = Nothing
+                End If
                 pnlButtons.Enabled = True
                 SetWaitCursor(False)
             End Try
@@ -1401,6 +1405,7 @@ SetSelection:
         ' A different flight group invalidates the flights picked for the old one, so the list is
         ' dropped and the flight options rebuilt.
         If m_nFlightGroupID <> nFlightGroupID Then
+            m_nFlightGroupID = nFlightGroupID
             m_objFlightList = Nothing
             m_nChanging += 1
             LoadFlightOptions()
