@@ -606,8 +606,8 @@ Public Class frmPairingManagement
                   ReassignTeeTimes(nPositionStart, Tee2, nMid + 1, nEnd, 1)
                End If
             Else
-               ' On any other round length, every group in the cache goes to the first tee only.
-               ReassignTeeTimes(nPositionStart, Tee1, -1, -1, 1)
+               ' On any other round length, every group in the range goes to the first tee only.
+               ReassignTeeTimes(nPositionStart, Tee1, nStart, nEnd, nStep)
             End If
 
          Case TPPPairingWaveTee.Shotgun
