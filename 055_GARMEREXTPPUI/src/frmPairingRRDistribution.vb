@@ -146,7 +146,7 @@ Partial Public Class frmPairingRRDistribution
             bEnable = ((Me.txtSize.Text IsNot Nothing) AndAlso (Me.txtSize.Text.Length > 0))
 
             If bEnable Then
-                nSize = Integer.Parse(Me.txtSize.Text)
+                If Not Integer.TryParse(Me.txtSize.Text, nSize) Then nSize = 0
                 ' For example 10 passes, while 9 or 0 fails.
                 bEnable = (((nSize > 0) AndAlso ((nSize Mod 2) = 0)))
             End If
@@ -225,7 +225,7 @@ Partial Public Class frmPairingRRDistribution
         Dim nSize As Integer
         If (Me.txtSize.Text IsNot Nothing) AndAlso (Me.txtSize.Text.Length > 0) Then
 
-            nSize = System.Convert.ToInt32(Me.txtSize.Text)
+            If Not Integer.TryParse(Me.txtSize.Text, nSize) Then nSize = 0
             ' Only positive even sizes pass; for example 8 is accepted, while 7 or 0 cancels and
             ' keeps focus in the box.
             e.Cancel = Not (((nSize Mod 2) <> 1) AndAlso (nSize > 0))
@@ -258,7 +258,7 @@ Partial Public Class frmPairingRRDistribution
             Case Keys.Enter
 
                 If (Me.txtSize.Text IsNot Nothing) AndAlso (Me.txtSize.Text.Length > 0) Then
-                    nSize = System.Convert.ToInt32(Me.txtSize.Text)
+                    If Not Integer.TryParse(Me.txtSize.Text, nSize) Then nSize = 0
 
                     ' Enter applies an even size at once, without waiting for focus to leave the
                     ' box.
