@@ -48,7 +48,7 @@ Public Class frmPairingRRDistributionImportExportName
 
     Private Function EnableOK() As Boolean
 
-        If Not txtReport.Text Is Nothing AndAlso txtReport.Text.Length > 0 Then
+        If Not txtReport.Text Is Nothing AndAlso txtReport.Text.Trim().Length > 0 Then
             ' Find gets the trimmed name, so a name that matches an existing setup apart from
             ' surrounding spaces still disables OK.
             cmdOK.Enabled = (Me.m_objRRSetups.Find(Me.ReportName) Is Nothing)
