@@ -142,10 +142,11 @@ Public Class frmPairingReassign
                     End If
                     nTee = System.Convert.ToInt32(.Item(nRow, CInt(GARMEREXGridColumns.NewTee)))
                     sTeeSub = System.Convert.ToString(.Item(nRow, CInt(GARMEREXGridColumns.NewTeeSub)))
-                    ' A group is only updated when its time, tee or sub-tee differs from the
-                    ' stored values.
+                    ' A group is only updated when its time, 36-hole time, tee or sub-tee differs
+                    ' from the stored values.
                     If (objPG.Time <> dtTime OrElse nTee <> objPG.Tee) OrElse _
-                            sTeeSub <> objPG.SubTee Then
+                            sTeeSub <> objPG.SubTee OrElse _
+                            (m_bFinal36 AndAlso objPG.Time36 <> dtTime36) Then
                         With objPG
                             .Time = dtTime
                             If m_bFinal36 Then
@@ -416,6 +417,7 @@ Public Class frmPairingReassign
                 Case DialogResult.Yes
                     Return Save()
                 Case DialogResult.No
+                    m_bChanges = False
                     Return True
                 Case DialogResult.Cancel
                     Return False
