@@ -96,8 +96,8 @@ Public Class frmPairingRemoveStroke
                     'Remove only those pairings for the selected round
                     If iTournamentRoundID = -1 OrElse _
                         (objPairing.TournamentRound.TournamentRoundID = iTournamentRoundID AndAlso _
-                        iTournamentCourseID = -1) OrElse _
-                        objPairing.TournamentCourse.TournamentCourseID = iTournamentCourseID Then
+                        (iTournamentCourseID = -1 OrElse _
+                        objPairing.TournamentCourse.TournamentCourseID = iTournamentCourseID)) Then
                         ' A round of -1 removes every non-match pairing. A matching round
                         ' with a course of -1 removes all of that round.
                         m_objPairings.RemoveAt(iIdx)
