@@ -304,7 +304,7 @@ Public Class frmPairingWaveShotgun
             End With
 
             With .Cols(GARMEREXGridColumns.CurrentGroups)
-                .DataType = GetType(Int32)
+                .DataType = GetType(String)
                 .TextAlignFixed = CType(C1.Win.C1FlexGrid.TextAlignEnum.RightCenter, C1.Win.C1FlexGrid.TextAlignEnum)
                 grdHole.Item(0, .Index) = "Current"
                 grdHole.Item(1, .Index) = "Current"
