@@ -224,6 +224,8 @@ Public Class frmPlayerCart
             ' frmPlayerCart_Closed.
             g_frmMain.SetupPlayerTeamFlightMenu(False, False, False, False)
         End If
+
+        SetWaitCursor(False)
     End Sub
 
     Private Sub SetupRoundChange()
@@ -244,6 +246,8 @@ Public Class frmPlayerCart
                         m_objPlayerRounds = newRound.PlayerRounds
                     End If
                     PopulateGrid()
+                Else
+                    Me.cboRound.Value = m_nRoundID.ToString
                 End If
             Else
                 ' If the selected round is the current one, the combo is set back to m_nRoundID
