@@ -781,7 +781,7 @@ Public Class frmPlayerMaster
             TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.MasterPlayerFilter) = nFilter.ToString
         End If
         'Here we update the private variable holding the last filter setting
-        m_nFilterOld = nFilter
+        m_nFilterOld = GetPlayerFilterOption()
     End Sub
 
     Private Sub cmdAddTournament_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddTournament.Click
