@@ -308,6 +308,7 @@ Public Class frmPlayerSetItem
         ' Description:  Cancels changes.
         '---------------------------------------------------------------------
         If PromptChanges() Then
+            m_bChanges = False
             Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
             Me.Close()
         End If
