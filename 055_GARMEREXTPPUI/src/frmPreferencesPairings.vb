@@ -116,9 +116,13 @@ Partial Public Class frmPreferencesPairings
 
     ''' <summary>
     ''' Copies whatever is on screen into the object for nRoundType, whichever type is
-    ''' displayed, then clears the unsaved flag. Always returns True.
+    ''' displayed, then clears the unsaved flag. Returns False without saving when the
+    ''' on-screen values are not valid, otherwise True.
     ''' </summary>
     Private Function Save(ByVal nRoundType As CPreferencesPairings.RoundType) As Boolean
+
+        EnableOK()
+        If Not cmdOK.Enabled Then Return False
 
         Dim objPref As CPreferencesPairings = m_objPref(CInt(nRoundType))
 
@@ -142,7 +146,7 @@ Partial Public Class frmPreferencesPairings
 
     ''' <summary>
     ''' True means the caller may go on, after a save, a discard or no changes; False means the
-    ''' user cancelled.
+    ''' user cancelled or the values could not be saved.
     ''' </summary>
     Private Function PromptChanges() As Boolean
 
