@@ -63,6 +63,7 @@ Public Class frmReportMenu
 
                     ' Draw report page to bitmap
                     objReport.Document.Pages(0).Draw(grfCurrent, RectPrintingArea)
+                    grfCurrent.Dispose()
                     objReport.Dispose()
                     objReport = Nothing
 
