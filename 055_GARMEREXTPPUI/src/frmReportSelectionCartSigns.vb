@@ -39,11 +39,11 @@ Public Class frmReportSelectionCartSigns
 
         With cboFlightGroup
             .BeginUpdate()
-            .Items.Clear()
 
             ' The previous flight-group choice is read here so it can be restored below if the new
             ' list still contains it.
             szFlightGroup = .Value
+            .Items.Clear()
 
             objTeamGroup = GetTeamGroup()
 
@@ -136,7 +136,7 @@ Public Class frmReportSelectionCartSigns
             End If
         End With
 
-        If cboCourse.Items.Count = 0 Then
+        If arrCourseID.Count = 0 Then
             Me.LoadStatus = GARMEREXReportLoadStatus.NoData
         Else
             ' This raises cboCourse_SelectedIndexChanged, which fills the round list for the
