@@ -25,8 +25,8 @@ Partial Public Class frmReportSelectionPairing
     Private Sub PopulateFlightGroups()
         With cboFlightGroup
             .BeginUpdate()
-            .Items.Clear()
             Dim szSelectedItem As String = .Value
+            .Items.Clear()
             Dim objTeamGroup As CTeamGroup = GetTeamGroup()
             .AddItem("<None>", (-1).ToString())
             Dim objFlightGroup As CFlightGroup
@@ -114,7 +114,7 @@ Partial Public Class frmReportSelectionPairing
         End With
 
 
-        If cboCourse.Items.Count = 0 Then
+        If cboCourse.Items.Count <= 1 Then
             Me.LoadStatus = frmReportCriteria.GARMEREXReportLoadStatus.NoData
         ElseIf m_bTeamScoring AndAlso cboTeamGroup.Items.Count = 0 Then
             Me.LoadStatus = frmReportCriteria.GARMEREXReportLoadStatus.NoData
@@ -163,6 +163,7 @@ Partial Public Class frmReportSelectionPairing
 
                 ' When both kinds of scoring are required, team scoring takes this branch. A
                 ' Nothing result from ScoringTeamOptions fails validation.
+                m_objRounds = Nothing
                 If objCurrentRound.Round > 1 AndAlso m_bTeamScoring Then
                     Dim objTeamGroup As CTeamGroup = g_objTournament.TeamGroups.Find(CInt(cboTeamGroup.Value))
                     m_objRounds = ScoringTeamOptions(nPriorTournamentRounds, objTeamGroup, False)
