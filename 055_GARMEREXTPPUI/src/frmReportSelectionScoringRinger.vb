@@ -132,20 +132,22 @@ Public Class frmReportSelectionScoringRinger
    Public Overrides Function ValidateForm() As Boolean
       Dim intNumSelected As Integer = rssRound.SelectedCount()
       Dim bValid As Boolean
+      Dim intTop As Integer
+      Dim intBalls As Integer
 
       bValid = intNumSelected > 0
 
       ' A failed leaderboard check does not skip the balls check, so two messages can appear.
       If bValid Then
          If String.Compare(cboLeaderboard.Value, TPPScoringLeaderboard.None.ToString(), True) <> 0 Then
-            bValid = (Val(txtLeaderboard.Text) > 0)
+            bValid = (Integer.TryParse(txtLeaderboard.Text, intTop) AndAlso intTop > 0)
             If Not bValid Then
                MessageBox.Show("Please enter a value for the leaderboard and try again.", _
                         "Tournament Pairing Program", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
          End If
          If CInt(GetScoring()) <> 999 Then
-            If General.StringEmpty(txtBalls.Text) OrElse Convert.ToInt32(txtBalls.Text) <= 0 Then
+            If General.StringEmpty(txtBalls.Text) OrElse Not Integer.TryParse(txtBalls.Text, intBalls) OrElse intBalls <= 0 Then
                MessageBox.Show("Please enter the number of balls/scores to use and try again.", _
                               "Tournament Pairing Program", MessageBoxButtons.OK, MessageBoxIcon.Error)
                bValid = False
