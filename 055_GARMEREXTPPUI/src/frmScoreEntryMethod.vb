@@ -352,7 +352,7 @@ Public Class frmScoreEntryMethod
                         cboTeamMethod.Value = TPPScoringMethod.BestScore.ToString
                     End If
                 Else
-                    cboTeamMethod.SelectedIndex = 0
+                    cboTeamMethod.Value = szOldValue
                 End If
             End If
             .EndUpdate()
