@@ -91,7 +91,7 @@ Partial Public Class frmScoring
             Dim szInput As String = .Editor.Text
             Dim txt As TextBox = CType(.Editor, TextBox)
 
-            If Not String.Compare(szInput, szInput.ToUpper, True) = 0 Then
+            If Not String.Compare(szInput, szInput.ToUpper, False) = 0 Then
                 .Editor.Text = szInput.ToUpper
                 txt.SelectionStart = txt.Text.Length
                 Exit Sub
@@ -360,7 +360,7 @@ Partial Public Class frmScoring
                             If Char.ToUpper(aChar(0)) <> "X"c Then
                                 e.Handled = True
                             Else
-                                Select Case aChar(0)
+                                Select Case aChar(1)
                                     Case "2"c To "9"c
                                         e.Handled = True
                                 End Select
@@ -663,7 +663,7 @@ Partial Public Class frmScoring
                 If m_objRound IsNot Nothing Then
 
                     Dim bRedrawScoresGrid As Boolean = grdScoring.Redraw
-                    Dim bRedrawPlayersGrid As Boolean = grdScoring.Redraw
+                    Dim bRedrawPlayersGrid As Boolean = grdPlayers.Redraw
 
                     grdScoring.Redraw = False
                     grdPlayers.Redraw = False
