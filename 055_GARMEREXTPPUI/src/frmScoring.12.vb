@@ -296,11 +296,11 @@ Partial Public Class frmScoring
 
         If e.KeyData = Keys.Delete Then
             Dim nPlayerId As Integer
-            m_bDirty = True
             ' The player ID is read before the prompt, while the current row is still the one
             ' the user pressed Delete on.
             nPlayerId = Convert.ToInt32(grdPlayers.Item(grdPlayers.Row, PlayerGridColumns.ID).ToString)
             If MessageBox.Show(String.Format("Would you like to delete scores for {0}?", m_szNameInProgress), "Tournament Pairing Program", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
+                m_bDirty = True
                 Dim g As C1.Win.C1FlexGrid.C1FlexGrid = Me.grdScoring
                 Select Case m_objScoringSettings.ScoreEntryMethod
                     Case ScoreEntryMethod.PlayerHBH
