@@ -86,6 +86,7 @@ Partial Public Class frmScoring
 
         ' When ScoringMethod is 998, the grid is not refilled.
         If m_objScoringSettings.ScoringMethod = 998 Then
+            SetWaitCursor(False)
         Else
             dtPlayerList = m_objPostScores.PlayerList(m_objRound.TournamentRoundID, m_objScoringSettings.FlightGroupID, m_objScoringSettings.TeamGroupID, m_objScoringSettings.IncludeInactivePlayers)
             If m_objScoringSettings.FlightGroupID > 0 Then
@@ -135,7 +136,7 @@ Partial Public Class frmScoring
                     intTournamentPlayerID = CType(dtrPlayerGross("TournamentPlayerID"), Integer)
 
                     strFindFilterGrossPlayer = ("TournamentPlayerID =" & intTournamentPlayerID.ToString & " AND Round = " & m_objRound.Round.ToString)
-                    strFindFilterRoundTeam = ("TeamID =" & CType(dtrPlayerGross("TeamID"), Integer) & " AND Round = " & m_objRound.Round.ToString)
+                    strFindFilterRoundTeam = ("TeamID =" & CType(IIf(dtrPlayerGross.IsNull("TeamID"), 0, dtrPlayerGross("TeamID")), Integer) & " AND Round = " & m_objRound.Round.ToString)
 
                     aryMember = dtGrossValuesFinal.Select(strFindFilterGrossPlayer)
                     objPT = m_objPlayerRounds.Find(intTournamentPlayerID, TPPTournamentPlayerRoundFind.TournamentPlayerID)
@@ -166,6 +167,9 @@ Partial Public Class frmScoring
                         objPlayer = m_objPlayers.Find(intTournamentPlayerID, TPPTournamentPlayerFind.ID)
 
                         If m_objScoringSettings.TeamGroupID > 0 Then
+                            dtrTeamGross = Nothing
+                            dtrTeamGrossFinal = Nothing
+                            dtrTeamNetFinal = Nothing
                             aryMemberTeamStats = dtTeamGross.Select(strFindFilterRoundTeam)
                             If Not aryMemberTeamStats Is Nothing AndAlso aryMemberTeamStats.Length > 0 Then
                                 dtrTeamGross = aryMemberTeamStats(0)
