@@ -109,6 +109,8 @@ Partial Public Class frmScoring
 							Select Case Col
 								' Only the hole columns can be edited here. Every other column
 								' except Net and ESC totals is made read-only.
+								Case ScoringGridColumns.Out
+									.AllowEditing = False
 								Case ScoringGridColumns.Hole1 To ScoringGridColumns.Hole18
 									.AllowEditing = True
 								Case ScoringGridColumns.NetTotal
