@@ -332,11 +332,13 @@ Partial Public Class frmScoring
 				End If
 				If Not drTeamNet Is Nothing Then
 					drTeamNet("Total") = .TeamNetTotal.Score
-					drTeamNet("TotalX") = .TeamGrossTotal.X
+					drTeamNet("TotalX") = .TeamNetTotal.X
 					SetSubTotal(sTeamFilter, sNetTable)
 				End If
 
-				SetupTeamBillboard(sFormattedTeamName, sTeamName, drTeam, drTeamNet)
+				If Not drTeam Is Nothing AndAlso Not drTeamNet Is Nothing Then
+					SetupTeamBillboard(sFormattedTeamName, sTeamName, drTeam, drTeamNet)
+				End If
 			End With
 		End If
 
@@ -461,7 +463,7 @@ Partial Public Class frmScoring
 				drTeam("TotalX") = .TeamGrossTotal.X
 				SetSubTotal(sTeamFilter, sGrossTable)
 				drTeamNet("Total") = .TeamNetTotal.Score
-				drTeamNet("TotalX") = .TeamGrossTotal.X
+				drTeamNet("TotalX") = .TeamNetTotal.X
 				SetSubTotal(sTeamFilter, sNetTable)
 
 				SetupTeamBillboard(sFormattedTeamName, sTeamName, drTeam, drTeamNet)
@@ -545,7 +547,7 @@ Partial Public Class frmScoring
 				drTeam("TotalX") = .TeamGrossTotal.X
 				SetSubTotal(sTeamFilter, sGrossTable)
 				drTeamNet("Total") = .TeamNetTotal.Score
-				drTeamNet("TotalX") = .TeamGrossTotal.X
+				drTeamNet("TotalX") = .TeamNetTotal.X
 				SetSubTotal(sTeamFilter, sNetTable)
 
 				SetupTeamBillboard(sFormattedTeamName, sTeamName, drTeam, drTeamNet)
