@@ -102,7 +102,7 @@ Partial Public Class frmScoring
 				drTeamRowGross(szColumnGrossX) = teamHoles.ScoreX(nHoleScorePosition)
 
 				'UPGRADE_WARNING: Couldn't resolve default property of object drTeamRowNet(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-				drTeamRowNet(szColumnGross) = teamHoles.Score(nHoleScorePosition)
+				drTeamRowNet(szColumnNet) = teamHoles.NetScore(nHoleScorePosition)
 				drTeamRowNet(szColumnGrossX) = teamHoles.ScoreX(nHoleScorePosition)
 			Else
 				'UPGRADE_WARNING: Couldn't resolve default property of object drTeamRowGross(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
@@ -138,11 +138,11 @@ Partial Public Class frmScoring
 			drTeamRowGrossApplied("Total") = scoreGross.Score
 			drTeamRowGrossApplied("TotalX") = scoreGross.X
 			drTeamRowGrossApplied("Chicago") = nChicagoGross
-			SetSubTotal(szFilterTeamGross, "TeamGross")
+			SetSubTotal(szFilterTeamGross, "TeamGrossStableford")
 			drTeamRowNetApplied("Total") = scoreNet.Score
 			drTeamRowNetApplied("TotalX") = scoreNet.X
 			drTeamRowNetApplied("Chicago") = nChicagoNet
-			SetSubTotal(szFilterTeamNet, "TeamNet")
+			SetSubTotal(szFilterTeamNet, "TeamNetStableford")
 		End If
 
 		' update grid score totals based on Trips
