@@ -541,9 +541,13 @@ Partial Public Class frmScoring
             'Need to set grid correctly before putting information in it
 
             Dim nTeamID As Integer
-            ' A null TeamID cannot convert to Integer here, so when a team group is set the row
-            ' must carry a team. The hole by hole load instead maps null to 0.
-            nTeamID = drGrossPlayerInfo("TeamID")
+            ' A player without a team still reaches LoadTeamFB, with team ID 0, as in the hole by
+            ' hole load.
+            If (drGrossPlayerInfo.IsNull("TeamID")) Then
+                nTeamID = 0
+            Else
+                nTeamID = Convert.ToInt32(drGrossPlayerInfo("TeamID"))
+            End If
             LoadTeamFB(nTeamID)
 
         End If
