@@ -74,6 +74,7 @@ Partial Public Class frmScoring
         ' The filter is built only from integer IDs, so no quoting is needed. When no rows match,
         ' Select returns an empty array, the loop is skipped, and the team calculation runs with
         ' no members.
+        If m_nSide = TPPSide.Back Then nStartHole = 9 Else nStartHole = 0
         strWhere = "TeamId = " & nTeamID.ToString & _
             " AND TournamentRoundID = " & m_objRound.TournamentRoundID.ToString
         dr = m_dsScores.Tables("PlayerGross").Select(strWhere)
@@ -574,6 +575,7 @@ Partial Public Class frmScoring
                 ' total and goes to ESCTotal.
                 hsFrontBack = .PlayerNetTotal(1)
                 hsNetScore = .PlayerESCTotal(1)
+                nTeamMemberPosition = .TournamentPlayerID(1)
 
                 With Me.grdScoring
                     .Item(ScoringGridRows.PlayerGross, ScoringGridColumns.NetTotal) = ScoreFormat(hsFrontBack)
