@@ -56,7 +56,7 @@ Public Class frmScoringMatchHBH
         If m_b36 Then
             mcSD.LoadFromMatch(objMatch, nTeeNumber, objTee, 37, 0)
         Else
-            mcSD.LoadFromMatch(objMatch, nTeeNumber, objTee, 19, 0)
+            mcSD.LoadFromMatch(objMatch, nTeeNumber, objTee, CType(eRound, Int32) + 1, 0)
         End If
         SetWaitCursor(False)
     End Sub
@@ -66,7 +66,7 @@ Public Class frmScoringMatchHBH
             ' still undecided.
             Return ((mc36.HolesPlayed = 18) AndAlso (mc36.MatchCompleted = False))
         Else
-            Return ((mcFirst.HolesPlayed = 18) AndAlso (mcFirst.MatchCompleted = False))
+            Return ((mcFirst.HolesPlayed = CType(m_objMatch.MatchGroupRound.TournamentRound.RoundLength, Int32)) AndAlso (mcFirst.MatchCompleted = False))
         End If
     End Function
     Private Sub SetupDisplay()
@@ -147,14 +147,14 @@ Public Class frmScoringMatchHBH
             If m_b36 Then
                 nLastHole = 36
             Else
-                nLastHole = 18
+                nLastHole = CType(m_objMatch.MatchGroupRound.TournamentRound.RoundLength, Int32)
             End If
             For i = 1 To Me.mcSD.HolesPlayed
                 SaveHole(objHoles, i + nLastHole, i, mcSD)
             Next
 
-            ' This is an assignment rather than an addition because extra holes always follow hole
-            ' 18 or 36 directly. A 36-hole final with 2 extra holes gives 38.
+            ' This is an assignment rather than an addition because extra holes always follow the
+            ' last regulation hole directly. A 36-hole final with 2 extra holes gives 38.
             nHolesPlayed = nLastHole + Me.mcSD.HolesPlayed
         End If
 
@@ -162,6 +162,14 @@ Public Class frmScoringMatchHBH
         ' For example, we may have updated a match for holes played that were less
         ' than the currently saved number of holes
         objHoles.Sort(New BusinessLayer.CMatchHolesSort)
+        ' First-card holes no longer played sit right after the saved first-card holes.
+        If m_b36 Then
+            For i = Me.mcFirst.HolesPlayed + 1 To 18
+                If objHoles.Find(i) IsNot Nothing Then
+                    objHoles.RemoveAt(Me.mcFirst.HolesPlayed)
+                End If
+            Next
+        End If
         ' Holes are sorted so the highest hole numbers sit at the end, and trimming from the end
         ' drops only holes beyond the count just saved. For example, if 20 holes were stored (18
         ' plus 2 extra) and the first card now shows 17 played, holes 18 to 20 are removed.
