@@ -392,19 +392,22 @@ Public Class frmTPlayerCopy
                         End If
 
                         arValues(GARMEREXGridColumns.Club, nAvailable) = m_objPlayerTournament.ClubName
-                        arValues(GARMEREXGridColumns.SortSequence1, nAvailable) = m_objPlayerTournament.SortSequence(0)
-                        arValues(GARMEREXGridColumns.SortSequence2, nAvailable) = m_objPlayerTournament.SortSequence(1)
-                        arValues(GARMEREXGridColumns.SortSequence3, nAvailable) = m_objPlayerTournament.SortSequence(2)
-                        arValues(GARMEREXGridColumns.SortSequence4, nAvailable) = m_objPlayerTournament.SortSequence(3)
-                        arValues(GARMEREXGridColumns.SortSequenceAlpha1, nAvailable) = m_objPlayerTournament.SortSequenceAlpha(0)
-                        arValues(GARMEREXGridColumns.SortSequenceAlpha2, nAvailable) = m_objPlayerTournament.SortSequenceAlpha(1)
+                        arValues(GARMEREXGridColumns.SortSequence1, nAvailable) = m_objPlayerTournament.SortSequence(1)
+                        arValues(GARMEREXGridColumns.SortSequence2, nAvailable) = m_objPlayerTournament.SortSequence(2)
+                        arValues(GARMEREXGridColumns.SortSequence3, nAvailable) = m_objPlayerTournament.SortSequence(3)
+                        arValues(GARMEREXGridColumns.SortSequence4, nAvailable) = m_objPlayerTournament.SortSequence(4)
+                        arValues(GARMEREXGridColumns.SortSequenceAlpha1, nAvailable) = m_objPlayerTournament.SortSequenceAlpha(1)
+                        arValues(GARMEREXGridColumns.SortSequenceAlpha2, nAvailable) = m_objPlayerTournament.SortSequenceAlpha(2)
 
                         arValues(GARMEREXGridColumns.Gender, nAvailable) = m_objPlayerMaster.Gender.ToString
 
-                        dIndex = m_objTPRTourn.HandicapIndex
+                        dIndex = New Decimal(999.0)
+                        If IsNothing(m_objTPRTourn) = False Then
+                            dIndex = m_objTPRTourn.HandicapIndex
+                        End If
                         Dim strIndex As String = HandicapIndexFormat(dIndex, Nothing)
 
-                        arValues(GARMEREXGridColumns.Active, nAvailable) = (m_objTPRTourn.Status = TPPStatus.Active)
+                        arValues(GARMEREXGridColumns.Active, nAvailable) = (IsNothing(m_objTPRTourn) = False AndAlso m_objTPRTourn.Status = TPPStatus.Active)
 
                         ' The numeric index goes into the hidden column so the handicap sort
                         ' compares numbers, not the formatted text.
@@ -455,12 +458,12 @@ Public Class frmTPlayerCopy
                     End If
 
                     arValuesAvailable(GARMEREXGridColumns.Club, nSelected) = m_objPlayerDuplicate.ClubName
-                    arValuesAvailable(GARMEREXGridColumns.SortSequence1, nSelected) = m_objPlayerDuplicate.SortSequence(0)
-                    arValuesAvailable(GARMEREXGridColumns.SortSequence2, nSelected) = m_objPlayerDuplicate.SortSequence(1)
-                    arValuesAvailable(GARMEREXGridColumns.SortSequence3, nSelected) = m_objPlayerDuplicate.SortSequence(2)
-                    arValuesAvailable(GARMEREXGridColumns.SortSequence4, nSelected) = m_objPlayerDuplicate.SortSequence(3)
-                    arValuesAvailable(GARMEREXGridColumns.SortSequenceAlpha1, nSelected) = m_objPlayerDuplicate.SortSequenceAlpha(0)
-                    arValuesAvailable(GARMEREXGridColumns.SortSequenceAlpha2, nSelected) = m_objPlayerDuplicate.SortSequenceAlpha(1)
+                    arValuesAvailable(GARMEREXGridColumns.SortSequence1, nSelected) = m_objPlayerDuplicate.SortSequence(1)
+                    arValuesAvailable(GARMEREXGridColumns.SortSequence2, nSelected) = m_objPlayerDuplicate.SortSequence(2)
+                    arValuesAvailable(GARMEREXGridColumns.SortSequence3, nSelected) = m_objPlayerDuplicate.SortSequence(3)
+                    arValuesAvailable(GARMEREXGridColumns.SortSequence4, nSelected) = m_objPlayerDuplicate.SortSequence(4)
+                    arValuesAvailable(GARMEREXGridColumns.SortSequenceAlpha1, nSelected) = m_objPlayerDuplicate.SortSequenceAlpha(1)
+                    arValuesAvailable(GARMEREXGridColumns.SortSequenceAlpha2, nSelected) = m_objPlayerDuplicate.SortSequenceAlpha(2)
 
                     arValuesAvailable(GARMEREXGridColumns.Gender, nSelected) = m_objPlayerMaster.Gender.ToString
 
@@ -469,7 +472,7 @@ Public Class frmTPlayerCopy
 
                     ' The Active flag of a selected row still comes from the source tournament's
                     ' last round.
-                    arValuesAvailable(GARMEREXGridColumns.Active, nSelected) = (m_objTPRTourn.Status = TPPStatus.Active)
+                    arValuesAvailable(GARMEREXGridColumns.Active, nSelected) = (IsNothing(m_objTPRTourn) = False AndAlso m_objTPRTourn.Status = TPPStatus.Active)
 
                     arValuesAvailable(CType(GARMEREXGridColumns.HandicapIndexSort, Integer), nSelected) = dAgeNew
                     arValuesAvailable(CType(GARMEREXGridColumns.HandicapHoles, Integer), nSelected) = 18
@@ -599,6 +602,8 @@ Public Class frmTPlayerCopy
                         ' passed to Add.
                         dIndex = New Decimal(999.0)
                         dTotalDiff = New Decimal(9999.0)
+                        nRoundSel = 0
+                        bCourseHandicapOverride = False
                         If IsNothing(objTPR) = False Then
                             dIndex = objTPR.HandicapIndex
                             dTotalDiff = objTPR.TotalDifferential
