@@ -19,9 +19,9 @@ Public Class frmTPlayerFromEO
             End If
 
             intRC = Player1.EntryNumber.CompareTo(Player2.EntryNumber)
-            If intRC = 0 Then Player1.NameFull().CompareTo(Player2.NameFull())
-            If intRC = 0 Then Player1.Player.GARMEREXNumber.CompareTo(Player2.Player.GARMEREXNumber)
-            If intRC = 0 Then Player1.TournamentPlayerID.CompareTo(Player2.TournamentPlayerID)
+            If intRC = 0 Then intRC = Player1.NameFull().CompareTo(Player2.NameFull())
+            If intRC = 0 Then intRC = Player1.Player.GARMEREXNumber.CompareTo(Player2.Player.GARMEREXNumber)
+            If intRC = 0 Then intRC = Player1.TournamentPlayerID.CompareTo(Player2.TournamentPlayerID)
 
             Return intRC
         End Function
@@ -329,8 +329,9 @@ Public Class frmTPlayerFromEO
             ' members of the same gender.
             bGender = eGenderTPP = Infrastructure.TPPGender.Male
 
-            ' The lookup is built once per form from the tournament players. Only positive numbers
+            ' The lookup is rebuilt on each load from the tournament players. Only positive numbers
             ' are indexed, so players without a number are never matched here.
+            m_objFind = Nothing
             If m_objFind Is Nothing Then
                 m_objFind = New Hashtable
 
