@@ -671,7 +671,7 @@ Partial Public Class frmTPlayerFromMaster
             gsPlayer.Enabled = True
             pnlButtons.Enabled = True
             SetProgressBar(Nothing, 0)
-            SetWaitCursor(True)
+            SetWaitCursor(False)
 
         End Try
 
