@@ -329,7 +329,7 @@ Public Class frmTPlayerFromMasterIndex
         ' Only rows with the course-handicap override get the entered course handicap applied
         ' after the add.
         If bOverrideEquitable Then
-            AddPlayer.UpdateHandicapIndex(decHI, decHI9, bOverrideEquitable, nCH, Nothing, True)
+            AddPlayer.UpdateHandicapIndex(decHI, decTD, bOverrideEquitable, nCH, Nothing, True)
         End If
 
     End Function
