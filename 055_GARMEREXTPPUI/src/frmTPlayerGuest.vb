@@ -118,6 +118,13 @@ Public Class frmTPlayerGuest
             .FlightPref = Me.m_szFlight
             .TeeTimePref = Me.m_szTeeTime
             If SetupModalDialog(frmDialog, True) = DialogResult.OK Then
+                For i = 0 To 3
+                    Me.m_szOptional(i) = .OptionalField(i + 1)
+                Next
+                Me.m_szTeam = .TeamPref
+                Me.m_szPairing = .PairingPref
+                Me.m_szFlight = .FlightPref
+                Me.m_szTeeTime = .TeeTimePref
                 ' Changes is marked only when the dialog returns OK.
                 Me.mpInfo.Changes = True
             End If
