@@ -83,6 +83,7 @@ Public Class frmTPlayerMemberRapid
 
             SetWaitCursor(False)
         Else
+            SetWaitCursor(False)
             CloseEO()
         End If
     End Sub
