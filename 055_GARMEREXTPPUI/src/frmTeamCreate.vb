@@ -442,7 +442,7 @@ Public Class frmTeamCreate
         ' A flight group is required when FlightLetterWithinTeam is the primary or secondary
         ' method, or when teams are split by flight.
         bGroupByFlights = If(nMethod = TPPTeamMethod.FlightLetterWithinTeam OrElse nSubMethod = TPPTeamMethod.FlightLetterWithinTeam _
-            OrElse Me.chkTeamSeparately.Checked, True, False)
+            OrElse (Me.chkTeamSeparately.Checked AndAlso Me.chkTeamSeparately.Enabled), True, False)
 
         Dim nGroupID As Integer
         Dim objFlightGroup As CFlightGroup
@@ -587,6 +587,7 @@ Public Class frmTeamCreate
                 Dim nScoringInfoDefault As GARMEREX.TPP.Scoring.OptionForms.GroupScoringGrossNetInfo = GARMEREX.TPP.Scoring.OptionForms.GroupScoringGrossNetInfo.GrossOnly
                 ' Cancelling the scoring choices returns False and the dialog stays open.
                 If Not GroupGetScoringItems(nScoreType, nTieBreakMethod, objRounds, objTeamGroupUsing, objFlightGroupUsing, objTieBreakRanges, objRoundUsing, nScoringInfoDefault, Nothing) Then
+                    SetWaitCursor(False)
                     Return False
                 End If
             ElseIf nMethod = TPPTeamMethod.RoundScoresTiesWithoutTeam OrElse nMethod = TPPTeamMethod.RoundScoresTiesWithTeam Then
@@ -656,11 +657,12 @@ Public Class frmTeamCreate
                         frmManagement = Nothing
                     End If
                 Case Else
+                    Dim objProgress As CTPPEngineProgress = Nothing
                     Try
                         ' Buttons stay disabled while teams are built so Build cannot be pressed
                         ' again; Finally re-enables them.
                         Me.pnlButtons.Enabled = False
-                        Dim objProgress As CTPPEngineProgress = New CTPPEngineProgress(0, 100)
+                        objProgress = New CTPPEngineProgress(0, 100)
                         Me.m_objTeamGroup.BuildTeams()
                         SetWaitCursor(False)
                         objProgress.Dispose()
@@ -673,11 +675,17 @@ Public Class frmTeamCreate
                         Throw ex
                     Finally
                         Me.pnlButtons.Enabled = True
+                        If objProgress IsNot Nothing Then
+                            objProgress.Dispose()
+                            objProgress = Nothing
+                        End If
+                        SetWaitCursor(False)
                     End Try
             End Select
         End If
 
         ' True makes cmdOK_Click close the dialog.
+        SetWaitCursor(False)
         Return bCheck
     End Function
     Private Sub cboMethod_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboMethod.SelectedIndexChanged
