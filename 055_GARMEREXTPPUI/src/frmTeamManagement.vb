@@ -360,8 +360,10 @@ Public Class frmTeamManagement
 
         Me.AdjustInfoGrid(m_objTeamGroup.Size, True)
 
-        If m_objTeamGroup.Method = TPPTeamMethod.Team Then
+        If m_objTeamGroup.Method = TPPTeamMethod.Team OrElse m_objTeamGroup.Method = TPPTeamMethod.None Then
             cboShow.Value = TPPTeamMethod.NetBestBall2.ToString
+        ElseIf m_objTeamGroup.Method = TPPTeamMethod.SubMethod Then
+            cboShow.Value = m_objTeamGroup.SubMethod.ToString
         Else
             cboShow.Value = m_objTeamGroup.Method.ToString
         End If
@@ -895,7 +897,7 @@ Public Class frmTeamManagement
 
     Private Sub frmTeamManagement_Undo(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Undo
 
-        If Create Then
+        If Create AndAlso m_nInitialTeams > 0 Then
             ' A new group is rebuilt from its initial size. An existing group is reloaded from its
             ' stored teams.
             SetupTeamGroup(m_nInitialTeams)
