@@ -442,7 +442,7 @@ Partial Public Class frmTeamRapidEntry
         Me.cboTG.DisplayMember = "Text"
         Me.cboTG.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboTG.DropdownWidthAuto = True
-        Me.cboTG.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.World, CType(0, Byte))
+        Me.cboTG.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.cboTG.Location = New System.Drawing.Point(80, 4)
         Me.cboTG.Name = "cboTG"
         Me.cboTG.Size = New System.Drawing.Size(256, 21)
