@@ -301,7 +301,7 @@ Public Class frmTeamRapidEntry
             Next
 
             ' The team number is Count + 1, matching the default name from SetTeamName.
-            m_objTeam = objTeams.Add(txtNewName.Text, 0, objTeams.Count + 1, Nothing, False, Nothing, True)
+            m_objTeam = objTeams.Add(txtNewName.Text.Trim, 0, objTeams.Count + 1, Nothing, False, Nothing, True)
             m_objTeam.SetAllMembers(nIDs, 0)
             ' Reloaded so that validation of the next team sees the players just added.
             m_objTPlayers = g_objTournament.Players
