@@ -141,7 +141,7 @@ Partial Public Class frmTeamRename
                                 If sNewName2 Is Nothing OrElse sNewName2.Trim.Length = 0 Then
                                     sNewName2 = Convert.ToString(.Item(nCol2, 1))
                                 End If
-                                If String.Compare(sNewName1, sNewName2, True) = 0 Then
+                                If String.Compare(sNewName1.Trim(), sNewName2.Trim(), True) = 0 Then
                                     bSuccess = False
                                     Exit For
                                 End If
