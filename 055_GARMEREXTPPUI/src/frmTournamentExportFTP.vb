@@ -46,7 +46,7 @@ Public Class frmTournamentExportFTP
 
     Public ReadOnly Property Port() As Integer
         Get
-            ' cmdOK refuses an empty port, and MaxLength 4 keeps the value at or below 9999.
+            ' cmdOK refuses an empty port, and MaxLength 5 keeps the value at or below 99999.
             Return Convert.ToInt32(txtPort.Text)
         End Get
     End Property
