@@ -80,6 +80,10 @@ Public Class frmTournamentTee
             If Not m_objDefaultCourseTee Is Nothing Then
                 .CourseTee = m_objDefaultCourseTee
             End If
+
+            If m_nSide <> TPPSide.Side18 Then
+                .Side = m_nSide
+            End If
         End With
 	End Sub
 
