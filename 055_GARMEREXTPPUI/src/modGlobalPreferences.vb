@@ -497,7 +497,7 @@ Friend Module modGlobalPreferences
                                         sbText.Append(",")
                                     End If
 
-                                    sbText.Append(.Item(objRow.Index, 0).ToString)
+                                    sbText.Append(Convert.ToString(.Item(objRow.Index, 0)))
                                 Next
 
                                 szValue = sbText.ToString
