@@ -316,8 +316,9 @@ Public Class rptHoleLocation
             txtRound.Height = sSize.Height
             sHeight += sSize.Height
 
-            ' The header is only shortened to the stacked text height here and never grown.
-            If sHeight < PageHeader.Height Then
+            ' The header is sized to the taller of the stacked text height and the logos.
+            sHeight = Math.Max(sHeight, Math.Max(picLogo1.Height, picLogo2.Height))
+            If sHeight <> PageHeader.Height Then
                 PageHeader.Height = sHeight
             End If
         End With
