@@ -173,7 +173,7 @@ Public Class rptHoleLocationSub
             txtDepth.Left = txtHole.Left
             txtDepth.Top = shpGreen.Top + (shpGreen.Height / 2) - (txtDepth.Height / 2)
 
-            txtDepth.Font = New System.Drawing.Font(txtDepth.Font, System.Drawing.FontStyle.Underline)
+            If Not txtDepth.Font.Underline Then txtDepth.Font = New System.Drawing.Font(txtDepth.Font, System.Drawing.FontStyle.Underline)
 
         Else
 
@@ -261,8 +261,11 @@ Public Class rptHoleLocationSub
             End If
         End If
 
-        ' A zero distance hides its label.
-        txtX1.Visible = nFromLeft > 0
+        Dim bCenter As Boolean = Not m_bPreview AndAlso Not m_bBlank AndAlso m_objHole IsNot Nothing _
+            AndAlso nFromLeft = 0 AndAlso nFromRight = 0 AndAlso m_objHole.FromCenterWidth <> 0
+
+        ' A zero distance hides its label, unless both sides are zero and a center width offset is set.
+        txtX1.Visible = nFromLeft > 0 OrElse bCenter
 
         With txtX2
 
@@ -271,11 +274,11 @@ Public Class rptHoleLocationSub
 
         End With
 
-        txtX2.Visible = nFromRight > 0
+        txtX2.Visible = nFromRight > 0 OrElse bCenter
 
         ' This runs after every visibility setting above and overrides them, so blank or missing
         ' holes show no pin marks at all.
-        If m_bBlank OrElse m_objHole Is Nothing Then
+        If m_bBlank OrElse (m_objHole Is Nothing AndAlso Not m_bPreview) Then
 
             linHoriz.Visible = False
             linVertical.Visible = False
@@ -487,6 +490,10 @@ Public Class rptHoleLocationSub
                         ' = +7.
                         Me.Fields("Y").Value = nDepth - .FromBack
                         nYCenter = (nDepth \ 2) - .FromBack
+
+                    Else
+
+                        Me.Fields("Y").Value = Nothing
 
                     End If
 
