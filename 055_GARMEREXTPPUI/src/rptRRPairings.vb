@@ -276,9 +276,9 @@ Public Class rptRRPairings
             ' Seeds become letters from position 0: 0 prints A and 2 prints C.
             Fields(mc_szFieldTeamNo).Value = Chr(65 + m_nFlightSeedPos)
         End If
-        Fields.Add(mc_szFieldTeamHI)
-        Fields.Add(mc_szFieldMemberHI)
-        Fields.Add(mc_szFieldGuestHI)
+        Fields(mc_szFieldTeamHI).Value = Nothing
+        Fields(mc_szFieldMemberHI).Value = Nothing
+        Fields(mc_szFieldGuestHI).Value = Nothing
         Dim objMember As CTournamentPlayer
         Dim objGuest As CTournamentPlayer
         Dim objTeam As CTeam
