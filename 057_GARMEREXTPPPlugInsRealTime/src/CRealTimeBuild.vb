@@ -211,7 +211,6 @@ Private Sub BuildStyleSheet(ByRef objWriter As StreamWriter)
     Dim objColors As TPPRealTimeSectionInfo
 
     With objWriter
-        .WriteLine("<style type=""text/css"">")
         .WriteLine("<!--")
 
         'Set the colors for the regular rows
@@ -252,7 +251,6 @@ Private Sub BuildStyleSheet(ByRef objWriter As StreamWriter)
         .WriteLine(" .Tee10 {  font-size: 10px; text-align: center; font-family: Arial, Helvetica, sans-serif}")
 
         .WriteLine("-->")
-        .WriteLine("</style>")
 
     End With
 
@@ -282,7 +280,7 @@ Private Sub HeaderFooterInclude(ByRef objWriter As StreamWriter, _
             szHeaderFooterPath = Path.Combine(szOutputPath, szHeader)
             ' A missing local file writes nothing and raises no error.
             If File.Exists(szHeaderFooterPath) Then
-                objFile = New FileStream(szHeaderFooterPath, FileMode.Open)
+                objFile = New FileStream(szHeaderFooterPath, FileMode.Open, FileAccess.Read, FileShare.Read)
                 ' Convert.ToInt32 throws for files over 2 GB. An empty file gives a
                 ' zero-length buffer and writes an empty line.
                 ReDim yHeaderFooter(Convert.ToInt32(objFile.Length) - 1)
@@ -811,7 +809,9 @@ Public Sub BuildStrokePlayReport(Optional ByVal nTop As Integer = mc_nStrokeTop)
         If bCalculateTeamsOnly Then
             Select Case objOptions.Scorecards
                 Case TPPRealTimeHTMLScorecards.Teams, TPPRealTimeHTMLScorecards.Both
-                    Call HTMLProduceStrokePlayHBH(True, objReportCSS, objTeamStoredResult, objRoundMax, objIncludeInfo, objOptions, bPlaySuspended, szPlaySuspended, szStrokePath, m_objTPP.Tournament.Name)
+                    If Not objTeamStoredResult Is Nothing Then
+                        Call HTMLProduceStrokePlayHBH(True, objReportCSS, objTeamStoredResult, objRoundMax, objIncludeInfo, objOptions, bPlaySuspended, szPlaySuspended, szStrokePath, m_objTPP.Tournament.Name)
+                    End If
                     nProgressMarker += mc_nProgressStrokeCard
                     SetProgressBar(mc_szProgressStroke, CInt(nProgressMarker))
             End Select
@@ -1613,9 +1613,9 @@ Private Sub HTMLStrokeListingBuildTable(ByRef objWriter As StreamWriter, _
         'Two set of header fields.  The first has a pretty good width so the name
         ' will not wrap and another field with a small width so the total column 
         'can be right next to the name to make reading easier
-        .Write("<th rowspan=2><u>Position</u>")
-
         If bOnTheCourse Then .Write("<th rowspan=2><u>Overall</u>")
+
+        .Write("<th rowspan=2><u>Position</u>")
 
 
         If bTeams Then
@@ -2217,7 +2217,7 @@ Private Sub HTMLBuildMatchListing(ByVal objMatches As CMatches, _
                 objPairingGroup = objPairingGroupFinder.FindGroup(objMatch.MatchID)
 
                 'Find out if any match started on the 10th tee and if so publish the key
-                If Not bShowAsterisk AndAlso objPairingGroup.Tee >= 10 Then bShowAsterisk = True
+                If Not bShowAsterisk AndAlso Not objPairingGroup Is Nothing AndAlso objPairingGroup.Tee >= 10 Then bShowAsterisk = True
 
                 'Need to make sure holes are sorted properly
                 objHoles = objMatch.Holes
@@ -2225,8 +2225,8 @@ Private Sub HTMLBuildMatchListing(ByVal objMatches As CMatches, _
                 ' as the current state and the card looks holes up by number.
                 objHoles.Sort(New CMatchHolesSort)
 
-                ' The pairing group found above must exist, because its Tee has already been
-                ' read without a check.
+                ' The pairing group found above may be Nothing, which both methods below
+                ' handle.
                 HTMLMatchListingTable(objWriter, objPlayers, bTeams, szOutputPath, szScorecard, objMatch, objHoles, objPairingGroup, objReportOptions, nMatchesCount, dtMatch, nMatchMinNumber)
                 'Build the match's associated match play card
                 HTMLBuildMatchScorecard(objMatch, objPlayers, objHoles, objPlayerRounds, bTeams, szOutputPath, szScorecard, objReportOptions, objInclude, bPlaySuspended, szPlaySuspended, objReportCSS, dtMatchCard, objPairingGroup, objExtraHoles, bFinal36)
@@ -2571,7 +2571,7 @@ Private Sub HTMLBuildMatchScorecard(ByVal objMatch As CMatch, _
             Else
                 ' Course holes wrap past 18 to 1 on 18-hole cards, past 9 to 1 on front
                 ' starts, and past 18 to 10 on back starts.
-                nCourseHole += 1
+                If nInc > nCount Then nCourseHole += 1
 
                 If nB9 = 18 Then
                     If nCourseHole > 18 Then nCourseHole = 1
@@ -2582,7 +2582,7 @@ Private Sub HTMLBuildMatchScorecard(ByVal objMatch As CMatch, _
                 End If
             End If
 
-            objCourseHole = objCourseHoles.Find(Convert.ToInt16(nCourseHole))
+            If Not objCourseHoles Is Nothing Then objCourseHole = objCourseHoles.Find(Convert.ToInt16(nCourseHole))
             objCourseHoleName = Nothing
 
             ' Hole names are looked up by match hole number, not by course hole.
@@ -3851,7 +3851,7 @@ Private Sub CourseStatisticsBuildTable(ByVal objWriter As StreamWriter, ByVal ob
     With objWriter
 
         .Write("<p class=CSH>")
-        .Write("<a name=""#{1}_{2}"">Course Summary - {0}", szRoundDesc, objCourse.CourseObject.CourseID, nTournamentRoundID)
+        .Write("<a name=""{1}_{2}"">Course Summary - {0}", szRoundDesc, objCourse.CourseObject.CourseID, nTournamentRoundID)
         If bShowLinks Then .Write("<br><font size=1><a href=""#TOP"">Return to the top</a></font>")
         .WriteLine("</p>")
         ' nClubID holds the CourseID and is the key for every statistics lookup.
