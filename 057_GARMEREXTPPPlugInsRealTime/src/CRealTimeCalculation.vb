@@ -429,8 +429,9 @@ Friend Class CRealTimeCalculation
 
         'If no universe, then get all players to calculate
         If drUniverse Is Nothing Then
-            ' With no row set given, every row of the subtotal table is used. The data set
-            ' must therefore contain the subtotal table for this team or individual mode.
+            ' With no row set given, every row of the subtotal table is used. When no
+            ' subtotal table exists for this team or individual mode, no results are added.
+            If dtSubTotal Is Nothing Then Exit Sub
             drUniverse = dtSubTotal.Select()
         End If
         Dim nLength As Integer = drUniverse.Length
