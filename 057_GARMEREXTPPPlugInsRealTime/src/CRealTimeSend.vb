@@ -23,6 +23,8 @@ Public Class CRealTimeSend
     ''' </summary>
     Private m_lStartSize As Long
 
+    Private m_objTimerLock As New Object
+
     Private m_nConnectMethod As GARMEREX.TPP.Infrastructure.RealTimeSettings.TPPRealTimeConnection = GARMEREX.TPP.Infrastructure.RealTimeSettings.TPPRealTimeConnection.DialUp
     Private m_szConnection As String
 
@@ -496,7 +498,7 @@ Public Class CRealTimeSend
                     For Each szFilename In aryFiles
                         szFullPath = IO.Path.Combine(szDir, szFilename)
                         objInfo = New IO.FileInfo(szFullPath)
-                        lTotalSize += objInfo.Length
+                        If objInfo.Exists Then lTotalSize += objInfo.Length
                     Next
                     Me.m_lTotalSize = lTotalSize
                     Me.m_lStartSize = 0
@@ -514,12 +516,12 @@ Public Class CRealTimeSend
                         End If
                         ' A file that has vanished since the list was built is skipped rather than
                         ' uploaded.
-                        If IO.File.Exists(szFullPath) Then
-                            fs.PutFile(szFullPath, szFTPFile)
-                        End If
                         szFullPath = IO.Path.Combine(szDir, szFilename)
                         objInfo = New IO.FileInfo(szFullPath)
-                        Me.m_lStartSize += objInfo.Length
+                        If objInfo.Exists Then
+                            fs.PutFile(szFullPath, szFTPFile)
+                            Me.m_lStartSize += objInfo.Length
+                        End If
                         ' This lets the form repaint the progress bar between files.
                         Application.DoEvents()
                     Next
@@ -563,9 +565,10 @@ Public Class CRealTimeSend
         dtLast = Me.m_objParams.ReportsLastModified
         objBuild = New CRealTimeBuild(Me.m_objTPP)
 
-        objBuild.RunReports()
         Try
-            If Me.SendFiles(Not Me.m_objParams.SendChangesOnly, dtLast) Then
+            objBuild.RunReports()
+            Dim fSent As Boolean = Me.SendFiles(Not Me.m_objParams.SendChangesOnly, dtLast)
+            If fSent Then
                 ' The last-modified mark advances only when SendFiles returns True, which needs a
                 ' reachable host and every upload finished. A failed or skipped send leaves the
                 ' mark, so the same changes are offered again.
@@ -573,8 +576,10 @@ Public Class CRealTimeSend
             End If
             ' Automatic runs report the outcome on the progress bar and swallow the error. Manual
             ' runs rethrow it wrapped.
-            If bAuto Then
+            If bAuto AndAlso fSent Then
                 Me.m_objTPP.Host.SetProgressBar("Build/Send Successful", 0)
+            ElseIf bAuto Then
+                Me.m_objTPP.Host.SetProgressBar("Build/Send Failed", 0)
             End If
         Catch ex As Exception
             If bAuto Then
@@ -601,16 +606,18 @@ Public Class CRealTimeSend
             GetInternetConnection()
         End If
 
-        BuildAndSendReports()
-
-        If fNeedInternet Then
-            If Me.m_objConnect IsNot Nothing Then
-                Me.m_objConnect.HangUp()
+        Try
+            BuildAndSendReports()
+        Finally
+            If fNeedInternet Then
+                If Me.m_objConnect IsNot Nothing Then
+                    Me.m_objConnect.HangUp()
+                End If
+                Me.m_objConnect = Nothing
             End If
-            Me.m_objConnect = Nothing
-        End If
 
-        If Me.m_objTimer IsNot Nothing Then Me.m_objTimer.Enabled = True
+            If Me.m_objTimer IsNot Nothing Then Me.m_objTimer.Enabled = True
+        End Try
 
     End Sub
 
@@ -641,10 +648,12 @@ Public Class CRealTimeSend
     'to the FTP server.
     Public Sub Start()
         ' Any previous timer is closed first so only one timer ever drives runs.
-        If Me.m_objTimer IsNot Nothing Then
-            Me.m_objTimer.Close()
-        End If
-        m_objTimer = Nothing
+        SyncLock Me.m_objTimerLock
+            If Me.m_objTimer IsNot Nothing Then
+                Me.m_objTimer.Close()
+            End If
+            m_objTimer = Nothing
+        End SyncLock
 
         Dim nRefreshRate As Integer
 
@@ -674,19 +683,27 @@ Public Class CRealTimeSend
         End If
         Me.m_objConnect = Nothing
 
-        If Me.m_objTimer IsNot Nothing Then
-            Me.m_objTimer.Close()
-        End If
-        m_objTimer = Nothing
+        SyncLock Me.m_objTimerLock
+            If Me.m_objTimer IsNot Nothing Then
+                Me.m_objTimer.Close()
+            End If
+            m_objTimer = Nothing
+        End SyncLock
     End Sub
 
     Private Sub m_objTimer_Elapsed(ByVal sender As Object, ByVal e As _
                 System.Timers.ElapsedEventArgs) Handles m_objTimer.Elapsed
         ' The timer is disabled while building and sending, so a run longer than the interval
         ' cannot start a second overlapping run. Re-enabling restarts the interval count.
-        m_objTimer.Enabled = False
-        Me.BuildAndSendReports(True)
-        m_objTimer.Enabled = True
+        Dim objTimer As System.Timers.Timer = DirectCast(sender, System.Timers.Timer)
+        objTimer.Enabled = False
+        Try
+            Me.BuildAndSendReports(True)
+        Finally
+            SyncLock Me.m_objTimerLock
+                If objTimer Is Me.m_objTimer Then objTimer.Enabled = True
+            End SyncLock
+        End Try
     End Sub
 
 #End Region
