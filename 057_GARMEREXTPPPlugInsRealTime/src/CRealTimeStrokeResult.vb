@@ -53,20 +53,20 @@ Class CRealTimeStrokeResult
                             Case Reflection.MemberTypes.Field
                                 ' If member was a field, get the value from the field info
                                 fi = .GetField(mi.Name) ' use mi.Name to avoid case statement
-                                dr(dc.ColumnName) = fi.GetValue(Me)
+                                dr(dc.ColumnName) = If(fi.GetValue(Me), DBNull.Value)
                             Case Reflection.MemberTypes.Property
                                 ' If member is a property, get the value using the property info
                                 ' and pass an empty array of indexes since we're not concerned
                                 ' with indexed properties here.
                                 pi = .GetProperty(mi.Name) ' use mi.Name to avoid case statement
-                                dr(dc.ColumnName) = pi.GetValue(Me, Nothing)
+                                dr(dc.ColumnName) = If(pi.GetValue(Me, Nothing), DBNull.Value)
                             Case Reflection.MemberTypes.Method
                                 ' If member is a method, invoke the method using an empty array
                                 ' of parameters
                                 mei = .GetMethod(mi.Name) ' use mi.Name to avoid case statement
                                 ' Only parameterless methods can be mapped. Today, TodayDisplay
                                 ' and CourseShortName are filled this way.
-                                dr(dc.ColumnName) = mei.Invoke(Me, Nothing)
+                                dr(dc.ColumnName) = If(mei.Invoke(Me, Nothing), DBNull.Value)
                         End Select
                     Next
                 End If
