@@ -282,7 +282,7 @@ Public Class frmReportOptions
             objCol = Nothing
 
             objCol = .Cols(GARMEREXGridColumns.Report)
-            objCol.DataType = GetType(System.Boolean)
+            objCol.DataType = GetType(System.String)
             objCol.Caption = "Report Name"
             objCol.Width = 225
             objCol = Nothing
@@ -581,7 +581,7 @@ Public Class frmReportOptions
             Case GARMEREXGridColumns.Include, GARMEREXGridColumns.Filename
                 Return
             Case Else
-                e.Cancel = False
+                e.Cancel = True
         End Select
     End Sub
 
