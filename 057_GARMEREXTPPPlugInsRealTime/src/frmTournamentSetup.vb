@@ -109,8 +109,8 @@ Public Class frmTournamentSetup
     End Sub
 
     ''' <summary>
-    ''' Only the first call does any work, since m_bLoaded is set at the end whether or not a grid
-    ''' was built. Later team group changes reach the grid through tsoprScoring.TeamGroup.
+    ''' Only the first call made with a team group does any work, since m_bLoaded is set only then.
+    ''' Later team group changes reach the grid through tsoprScoring.TeamGroup.
     ''' </summary>
     Private Sub LoadTeamScoringGrid()
         Dim objRounds As CTournamentRounds = m_objTPP.Tournament.Rounds
@@ -166,7 +166,7 @@ Public Class frmTournamentSetup
                 End If
             End If
 
-            m_bLoaded = True
+            m_bLoaded = (Not m_objTeamGroup Is Nothing)
         End If
     End Sub
 
@@ -288,6 +288,18 @@ Public Class frmTournamentSetup
                             Globalization.NumberStyles.Integer, _
                             Globalization.CultureInfo.CurrentCulture, _
                             dblProjectedCutWithin)
+        Else
+            ' With the cut unchecked, unparseable count text leaves 0.
+            Double.TryParse(txtProjectedCutCount.Text, _
+                            Globalization.NumberStyles.Integer, _
+                            Globalization.CultureInfo.CurrentCulture, _
+                            dblProjectedCutCount)
+        End If
+
+        If Not m_objTeamGroup Is Nothing AndAlso Not tsoprScoring.ValidateControl(strMessage) Then
+            MessageBox.Show(strMessage, _
+                            m_objTPP.Host.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            Return False
         End If
 
         With m_objTPP.Parameters
@@ -307,7 +319,7 @@ Public Class frmTournamentSetup
             .HandicapMethod = CRealTimeSettings.TPPHandicapMethodFromString(cboHCP.Value)
             .IncludeStatusedPlayers = chkIncludeStatus.Checked
             .IncludeProjectedCut = chkIncludeProjectedCut.Checked
-            .ProjectedCutCount = Convert.ToInt32(txtProjectedCutCount.Text)
+            .ProjectedCutCount = Convert.ToInt32(dblProjectedCutCount)
             .ProjectedCutWithin = Convert.ToInt32(dblProjectedCutWithin)
             .ProjectedCutTeams = chkProjectedCutTeams.Checked
         End With
