@@ -117,6 +117,7 @@ Public Class CRealTimeSettings
             If (objParentKey IsNot Nothing) Then
                 m_objRegKey = objParentKey.OpenSubKey(mc_szRegistryRealTime, True)
                 If (m_objRegKey Is Nothing) Then m_objRegKey = objParentKey.CreateSubKey(mc_szRegistryRealTime)
+                objParentKey.Close()
             End If
         Catch
             m_objRegKey = Nothing
@@ -124,11 +125,15 @@ Public Class CRealTimeSettings
     End Sub
 
     ''' <summary>
-    ''' Releases only the tournament reference. The copied ID remains, so TournamentID still
-    ''' works afterwards.
+    ''' Releases the tournament reference and closes the registry key. The copied ID remains,
+    ''' so TournamentID still works afterwards.
     ''' </summary>
     Public Sub Dispose() Implements IDisposable.Dispose
         m_objTournament = Nothing
+        If (m_objRegKey IsNot Nothing) Then
+            m_objRegKey.Close()
+            m_objRegKey = Nothing
+        End If
     End Sub
 
     Public Property Tournament() As CTournament
@@ -380,6 +385,7 @@ Public Class CRealTimeSettings
         Dim tppReports As New TPPPreferences(TournamentID, 0, TournamentSettingReports, Nothing, Nothing, False)
 
         tppReports.Clear()
+        tppReports.Update()
 
     End Sub
 
