@@ -137,8 +137,9 @@ Public Class CPrizeDistributionDetail
             GARMEREX.TPP.Infrastructure.TPPDatabase.ExecuteStoredProc(objCmd)
         Catch exp As System.Exception
             Throw New TPPBusinessLayerException(exp)
+        Finally
+            objCmd.Dispose()
         End Try
-        objCmd.Dispose()
         objCmd = Nothing
     End Sub
     Friend Function UpdateString() As String
