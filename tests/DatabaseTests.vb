@@ -91,6 +91,14 @@ Public Class DatabaseTests
   End Sub
 
   <Test>
+  Public Sub FlightsByGenderOfAnAllMaleFieldAreBuilt()
+    Dim objGroup As CFlightGroup = m_objTournament.FlightGroups().Add("Men's Flights", 2, TPPFlightMethod.HandicapIndex, TPPFlightSizeMethod.Groups, _
+                                                                        True, TPPScoreType.GrossNet, TPPTieBreakMethod.None, True, False)
+    objGroup.BuildFlights()
+    Assert.AreEqual(New Integer() {1, 2}, (From f As CFlight In objGroup.Flights() Select f.Number Order By Number).ToArray())
+  End Sub
+
+  <Test>
   Public Sub TeamsOfTwoAreBuiltAndCarryTheirPlayersHandicaps()
     Dim objGroup As CTeamGroup = m_objTournament.TeamGroups().Add("Better Ball", 2, TPPTeamMethod.HandicapIndex)
     Dim nPlayers As Integer
