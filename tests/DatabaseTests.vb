@@ -144,6 +144,16 @@ Public Class DatabaseTests
   End Sub
 
   <Test>
+  Public Sub TwosomesInAnNFromTees1And10AllGetTimes()
+    Dim objPairing As CPairing = m_objTournament.Pairings().Add(2, #6/6/2024#, False, Round(6), m_objCourse, TPPPairingTypes.Players, _
+                                                                 TPPPairingMethod.HandicapIndex)
+    objPairing.Waves().Add(1, 10, 10, 0, 4, TPPPairingWaveTee.Tee1_10, #8:00:00 AM#, TPPPairingWaveMethod.N)
+    objPairing.BuildPairings()
+    Assert.AreEqual(4, objPairing.Waves()(0).Groups().Count)
+    Assert.AreEqual(0, objPairing.GetUnpairedIDs().Count, "everyone has a time")
+  End Sub
+
+  <Test>
   Public Sub RemovingAWaveByItsNumberRemovesThatWave()
     Dim objPairing As CPairing = m_objTournament.Pairings().Add(4, #6/7/2024#, False, Round(7), m_objCourse, TPPPairingTypes.Players, _
                                                                  TPPPairingMethod.HandicapIndex)
