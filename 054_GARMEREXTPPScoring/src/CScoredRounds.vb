@@ -106,6 +106,7 @@ Public Class CScoredRounds
     Friend Overloads Function Add(ByVal objScoredRound As CScoredRound) As CScoredRound
 
         MyBase.Add(objScoredRound, objScoredRound.TournamentRoundID)
+        Return objScoredRound
 
     End Function
 
