@@ -194,6 +194,19 @@ Public Class ScorecardsTests
   End Sub
 
   <Test>
+  Public Sub EighteenHoleRowAfterANineIsLaidOutAsAFreshOne()
+    Dim objFresh As Object = NewItem("ScorecardHole")
+    objFresh.SetupLayout(TPPSide.Side18)
+    Dim objRow As Object = NewItem("ScorecardHole")
+
+    objRow.SetupLayout(TPPSide.Front)
+    objRow.SetupLayout(TPPSide.Side18)
+
+    Assert.IsTrue(objRow.Holes(10).Visible)
+    Assert.AreEqual(objFresh.Net.Left, objRow.Net.Left)
+  End Sub
+
+  <Test>
   Public Sub BackNineRowNumbersItsNineCellsTenToEighteen()
     Dim objRow As Object = NewItem("ScorecardHole")
 
