@@ -167,6 +167,24 @@ Public Class ScoreCalculatorTests
   End Sub
 
   <Test>
+  Public Sub PlayoffHolesKeepTheirOrderWhenResizedAgain()
+    ' Holes 1 to 3 repeating from hole 1, grown to five; each round resizes the same list.
+    Dim objHoles As New CPlayoffHoles(0, 0, 0, False)
+    objHoles.Add(1, 1, True)
+    objHoles.Add(2, 2, False)
+    objHoles.Add(3, 3, False)
+    Dim miResize As Reflection.MethodInfo = GetType(CPlayoffHoles).GetMethod("Resize", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+    miResize.Invoke(objHoles, New Object() {5})
+    miResize.Invoke(objHoles, New Object() {5})
+
+    Dim szHoles As String = ""
+    For i As Integer = 0 To objHoles.Count - 1
+      szHoles &= objHoles.Item(i).CourseHole & " "
+    Next
+    Assert.AreEqual("1 2 3 1 2 ", szHoles)
+  End Sub
+
+  <Test>
   Public Sub BestBallTakesTheLowestScoreOnEachHole()
     Dim nScoresA() As Integer = Fives(18)
     Dim nScoresB() As Integer = Fives(18)
