@@ -42,6 +42,7 @@ Public Class CTieBreakRanges
 
         If RangeIsOk(objTieBreak) Then
             MyBase.Add(objTieBreak, Me.Count + 1)
+            Return objTieBreak
         Else
             Throw New TPPScoringException(mc_szOverlap)
         End If
