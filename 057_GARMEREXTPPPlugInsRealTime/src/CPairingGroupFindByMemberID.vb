@@ -29,9 +29,10 @@ Public Class CPairingGroupFindByMemberID
                     Else
                         nID = objMember.TeamID
                     End If
-                    ' Hashtable.Add throws on a duplicate key, so two members resolving to one
-                    ' ID stop construction.
-                    m_objHashMember.Add(nID, objMember)
+                    ' When two members resolve to one ID, the first one found keeps it.
+                    If Not m_objHashMember.ContainsKey(nID) Then
+                        m_objHashMember.Add(nID, objMember)
+                    End If
                 Next
             Next
         Next
