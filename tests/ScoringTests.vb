@@ -204,6 +204,49 @@ Public Class ScoreCalculatorTests
   End Sub
 
   <Test>
+  Public Sub ProCountsWithTheBestOtherRoundAndKeepsHisPlace()
+    ' Two balls: the pro's 108 always counts, with the better of 90 and 81.
+    Dim nScores81(17) As Integer
+    Dim nScoresPro(17) As Integer
+    For i As Integer = 0 To 17
+      nScores81(i) = If(i < 9, 4, 5)
+      nScoresPro(i) = 6
+    Next
+    Dim sc As ScoreCalculator = NewCalculator(3, 18, True)
+    sc.ScoringMethod = TPPScoringMethod.BestScore
+    sc.UsePro = True
+    sc.Balls(1) = 2
+    SetCard(sc, 1, 0, Fives(18))
+    SetCard(sc, 2, 0, nScores81)
+    SetCard(sc, 3, 0, nScoresPro)
+    sc.PlayerPro(3) = True
+    For nPlayer As Integer = 1 To 3
+      sc.CalculateScoresPlayer(nPlayer)
+    Next
+    sc.CalculateScoresTeam()
+
+    Assert.AreEqual(108 + 81, sc.TeamGrossTotal.Score)
+    Assert.AreEqual(90, sc.PlayerGrossTotal(1).Score)
+    Assert.AreEqual(108, sc.PlayerGrossTotal(3).Score)
+  End Sub
+
+  <Test>
+  Public Sub TeamRelativeToParIsTheSameOnASecondCalculation()
+    Dim nScoresA() As Integer = Fives(18)
+    nScoresA(0) = 3
+    Dim sc As ScoreCalculator = NewCalculator(2, 18, True)
+    sc.ScoringMethod = TPPScoringMethod.BestBall
+    SetCard(sc, 1, 0, nScoresA)
+    SetCard(sc, 2, 0, Fives(18))
+    sc.CalculateScoresPlayer(1)
+    sc.CalculateScoresPlayer(2)
+    sc.CalculateScoresTeam()
+    sc.CalculateScoresTeam()
+
+    Assert.AreEqual(16, sc.TeamGrossRelToParTotal)
+  End Sub
+
+  <Test>
   Public Sub NineHoleSplitGivesTheFrontTheRoundedHalf()
     Dim sc As ScoreCalculator = NewCalculator(1, 18, False)
     Dim hs As New HoleScore()
