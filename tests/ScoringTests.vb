@@ -273,4 +273,11 @@ Public Class TieBreakRangeTests
     Assert.AreEqual(3, objRanges.Count)
   End Sub
 
+  <Test>
+  Public Sub RangeInsideAnOpenEndedRangeIsRefused()
+    Dim objRanges As New CTieBreakRanges()
+    objRanges.Add(5, 0, TPPTieBreakMethod.Playoff)
+    Assert.Throws(Of TPPScoringException)(Sub() objRanges.Add(7, 10, TPPTieBreakMethod.CardMatch))
+  End Sub
+
 End Class
