@@ -20,6 +20,7 @@ Public Class ReportLeftoversTests
   Private m_objDatabase As TPPTestDatabase
   Private m_objTPP As CTPPEngine
   Private m_objTournament As CTournament
+  Private m_objTee As CCourseTee
   Private m_objEngine As CReportEngine
   Private m_szDir As String
   Private m_objSaved As New Dictionary(Of String, Object)
@@ -38,6 +39,7 @@ Public Class ReportLeftoversTests
     TPPDatabase.CloseConnection()
     m_objTPP = New CTPPEngine()
     objTee = m_objTPP.CourseClubs().Add("Links Club").Courses().Add("Links").Tees().Add("Blue", TPPGender.Male, 72.0D, 113)
+    m_objTee = objTee
     For nHole As Short = 1 To 18
       objTee.Holes().Add(nHole, 400, nHole, 4, nHole)
     Next
@@ -161,6 +163,29 @@ Public Class ReportLeftoversTests
       Dim szOrder As String = String.Join(",", dv.Cast(Of DataRowView)().Select(Function(r) Convert.ToString(r("vwRptScoring_LastName"))).ToArray())
       Assert.AreEqual(If(szKind = "Gross", "Adams,Baker,Clark,Davis", "Davis,Clark,Baker,Adams"), szOrder, szKind)
     Next
+  End Sub
+
+  ''' <summary>Scoring, with its ESC table, the round of a tournament that has no players yet gives a result instead of an error.</summary>
+  <Test>
+  Public Sub ScoringOfARoundWithoutPlayersRuns()
+    Dim objTournament As CTournament = m_objTPP.Tournaments().Add("Empty Cup", TPPGender.Male)
+    objTournament.Rounds().Add(1, TPPRoundTypes.Stroke, TPPRoundLengths.Holes18, m_objTee, CType(Nothing, CCourseTee), #6/1/2024#)
+    Dim objRounds As New CRounds()
+    objRounds.Add(objTournament.Rounds().Find(1, TPPTournamentRoundFind.Round).TournamentRoundID)
+    Dim dsScores As DataSet = New GARMEREX.TPP.Scoring.PostProcess.CScoringPostProcess().RunScoring(objTournament, False, False, False, TPPHandicapMethod.USGA, _
+      TPPScoreType.GrossNet, GARMEREX.TPP.Scoring.PostProcess.TPPTieBreakMethod.None, GARMEREX.TPP.Scoring.PostProcess.TPPScoringLeaderboard.None, objRounds, 0, 0, 0, False, True)
+
+    Assert.IsNotNull(dsScores)
+  End Sub
+
+  ''' <summary>Flight seeds as a grouping statistic are the players' places in the flight group given.</summary>
+  <Test>
+  Public Sub FlightSeedStatisticComesFromTheFlightGroupGiven()
+    Dim objStats As New CGroupStatistics()
+    objStats.SetupObject(TPPGroupingTypes.FlightSeed, m_objTournament.Players(), CType(m_objTournament.FlightGroups()(0), CFlightGroup))
+
+    Dim aszSeeds() As String = m_objTournament.Players().Cast(Of CTournamentPlayer)().Select(Function(p) objStats.GetStatisticsDisplay(p.TournamentPlayerID)).OrderBy(Function(s) s).ToArray()
+    Assert.AreEqual("1,2,3,4", String.Join(",", aszSeeds))
   End Sub
 
 End Class
