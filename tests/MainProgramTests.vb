@@ -121,6 +121,14 @@ Public Class MainProgramTests
     Assert.IsFalse(EditWave(ctl, 1, mc_nColStarterTime, "-1"))
   End Sub
 
+  <Test>
+  Public Sub AnIntervalBeyondWholeNumbersIsRefused()
+    Dim ctl As New ctlWave()
+    ctl.SetupWaves(2, 8)
+    Assert.IsFalse(EditWave(ctl, 1, mc_nColInterval1, "99999999999"))
+    Assert.AreEqual(10, ctl(1))
+  End Sub
+
 #End Region
 
 #Region " Shotgun waves (CPairingWavesInfo, modPairingFunctions) "
