@@ -190,6 +190,28 @@ Public Class TournamentCourseTests
     Assert.AreEqual(1, alShown.Count, "OK asks nothing of the nine-hole boxes (0) that were never left")
   End Sub
 
+  ''' <summary>Course > Management on a tee without holes: the shotgun priorities typed in are kept by Apply.</summary>
+  <Test, Timeout(30000)>
+  Public Sub ShotgunPrioritiesOfATeeWithoutHolesAreSaved()
+    Dim alShown As New ArrayList
+    Dim objTee As CCourseTee = m_objTPP.CourseClubs().Add("Priority Club").Courses().Add("Priority").Tees().Add("Blue", TPPGender.Male, 70.1D, 121)
+    SetGlobal("g_objTPP", m_objTPP)
+
+    Using frm As New GARMEREX.TPP.UI.frmCourseManagement(), tmr As Timer = AnswerMessageBoxes(DialogResult.OK, alShown)
+      frm.Show()
+      CType(frm.GetType().GetField("_ctvCourse", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm), GARMEREX.TPP.UI.ctlTreeviewCourse).CourseTeeID = objTee.CourseTeeID
+      Dim fg As C1.Win.C1FlexGrid.C1FlexGrid = CType(frm.GetType().GetField("_fg", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm), C1.Win.C1FlexGrid.C1FlexGrid)
+      For nHole As Integer = 1 To 18
+        fg(7, If(nHole <= 9, nHole, nHole + 1)) = 19 - nHole
+      Next
+      frm.cmdApply.PerformClick()
+    End Using
+    Assert.AreEqual(0, alShown.Count)
+    Using objRead As New CTPPEngine(False)
+      Assert.AreEqual(18, objRead.CourseClubs().Find("Priority Club").Courses().Find("Priority").ShotgunHoles().Count)
+    End Using
+  End Sub
+
   ''' <summary>Tournament > Exit answered No: the main window stays, not disposed.</summary>
   <Test, Timeout(30000)>
   Public Sub ExitAnsweredNoKeepsTheMainWindow()
