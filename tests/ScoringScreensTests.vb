@@ -178,6 +178,52 @@ Public Class ScoringScreensTests
     End Using
   End Sub
 
+  <Test, Timeout(60000)>
+  Public Sub RemoveStrokePairingsOfARoundAndCourseKeepsTheOtherRoundsOnThatCourse()
+    ' A pairing for each of two flights in the first round and one in the second, all on the same course.
+    Dim objTournament As CTournament = m_objTPP.Tournaments().Add("Spring Open", TPPGender.Male)
+    Dim objTee As CCourseTee = m_objTournament.Courses()(0).CourseObject.Tees()(0)
+    For nRound As Integer = 1 To 2
+      objTournament.Rounds().Add(nRound, GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Stroke, TPPRoundLengths.Holes18, objTee, CType(Nothing, CCourseTee), #4/1/2024#.AddDays(nRound - 1))
+    Next
+    For Each objPlayer As CTournamentPlayer In m_objTournament.Players()
+      objTournament.Players().Add(objPlayer.Player, EntryNumber:=objPlayer.EntryNumber, HandicapIndex:=2.4D)
+    Next
+    Dim objFlightGroup As CFlightGroup = objTournament.FlightGroups().Add("Flights", 2, TPPFlightMethod.HandicapIndex, TPPFlightSizeMethod.Groups, _
+                                                                         True, TPPScoreType.GrossNet, TPPTieBreakMethod.None, False, False)
+    objFlightGroup.BuildFlights()
+    Dim aobjPairings As New List(Of CPairing)
+    For Each objFlight As CFlight In objFlightGroup.Flights()
+      Dim objFlightList As New CFlightList(objFlightGroup)
+      objFlightList.Add(objFlight)
+      aobjPairings.Add(objTournament.Pairings().Add(4, #4/1/2024#, False, objTournament.Rounds().Find(1, TPPTournamentRoundFind.Round), _
+                                                    objTournament.Courses()(0), objFlightList, TPPPairingTypes.Players, TPPPairingMethod.HandicapIndex))
+    Next
+    aobjPairings.Add(objTournament.Pairings().Add(4, #4/2/2024#, False, objTournament.Rounds().Find(2, TPPTournamentRoundFind.Round), _
+                                                  objTournament.Courses()(0), TPPPairingTypes.Players, TPPPairingMethod.HandicapIndex))
+    Assert.AreEqual(3, aobjPairings.Count)
+
+    GlobalField("g_objTournament").SetValue(Nothing, objTournament)
+    Try
+      Using frm As New frmPairingRemoveStroke(), tmr As System.Windows.Forms.Timer = TournamentCourseTests.AnswerMessageBoxes(DialogResult.OK, New ArrayList())
+        frm.Show()
+        ' The first round on the course, with "<All>" of its flights.
+        Dim psSelect As ctlPairingSelection = CType(Member(frm, "psSelect"), ctlPairingSelection)
+        psSelect.Pairing = aobjPairings(0)
+        CType(Member(psSelect, "cboFlight"), GARMEREX.Infrastructure.Controls.GARMEREXComboBox).Value = "-1"
+        CallPrivate(frm, "cmdOK_Click", frm, EventArgs.Empty)
+      End Using
+    Finally
+      GlobalField("g_objTournament").SetValue(Nothing, m_objTournament)
+    End Try
+
+    Using objRead As New CTPPEngine(False)
+      Dim objPairings As CPairings = objRead.Tournaments().Find(objTournament.TournamentID).Pairings()
+      Assert.AreEqual(1, objPairings.Count)
+      Assert.AreEqual(aobjPairings(2).PairingID, objPairings(0).PairingID)
+    End Using
+  End Sub
+
   <Test>
   Public Sub RoundRobinWinnersAreScoredAndShownAgain()
     Dim objPlugIn As New GARMEREX.TPP.Plugins.Scoring.LeagueRR.TPPLeagueRRScoring()
