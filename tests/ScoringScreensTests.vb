@@ -149,6 +149,28 @@ Public Class ScoringScreensTests
   End Sub
 
   <Test>
+  Public Sub HoleLocationsClearTheOffsetWhenFromFrontIsDeleted()
+    Using frm As New frmHoleLocations()
+      frm.Show()
+      Dim fgHoles As C1FlexGrid = CType(Member(frm, "fgHoles"), C1FlexGrid)
+      ' Hole 1: a green 30 deep with the pin 20 from the front is 5 past the middle.
+      fgHoles.StartEditing(fgHoles.Rows.Fixed, 1)
+      fgHoles.Editor.Text = "30"
+      fgHoles.FinishEditing()
+      fgHoles.StartEditing(fgHoles.Rows.Fixed, 2)
+      fgHoles.Editor.Text = "20"
+      fgHoles.FinishEditing()
+      Assert.AreEqual("+5", fgHoles(fgHoles.Rows.Fixed, 3))
+      ' Delete on the from-front cell.
+      fgHoles.Select(fgHoles.Rows.Fixed, 2)
+      GetType(Control).GetMethod("OnKeyDown", mc_nFlags).Invoke(fgHoles, New Object() {New KeyEventArgs(Keys.Delete)})
+      Assert.IsNull(fgHoles(fgHoles.Rows.Fixed, 2))
+      Assert.IsNull(fgHoles(fgHoles.Rows.Fixed, 3))
+      frm.Close()
+    End Using
+  End Sub
+
+  <Test>
   Public Sub ReassignMatchTimesOffersOKOnlyWithAGroupSize()
     Using frm As New frmPairingReassignMatch()
       Dim txtSize As Control = CType(Member(frm, "txtSize"), Control)
