@@ -762,7 +762,11 @@ Partial Public Class frmScoring
         '*************************************************
         If m_objScoringSettings.TeamGroupID > 0 Then
             'Need to set grid correctly before putting information in it
-            nTeamID = Convert.ToInt32(drGrossPlayerInfo("TeamID"))
+            If (drGrossPlayerInfo.IsNull("TeamID")) Then
+                nTeamID = 0
+            Else
+                nTeamID = Convert.ToInt32(drGrossPlayerInfo("TeamID"))
+            End If
             LoadTeamTS(nTeamID)
 
         End If
