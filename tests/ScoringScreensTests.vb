@@ -184,6 +184,17 @@ Public Class ScoringScreensTests
     End Using
   End Sub
 
+  <Test>
+  Public Sub StartingTimesSaveAllWithAnEmptyIntervalSavesNothing()
+    Using frm As New frmPreferencesPairings()
+      frm.Show()
+      CType(Member(frm, "txtInterval1"), Control).Text = ""
+      CallPrivate(frm, "cmdSaveAll_Click", frm, EventArgs.Empty)
+      frm.Close()
+    End Using
+    Assert.AreEqual(10, New CPreferencesPairings(CPreferencesPairings.RoundType.Stroke).Interval1)
+  End Sub
+
   <Test, Timeout(60000)>
   Public Sub RemoveStrokePairingsLeavesTheMatchPairings()
     ' The count message that RemovePairings shows is answered OK.
