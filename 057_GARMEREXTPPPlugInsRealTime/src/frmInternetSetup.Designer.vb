@@ -243,7 +243,7 @@ Partial Class frmInternetSetup
         Me.txtPort.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtPort.Format = Nothing
         Me.txtPort.Location = New System.Drawing.Point(496, 0)
-        Me.txtPort.MaxLength = 4
+        Me.txtPort.MaxLength = 5
         Me.txtPort.Name = "txtPort"
         Me.txtPort.Size = New System.Drawing.Size(36, 20)
         Me.txtPort.TabIndex = 3

@@ -80,7 +80,7 @@ Public Class frmInternetSetup
             Return False
         End If
         ' Only emptiness is checked here; the numeric box allows no sign, no decimal and at most
-        ' four characters, so the value converted below runs from 0 to 9999.
+        ' five characters, so the value converted below runs from 0 to 99999.
         If (Me.txtPort.Text Is Nothing) OrElse (Me.txtPort.Text.Length = 0) Then
             MessageBox.Show("Please enter the FTP Port and try again.", m_objTPP.Host.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return False
