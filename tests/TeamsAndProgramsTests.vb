@@ -120,6 +120,24 @@ Public Class TeamsTests
     End Using
   End Sub
 
+  ''' <summary>Team management of an existing team group: Undo reloads the group's stored teams.</summary>
+  <Test>
+  Public Sub UndoInTeamManagementOfAnExistingGroupReloadsItsTeams()
+    SetGlobal("g_objHelp", New CContextSensitiveHelp())
+    SetGlobal("g_objTournament", m_objTournament)
+    Using frmMainWindow As New frmMain()
+      SetGlobal("g_frmMain", frmMainWindow)
+      frmMainWindow.Show()
+      Using frm As New frmTeamManagement(m_objGroup)
+        frm.Show()
+        frm.GetType().GetMethod("SetChanges", mc_nFlags).Invoke(frm, New Object() {True})
+        frm.cmdUndo.PerformClick()
+        Assert.AreEqual("2", CType(frm.GetType().GetProperty("txtSize", mc_nFlags).GetValue(frm, Nothing), Control).Text)
+      End Using
+      SetGlobal("g_frmMain", Nothing)
+    End Using
+  End Sub
+
 End Class
 
 ''' <summary>
