@@ -109,6 +109,19 @@ Public Class TournamentCourseTests
     End Using
   End Sub
 
+  ''' <summary>A round's course on the back nine, its tee dialog opened and OK pressed: the side stays Back.</summary>
+  <Test>
+  Public Sub TheTeeDialogKeepsTheRoundsSide()
+    Dim objTee As CCourseTee = m_objTPP.CourseClubs().Add("Side Club").Courses().Add("Side").Tees().Add("Red", TPPGender.Male, 70.1D, 120)
+    SetGlobal("g_objTPP", m_objTPP)
+
+    Using frm As New GARMEREX.TPP.UI.frmTournamentTee(TPPGender.Male, TPPSide.Back, objTee)
+      AddHandler frm.Shown, Sub() frm.cmdOK.PerformClick()
+      Assert.AreEqual(DialogResult.OK, frm.ShowDialog())
+      Assert.AreEqual(TPPSide.Back, frm.Side)
+    End Using
+  End Sub
+
   ''' <summary>
   ''' Answers every message box the code shows while a test runs (a form of Mono's MessageBoxForm,
   ''' found by a timer that ticks in its modal loop), so a test fails instead of waiting for a user.
