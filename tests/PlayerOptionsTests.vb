@@ -201,6 +201,51 @@ Public Class PlayerOptionsTests
     End Try
   End Sub
 
+  ''' <summary>Players > Copy from Tournament with sort sequences: each shows and is copied in its own column.</summary>
+  <Test>
+  Public Sub CopyFromTournamentKeepsEachSortSequenceInItsColumn()
+    Dim objTee As CCourseTee = m_objTPP.CourseClubs().Add("Ladies Club").Courses().Add("Ladies").Tees().Add("Red", TPPGender.Female, 70.0D, 113)
+    For nHole As Short = 1 To 18
+      objTee.Holes().Add(nHole, 300, nHole, 4, nHole)
+    Next
+    Dim objSource As CTournament = m_objTPP.Tournaments().Add("Ladies Fall Open", TPPGender.Female)
+    Dim objTarget As CTournament = m_objTPP.Tournaments().Add("Ladies Spring Open", TPPGender.Female)
+    For Each objTournament As CTournament In New CTournament() {objSource, objTarget}
+      objTournament.Rounds().Add(1, GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Stroke, TPPRoundLengths.Holes18, CType(Nothing, CCourseTee), objTee, #9/1/2024#)
+    Next
+    Dim objPlayer As CPlayer = m_objTPP.Players().Add(Nothing, "Sue", Nothing, "Sequence", Nothing, TPPGender.Female, True)
+    objSource.Players().Add(objPlayer, SortSequence1:=11, SortSequence2:=12, SortSequence3:=13, SortSequence4:=14, SortSequenceAlpha1:="A", SortSequenceAlpha2:="B")
+
+    ' Switching the open tournament notifies the plug-ins: here none.
+    Dim objHost As Object = GlobalField("g_objPlugInHost").GetValue(Nothing)
+    Dim objList As Object = GlobalField("g_objPlugInList").GetValue(Nothing)
+    GlobalField("g_objPlugInHost").SetValue(Nothing, m_objHost)
+    GlobalField("g_objPlugInList").SetValue(Nothing, New GARMEREX.TPP.Infrastructure.PlugIn.TPPPlugInServices.AvailablePlugin() {})
+    GlobalField("g_objTournament").SetValue(Nothing, objTarget)
+    Try
+      Using frm As New frmTPlayerCopy()
+        CType(Member(frm, "cboTournament"), GARMEREX.Infrastructure.Controls.GARMEREXComboBox).Value = objSource.TournamentID.ToString()
+        Dim gs As GARMEREXSelection = CType(Member(frm, "gsPlayer"), GARMEREXSelection)
+        Dim nRow As Integer = gs.Available.Find(objPlayer.PlayerID.ToString(), 0)
+        Assert.AreEqual(11, gs.Available(nRow, 12))
+        Assert.AreEqual("B", gs.Available(nRow, 17))
+        CType(Member(frm, "chkSS"), CheckBox).Checked = True
+        gs.Available.Selected(nRow) = True
+        gs.MoveToSelected(False)
+        ClickOK(frm)
+      End Using
+      Dim objCopy As CTournamentPlayer = objTarget.Players().Find("Sequence, Sue")
+      Assert.AreEqual(11, objCopy.SortSequence(1))
+      Assert.AreEqual(14, objCopy.SortSequence(4))
+      Assert.AreEqual("B", objCopy.SortSequenceAlpha(2))
+    Finally
+      GlobalField("g_objTournament").SetValue(Nothing, m_objTournament)
+      CallPrivate(m_frmMain, "SetupTournamentDisplay")
+      GlobalField("g_objPlugInHost").SetValue(Nothing, objHost)
+      GlobalField("g_objPlugInList").SetValue(Nothing, objList)
+    End Try
+  End Sub
+
   <Test>
   Public Sub HandicapInquiryOffersARoundBeforeAnyScores()
     Dim objPlugIn As New GARMEREX.TPP.PlugIns.Inquiry.TPPInquiry()
