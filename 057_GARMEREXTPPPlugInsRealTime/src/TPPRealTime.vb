@@ -115,7 +115,7 @@ Public Class TPPRealTime
             EnableMenuItem(RealTimeMenuItems.ReportsPost, True)
             EnableMenuItem(RealTimeMenuItems.Send, True)
             EnableMenuItem(RealTimeMenuItems.Start, True)
-            EnableFTPSetup(True)
+            EnableFTPSetup(m_objMenuRoot Is Nothing OrElse Not m_objMenuRoot.MenuItems(RealTimeMenuItems.Start).Checked)
         End Try
     End Sub
     Private Sub MenuItemStartStop_Click(ByVal sender As Object, ByVal e As EventArgs)
