@@ -105,6 +105,7 @@ Friend Class frmLogo
             m_objLogoItem(iIndex).Logo.Dispose()
         End If
         m_objLogoItem(iIndex).Logo = Nothing
+        picLogo.Image = Nothing
         m_objLogoItem(iIndex).MakeTransparent = False
         Using objGraphics As Graphics = picLogo.CreateGraphics()
             PaintLogo(objGraphics)
