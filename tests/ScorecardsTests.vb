@@ -237,6 +237,27 @@ Public Class ScorecardsTests
   End Sub
 
   <Test>
+  Public Sub ClearLogoAfterAPictureIsShownLetsTheFormPaintAgain()
+    Dim szPicture As String = Path.Combine(m_szPath, "logo.png")
+    Using bmp As New Bitmap(4, 3)
+      bmp.Save(szPicture, System.Drawing.Imaging.ImageFormat.Png)
+    End Using
+    Dim objLogo As CLogo = New CTppScoreCardEngine(Nothing).Logo
+    objLogo.Item(TPPScorecardLogo.Logo1).SetLogo(szPicture, False)
+
+    Using frm As Form = CType(NewItem("frmLogo", objLogo), Form)
+      Dim pic As PictureBox = CType(frm.Controls.Find("picLogo", True)(0), PictureBox)
+      ' What Set Logo leaves after picking a file: the slot's picture shown in the box.
+      pic.Image = objLogo.Item(TPPScorecardLogo.Logo1).Logo
+      frm.GetType().GetMethod("cmdClear_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, New Object() {Nothing, EventArgs.Empty})
+
+      Using bmp As New Bitmap(pic.Width, pic.Height)
+        pic.DrawToBitmap(bmp, New Rectangle(0, 0, pic.Width, pic.Height))
+      End Using
+    End Using
+  End Sub
+
+  <Test>
   Public Sub ThreeCardsPrintTwoToALandscapePage()
     CopyShippedTemplate()
     Dim objEngine As New CTppScoreCardEngine(Nothing)
