@@ -45,15 +45,15 @@ Friend Class CRealTimeStrokeResultRound
                Select Case objInfo.MemberType
                   Case System.Reflection.MemberTypes.Field
                      objField = objType.GetField(objInfo.Name)
-                     dr(szColumn.ColumnName) = objField.GetValue(Me)
+                     dr(szColumn.ColumnName) = If(objField.GetValue(Me), DBNull.Value)
                   Case System.Reflection.MemberTypes.Property
                      objProp = objType.GetProperty(objInfo.Name)
-                     dr(szColumn.ColumnName) = objProp.GetValue(Me, Nothing)
+                     dr(szColumn.ColumnName) = If(objProp.GetValue(Me, Nothing), DBNull.Value)
                   ' Invokes the method with no arguments, so methods such as Round, Completed and
                   ' CourseShortName can back computed columns.
                   Case System.Reflection.MemberTypes.Method
                      objMethod = objType.GetMethod(objInfo.Name)
-                     dr(szColumn.ColumnName) = objMethod.Invoke(Me, Nothing)
+                     dr(szColumn.ColumnName) = If(objMethod.Invoke(Me, Nothing), DBNull.Value)
                End Select
             Next
          End If
