@@ -130,4 +130,21 @@ Public Class PlayersPlugInsTests
     End Try
   End Sub
 
+  <Test>
+  Public Sub RealTimeTournamentSetupSavesWithAnEmptyCutCountWhenTheCutIsOff()
+    Dim objPlugIn As New GARMEREX.TPP.PlugIns.RealTime.TPPRealTime()
+
+    objPlugIn.Initialize(m_objHost)
+    objPlugIn.TournamentChange()
+    Try
+      Using frm As New GARMEREX.TPP.PlugIns.RealTime.frmTournamentSetup(objPlugIn)
+        DirectCast(frm.Controls.Find("chkIncludeProjectedCut", True)(0), CheckBox).Checked = False
+        frm.Controls.Find("txtProjectedCutCount", True)(0).Text = ""
+        Assert.IsTrue(CBool(frm.GetType().GetMethod("Save", mc_nFlags).Invoke(frm, Nothing)))
+      End Using
+    Finally
+      objPlugIn.Close()
+    End Try
+  End Sub
+
 End Class
