@@ -2428,7 +2428,7 @@ Public Class frmPairingCreateMatch
                     Dim dValue As Double = 0
                     ' Only whole, non-negative numbers are accepted for byes. Each row below
                     ' receives the value and has its total and distribution recomputed.
-                    If Double.TryParse(.Editor.Text, System.Globalization.NumberStyles.Integer, System.Globalization.CultureInfo.CurrentCulture, dValue) Then
+                    If Double.TryParse(.Editor.Text, System.Globalization.NumberStyles.Integer, System.Globalization.CultureInfo.CurrentCulture, dValue) AndAlso dValue >= Integer.MinValue AndAlso dValue <= Integer.MaxValue Then
                         nByes = System.Convert.ToInt32(.Editor.Text)
                         e.Cancel = (nByes < 0)
                         If nByes >= 0 Then
