@@ -569,7 +569,7 @@ Public Class frmPairingWaveShotgun
                 Dim dResult As Double
                 ' Integer style allows only digits and a leading sign, so text like "1.5"
                 ' fails and the edit is not cancelled here.
-                If Double.TryParse(szGroupCount, Globalization.NumberStyles.Integer, Globalization.NumberFormatInfo.CurrentInfo, dResult) Then     'got a valid double
+                If Double.TryParse(szGroupCount, Globalization.NumberStyles.Integer, Globalization.NumberFormatInfo.CurrentInfo, dResult) AndAlso dResult >= Integer.MinValue AndAlso dResult <= Integer.MaxValue Then     'got a valid double
                     nGroupCount = Convert.ToInt32(dResult)
                     ' Rejects negative counts. Zero is allowed and skips the hole.
                     e.Cancel = (nGroupCount < 0)
@@ -612,7 +612,7 @@ Public Class frmPairingWaveShotgun
                 szGroupCount = .Editor.Text
                 If Not (szGroupCount Is Nothing) AndAlso szGroupCount.Length > 0 Then        'if value passed, check boundary values
                     Dim dResult As Double
-                    If Double.TryParse(szGroupCount, Globalization.NumberStyles.Integer, Globalization.NumberFormatInfo.CurrentInfo, dResult) Then     'got a valid double
+                    If Double.TryParse(szGroupCount, Globalization.NumberStyles.Integer, Globalization.NumberFormatInfo.CurrentInfo, dResult) AndAlso dResult >= Integer.MinValue AndAlso dResult <= Integer.MaxValue Then     'got a valid double
                         nGroupCount = Convert.ToInt32(dResult)
                         .Item(.Row, .Col) = nGroupCount
                     End If
