@@ -140,6 +140,7 @@ Public Class frmLogo
       m_objLogoItem(iLogo).Logo.Dispose()
     End If
     m_objLogoItem(iLogo).Logo = Nothing
+    picLogo.Image = Nothing
     Using objGraphics As System.Drawing.Graphics = picLogo.CreateGraphics
       PaintLogo(objGraphics)
     End Using
