@@ -155,7 +155,7 @@ Public Class CPlayoffHoles
 
         ' Counting down from the last index to Holes keeps the first Holes entries.
         For nPlayoffHole = (MyBase.Count - 1) To Holes Step -1
-            MyBase.Remove(nPlayoffHole)
+            MyBase.RemoveAt(nPlayoffHole)
         Next
 
     End Sub
