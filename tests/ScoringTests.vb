@@ -182,6 +182,8 @@ Public Class ScoreCalculatorTests
       szHoles &= objHoles.Item(i).CourseHole & " "
     Next
     Assert.AreEqual("1 2 3 1 2 ", szHoles)
+    miResize.Invoke(objHoles, New Object() {3})
+    Assert.AreEqual(3, objHoles.Item(2).CourseHole)
   End Sub
 
   <Test>
