@@ -301,7 +301,8 @@ Public Class frmTPlayerCopy
         ' source tournament.
         m_objRoundLastTournament = rndCol(rndCol.Count - 1)
 
-        m_objTPRTournament = m_objRoundLastTournament.PlayerRounds
+        ' A source tournament without rounds has no last-round records.
+        If Not m_objRoundLastTournament Is Nothing Then m_objTPRTournament = m_objRoundLastTournament.PlayerRounds
 
         If IsNothing(m_objHashTPR) = True Then
             m_objHashTPR = New System.Collections.Hashtable
@@ -309,11 +310,13 @@ Public Class frmTPlayerCopy
             m_objHashTPR.Clear()
         End If
 
-        For Each m_objTPR In m_objTPRTournament
-            ' Keys must be unique TournamentPlayerIDs. The indexer returns Nothing for a player
-            ' without a record in the last round.
-            m_objHashTPR.Add(m_objTPR.TournamentPlayerID, m_objTPR)
-        Next
+        If Not m_objRoundLastTournament Is Nothing Then
+            For Each m_objTPR In m_objTPRTournament
+                ' Keys must be unique TournamentPlayerIDs. The indexer returns Nothing for a player
+                ' without a record in the last round.
+                m_objHashTPR.Add(m_objTPR.TournamentPlayerID, m_objTPR)
+            Next
+        End If
 
         With gsPlayer
 
