@@ -187,7 +187,7 @@ static class Translator
         var st = new Statement { Kind = StmtKind.Sql };
         var sb = new StringBuilder();
         var limits = new Dictionary<int, string>();
-        int depth = 0;
+        int depth = 0, orderBy = -1;                        // orderBy: depth of the ORDER BY list being read
         string prev = "";                                   // previous significant token, upper case
         int Next(int i) { for (int j = i + 1; j < toks.Count; j++) if (toks[j].Kind is not (Tk.Space or Tk.Comment)) return j; return -1; }
         bool NextIs(int i, string text) { int j = Next(i); return j >= 0 && toks[j].Text == text; }
@@ -197,6 +197,7 @@ static class Translator
             var t = toks[i];
             string up = t.Text.ToUpperInvariant();
             if (t.Kind is not (Tk.Space or Tk.Comment) && st.Verb == "") st.Verb = up;
+            if (up == "BY" && prev == "ORDER") orderBy = depth;
             switch (t.Kind)
             {
                 case Tk.Word:
@@ -204,6 +205,9 @@ static class Translator
                     string name = t.Kind == Tk.Bracket ? t.Text.Trim('[', ']') : t.Text;
                     if (name.Equals("dbo", StringComparison.OrdinalIgnoreCase) && i + 1 < toks.Count && toks[i + 1].Text == ".") { i++; continue; }
                     if (t.Kind == Tk.Bracket) { Learn(st.Names, name); sb.Append('"').Append(name.ToLowerInvariant().Replace("\"", "\"\"")).Append('"'); break; }
+                    // SQL Server, as the program used it, ignores a NULL sort key (its random grouping sorts by "Null");
+                    // PostgreSQL refuses a bare constant there, not an expression.
+                    if (up == "NULL" && orderBy == depth && prev is "BY" or ",") { sb.Append("NULL::int"); break; }
                     if (up == "ISNULL" && NextIs(i, "(")) { sb.Append("COALESCE"); break; }
                     if (up == "LEN" && NextIs(i, "(")) { sb.Append("length"); break; }
                     if (up is "GETDATE" or "GETUTCDATE" or "SCOPE_IDENTITY" or "NEWID" && NextIs(i, "(") && NextIs(Next(i), ")"))
@@ -263,6 +267,7 @@ static class Translator
                     break;
                 case Tk.Sym when t.Text == ")":
                     if (limits.Remove(depth, out var lim)) sb.Append(" LIMIT ").Append(lim);
+                    if (orderBy == depth) orderBy = -1;
                     depth--; sb.Append(')');
                     break;
                 default:
