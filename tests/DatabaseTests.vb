@@ -92,7 +92,7 @@ Public Class DatabaseTests
 
   <Test>
   Public Sub FlightsByGenderOfAnAllMaleFieldAreBuilt()
-    Dim objGroup As CFlightGroup = m_objTournament.FlightGroups().Add("Men's Flights", 2, TPPFlightMethod.HandicapIndex, TPPFlightSizeMethod.Groups, _
+    Dim objGroup As CFlightGroup = m_objTournament.FlightGroups().Add("Men's Flights", 2, TPPFlightMethod.Random, TPPFlightSizeMethod.Groups, _
                                                                         True, TPPScoreType.GrossNet, TPPTieBreakMethod.None, True, False)
     objGroup.BuildFlights()
     Assert.AreEqual(New Integer() {1, 2}, (From f As CFlight In objGroup.Flights() Select f.Number Order By Number).ToArray())
