@@ -301,16 +301,15 @@ Public Class frmTPlayerCopy
         ' source tournament.
         m_objRoundLastTournament = rndCol(rndCol.Count - 1)
 
-        ' A source tournament without rounds has no last-round records.
-        If Not m_objRoundLastTournament Is Nothing Then m_objTPRTournament = m_objRoundLastTournament.PlayerRounds
-
         If IsNothing(m_objHashTPR) = True Then
             m_objHashTPR = New System.Collections.Hashtable
         Else
             m_objHashTPR.Clear()
         End If
 
+        ' A source tournament without rounds has no last-round records.
         If Not m_objRoundLastTournament Is Nothing Then
+            m_objTPRTournament = m_objRoundLastTournament.PlayerRounds
             For Each m_objTPR In m_objTPRTournament
                 ' Keys must be unique TournamentPlayerIDs. The indexer returns Nothing for a player
                 ' without a record in the last round.
