@@ -1,6 +1,6 @@
 -- =============================================================================================
 -- The program's database, the report views: what the report groups of the report database
--- (048_GARMEREXInfrastructureReports/Reports_Template.sql) read as their FromClause. A report
+-- (GARMEREX.Infrastructure.Reports/Reports_Template.sql) read as their FromClause. A report
 -- selects its fields from the view (or from the function with the group's parameters) and the
 -- group's criteria form filters it by the columns it names (TournamentPlayerID, FlightGroupID,
 -- TournamentRoundID, MatchGroupID, CourseTeeID, ...). Same conventions as TPP_0800_Core.sql;

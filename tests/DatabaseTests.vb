@@ -287,9 +287,9 @@ Public Class DatabaseTests
     Dim objAppended As New Regex("FROM dbo\.""\)((?:[^\n]*\n){1,8})")
 
     For Each szFile As String In Directory.GetFiles(szRoot, "*.*", SearchOption.AllDirectories)
-      ' 045 reads the handicap program's own database, through that program's assembly.
-      If Not (szFile.EndsWith(".vb") OrElse szFile.EndsWith(".cs")) OrElse Not Regex.IsMatch(szFile, "/\d{3}_[^/]+/src/") _
-         OrElse szFile.Contains("/obj/") OrElse szFile.Contains("/045_") Then Continue For
+      ' GARMEREX.CALSAVIA.Interfaces reads the handicap program's own database, through that program's assembly.
+      If Not (szFile.EndsWith(".vb") OrElse szFile.EndsWith(".cs")) OrElse Not Regex.IsMatch(szFile, "/GARMEREX\.[^/]+/src/") _
+         OrElse szFile.Contains("/obj/") OrElse szFile.Contains("/GARMEREX.CALSAVIA.Interfaces/") Then Continue For
       Dim szText As String = Regex.Replace(File.ReadAllText(szFile), "(?m)^\s*('|//).*$", "")
       For Each objPattern As Regex In aobjPatterns
         For Each objMatch As Match In objPattern.Matches(szText)

@@ -196,7 +196,7 @@ Public Class MakerServersTests
   ''' </summary>
   <Test>
   Public Sub AScoreCardHeldOnTheServerIsListedAndImported()
-    Dim szShipped As String = Path.Combine(m_szRoot, "053_GARMEREXTPPScoreCards/src")
+    Dim szShipped As String = Path.Combine(m_szRoot, "GARMEREX.TPP.ScoreCards/src")
     Dim szFrom As String = Path.Combine(m_szData, "cardsfrom")
     Dim szTo As String = Path.Combine(m_szData, "cardsto")
     Dim objSaved As Object

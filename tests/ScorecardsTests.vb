@@ -45,10 +45,10 @@ Public Class ScorecardsTests
   ''' <summary>The template and its layout as 053 ships them beside the program.</summary>
   Private Sub CopyShippedTemplate()
     Dim szDir As String = TestContext.CurrentContext.TestDirectory
-    While Not Directory.Exists(Path.Combine(szDir, "053_GARMEREXTPPScoreCards/src"))
+    While Not Directory.Exists(Path.Combine(szDir, "GARMEREX.TPP.ScoreCards/src"))
       szDir = Path.GetDirectoryName(szDir)
     End While
-    szDir = Path.Combine(szDir, "053_GARMEREXTPPScoreCards/src")
+    szDir = Path.Combine(szDir, "GARMEREX.TPP.ScoreCards/src")
     For Each szFile As String In New String() {"ScorecardsTemplate.xml", "scorecard_Standard.xml"}
       File.Copy(Path.Combine(szDir, szFile), Path.Combine(m_szPath, szFile))
     Next
