@@ -2,7 +2,7 @@ Imports NUnit.Framework
 Imports GARMEREX.TPP.BusinessLayer
 
 ''' <summary>
-''' Rules of 051's business layer that need no database: player name forms and hole scores of a
+''' Rules of GARMEREX.TPP.BusinessLayer that need no database: player name forms and hole scores of a
 ''' match.
 ''' </summary>
 <TestFixture>

@@ -6,9 +6,9 @@ Imports GARMEREX.TPP.UI
 Imports GARMEREX.TPP.Scoring.OptionForms
 
 ''' <summary>
-''' Rules of 029's client controls and 035's scoring option form that need no database: the round
-''' list, the round combo boxes, the per-round team scoring grid, the address block and the
-''' tie-break choices.
+''' Rules of the client controls of GARMEREX.TPP.UI.Controls and the scoring option form of
+''' GARMEREX.TPP.Scoring.OptionForms that need no database: the round list, the round combo boxes,
+''' the per-round team scoring grid, the address block and the tie-break choices.
 ''' </summary>
 <TestFixture>
 Public Class ClientControlsTests

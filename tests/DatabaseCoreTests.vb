@@ -5,7 +5,7 @@ Imports GARMEREX.TPP.BusinessLayer
 Imports GARMEREX.TPP.Infrastructure
 
 ''' <summary>
-''' Points the program's own settings (010 TPPGenericFunctions, the registry) at an empty database of the
+''' Points the program's own settings (TPPGenericFunctions, the registry) at an empty database of the
 ''' SQL Server stand-in and at a data path that holds copies of database/*.sql, as a fresh install has them;
 ''' Restore puts the settings back.
 ''' </summary>
@@ -83,7 +83,8 @@ End Class
 
 ''' <summary>
 ''' The core database scripts (database/TPP_0800_Core.sql and later) through the stand-in: CTPPEngine's
-''' upgrade from an empty database, then 051's course, player and tournament classes on it.
+''' upgrade from an empty database, then the course, player and tournament classes of
+''' GARMEREX.TPP.BusinessLayer on it.
 ''' </summary>
 <TestFixture>
 Public Class DatabaseCoreTests
@@ -175,7 +176,7 @@ Public Class DatabaseCoreTests
     Assert.AreEqual("oak hill (2)", objCopy.Name)
     objCopy.Name = "OAK HILL"
     Assert.IsFalse(objCopy.IsUnique())
-    ' Update refuses a taken name (051's TPPBusinessLayerException; any exception while its constructor
+    ' Update refuses a taken name (TPPBusinessLayerException; any exception while its constructor
     ' fails under Mono) and the row keeps its name.
     Assert.Catch(Of Exception)(Sub() objCopy.Update())
     Assert.AreEqual("oak hill (2)", TPPDatabase.ExecuteScalar("SELECT Name FROM CourseClub WHERE CourseClubID = " & objCopy.CourseClubID))

@@ -6,9 +6,9 @@ Imports GARMEREX.TPP.Infrastructure
 
 ''' <summary>
 ''' The rest of the database scripts (flights, teams, pairings, matches, scoring, prizes, export) through the
-''' stand-in: every procedure and function the code calls exists, and 051's flight, team, pairing and match
-''' builders work on one tournament of eight players with a stroke round, three match rounds and three round
-''' robin rounds.
+''' stand-in: every procedure and function the code calls exists, and the flight, team, pairing and
+''' match builders of GARMEREX.TPP.BusinessLayer work on one tournament of eight players with a stroke
+''' round, three match rounds and three round robin rounds.
 ''' </summary>
 <TestFixture>
 Public Class DatabaseTests

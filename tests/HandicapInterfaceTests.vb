@@ -4,7 +4,7 @@ Imports GARMEREX.TPP.Infrastructure
 Imports GARMEREX.TPP.Infrastructure.CALSAVIAInterface
 
 ''' <summary>
-''' 016, the handicap-service interface (CTPPGHPInterface): rules that need no handicap program.
+''' GARMEREX.TPP.Infrastructure.CALSAVIAInterface, the handicap-service interface (CTPPGHPInterface): rules that need no handicap program.
 ''' </summary>
 <TestFixture>
 Public Class HandicapInterfaceTests

@@ -9,8 +9,9 @@ Imports GARMEREX.TPP.Infrastructure.CALSAVIAInterface
 Imports GARMEREX.TPP.UI
 
 ''' <summary>
-''' 016, the handicap-service interface (CTPPGHPInterface), on the GARMEREX Handicap Program
-''' stand-in (stubs/HandicapProgram) registered where 045 looks for the program, over a store of
+''' GARMEREX.TPP.Infrastructure.CALSAVIAInterface, the handicap-service interface (CTPPGHPInterface), on
+''' the GARMEREX Handicap Program stand-in (stubs/HandicapProgram) registered where
+''' GARMEREX.CALSAVIA.Interfaces looks for the program, over a store of
 ''' the test's own. The key is put back as it was after each test.
 ''' </summary>
 <TestFixture>
@@ -104,7 +105,7 @@ Public Class HandicapProgramTests
   End Sub
 
   ''' <summary>
-  ''' 045 read one member in full (by number, by ID): his current and next indexes and differential
+  ''' A member read in full by GARMEREX.CALSAVIA.Interfaces (by number, by ID): his current and next indexes and differential
   ''' come with him, and a nine-hole member's index carries its N.
   ''' </summary>
   <Test>

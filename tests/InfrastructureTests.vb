@@ -9,7 +9,7 @@ Imports GARMEREX.TPP.Infrastructure
 Imports GARMEREX.Infrastructure.Database
 
 ''' <summary>
-''' Rules of 022 Utilities (handicap display, ages) under a fixed en-US culture.
+''' Rules of GARMEREX.Infrastructure.Utilities (handicap display, ages) under a fixed en-US culture.
 ''' </summary>
 <TestFixture>
 Public Class UtilitiesGeneralTests
@@ -97,7 +97,7 @@ Public Class UtilitiesGeneralTests
 End Class
 
 ''' <summary>
-''' Rules of 045, the handicap program interface, that need no installed handicap program.
+''' Rules of GARMEREX.CALSAVIA.Interfaces, the handicap program interface, that need no installed handicap program.
 ''' </summary>
 <TestFixture>
 Public Class CALSAVIAInterfacesTests
@@ -143,7 +143,7 @@ Public Class CALSAVIAInterfacesTests
 End Class
 
 ''' <summary>
-''' Rules of 010 TPP Infrastructure that need no database.
+''' Rules of GARMEREX.TPP.Infrastructure that need no database.
 ''' </summary>
 <TestFixture>
 Public Class TPPInfrastructureTests
@@ -179,7 +179,7 @@ Public Class TPPInfrastructureTests
 End Class
 
 ''' <summary>
-''' 046 DatabaseUpgrade with DatabaseUpgradeType.TPP (the way CTPPEngine.UpgradeDB calls it) through the
+''' DatabaseUpgrade with DatabaseUpgradeType.TPP (the way CTPPEngine.UpgradeDB calls it) through the
 ''' SQL Server stand-in: GO batches, the version check and the move to SQLProcessed.
 ''' </summary>
 <TestFixture>

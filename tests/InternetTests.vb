@@ -8,7 +8,7 @@ Imports GARMEREX.Infrastructure.Internet
 Imports GARMEREX.Infrastructure.Updates.Start
 
 ''' <summary>
-''' Rules of 005, the software starter: its start configuration (CAppStartConfig) and the
+''' Rules of GARMEREX.Infrastructure.Updates.Start, the software starter: its start configuration (CAppStartConfig) and the
 ''' updates it applies before it starts the program.
 ''' </summary>
 <TestFixture>
@@ -66,7 +66,7 @@ Public Class UpdatesStartTests
     End Using
     Try
       Dim objConfig As New CAppStartConfig(WriteConfig("<UpdatesHive>currentuser</UpdatesHive><UpdatesKey>" & szKey & "</UpdatesKey><UpdatesValue>DataPath</UpdatesValue>"))
-      ' The download engine (039) puts its files in the data path's "Updates" folder.
+      ' The download engine (GARMEREX.Infrastructure.Updates.Download) puts its files in the data path's "Updates" folder.
       Assert.AreEqual(Path.Combine(m_szFolder, "Updates"), objConfig.AppUpdatePath())
     Finally
       Registry.CurrentUser.DeleteSubKeyTree(szKey)
@@ -148,7 +148,7 @@ Public Class UpdatesStartTests
 End Class
 
 ''' <summary>
-''' Rules of 004, the web helper CGHINWeb, against a listener on this machine.
+''' Rules of the web helper CGHINWeb against a listener on this machine.
 ''' </summary>
 <TestFixture>
 Public Class InternetWebTests

@@ -6,7 +6,7 @@ Imports GARMEREX.TPP.BusinessLayer
 Imports GARMEREX.TPP.UI
 
 ''' <summary>
-''' Rules of the main program's own modules (055, GARMEREX.TPP.UI.exe) that need no database:
+''' Rules of the main program's own modules (GARMEREX.TPP.UI.exe) that need no database:
 ''' wave groups, times and tees, shotgun waves, group caches and unique names, group statistics,
 ''' players and handicaps, the update date, form preference order, method lists, menus, progress.
 ''' The program's modules are Friend, so their functions are called through reflection.

@@ -4,9 +4,10 @@ Imports GARMEREX.TPP.BusinessLayer
 Imports GARMEREX.TPP.Infrastructure.PlugIn
 
 ''' <summary>
-''' Merchandise, prize distribution and gift certificates (052 and the plug-in 040): the plug-in is
-''' found beside the program, and the rules that need no screen or database (tie display of the
-''' prize ranks, the values a distribution takes and how they show, the scoring tables' keys).
+''' Merchandise, prize distribution and gift certificates (GARMEREX.TPP.BusinessLayer.Merchandise and
+''' the plug-in GARMEREX.TPP.Plugins.Merchandise): the plug-in is found beside the program, and the
+''' rules that need no screen or database (tie display of the prize ranks, the values a distribution
+''' takes and how they show, the scoring tables' keys).
 ''' </summary>
 <TestFixture>
 Public Class MerchandiseTests

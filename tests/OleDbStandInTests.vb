@@ -4,7 +4,7 @@ Imports NUnit.Framework
 Imports GARMEREX.Infrastructure.ADO
 
 ''' <summary>
-''' Rules of 024's OLEDB helpers on a report database, run through the Jet stand-in (stubs/OleDb) on a
+''' Rules of the OLEDB helpers of GARMEREX.Infrastructure.ADO on a report database, run through the Jet stand-in (stubs/OleDb) on a
 ''' new database file for each test.
 ''' </summary>
 <TestFixture>

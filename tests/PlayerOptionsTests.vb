@@ -12,8 +12,9 @@ Imports GARMEREX.TPP.PlugIns.ImportExport
 
 ''' <summary>
 ''' The player options of the Players menu on the SQL Server stand-in, with the main program's own
-''' plug-in host and globals: player ages (032), player export and import (018), rapid entry and
-''' carts/caddies (055), the handicap index inquiry (043). The forms are made as their menus make
+''' plug-in host and globals: player ages (GARMEREX.TPP.Plugins.Player), player export and import
+''' (GARMEREX.TPP.PlugIns.ImportExport), rapid entry and carts/caddies (GARMEREX.TPP.UI), the handicap
+''' index inquiry (GARMEREX.TPP.PlugIns.Inquiry). The forms are made as their menus make
 ''' them and driven through their own handlers; their private members are reached through reflection.
 ''' </summary>
 <TestFixture>

@@ -7,9 +7,9 @@ Imports GARMEREX.TPP.Infrastructure
 Imports GARMEREX.TPP.UI
 
 ''' <summary>
-''' Plug-ins 028 (email players), 008 (eClubhouse import) and 057 (real time) on the program's own
-''' plug-in host (055 CTPPPlugInHost over the globals that modStart sets) and a database of two
-''' tournaments, so that the rounds of the second one, which the plug-ins work on, have IDs other
+''' The plug-ins Players.EmailPlayers, eClubhouse (player import) and RealTime (real time results) on
+''' the program's own plug-in host (CTPPPlugInHost over the globals that modStart sets) and a database
+''' of two tournaments, so that the rounds of the second one, which the plug-ins work on, have IDs other
 ''' than their round numbers.
 ''' </summary>
 <TestFixture>

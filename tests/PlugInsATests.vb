@@ -4,8 +4,10 @@ Imports GARMEREX.TPP.Infrastructure
 Imports GARMEREX.TPP.Infrastructure.PlugIn
 
 ''' <summary>
-''' Plug-ins 003 to 023: FindPlugins finds them beside the program, and the rules of their own modules
-''' that need no screen or database (round robin points text of 023, gender codes of 012).
+''' The plug-ins CourseMigration, ESInterface, PairingSlick, Flights.Junior, Players.WaitingList, Scorecards
+''' and Scoring.LeagueRR: FindPlugins finds them beside the program, and the rules of their own modules
+''' that need no screen or database (round robin points text of Scoring.LeagueRR, gender codes of
+''' ESInterface).
 ''' </summary>
 <TestFixture>
 Public Class PlugInsATests

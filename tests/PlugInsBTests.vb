@@ -4,7 +4,7 @@ Imports NUnit.Framework
 Imports GARMEREX.TPP.Infrastructure.PlugIn
 
 ''' <summary>
-''' Rules of the plug-ins 028 (email players), 032 (player ages), 036 (post scores), 044 (Chelsea), 050 (player cleanup) and 057 (real time)
+''' Rules of the plug-ins Players.EmailPlayers, Player (player ages), PostScores, Chelsea, PlayerCleanup and RealTime
 ''' that need no window or database: where each puts its menu items through
 ''' the host, what Close takes away again, when the items are enabled, and the posting error report.
 ''' </summary>

@@ -6,7 +6,7 @@ Imports GARMEREX.TPP.Infrastructure.PlugIn
 Imports GARMEREX.TPP.PlugIns.ImportExport
 
 ''' <summary>
-''' Plug-ins 008, 018 and 027: FindPlugins finds them beside the program, and the rules of their own
+''' The plug-ins eClubhouse, ImportExport and CourseStatistics: FindPlugins finds them beside the program, and the rules of their own
 ''' code that need no screen or database (eClubhouse gender codes, import line splitting, the player
 ''' import fields that the master field list resolves).
 ''' </summary>

@@ -4,7 +4,7 @@ Imports GARMEREX.TPP.Infrastructure
 Imports GARMEREX.TPP.Scoring.PostProcess
 
 ''' <summary>
-''' Rules of 042 Scoring.PostProcess that need no database: skins join, table choice, card match
+''' Rules of GARMEREX.TPP.Scoring.PostProcess that need no database: skins join, table choice, card match
 ''' keys, the display columns of a score table and leaderboard trimming.
 ''' </summary>
 <TestFixture>

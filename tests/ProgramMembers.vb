@@ -1,7 +1,7 @@
 Imports System.Reflection
 
 ''' <summary>
-''' What the tests reach through reflection: the main program's globals (055 modGlobals) and the
+''' What the tests reach through reflection: the main program's globals (modGlobals) and the
 ''' private members of the program's forms, classes and plug-in modules.
 ''' </summary>
 Friend Module ProgramMembers

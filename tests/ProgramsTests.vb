@@ -11,14 +11,14 @@ Imports GARMEREX.TPP.UI.DataPath
 Imports GARMEREX.TPP.UI.TPPCopy
 
 ''' <summary>
-''' Keeps the machine's own settings (010 TPPGenericFunctions, the registry) and puts them back
+''' Keeps the machine's own settings (TPPGenericFunctions, the registry) and puts them back
 ''' after each test; the two profiles the tests may add are removed. Also finds and starts the
 ''' build's programs (bin/) as the README's start command does.
 ''' </summary>
 Public MustInherit Class ProgramSettingsFixture
 
-  Protected Const mc_szProfileA As String = "NUnit 009 A"
-  Protected Const mc_szProfileB As String = "NUnit 009 B"
+  Protected Const mc_szProfileA As String = "NUnit DataPath A"
+  Protected Const mc_szProfileB As String = "NUnit DataPath B"
 
   Private m_objSaved As Hashtable
   Private m_objSavedCurrent As Object
@@ -84,7 +84,7 @@ Public MustInherit Class ProgramSettingsFixture
 End Class
 
 ''' <summary>
-''' 009 DataPath: what frmDataPath saves is what the main program reads through 010's
+''' GARMEREX.TPP.UI.DataPath: what frmDataPath saves is what the main program reads through
 ''' TPPGenericFunctions.
 ''' </summary>
 <TestFixture>
@@ -145,7 +145,7 @@ Public Class DataPathTests
 End Class
 
 ''' <summary>
-''' 031 Installer: bin/GARMEREXTPPInstaller.exe copies the scripts beside it into the current data
+''' GARMEREX.TPP.Installer: bin/GARMEREXTPPInstaller.exe copies the scripts beside it into the current data
 ''' path and into the data path of each saved profile.
 ''' </summary>
 <TestFixture>
@@ -197,7 +197,7 @@ Public Class InstallerTests
     End Try
   End Sub
 
-  ''' <summary>start.sh copies the score card files (053) as it copies the scripts; the engine then lists the Standard card.</summary>
+  ''' <summary>start.sh copies the score card files (GARMEREX.TPP.ScoreCards) as it copies the scripts; the engine then lists the Standard card.</summary>
   <Test>
   Public Sub ScoreCardFilesGoIntoTheDataPath()
     Dim szCurrent As String = NewFolder("Installer")
@@ -219,7 +219,7 @@ Public Class InstallerTests
 End Class
 
 ''' <summary>
-''' 005 Updates.Start: started from bin/ with no arguments, it reads the configuration shipped beside
+''' GARMEREX.Infrastructure.Updates.Start: started from bin/ with no arguments, it reads the configuration shipped beside
 ''' it and starts the program that the configuration names (how it applies updates is in
 ''' InternetTests), and the configuration's folders send an update's data files into the data path
 ''' setting and its logos into the program's Logos folder. The program it starts is stopped again at once.
@@ -289,7 +289,7 @@ Public Class StarterProgramTests
 End Class
 
 ''' <summary>
-''' 038 Compact: bin/GARMEREXInfrastructureCompact.exe FILE compacts a report database (here one made
+''' GARMEREX.Infrastructure.Compact: bin/GARMEREXInfrastructureCompact.exe FILE compacts a report database (here one made
 ''' from the build's template, with the free pages of a dropped table) and keeps the original as
 ''' FILE_archive.
 ''' </summary>
@@ -326,7 +326,7 @@ Public Class CompactProgramTests
 End Class
 
 ''' <summary>
-''' 007 TPPCopy: the copy choices are kept between runs by DBCopySettings, and frmTPPDBCopy runs
+''' GARMEREX.TPP.UI.TPPCopy: the copy choices are kept between runs by DBCopySettings, and frmTPPDBCopy runs
 ''' them on the database of the program's settings (through the SQL Server stand-in) as its Run
 ''' button does: backup to a file, restore from it, and backup with upload to an FTP server
 ''' (Debian's python3-pyftpdlib, started here on 127.0.0.1).

@@ -3,7 +3,7 @@ Imports NUnit.Framework
 Imports GARMEREX.TPP.Infrastructure.RealTimeSettings
 
 ''' <summary>
-''' Rules of 058 RealTimeSettings that need no database: the colour text of a report section and
+''' Rules of GARMEREX.TPP.Infrastructure.RealTimeSettings that need no database: the colour text of a report section and
 ''' the built-in defaults that apply when nothing is stored.
 ''' </summary>
 <TestFixture>

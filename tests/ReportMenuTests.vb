@@ -7,7 +7,7 @@ Imports GARMEREX.TPP.Infrastructure
 
 ''' <summary>
 ''' The report menu on the report database the program starts from (RPT_TPP2004_TEMPLATE.MDB, made from
-''' 048's Reports_Template.sql) over the program's database (database/*.sql): its report groups, their
+''' Reports_Template.sql of GARMEREX.Infrastructure.Reports) over the program's database (database/*.sql): its report groups, their
 ''' fields on the report views, and the menu's tree of groups.
 ''' </summary>
 <TestFixture>

@@ -8,8 +8,8 @@ Imports GARMEREX.TPP.Infrastructure
 Imports GARMEREX.TPP.UI
 
 ''' <summary>
-''' A report of the main program (055 rptHoleLocation) run over a DataTable of course records into
-''' pages, and exported to PDF through the report engine (048 CReportEngine.ExportReportToFile), as the
+''' A report of the main program (rptHoleLocation) run over a DataTable of course records into
+''' pages, and exported to PDF through the report engine (CReportEngine.ExportReportToFile), as the
 ''' program does. The report engine is the program's own (CTPPReportEngine) on a report database in a
 ''' folder of the test's own, named by a settings file there; the machine's settings stay as they are.
 ''' </summary>
@@ -105,7 +105,7 @@ Public Class ReportRunTests
   End Sub
 
   ''' <summary>
-  ''' The posting error report (036 rptError) over a round's errors longer than a page: its column
+  ''' The posting error report (rptError of the PostScores plug-in) over a round's errors longer than a page: its column
   ''' labels start each page again, while the error and round heading prints once at the round's start.
   ''' </summary>
   <Test>

@@ -5,7 +5,7 @@ Imports GARMEREX.Infrastructure.ADO
 Imports GARMEREX.Infrastructure.Reports
 
 ''' <summary>
-''' The report engine (048) on report databases made from the build's Reports_Template.mdb, through the
+''' The report engine (GARMEREX.Infrastructure.Reports) on report databases made from the build's Reports_Template.mdb, through the
 ''' Jet stand-in (stubs/OleDb): its start, which copies or upgrades the database from the template, and
 ''' rules of its reports. Each test works in a folder of its own with a copy of the template, to which
 ''' it adds a report group of its own (group 1) beside the program's groups.

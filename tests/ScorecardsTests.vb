@@ -6,7 +6,7 @@ Imports GARMEREX.TPP.Infrastructure
 Imports GARMEREX.TPP.ScoreCards
 
 ''' <summary>
-''' Rules of 053's scorecard engine that need no database: the scorecard catalogue and its
+''' Rules of the scorecard engine of GARMEREX.TPP.ScoreCards that need no database: the scorecard catalogue and its
 ''' template, the layout files, the logos, the row layout per side and the printed pages. The
 ''' engine finds its files in the report database path, which each test points at a folder of its
 ''' own. Most scorecard classes are Friend: they are made and read through reflection and late
@@ -42,7 +42,7 @@ Public Class ScorecardsTests
 
 #Region "Helpers"
 
-  ''' <summary>The template and its layout as 053 ships them beside the program.</summary>
+  ''' <summary>The template and its layout as GARMEREX.TPP.ScoreCards ships them beside the program.</summary>
   Private Sub CopyShippedTemplate()
     Dim szDir As String = TestContext.CurrentContext.TestDirectory
     While Not Directory.Exists(Path.Combine(szDir, "GARMEREX.TPP.ScoreCards/src"))

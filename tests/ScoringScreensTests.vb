@@ -10,7 +10,7 @@ Imports GARMEREX.TPP.UI
 ''' Scoring and pairing screens of the main program on a tournament of four players with a stroke
 ''' round, two match rounds, three round robin rounds and stroke and match pairings: stroke play
 ''' scoring (frmScoring), removing stroke pairings (frmPairingRemoveStroke), reassigning match
-''' starting times (frmPairingReassignMatch) and round robin scoring (plug-in 023 through the
+''' starting times (frmPairingReassignMatch) and round robin scoring (the Scoring.LeagueRR plug-in through the
 ''' program's own host), used as the menus open them.
 ''' </summary>
 <TestFixture>

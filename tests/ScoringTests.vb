@@ -3,7 +3,7 @@ Imports GARMEREX.TPP.Infrastructure
 Imports GARMEREX.TPP.Scoring
 
 ''' <summary>
-''' Rules of 054's score calculator (net scores, handicap strokes, Stableford, card match, best
+''' Rules of the score calculator of GARMEREX.TPP.Scoring (net scores, handicap strokes, Stableford, card match, best
 ''' ball, playoff) on an 18-hole card of par 4s, hole n having handicap allocation n.
 ''' </summary>
 <TestFixture>
@@ -260,7 +260,7 @@ Public Class ScoreCalculatorTests
 End Class
 
 ''' <summary>
-''' Tie-break ranges of 054: a flight's ranges may not overlap.
+''' Tie-break ranges of GARMEREX.TPP.Scoring: a flight's ranges may not overlap.
 ''' </summary>
 <TestFixture>
 Public Class TieBreakRangeTests

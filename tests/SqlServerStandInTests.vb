@@ -3,7 +3,7 @@ Imports NUnit.Framework
 Imports GARMEREX.Infrastructure.ADO
 
 ''' <summary>
-''' 024's SQLServer helpers through Mono's SqlClient against the SQL Server stand-in (stubs/SqlServer), which
+''' The SQLServer helpers of GARMEREX.Infrastructure.ADO through Mono's SqlClient against the SQL Server stand-in (stubs/SqlServer), which
 ''' hands every call to PostgreSQL. Where the stand-in listens comes from its settings file; start.sh starts it
 ''' (and PostgreSQL) when nothing answers there.
 ''' </summary>
@@ -132,7 +132,7 @@ Public Class SqlServerStandInTests
   Public Sub NumberRightBeforeOrderByEndsThere()
     AddPlayer("Smith", "Jo", 1D)
 
-    ' As 044's Chelsea export writes it: "... = 1ORDER BY".
+    ' As the Chelsea plug-in's export writes it: "... = 1ORDER BY".
     Assert.AreEqual("Smith", SQLServer.ExecuteScalar("SELECT LastName FROM TestPlayer WHERE PlayerID = 1ORDER BY LastName", m_szConnect))
   End Sub
 

@@ -6,7 +6,7 @@ Imports GARMEREX.TPP.Infrastructure
 Imports GARMEREX.TPP.Infrastructure.PlugIn
 
 ''' <summary>
-''' The main program's start (055 modStart: Main runs Start, then the main window) on the SQL Server
+''' The main program's start (modStart: Main runs Start, then the main window) on the SQL Server
 ''' stand-in. Start looks for the plug-ins in Application.StartupPath, which Mono takes from the
 ''' process's first command-line argument: inside NUnit's agent that is the agent's folder, so the
 ''' program runs as its own process from a copy of its folder (bin/) that also holds this assembly,

@@ -10,7 +10,7 @@ Imports GARMEREX.TPP.UI
 ''' <summary>
 ''' Teams on a tournament of four players in teams of two with one stroke round: the team group's
 ''' course handicap percentages (Teams > Team Settings) and the teams' skins (Teams > Assign Teams
-''' for Skins, 055 frmTeamSkins) through the program's own classes on the SQL Server stand-in.
+''' for Skins, frmTeamSkins) through the program's own classes on the SQL Server stand-in.
 ''' </summary>
 <TestFixture>
 Public Class TeamsTests
@@ -142,7 +142,7 @@ End Class
 
 ''' <summary>
 ''' The programs' own dialogs where something goes wrong: the main program's start with a server that
-''' does not exist, and the software starter's (005) error dialog.
+''' does not exist, and the software starter's (GARMEREX.Infrastructure.Updates.Start) error dialog.
 ''' </summary>
 <TestFixture>
 Public Class ProgramErrorDialogTests
@@ -191,7 +191,7 @@ Public Class ProgramErrorDialogTests
 End Class
 
 ''' <summary>
-''' Help > Show/Hide Help Messages on the main window (055 frmMain) with the assistant (CAssistant).
+''' Help > Show/Hide Help Messages on the main window (frmMain) with the assistant (CAssistant).
 ''' </summary>
 <TestFixture>
 Public Class HelpMessagesTests
@@ -219,7 +219,7 @@ Public Class HelpMessagesTests
   End Sub
 
   ''' <summary>
-  ''' The balloon the assistant shows for the focused control (033 GARMEREXBalloonPopup): shown beside
+  ''' The balloon the assistant shows for the focused control (GARMEREXBalloonPopup): shown beside
   ''' a control, shown again for the next (which first hides the last), then hidden.
   ''' </summary>
   <Test>

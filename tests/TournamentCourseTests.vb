@@ -6,7 +6,7 @@ Imports GARMEREX.TPP.BusinessLayer
 Imports GARMEREX.TPP.Infrastructure
 
 ''' <summary>
-''' Tournament > Import Tournament of a file that Export Tournament wrote: 051's CTournamentImportExport makes the
+''' Tournament > Import Tournament of a file that Export Tournament wrote: CTournamentImportExport makes the
 ''' tournament anew, remaps the IDs through the foreign keys sp_fkeys reports and loads the other tables through a
 ''' temporary procedure with OPENXML.
 ''' </summary>

@@ -4,7 +4,7 @@ Imports GARMEREX.TPP.BusinessLayer
 Imports GARMEREX.TPP.Infrastructure
 
 ''' <summary>
-''' Tournament > Export Tournament: 051's CTournamentImportExport fills a data set from procedure TournamentExport
+''' Tournament > Export Tournament: CTournamentImportExport fills a data set from procedure TournamentExport
 ''' (database/TPP_0870_Export.sql, one result set a table) and writes it, with its schema, zipped into the file.
 ''' </summary>
 <TestFixture>

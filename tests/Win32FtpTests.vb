@@ -5,7 +5,7 @@ Imports NUnit.Framework
 Imports GARMEREX.Infrastructure.Internet
 
 ''' <summary>
-''' 004's FTP class through the Windows API stand-in (stubs/Win32) against a local FTP server
+''' The FTP class CGHINFTPWindows through the Windows API stand-in (stubs/Win32) against a local FTP server
 ''' (Debian's python3-pyftpdlib) that the fixture starts on 127.0.0.1 with one user and folder.
 ''' </summary>
 <TestFixture>

@@ -6,8 +6,8 @@ Imports GARMEREX.TPP.Infrastructure
 
 ''' <summary>
 ''' Project code that calls the Windows API, run under Mono through the stand-in in stubs/Win32:
-''' the settings INI file (010 TPPGenericFunctions, 022 GHININI) and the button template's
-''' layout (022 frmTemplateButtonsOnBottom).
+''' the settings INI file (TPPGenericFunctions, GHININI) and the button template's
+''' layout (frmTemplateButtonsOnBottom).
 ''' </summary>
 <TestFixture>
 Public Class Win32StandInTests
