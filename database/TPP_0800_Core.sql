@@ -6,7 +6,7 @@
 -- the waiting list and preferences.
 --
 -- PostgreSQL's dialect, run through the SQL Server stand-in by CTPPEngine.UpgradeDB
--- (046 DatabaseUpgrade): batches end at a line reading GO (CR LF line ends, plain ASCII), each
+-- (DatabaseUpgrade): batches end at a line reading GO (CR LF line ends, plain ASCII), each
 -- file runs in one transaction, and the version check batch (marked by the comment that
 -- DatabaseUpgrade looks for, which must appear nowhere else) answers
 -- 0 (already applied), 1 (apply) or 2 (out of sync). This file takes the database to 8.000.
@@ -1475,7 +1475,7 @@ BEGIN
 END $$
 GO
 -- ---------------------------------------------------------------------------------------------
--- Preferences (010 TPPPreferences): tournament and round 0 are kept as NULL, and the list
+-- Preferences (TPPPreferences): tournament and round 0 are kept as NULL, and the list
 -- matches them exactly; form, group and control names narrow the list only when given.
 -- ---------------------------------------------------------------------------------------------
 CREATE FUNCTION PreferenceList(nTournamentID integer, nTournamentRoundID integer, szFormName varchar,

@@ -1,5 +1,5 @@
 -- =============================================================================================
--- The program's database, flights (first part of the rest, issue 14): flight groups with their
+-- The program's database, flights: flight groups with their
 -- rounds, tie-break ranges and per-flight setups, flights and flight members. Same conventions
 -- as TPP_0800_Core.sql; takes the database from 8.000 to 8.100. Team and match objects come in
 -- later scripts: FlightMember.TeamID and FlightGroup.TeamGroupID are plain numbers here, and the

@@ -1,7 +1,7 @@
 -- =============================================================================================
 -- The program's database, pairings: a pairing of a round on a tournament course with its
 -- rounds, tie-break ranges and flights, its waves (start tee, times, shotgun holes) and their
--- groups and members, and the functions 051's pairing engine (modGroupMembers) reads the
+-- groups and members, and the functions the pairing engine (modGroupMembers) reads the
 -- members to group from. Same conventions as TPP_0800_Core.sql; takes the database from 8.200
 -- to 8.300. A group member is a tournament player, a team or a match (PairingType 0, 1, 2);
 -- the match part (PairingFlight.MatchGroupRoundID, PairingGroupMembers.MatchID) is tied to its
@@ -666,7 +666,7 @@ SELECT f.FlightID, t.TeamID, t.Name, t.TeamNumber
  WHERE f.FlightGroupID = nFlightGroupID
 $$
 GO
--- The pairing sheet a line a player, a team's members each (Chelsea export, 044): the group's tee, time and
+-- The pairing sheet a line a player, a team's members each (the Chelsea plug-in's export): the group's tee, time and
 -- course and the player's number and tee.
 CREATE VIEW ReportPairingPlayer AS
 SELECT tr.TournamentID, p.TournamentRoundID, tr.Round, p.TournamentCourseID, g.PairingGroupID, w.WaveNumber,

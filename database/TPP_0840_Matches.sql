@@ -4,7 +4,7 @@
 -- the matches and their hole scores, the tournament's playoff holes and the round robin setups.
 -- Same conventions as TPP_0800_Core.sql; takes the database from 8.300 to 8.400.
 --
--- How the builders lay out a group (051 CMatchGroup.BuildMatches, 055 frmPairingCreateMatch):
+-- How the builders lay out a group (CMatchGroup.BuildMatches, frmPairingCreateMatch):
 -- - The entrants are the members of the group's flight (players or teams, as its flight group
 --   says), seeded by their place in the flight; round robin seeds go through the group's
 --   distribution (place -> seed) where it has one.
@@ -281,7 +281,7 @@ CREATE FUNCTION MatchGroupRoundPairingID(nMatchGroupRoundID integer DEFAULT NULL
 SELECT (SELECT MIN(PairingID) FROM PairingFlight WHERE MatchGroupRoundID = nMatchGroupRoundID)
 $$;
 
--- The tournament's playoff holes (CPlayoffHoles of 051 and 054).
+-- The tournament's playoff holes (CPlayoffHoles of GARMEREX.TPP.BusinessLayer and GARMEREX.TPP.Scoring).
 CREATE FUNCTION TournamentPlayoffHoleList(nTournamentID integer) RETURNS TABLE (TournamentID integer,
   PlayoffHole integer, CourseHole integer, StartRepeat boolean) LANGUAGE sql STABLE AS $$
 SELECT h.TournamentID, h.PlayoffHole, h.CourseHole, h.StartRepeat FROM TournamentPlayoffHole h

@@ -1,9 +1,9 @@
 -- =============================================================================================
--- The program's database, scoring: the functions the scoring engine (054 CTournamentScores,
--- CPostScores), the post-processing (042), the real-time results (057, 058) and the on-course
--- scoreboard (056) read, with what they keep: the on-course leaderboard orders and the
--- scoreboard audit, and the times scores last changed. Same conventions as TPP_0800_Core.sql;
--- takes the database from 8.400 to 8.500.
+-- The program's database, scoring: the functions the scoring engine (CTournamentScores,
+-- CPostScores), the post-processing (CScoringPostProcess), the real-time results (the RealTime
+-- plug-in, RealTimeSettings) and the on-course scoreboard (OnCourseSettings) read, with what they
+-- keep: the on-course leaderboard orders and the scoreboard audit, and the times scores last
+-- changed. Same conventions as TPP_0800_Core.sql; takes the database from 8.400 to 8.500.
 -- The scoring engine reads numbers as they come: a score that is missing comes back as 9999
 -- and a missing course handicap as 999, the values it takes for "none" (TPPConstants).
 -- =============================================================================================
@@ -333,7 +333,7 @@ SELECT coalesce(CASE WHEN bTee = 1 THEN
                   WHERE tp.TournamentPlayerID = nTournamentPlayerID))
 $$;
 
--- The players' lines of the newspaper results (042): name, club and hometown, and team (of the
+-- The players' lines of the newspaper results (CScoringPostProcess): name, club and hometown, and team (of the
 -- tournament's first team group the player is on), one line a player.
 CREATE FUNCTION ReportScoringNewspaperPlayer(nTournamentID integer) RETURNS TABLE (TournamentPlayerID integer,
   FirstName varchar, LastName varchar, ClubName varchar, Hometown varchar, TeamID integer, TeamName varchar)
@@ -348,7 +348,7 @@ SELECT DISTINCT ON (tp.TournamentPlayerID) tp.TournamentPlayerID, coalesce(tp.Fi
 $$
 GO
 -- ---------------------------------------------------------------------------------------------
--- Course statistics for the real-time results (057 CRealTimeCourseStats): over the rounds named
+-- Course statistics for the real-time results (CRealTimeCourseStats): over the rounds named
 -- by number in szRounds, each course's and hole's scores counted against the hole's par on the
 -- tee played (2 or more under: eagles; 1 under: birdies; par; 1 over: bogeys; 2 over: double
 -- bogeys; more: others).
@@ -435,7 +435,7 @@ SELECT tc.CourseID, ch.Hole::integer,
 $$
 GO
 -- ---------------------------------------------------------------------------------------------
--- Scores changed since a time (057 CRealTimeSend)
+-- Scores changed since a time (CRealTimeSend)
 -- ---------------------------------------------------------------------------------------------
 CREATE FUNCTION TPPRealTimePlayerScoresUpdated(nTournamentID integer, dtSince timestamp) RETURNS TABLE (
   TournamentPlayerID integer, TournamentRoundID integer) LANGUAGE sql STABLE AS $$
@@ -458,7 +458,7 @@ SELECT m.MatchID, m.MatchNumber, r.Round, r.TournamentRoundID
 $$
 GO
 -- ---------------------------------------------------------------------------------------------
--- The on-course scoreboard (056 CTPPOnCourseSettings)
+-- The on-course scoreboard (CTPPOnCourseSettings)
 -- ---------------------------------------------------------------------------------------------
 CREATE FUNCTION TPPOnCourseLeaderboardTournamentPlayerList(nTournamentID integer DEFAULT NULL) RETURNS TABLE (
   TournamentID integer, "position" integer, TournamentPlayerID integer) LANGUAGE sql STABLE AS $$

@@ -1,9 +1,9 @@
 -- =============================================================================================
--- The program's database, prizes (052 TPPMerchandise, plug-in 040): prize distributions with
--- their values by place, gift certificates, and season points settings with their tournaments
--- and bonus points. Same conventions as TPP_0800_Core.sql; takes the database from 8.500 to
--- 8.600. A distribution's Type is 0 points, 1 amount, 2 merchandise (TPPPrizeTypes): its places
--- hold numbers (DecimalValue) or, for merchandise, text (StringValue).
+-- The program's database, prizes (GARMEREX.TPP.BusinessLayer.Merchandise, the Merchandise
+-- plug-in): prize distributions with their values by place, gift certificates, and season points
+-- settings with their tournaments and bonus points. Same conventions as TPP_0800_Core.sql; takes
+-- the database from 8.500 to 8.600. A distribution's Type is 0 points, 1 amount, 2 merchandise
+-- (TPPPrizeTypes): its places hold numbers (DecimalValue) or, for merchandise, text (StringValue).
 -- =============================================================================================
 -- GARMEREX Version Check
 SELECT CASE WHEN MAX(Version) >= 8.6 THEN 0 WHEN MAX(Version) < 8.5 THEN 2 ELSE 1 END FROM Version

@@ -1,6 +1,6 @@
 -- =============================================================================================
--- The program's database, the rest: the tournament export (051 CTournamentImportExport) and the
--- master player cleanup (plug-in 050). Same conventions as TPP_0800_Core.sql; takes the
+-- The program's database, the rest: the tournament export (CTournamentImportExport) and the
+-- master player cleanup (the PlayerCleanup plug-in). Same conventions as TPP_0800_Core.sql; takes the
 -- database from 8.600 to 8.700.
 -- TournamentExport hands back one result set per table, in the order CTournamentImportExport
 -- maps them (its list for databases after 7.43), as PostgreSQL does it: a set of cursors, one

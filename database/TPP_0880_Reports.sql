@@ -133,7 +133,7 @@ CREATE FUNCTION RptMatchTree(nMatchGroupID integer DEFAULT NULL, nTournamentID i
 SELECT * FROM vwRptMatch WHERE MatchGroupID = nMatchGroupID AND TournamentID = nTournamentID
 $$;
 
--- Hole by hole statistics of the tournament's rounds (plug-in 027: parameters TournamentID and
+-- Hole by hole statistics of the tournament's rounds (the CourseStatistics plug-in: parameters TournamentID and
 -- Rounds, the selected TournamentRoundIDs as "11,12"; its WHERE clause names CourseID).
 CREATE FUNCTION RptCourseStatistics(nTournamentID integer DEFAULT NULL, szRounds varchar DEFAULT NULL)
   RETURNS TABLE (TournamentID integer, CourseID integer, CourseName varchar, Hole integer, Par integer,
