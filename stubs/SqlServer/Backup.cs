@@ -1,4 +1,4 @@
-// Stand-in for SQL Server: the backup statements that 002's SQLServerBackupRestore sends (BACKUP DATABASE .. TO DISK,
+// Stand-in for SQL Server: the backup statements that SQLServerBackupRestore sends (BACKUP DATABASE .. TO DISK,
 // RESTORE HEADERONLY / FILELISTONLY / DATABASE, BACKUP LOG, DBCC SHRINKDATABASE) and the SysFiles table it reads.
 // A backup file is a plain dump of the PostgreSQL database (pg_dump) behind a few "-- Key=Value" header lines; RESTORE
 // loads it with psql into a new database that then takes the target's place. Each file holds one backup (as WITH INIT).

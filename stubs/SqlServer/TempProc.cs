@@ -1,6 +1,6 @@
 // Stand-in for SQL Server: temporary numbered procedures (CREATE PROCEDURE #name;n @p type AS ..., EXEC #name;n,
-// DROP PROCEDURE #name), kept per session as SQL Server keeps them per connection, and the XML forms that 051's
-// tournament import runs in them: DECLARE @h int, EXEC sp_xml_preparedocument @h OUTPUT, @p,
+// DROP PROCEDURE #name), kept per session as SQL Server keeps them per connection, and the XML forms that
+// CTournamentImportExport's tournament import runs in them: DECLARE @h int, EXEC sp_xml_preparedocument @h OUTPUT, @p,
 // OPENXML(@h, 'path', flags) WITH table (the table's columns, read from the elements (flags 2) or attributes of each
 // row, names matched ignoring case) and EXEC sp_xml_removedocument @h.
 using System.Text.RegularExpressions;

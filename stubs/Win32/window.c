@@ -1,7 +1,7 @@
 /* Stand-in for the Windows API under Mono: user32's window measuring and messages, for the
  * windows of Mono's X11 window system, whose handles (Hwnd.Handle, the client window) are X
  * windows on the program's display. The one control the parts message is the tracking tooltip
- * (tooltips_class32) of 033's balloon: its window from Mono stays unmapped, and the stand-in draws
+ * (tooltips_class32) of GARMEREXBalloonPopup: its window from Mono stays unmapped, and the stand-in draws
  * the tip as a plain box -- title over text, wrapped at the maximum width, in the tip's colours --
  * in an override-redirect X window of its own at the tracked screen point, shown and hidden by
  * TTM_TRACKACTIVATE. Mono's strings for Windows' TCHAR are UTF-8 here, so the title comes in UTF-8

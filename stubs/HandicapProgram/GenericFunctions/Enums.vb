@@ -1,5 +1,5 @@
 ' Stand-in for the GARMEREX Handicap Program (a host program of the maker, not rebuilt): the enums
-' of CALSAVIAGenericFunctions.dll that 045 reaches by name and value.
+' of CALSAVIAGenericFunctions.dll that GARMEREX.CALSAVIA.Interfaces reaches by name and value.
 Namespace GARMEREX.CALSAVIA.Infrastructure
 
     Public Enum CALSAVIAGender
@@ -9,7 +9,7 @@ Namespace GARMEREX.CALSAVIA.Infrastructure
     End Enum
 
     ''' <summary>
-    ''' The values are the hole counts: 045 passes 18 or 9 as well as the names.
+    ''' The values are the hole counts: GARMEREX.CALSAVIA.Interfaces passes 18 or 9 as well as the names.
     ''' </summary>
     Public Enum CALSAVIAHoles
         Unknown = 0
