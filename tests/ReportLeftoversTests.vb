@@ -182,7 +182,7 @@ Public Class ReportLeftoversTests
   <Test>
   Public Sub FlightSeedStatisticComesFromTheFlightGroupGiven()
     Dim objStats As New CGroupStatistics()
-    objStats.SetupObject(TPPGroupingTypes.FlightSeed, m_objTournament.Players(), CType(m_objTournament.FlightGroups()(0), CFlightGroup))
+    objStats.SetupObject(TPPGroupingTypes.FlightSeed, m_objTournament.Players(), m_objTournament.FlightGroups()(0))
 
     Dim aszSeeds() As String = m_objTournament.Players().Cast(Of CTournamentPlayer)().Select(Function(p) objStats.GetStatisticsDisplay(p.TournamentPlayerID)).OrderBy(Function(s) s).ToArray()
     Assert.AreEqual("1,2,3,4", String.Join(",", aszSeeds))
