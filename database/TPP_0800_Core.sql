@@ -10,7 +10,7 @@
 -- file runs in one transaction, and the version check batch (marked by the comment that
 -- DatabaseUpgrade looks for, which must appear nowhere else) answers
 -- 0 (already applied), 1 (apply) or 2 (out of sync). This file takes the database to 8.000.
--- Conventions (/tmp/brief/sql-dialect.md): names unquoted in the case the code reads them; a
+-- Conventions: names unquoted in the case the code reads them; a
 -- procedure is a function whose parameters are the @parameters without '@', each with a
 -- default; Output parameters are INOUT; procedures that return rows and the table-valued
 -- functions return SETOF/TABLE. Delete procedures rely on ON DELETE CASCADE for dependants.
