@@ -110,13 +110,13 @@ Public Class HandicapProgramTests
   ''' </summary>
   <Test>
   Public Sub AMemberReadInFullCarriesHisIndexes()
-    Using objCyteVex As GARMEREX.CALSAVIA.Interfaces.CyteVex = GARMEREX.CALSAVIA.Interfaces.CyteVex.CreateInstance()
-      Dim objPlayer As GARMEREX.CALSAVIA.Interfaces.PlayerInformation = GARMEREX.CALSAVIA.Interfaces.PlayerInformation.LoadByGARMEREXNumber(objCyteVex, 1234567)
+    Using objInterface As GARMEREX.CALSAVIA.Interfaces.CALSAVIA2005Interface = GARMEREX.CALSAVIA.Interfaces.CALSAVIA2005Interface.CreateInstance()
+      Dim objPlayer As GARMEREX.CALSAVIA.Interfaces.PlayerInformation = GARMEREX.CALSAVIA.Interfaces.PlayerInformation.LoadByGARMEREXNumber(objInterface, 1234567)
       Assert.AreEqual("12.4", objPlayer.IndexCurrent)
       Assert.AreEqual(12.4D, objPlayer.IndexCurrentRaw)
       Assert.AreEqual(150.2D, objPlayer.TotalDiffCurrent)
       Assert.AreEqual(11.9D, objPlayer.IndexNextRaw)
-      Dim objNine As GARMEREX.CALSAVIA.Interfaces.PlayerInformation = GARMEREX.CALSAVIA.Interfaces.PlayerInformation.LoadByID(objCyteVex, 2)
+      Dim objNine As GARMEREX.CALSAVIA.Interfaces.PlayerInformation = GARMEREX.CALSAVIA.Interfaces.PlayerInformation.LoadByID(objInterface, 2)
       Assert.AreEqual("8.1N", objNine.IndexCurrent)
       Assert.AreEqual("N", objNine.IndexCurrentSuffix)
     End Using

@@ -104,7 +104,7 @@ Public Class CALSAVIAInterfacesTests
 
   <Test>
   Public Sub WithoutTheHandicapProgramNoInterfaceAndNoPlayers()
-    Assert.IsNull(CyteVex.CreateInstance())
+    Assert.IsNull(CALSAVIA2005Interface.CreateInstance())
     Assert.IsNull(PlayerInformation.PlayerList(Nothing))
   End Sub
 

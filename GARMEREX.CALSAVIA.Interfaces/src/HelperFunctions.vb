@@ -31,7 +31,7 @@ Friend Class HelperFunctions
 	''' <summary>
 	''' Member names are sent as property names through ToString, so each name must match a
 	''' static property on CALSAVIAPreferences. The same rule applies to the matching enum in
-	''' CyteVex.
+	''' CALSAVIA2005Interface.
 	''' </summary>
 	Public Enum PreferenceObjectTypes
 
@@ -199,7 +199,7 @@ Friend Class HelperFunctions
 	''' Calls the static Listing method on szClass, then reads the listing's DataTable property
 	''' with a False index argument.
 	''' </summary>
-	Public Shared Function GetDataTableThruListing(ByVal objInterface As CyteVex, ByVal szClass As String, ByVal ParamArray objParam() As Object) As Data.DataTable
+	Public Shared Function GetDataTableThruListing(ByVal objInterface As CALSAVIA2005Interface, ByVal szClass As String, ByVal ParamArray objParam() As Object) As Data.DataTable
 
 		Return GetDataTableFromListing(GetListingObject(objInterface, szClass, objParam))
 
@@ -211,7 +211,7 @@ Friend Class HelperFunctions
 
 	End Function
 
-	Public Shared Function GetListingObject(ByVal objInterface As CyteVex, ByVal szClass As String, ByVal objParam() As Object) As Object
+	Public Shared Function GetListingObject(ByVal objInterface As CALSAVIA2005Interface, ByVal szClass As String, ByVal objParam() As Object) As Object
 
 		Dim objType As Type = objInterface.AssemblyCALSAVIA.GetType(szClass)
 
@@ -219,7 +219,7 @@ Friend Class HelperFunctions
 
 	End Function
 
-	Public Shared Function CALSAVIA2005PreferenceObject(ByVal objInterface As CyteVex, ByVal nType As PreferenceObjectTypes) As Object
+	Public Shared Function CALSAVIA2005PreferenceObject(ByVal objInterface As CALSAVIA2005Interface, ByVal nType As PreferenceObjectTypes) As Object
 
 		Dim objType As Type = objInterface.AssemblyPreference.GetType(CALSAVIA2005NamespacePreference_Root)
 
@@ -231,7 +231,7 @@ Friend Class HelperFunctions
 	''' Arguments are bound by position, so the order of objParam must follow the target
 	''' method's parameter order.
 	''' </summary>
-	Public Shared Function GetHandicapIndexDisplay(ByVal objInterface As CyteVex, ByVal decIndex As Decimal, ByVal nIndexType As Integer, ByVal nHoles As Integer, ByVal szGender As String, ByVal bTrend As Boolean, ByVal bFormatOnly As Boolean) As String
+	Public Shared Function GetHandicapIndexDisplay(ByVal objInterface As CALSAVIA2005Interface, ByVal decIndex As Decimal, ByVal nIndexType As Integer, ByVal nHoles As Integer, ByVal szGender As String, ByVal bTrend As Boolean, ByVal bFormatOnly As Boolean) As String
 
 		Dim objConstantsType As Type = objInterface.AssemblyCALSAVIA.GetType(CALSAVIA2005Namespace_Constants)
 		Dim objParam() As Object

@@ -117,7 +117,7 @@ Public Class HoleInformation
 	''' Returns Nothing when the interface is Nothing or failed to load. A TeeID of 0 is passed
 	''' through unchanged.
 	''' </summary>
-	Public Shared Function HoleList(ByVal objInterface As CyteVex, Optional ByVal TeeID As Integer = 0) As DataTable
+	Public Shared Function HoleList(ByVal objInterface As CALSAVIA2005Interface, Optional ByVal TeeID As Integer = 0) As DataTable
 
 		If (objInterface IsNot Nothing AndAlso objInterface.LoadedOK) Then
 

@@ -87,7 +87,7 @@ Public Class ClubInformation
     ''' Returns Nothing when the interface is missing or not loaded, so callers must check the
     ''' result before use.
     ''' </summary>
-    Public Shared Function ClubList(ByVal objInterface As CyteVex) As DataTable
+    Public Shared Function ClubList(ByVal objInterface As CALSAVIA2005Interface) As DataTable
         If (Not objInterface Is Nothing AndAlso objInterface.LoadedOK) Then
             ClubList = HelperFunctions.GetDataTableFromListing(HelperFunctions.GetListingObject(objInterface, "GARMEREX.CALSAVIA.BusinessLayer.CClub", Nothing))
         End If
@@ -311,7 +311,7 @@ Public Class ClubServiceInformation
     ''' given, ClubID 0 and Gender.Unknown are passed on unchanged. Returns Nothing when the
     ''' interface is missing or not loaded.
     ''' </summary>
-    Public Shared Function ServiceList(ByVal objInterface As CyteVex, Optional ByVal ClubID As Integer = 0, Optional ByVal Gender As CALSAVIAGender = CALSAVIAGender.Unknown) As DataTable
+    Public Shared Function ServiceList(ByVal objInterface As CALSAVIA2005Interface, Optional ByVal ClubID As Integer = 0, Optional ByVal Gender As CALSAVIAGender = CALSAVIAGender.Unknown) As DataTable
         If (Not objInterface Is Nothing AndAlso objInterface.LoadedOK) Then
             ServiceList = HelperFunctions.GetDataTableFromListing(HelperFunctions.GetListingObject(objInterface, "GARMEREX.CALSAVIA.BusinessLayer.CClubService", New Object() {ClubID, HelperFunctions.GetEnumValue(objInterface.AssemblyGeneric, "GARMEREX.CALSAVIA.Infrastructure", "CALSAVIAGender", Gender.ToString)}))
         End If

@@ -537,7 +537,7 @@ Public Class PlayerInformation
     End Function
 
 
-    Private Shared Function GetIndexListing(ByVal objInterface As CyteVex, ByVal nType As Integer, Optional ByVal nGARMEREXNumber As Integer = 0, Optional ByVal nLocalNumber As Integer = 0, Optional ByVal nID As Integer = 0) As DataTable
+    Private Shared Function GetIndexListing(ByVal objInterface As CALSAVIA2005Interface, ByVal nType As Integer, Optional ByVal nGARMEREXNumber As Integer = 0, Optional ByVal nLocalNumber As Integer = 0, Optional ByVal nID As Integer = 0) As DataTable
         Dim _l_sql As New System.Text.StringBuilder
         With _l_sql
             ' nType selects which index set the report returns; in this class 0 feeds the
@@ -589,7 +589,7 @@ Public Class PlayerInformation
         _l_dc(0) = GetIndexListing.Columns("PlayerID")
         GetIndexListing.PrimaryKey = _l_dc
     End Function
-    Private Shared Sub SetIndexValues(ByVal objInterface As CyteVex, ByRef drNew As DataRow, ByVal szGender As String, ByVal nHoles As Integer, ByVal nID As Integer, ByVal szIndex As String, ByVal szIndexRaw As String, ByVal szTD As String, ByVal szIndexSuffix As String, ByVal drFind As DataRow, Optional ByVal szFieldIndex As String = "Index", Optional ByVal szFieldTotalDifferential As String = "TotalDifferential", Optional ByVal bTrend As Boolean = False)
+    Private Shared Sub SetIndexValues(ByVal objInterface As CALSAVIA2005Interface, ByRef drNew As DataRow, ByVal szGender As String, ByVal nHoles As Integer, ByVal nID As Integer, ByVal szIndex As String, ByVal szIndexRaw As String, ByVal szTD As String, ByVal szIndexSuffix As String, ByVal drFind As DataRow, Optional ByVal szFieldIndex As String = "Index", Optional ByVal szFieldTotalDifferential As String = "TotalDifferential", Optional ByVal bTrend As Boolean = False)
         If Not drFind Is Nothing Then
             Dim _l_decIndex As Decimal
             ' A null index is shown as if it were 999, but the raw column still gets the null
@@ -626,14 +626,14 @@ Public Class PlayerInformation
             drNew(szIndex) = GetHandicapIndexDisplay(objInterface, 999, 0, nHoles, szGender, bTrend, False)
         End If
     End Sub
-    Private Shared Sub SetIndexValues(ByVal objInterface As CyteVex, ByRef drNew As DataRow, ByVal szGender As String, ByVal nHoles As Integer, ByVal nID As Integer, ByVal szIndex As String, ByVal szIndexRaw As String, ByVal szTD As String, ByVal szIndexSuffix As String, ByVal dtIndex As DataTable)
+    Private Shared Sub SetIndexValues(ByVal objInterface As CALSAVIA2005Interface, ByRef drNew As DataRow, ByVal szGender As String, ByVal nHoles As Integer, ByVal nID As Integer, ByVal szIndex As String, ByVal szIndexRaw As String, ByVal szTD As String, ByVal szIndexSuffix As String, ByVal dtIndex As DataTable)
         ' Rows.Find depends on the PlayerID key set in GetIndexListing. A player with no index
         ' row gets Nothing here and takes the DBNull branch of the other overload.
         Dim _l_drFind As DataRow = dtIndex.Rows.Find(nID)
         SetIndexValues(objInterface, drNew, szGender, nHoles, nID, szIndex, szIndexRaw, szTD, szIndexSuffix, _l_drFind)
     End Sub
 
-    Public Shared Function PlayerList(ByVal objInterface As CyteVex, Optional ByVal ClubID As Integer = 0, Optional ByVal ClubServiceID As Integer = 0, Optional ByVal Gender As CALSAVIAGender = CALSAVIAGender.Unknown, Optional ByVal Holes As Integer = 0) As DataTable
+    Public Shared Function PlayerList(ByVal objInterface As CALSAVIA2005Interface, Optional ByVal ClubID As Integer = 0, Optional ByVal ClubServiceID As Integer = 0, Optional ByVal Gender As CALSAVIAGender = CALSAVIAGender.Unknown, Optional ByVal Holes As Integer = 0) As DataTable
         ' When objInterface is Nothing or not LoadedOK, the function falls through and returns
         ' Nothing, not an empty table.
         If Not objInterface Is Nothing Then
@@ -733,7 +733,7 @@ Public Class PlayerInformation
     ''' Fields are read from a business-layer player through reflection, so each property name
     ''' passed here must exist on that object's type or the call fails at run time.
     ''' </summary>
-    Friend Sub Load(ByVal objInterface As CyteVex, ByVal objPlayer As Object, ByVal dtCurrent As DataTable, ByVal dtNext As DataTable)
+    Friend Sub Load(ByVal objInterface As CALSAVIA2005Interface, ByVal objPlayer As Object, ByVal dtCurrent As DataTable, ByVal dtNext As DataTable)
         Dim _l_type As Type
         Dim _l_nIGNID As Integer
         _l_type = objPlayer.GetType
@@ -799,7 +799,7 @@ Public Class PlayerInformation
         objPlayer = Nothing
     End Sub
 
-    Private Shared Function LoadPlayer(ByVal objInterface As CyteVex, ByVal objPlayer As Object, ByVal dtCurrent As DataTable, ByVal dtNext As DataTable) As PlayerInformation
+    Private Shared Function LoadPlayer(ByVal objInterface As CALSAVIA2005Interface, ByVal objPlayer As Object, ByVal dtCurrent As DataTable, ByVal dtNext As DataTable) As PlayerInformation
         ' A lookup that found no player returns Nothing rather than an object filled with
         ' defaults.
         If objPlayer Is Nothing Then Return Nothing
@@ -812,7 +812,7 @@ Public Class PlayerInformation
     ''' matches. The index listings are filtered by the same GARMEREX number as the player
     ''' lookup.
     ''' </summary>
-    Public Shared Function LoadByGARMEREXNumber(ByVal objInterface As CyteVex, ByVal GARMEREXNumber As Integer) As PlayerInformation
+    Public Shared Function LoadByGARMEREXNumber(ByVal objInterface As CALSAVIA2005Interface, ByVal GARMEREXNumber As Integer) As PlayerInformation
         If Not objInterface Is Nothing Then
             If objInterface.LoadedOK Then
                 Dim _l_type As Type
@@ -830,7 +830,7 @@ Public Class PlayerInformation
     ''' <summary>
     ''' Same rules as LoadByGARMEREXNumber; the index listings are filtered on P.LocalNumber.
     ''' </summary>
-    Public Shared Function LoadByLocalNumber(ByVal objInterface As CyteVex, ByVal LocalNumber As Integer) As PlayerInformation
+    Public Shared Function LoadByLocalNumber(ByVal objInterface As CALSAVIA2005Interface, ByVal LocalNumber As Integer) As PlayerInformation
         If Not objInterface Is Nothing Then
             If objInterface.LoadedOK Then
                 Dim _l_type As Type
@@ -849,7 +849,7 @@ Public Class PlayerInformation
     ''' Same rules as LoadByGARMEREXNumber; ID is used as the PlayerID filter for the index
     ''' listings.
     ''' </summary>
-    Public Shared Function LoadByID(ByVal objInterface As CyteVex, ByVal ID As Integer) As PlayerInformation
+    Public Shared Function LoadByID(ByVal objInterface As CALSAVIA2005Interface, ByVal ID As Integer) As PlayerInformation
         If Not objInterface Is Nothing Then
             If objInterface.LoadedOK Then
                 Dim _l_type As Type

@@ -90,7 +90,7 @@ Public Class ScoreInformation
     ''' Returns False for every rule rejection as well as for a failed Add, with no reason
     ''' given. PostScoreESC returns a result code instead.
     ''' </summary>
-    Public Shared Function PostScoreHBH(ByVal objInterface As CyteVex, _
+    Public Shared Function PostScoreHBH(ByVal objInterface As CALSAVIA2005Interface, _
                                         ByVal nGARMEREXNumber As Integer, _
                                         ByVal nScoreHole() As Integer, _
                                         ByVal decRating As Decimal, _
@@ -136,7 +136,7 @@ Public Class ScoreInformation
             ' post golfer preference
             Dim b18Score As Boolean
             b18Score = CType(objInterface.PreferenceValue( _
-                CyteVex.PreferenceObjectTypes.Global, _
+                CALSAVIA2005Interface.PreferenceObjectTypes.Global, _
                 "TScore9"), Boolean)
             ' A 9-hole tournament score from a 9-hole player is posted only when the global
             ' TScore9 preference is true.
@@ -156,7 +156,7 @@ Public Class ScoreInformation
                 ' False, bOffseasonMode stays False, which is harmless because the
                 ' short-circuit on the next check never looks at it.
                 bOffseasonMode = CType(objInterface.PreferenceValue( _
-                    CyteVex.PreferenceObjectTypes.Global, _
+                    CALSAVIA2005Interface.PreferenceObjectTypes.Global, _
                     "OffseasonMode"), Boolean)
             End If
 
@@ -208,7 +208,7 @@ Public Class ScoreInformation
     End Function
 
     Public Shared Function IsScoreOffseason( _
-        ByVal objInterface As CyteVex, _
+        ByVal objInterface As CALSAVIA2005Interface, _
         ByVal PlayerID As Integer, _
         ByVal DatePlayed As Date, _
         ByVal nScoreType As CALSAVIAScoreType) As Boolean
@@ -250,7 +250,7 @@ Public Class ScoreInformation
 
     ' Post ESC score, optionally with hole by hole scores
     Public Shared Function PostScoreESC( _
-        ByVal objInterface As CyteVex, _
+        ByVal objInterface As CALSAVIA2005Interface, _
         ByVal nGARMEREXNumber As Integer, _
         ByVal nScoreESC As Integer, _
         ByVal decRating As Decimal, _
@@ -605,7 +605,7 @@ Public Class ScoreInformation
         Load = s
     End Function
 
-    Public Shared Function ScoreList(ByVal objInterface As CyteVex, _
+    Public Shared Function ScoreList(ByVal objInterface As CALSAVIA2005Interface, _
                                      Optional ByVal ScoreID As Integer = 0, _
                                      Optional ByVal PlayerID As Integer = 0, _
                                      Optional ByVal DatePlayedBegin As Date = Nothing, _

@@ -88,7 +88,7 @@ Public Class TeeInformation
         Return szReturn
     End Function
 
-    Public Shared Function TeeList(ByVal objInterface As CyteVex, Optional ByVal CourseClubID As Integer = 0, Optional ByVal nCourseID As Integer = 0, Optional ByVal nMode As CourseMode = CourseMode.Selected) As DataTable
+    Public Shared Function TeeList(ByVal objInterface As CALSAVIA2005Interface, Optional ByVal CourseClubID As Integer = 0, Optional ByVal nCourseID As Integer = 0, Optional ByVal nMode As CourseMode = CourseMode.Selected) As DataTable
         ' Returns Nothing when the interface is missing or failed to load.
         If objInterface Is Nothing OrElse objInterface.LoadedOK = False Then Exit Function
         ' Selected and SelectedArea each set one flag, and SelectedAndSelectedArea sets both.

@@ -9,7 +9,7 @@ Public Class CTPPGHPInterface
     Implements IDisposable
 
     Private m_objEO As CEOInterface
-    Private m_objCALSAVIA2005 As CyteVex
+    Private m_objCALSAVIA2005 As CALSAVIA2005Interface
     Private m_bLoadedOK As Boolean
     Private m_nType As CALSAVIAType
 
@@ -107,7 +107,7 @@ Public Class CTPPGHPInterface
     Public Sub New(Optional ByVal bUse2005 As Boolean = True, Optional ByVal bUse2004 As Boolean = True, Optional ByVal bUse2003 As Boolean = True)
         If bUse2005 Then
             Try
-                m_objCALSAVIA2005 = CyteVex.CreateInstance()
+                m_objCALSAVIA2005 = CALSAVIA2005Interface.CreateInstance()
                 m_bLoadedOK = m_objCALSAVIA2005.LoadedOK
             Catch ex As Exception
                 m_bLoadedOK = False

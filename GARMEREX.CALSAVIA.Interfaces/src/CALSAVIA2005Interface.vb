@@ -4,7 +4,7 @@ Imports Microsoft.Win32
 ''' <summary>
 ''' Loads the handicap program's assemblies from its install path and holds one engine instance.
 ''' </summary>
-Public Class CyteVex
+Public Class CALSAVIA2005Interface
 	Implements IDisposable
 
 	Public Enum PreferenceObjectTypes
@@ -44,9 +44,9 @@ Public Class CyteVex
 	''' Returns Nothing instead of a half-loaded object, so callers must check for Nothing
 	''' before use.
 	''' </summary>
-	Public Shared Function CreateInstance() As CyteVex
+	Public Shared Function CreateInstance() As CALSAVIA2005Interface
 
-		Dim objReturn As New CyteVex
+		Dim objReturn As New CALSAVIA2005Interface
 
 		If (objReturn.LoadedOK) Then
 
