@@ -119,7 +119,7 @@ Public Class SelectionItems
         m_objGrid = objGrid
         m_bDestination = bDest
         m_objParent = Parent
-        'Restore these by default.  It's the only way to meet C&T #27
+        'Restore these by default.
         With m_objGrid
             .ExtendLastCol = True
             .AutoSearch = AutoSearchEnum.FromTop
