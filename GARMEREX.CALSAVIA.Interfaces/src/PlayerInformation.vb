@@ -7,12 +7,12 @@ Public Class PlayerInformation
     ''' DateTime(0) is zero ticks, the same value as DateTime.MinValue.
     ''' </summary>
     Friend Sub New()
-        m_decIndexCurrent = 999
-        m_decTDCurrent = 9999
-        m_decIndexTrend = 999
-        m_decTDTrend = 9999
-        m_decIndexNext = 999
-        m_decTDNext = 9999
+        m_decIndexCurrent = CALSAVIA2005Interface.HandicapIndexNull
+        m_decTDCurrent = CALSAVIA2005Interface.TotalDifferentialNull
+        m_decIndexTrend = CALSAVIA2005Interface.HandicapIndexNull
+        m_decTDTrend = CALSAVIA2005Interface.TotalDifferentialNull
+        m_decIndexNext = CALSAVIA2005Interface.HandicapIndexNull
+        m_decTDNext = CALSAVIA2005Interface.TotalDifferentialNull
         m_nGender = CALSAVIAGender.Male
         m_dtBirthdate = New DateTime(0)
         m_nHoles = 18
@@ -435,20 +435,20 @@ Public Class PlayerInformation
         If CheckFieldExists(dr, FieldIndexCurrentRaw) Then
             m_decIndexCurrent = Convert.ToDecimal(dr(FieldIndexCurrentRaw))
         Else
-            m_decIndexCurrent = 999
+            m_decIndexCurrent = CALSAVIA2005Interface.HandicapIndexNull
         End If
 
         If CheckFieldExists(dr, FieldIndexNextRaw) Then
             m_decIndexNext = Convert.ToDecimal(dr(FieldIndexNextRaw))
         Else
-            m_decIndexNext = 999
+            m_decIndexNext = CALSAVIA2005Interface.HandicapIndexNull
         End If
 
 
         If CheckFieldExists(dr, FieldIndexTrendRaw) Then
             m_decIndexTrend = Convert.ToDecimal(dr(FieldIndexTrendRaw))
         Else
-            m_decIndexTrend = 999
+            m_decIndexTrend = CALSAVIA2005Interface.HandicapIndexNull
         End If
 
 
@@ -474,19 +474,19 @@ Public Class PlayerInformation
         If CheckFieldExists(dr, FieldTotalDiffCurrent) Then
             m_decTDCurrent = Convert.ToDecimal(dr(FieldTotalDiffCurrent))
         Else
-            m_decTDCurrent = 9999
+            m_decTDCurrent = CALSAVIA2005Interface.TotalDifferentialNull
         End If
 
         If CheckFieldExists(dr, FieldTotalDiffNext) Then
             m_decTDNext = Convert.ToDecimal(dr(FieldTotalDiffNext))
         Else
-            m_decTDNext = 9999
+            m_decTDNext = CALSAVIA2005Interface.TotalDifferentialNull
         End If
 
         If CheckFieldExists(dr, FieldTotalDiffTrend) Then
             m_decTDTrend = Convert.ToDecimal(dr(FieldTotalDiffTrend))
         Else
-            m_decTDTrend = 9999
+            m_decTDTrend = CALSAVIA2005Interface.TotalDifferentialNull
         End If
 
 
@@ -595,7 +595,7 @@ Public Class PlayerInformation
             ' A null index is shown as if it were 999, but the raw column still gets the null
             ' copied from drFind.
             If drFind.IsNull(szFieldIndex) Then
-                _l_decIndex = 999
+                _l_decIndex = CALSAVIA2005Interface.HandicapIndexNull
             Else
                 _l_decIndex = Convert.ToDecimal(drFind(szFieldIndex))
             End If
@@ -623,7 +623,7 @@ Public Class PlayerInformation
             drNew(szIndexSuffix) = DBNull.Value
             drNew(szIndexRaw) = DBNull.Value
             drNew(szTD) = DBNull.Value
-            drNew(szIndex) = GetHandicapIndexDisplay(objInterface, 999, 0, nHoles, szGender, bTrend, False)
+            drNew(szIndex) = GetHandicapIndexDisplay(objInterface, CALSAVIA2005Interface.HandicapIndexNull, 0, nHoles, szGender, bTrend, False)
         End If
     End Sub
     Private Shared Sub SetIndexValues(ByVal objInterface As CALSAVIA2005Interface, ByRef drNew As DataRow, ByVal szGender As String, ByVal nHoles As Integer, ByVal nID As Integer, ByVal szIndex As String, ByVal szIndexRaw As String, ByVal szTD As String, ByVal szIndexSuffix As String, ByVal dtIndex As DataTable)

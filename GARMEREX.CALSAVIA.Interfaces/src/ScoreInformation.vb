@@ -180,7 +180,7 @@ Public Class ScoreInformation
                 HelperFunctions.GetEnumValue(objInterface.AssemblyGeneric, "GARMEREX.CALSAVIA.Infrastructure", "CALSAVIASide", nSide.ToString), _
                 IsScoreOffseason(objInterface, nPlayerID, dtPlayed, nScoreType), _
                 HelperFunctions.GetEnumValue(objInterface.AssemblyGeneric, "GARMEREX.CALSAVIA.Infrastructure", "CALSAVIAHoles", String.Format("Holes{0}", nPlayerHoles)), _
-                CDec(999)) Is Nothing)
+                CALSAVIA2005Interface.HandicapIndexNull) Is Nothing)
             Else
                 Return False
             End If
@@ -201,7 +201,7 @@ Public Class ScoreInformation
             nTeeID, _
             HelperFunctions.GetEnumValue(objInterface.AssemblyGeneric, "GARMEREX.CALSAVIA.Infrastructure", "CALSAVIASide", nSide.ToString), _
             HelperFunctions.GetEnumValue(objInterface.AssemblyGeneric, "GARMEREX.CALSAVIA.Infrastructure", "CALSAVIAHoles", String.Format("Holes{0}", nPlayerHoles)), _
-            CDec(999)) Is Nothing)
+            CALSAVIA2005Interface.HandicapIndexNull) Is Nothing)
         Else
             Return False
         End If
@@ -492,14 +492,14 @@ Public Class ScoreInformation
                 m_decDiff = CType(dr.Item(FieldDiff), Decimal)
             Else
                 ' This value is used when the Diff column is absent.
-                m_decDiff = CDec(9999)
+                m_decDiff = CALSAVIA2005Interface.TotalDifferentialNull
             End If
 
             If modGeneralFunctions.CheckFieldExists(dr, FieldIndexAtTime) Then
                 m_decIndexAtTime = CType(dr.Item(FieldIndexAtTime), Decimal)
             Else
                 ' This value is used when the IndexAtTime column is absent.
-                m_decIndexAtTime = CDec(999)
+                m_decIndexAtTime = CALSAVIA2005Interface.HandicapIndexNull
             End If
 
             If modGeneralFunctions.CheckFieldExists(dr, FieldInternet) Then

@@ -287,14 +287,14 @@ Public Class CGHINInquiryItem
          ' Empty, NH and WD all use the sentinels 999 and 9999 that the HandicapIndex and
          ' Differential getters also return for non-OK golfers.
          If szTemp Is Nothing OrElse szTemp.Length = 0 Then
-            m_decIndex = 999
-            m_decDiff = 9999
+            m_decIndex = gc_decNoIndex
+            m_decDiff = gc_decNoDiff
          ElseIf String.Compare(szTemp, "NH", True) = 0 Then
-            m_decIndex = 999
-            m_decDiff = 9999
+            m_decIndex = gc_decNoIndex
+            m_decDiff = gc_decNoDiff
          ElseIf String.Compare(szTemp, "WD", True) = 0 Then
-            m_decIndex = 999
-            m_decDiff = 9999
+            m_decIndex = gc_decNoIndex
+            m_decDiff = gc_decNoDiff
             m_szHISuffix = "WD"
          Else
             ' A leading plus becomes a minus, so "+2.1" is stored as -2.1.
@@ -324,7 +324,7 @@ Public Class CGHINInquiryItem
 
             ' The column holds tenths, so 153 becomes 15.3. A missing column gives 0.
             m_decDiff = GetTrimmedDataValueDecimal(drRow, "HCPDiff")
-            If m_decDiff < 9999 Then
+            If m_decDiff < gc_decNoDiff Then
                m_decDiff = m_decDiff / 10
             End If
 
@@ -387,8 +387,8 @@ Public Class CGHINInquiryItem
          ' A date starting with NOT overrides any parsed index with the sentinels and leaves
          ' RevisionDate at DateTime.MinValue.
          If Not szTemp Is Nothing AndAlso szTemp.StartsWith("NOT") Then
-            m_decDiff = 9999
-            m_decIndex = 999
+            m_decDiff = gc_decNoDiff
+            m_decIndex = gc_decNoIndex
             m_szHISuffix = Nothing
          ElseIf szTemp Is Nothing Then
             m_dtRevision = Date.Today
@@ -468,7 +468,7 @@ Public Class CGHINInquiryItem
          If m_nStatus = GolferStatus.OK Then
             Return m_decIndex
          End If
-         Return 999
+         Return gc_decNoIndex
       End Get
    End Property
    Public ReadOnly Property Differential() As Decimal
@@ -476,7 +476,7 @@ Public Class CGHINInquiryItem
          If m_nStatus = GolferStatus.OK Then
             Return m_decDiff
          End If
-         Return 9999
+         Return gc_decNoDiff
       End Get
    End Property
    Public ReadOnly Property HandicapIndexSuffix() As String

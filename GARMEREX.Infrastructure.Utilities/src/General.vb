@@ -323,8 +323,8 @@ Public Class General
 	End Function
 	
 	Public Shared Function HandicapIndex18To9(ByVal dec18 As Decimal) As Decimal
-		If dec18 = 999 Then
-			Return 999
+		If dec18 = mc_decNoIndex Then
+			Return mc_decNoIndex
 		Else
 			' Example: 12.5 halves to 6.25 and rounds half up to 6.3. Doubling that back gives
 			' 12.6, not 12.5.
@@ -333,24 +333,24 @@ Public Class General
 	End Function
 	
 	Public Shared Function TotalDifferential18To9(ByVal dec18 As Decimal) As Decimal
-		If dec18 = 9999 Then
-			Return 9999
+		If dec18 = mc_decNoDiff Then
+			Return mc_decNoDiff
 		Else
 			Return RoundUpValue(dec18 / 2, 1)
 		End If
 	End Function
 	
 	Public Shared Function HandicapIndex9to18(ByVal dec9 As Decimal) As Decimal
-		If dec9 = 999 Then
-			Return 999
+		If dec9 = mc_decNoIndex Then
+			Return mc_decNoIndex
 		Else
 			Return dec9 * 2
 		End If
 	End Function
 	
 	Public Shared Function TotalDifferential9to18(ByVal dec9 As Decimal) As Decimal
-		If dec9 = 9999 Then
-			Return 9999
+		If dec9 = mc_decNoDiff Then
+			Return mc_decNoDiff
 		Else
 			Return dec9 * 2
 		End If
