@@ -246,12 +246,12 @@ Friend Class HelperFunctions
 
 		ReDim objParam(5)
 
-		objParam(0) = CType(decIndex, Decimal)
+		objParam(0) = decIndex
 		objParam(1) = GetEnumValue(objInterface.AssemblyGeneric, CALSAVIA2005NamespaceInfrastructure_Root, "CALSAVIAHandicapType", nIndexType)
 		objParam(2) = GetEnumValue(objInterface.AssemblyGeneric, CALSAVIA2005NamespaceInfrastructure_Root, "CALSAVIAHoles", nHoles)
 		objParam(3) = GetEnumValue(objInterface.AssemblyGeneric, CALSAVIA2005NamespaceInfrastructure_Root, "CALSAVIAGender", nGender)
-		objParam(4) = CType(bTrend, Boolean)
-		objParam(5) = CType(bFormatOnly, Boolean)
+		objParam(4) = bTrend
+		objParam(5) = bFormatOnly
 
 		Return System.Convert.ToString(CallObjectMethod(Nothing, objConstantsType, "HandicapIndexDisplay", objParam))
 

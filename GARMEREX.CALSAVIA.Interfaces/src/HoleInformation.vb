@@ -131,9 +131,7 @@ Public Class HoleInformation
 			objParam(1) = 0	'	Optional
 			objParam(2) = 0	'	Optional
 
-			Dim dt As DataTable = HelperFunctions.GetDataTableThruListing(objInterface, HelperFunctions.CALSAVIA2005Namespace_Hole, objParam)
-
-			Return dt
+			Return HelperFunctions.GetDataTableThruListing(objInterface, HelperFunctions.CALSAVIA2005Namespace_Hole, objParam)
 		End If
 
 	End Function

@@ -158,7 +158,7 @@ Public Class CACRDBInterface
                                 ' gives Substring(12), which is "North". A full name only one
                                 ' or two characters longer than the club name gives a
                                 ' CourseName of Nothing.
-                                .CourseName = CStr(.FullName.Substring(.ClubName.Length + 3))
+                                .CourseName = .FullName.Substring(.ClubName.Length + 3)
                             Else
                                 .CourseName = Nothing
                             End If

@@ -529,8 +529,7 @@ Public Class GARMEREXBalloonPopup
     ''' negative x such as -10 is masked to &amp;HFFF6, so it cannot spill into the y half.
     ''' </summary>
     Private Function MAKELONG(ByVal loWord As Int32, ByVal hiWord As Int32) As Int32
-        Dim result As Int32 = hiWord << 16 Or (loWord And &HFFFF)
-        Return result
+        Return hiWord << 16 Or (loWord And &HFFFF)
     End Function
 
 #Region " Show/Hide the Tooltip "

@@ -197,9 +197,7 @@ Partial Public Class GARMEREXFixedLengthSelector
         ' This reverses FixedLengthPositionFromChar and rounds to the nearest boundary. With a
         ' width of 6, x = 20 gives 19 / 6 = 3.17, so character 3. Math.Round rounds an exact half
         ' to the even number.
-        Dim nChar As Integer = Convert.ToInt32(Math.Round((sPos / Me.m_sCharWidth), 0))
-
-        Return nChar
+        Return Convert.ToInt32(Math.Round((sPos / Me.m_sCharWidth), 0))
     End Function
 
     Private Function FixedLengthPositionFromChar(ByVal nChar As Integer) As Single
@@ -490,7 +488,7 @@ Partial Public Class GARMEREXFixedLengthSelector
     End Sub
 
     Public Sub LoadText(ByVal Text As String)
-        LoadText(Text, String.Format("{0}{1}", Convert.ToChar(13), Convert.ToChar(10)))
+        LoadText(Text, String.Format("{0}{1}", ControlChars.Cr, ControlChars.Lf))
     End Sub
 
     Public Sub LoadText(ByVal Text As String, ByVal Delimiter As String)

@@ -175,7 +175,7 @@ Public MustInherit Class GARMEREXCollection
 
     Public Overridable Function IndexOf(ByVal Key As String) As Integer
         Try
-            Return CType(m_colKey.IndexOf(Key), Integer)
+            Return m_colKey.IndexOf(Key)
 
         Catch ex As Exception
             Return -1

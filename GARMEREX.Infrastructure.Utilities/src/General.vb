@@ -143,11 +143,11 @@ Public Class General
 		
 		If dblValue < 0 Then
 			'-- reverse for computation of negative numbers
-			Return CDbl(Math.Ceiling(dblValue * dblFactor) / dblFactor)
+			Return Math.Ceiling(dblValue * dblFactor) / dblFactor
 		Else
 			'-- compute the number-of-digits place
 			'-- (floor value-to-be-truncated[base, digits])/base
-			Return CDbl(Math.Floor(dblValue * dblFactor) / dblFactor)
+			Return Math.Floor(dblValue * dblFactor) / dblFactor
 		End If
 		
 	End Function
@@ -199,7 +199,7 @@ Public Class General
 		'-- build the mathematic base for the number of digits
 		dblMult = Math.Pow(10, nDigits)
 		
-		Return CDbl(Math.Floor(dblValue * dblMult + 0.5) / dblMult)
+		Return Math.Floor(dblValue * dblMult + 0.5) / dblMult
 	End Function
 	
 	Public Shared Function RoundUpValue(ByVal decValue As Decimal, ByVal nDigits As Integer) As Decimal
