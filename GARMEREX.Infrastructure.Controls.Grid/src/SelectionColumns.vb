@@ -505,9 +505,7 @@ Public Class SelectionColumns
                 If Me.m_nIndex < m_objCol.AvailableGrid.Cols.Fixed Then
                     Throw New InvalidOperationException
                 End If
-                Dim objColumn As SelectionColumn
-                objColumn = New SelectionColumn(Me.m_nIndex, m_objCol)
-                Return objColumn
+                Return New SelectionColumn(Me.m_nIndex, m_objCol)
             End Get
         End Property
 
@@ -646,9 +644,7 @@ Friend Module modGARMEREXSelection
     ''' </summary>
     Public Function GetColumn(ByVal grd As C1.Win.C1FlexGrid.C1FlexGrid, ByVal szKey As String) As C1.Win.C1FlexGrid.Column
         Try
-            Dim col As C1.Win.C1FlexGrid.Column
-            col = grd.Cols.Item(szKey)
-            Return col
+            Return grd.Cols.Item(szKey)
         Catch
         End Try
     End Function

@@ -97,7 +97,6 @@ Public Class GARMEREXInquiryListSort
 
 
     Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements System.Collections.IComparer.Compare
-        Dim iCompare As Integer
         Dim item1 As CGHINInquiryItem
         Dim item2 As CGHINInquiryItem
 
@@ -105,9 +104,7 @@ Public Class GARMEREXInquiryListSort
         item2 = CType(y, CGHINInquiryItem)
 
         ' Orders items by number, ascending only.
-        iCompare = item1.GARMEREXNumber.CompareTo(item2.GARMEREXNumber)
-
-        Return iCompare
+        Return item1.GARMEREXNumber.CompareTo(item2.GARMEREXNumber)
 
     End Function
 

@@ -674,7 +674,7 @@ Public Class GHININI
 
   Public Shared Function GetSectionNames(ByVal FileName As String) As String()
     Try
-      Dim sb(256) As Byte
+      Dim sb(MAX_ENTRY) As Byte
 
       Call GetPrivateProfileSectionNames(sb, MAX_ENTRY, FileName)
 
