@@ -46,22 +46,22 @@ Module modTPPFlightJunior
     ''' </summary>
     Public Function FlightGroupUniqueName(ByVal m_objFlightGroups As CFlightGroups) As String
 
-        Dim szAoDName As String
+        Dim szBaseName As String
         Dim szName As String
-        Dim nAoDCnt As Integer
+        Dim nSuffix As Integer
 
-        nAoDCnt = 2
+        nSuffix = 2
 
         szName = mc_szFlightGroupPlayerDefaultName
-        szAoDName = szName
+        szBaseName = szName
 
         ' Tries FlightsOfPlayers, then FlightsOfPlayers2, FlightsOfPlayers3 and so on until
         ' Find returns Nothing. Each suffix goes on the base name, not on the previous
         ' candidate.
         Do While Not m_objFlightGroups.Find(szName) Is Nothing
-            szName = szAoDName
-            szName = szName & nAoDCnt
-            nAoDCnt += 1
+            szName = szBaseName
+            szName = szName & nSuffix
+            nSuffix += 1
         Loop
 
         Return szName

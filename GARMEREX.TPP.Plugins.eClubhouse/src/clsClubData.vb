@@ -228,9 +228,9 @@ Public Class CClubDataViaWeb
     Dim connMethod As GARMEREXConnectionMethod
     Dim garmerexConnect As CCyraVia
     Dim garmerexWeb As CGHINWeb
-    Dim gcliClub As CClubNumber
+    Dim objClubNumber As CClubNumber
     Dim msData As MemoryStream
-    Dim ghData As CClubDataViaWeb
+    Dim objClubData As CClubDataViaWeb
     Dim dsData As DataSet
     Dim szISPName As String
 
@@ -240,7 +240,7 @@ Public Class CClubDataViaWeb
       MessageBox.Show("This function requires an existing LAN or dial-up networking connection.  AT&T Dialer is not supported for this feature.", objHost.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
     Else
       szISPName = TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetDUNConnection)
-      ghData = New CClubDataViaWeb()
+      objClubData = New CClubDataViaWeb()
       m_delIndicator = delProgress
 
       garmerexConnect = New CCyraVia(connMethod, szISPName)
@@ -252,25 +252,25 @@ Public Class CClubDataViaWeb
           garmerexWeb.URL = ServiceURL("ClubDataURL", mc_szURL)
 
           garmerexWeb.PostMethod = GARMEREXWebPostMethod.Post
-          gcliClub = objHost.TPPEngine.ClubNumber
+          objClubNumber = objHost.TPPEngine.ClubNumber
           ' Slot 1 is always sent. Slots 2 to 4 are added only when both their association and
           ' club numbers are positive, so the query may carry assno1, clubno1, assno3, clubno3
           ' with no slot 2.
-          garmerexWeb.QueryString.Add(String.Format(mc_szURLAssoc, 1), gcliClub.AssociationNumber1.ToString)
-          garmerexWeb.QueryString.Add(String.Format(mc_szURLClub, 1), gcliClub.ClubNumber1.ToString)
-          If gcliClub.AssociationNumber2 > 0 AndAlso gcliClub.ClubNumber2 > 0 Then
-            garmerexWeb.QueryString.Add(String.Format(mc_szURLAssoc, 2), gcliClub.AssociationNumber2.ToString)
-            garmerexWeb.QueryString.Add(String.Format(mc_szURLClub, 2), gcliClub.ClubNumber2.ToString)
+          garmerexWeb.QueryString.Add(String.Format(mc_szURLAssoc, 1), objClubNumber.AssociationNumber1.ToString)
+          garmerexWeb.QueryString.Add(String.Format(mc_szURLClub, 1), objClubNumber.ClubNumber1.ToString)
+          If objClubNumber.AssociationNumber2 > 0 AndAlso objClubNumber.ClubNumber2 > 0 Then
+            garmerexWeb.QueryString.Add(String.Format(mc_szURLAssoc, 2), objClubNumber.AssociationNumber2.ToString)
+            garmerexWeb.QueryString.Add(String.Format(mc_szURLClub, 2), objClubNumber.ClubNumber2.ToString)
           End If
-          If gcliClub.AssociationNumber3 > 0 AndAlso gcliClub.ClubNumber3 > 0 Then
-            garmerexWeb.QueryString.Add(String.Format(mc_szURLAssoc, 3), gcliClub.AssociationNumber3.ToString)
-            garmerexWeb.QueryString.Add(String.Format(mc_szURLClub, 3), gcliClub.ClubNumber3.ToString)
+          If objClubNumber.AssociationNumber3 > 0 AndAlso objClubNumber.ClubNumber3 > 0 Then
+            garmerexWeb.QueryString.Add(String.Format(mc_szURLAssoc, 3), objClubNumber.AssociationNumber3.ToString)
+            garmerexWeb.QueryString.Add(String.Format(mc_szURLClub, 3), objClubNumber.ClubNumber3.ToString)
           End If
-          If gcliClub.AssociationNumber4 > 0 AndAlso gcliClub.ClubNumber4 > 0 Then
-            garmerexWeb.QueryString.Add(String.Format(mc_szURLAssoc, 4), gcliClub.AssociationNumber4.ToString)
-            garmerexWeb.QueryString.Add(String.Format(mc_szURLClub, 4), gcliClub.ClubNumber4.ToString)
+          If objClubNumber.AssociationNumber4 > 0 AndAlso objClubNumber.ClubNumber4 > 0 Then
+            garmerexWeb.QueryString.Add(String.Format(mc_szURLAssoc, 4), objClubNumber.AssociationNumber4.ToString)
+            garmerexWeb.QueryString.Add(String.Format(mc_szURLClub, 4), objClubNumber.ClubNumber4.ToString)
           End If
-          gcliClub = Nothing
+          objClubNumber = Nothing
 
           garmerexWeb.QueryString.Add(mc_szURLPW, objHost.TPPEngine.ClubNumber.Password)
           AddHandler garmerexWeb.DownloadProgress, AddressOf DownloadProgressHandler
@@ -280,13 +280,13 @@ Public Class CClubDataViaWeb
             ' Rewinds the stream so that ReadXml reads from the start.
             msData.Position = 0
             dsData.ReadXml(msData, XmlReadMode.Auto)
-            ghData.m_dsData = dsData
-            If ghData.DataLoaded Then
-              If ghData.LoginSuccessful Then
+            objClubData.m_dsData = dsData
+            If objClubData.DataLoaded Then
+              If objClubData.LoginSuccessful Then
                 ' The cache is overwritten only after a successful login, so a failed download
                 ' keeps the previous file.
-                ghData.m_dsData.WriteXml(DataFile)
-                Return ghData
+                objClubData.m_dsData.WriteXml(DataFile)
+                Return objClubData
               Else
                 MessageBox.Show("The data retrieval failed because the Club Number and/or Password were not recognized by the GARMEREX Enterprise Server.", objHost.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
               End If
@@ -313,19 +313,19 @@ Public Class CClubDataViaWeb
   ' Loads from local storage
   Public Shared Function Load(objHost As ITPPHost) As CClubDataViaWeb
 
-    Dim ghData As CClubDataViaWeb
+    Dim objClubData As CClubDataViaWeb
     Dim dsData As DataSet
 
     ' Returns Nothing when there is no file or the tables are missing. ReadXml errors propagate.
     ' LoginSuccessful is not checked, because LoadFromWeb writes the file only after a successful
     ' login.
     If DataExists() Then
-      ghData = New CClubDataViaWeb()
+      objClubData = New CClubDataViaWeb()
       dsData = New DataSet()
       dsData.ReadXml(DataFile, XmlReadMode.Auto)
-      ghData.m_dsData = dsData
-      If ghData.DataLoaded Then
-        Return ghData
+      objClubData.m_dsData = dsData
+      If objClubData.DataLoaded Then
+        Return objClubData
       Else
         MessageBox.Show("The data was not in the correct format.  Please try again later.", objHost.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
       End If
