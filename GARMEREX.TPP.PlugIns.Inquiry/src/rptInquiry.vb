@@ -129,13 +129,13 @@ Public Class rptInquiry
 
             ' Field names are the enum member names, for example "GARMEREXNumber". They must match
             ' the DataField names in the rpx layout.
-            .Add(CType(InquiryAcceptGridColumns.GARMEREXNumber, InquiryAcceptGridColumns).ToString)
-            .Add(CType(InquiryAcceptGridColumns.Name, InquiryAcceptGridColumns).ToString)
-            .Add(CType(InquiryAcceptGridColumns.InquiryName, InquiryAcceptGridColumns).ToString)
-            .Add(CType(InquiryAcceptGridColumns.OldHandicapIndex, InquiryAcceptGridColumns).ToString)
-            .Add(CType(InquiryAcceptGridColumns.HandicapIndex, InquiryAcceptGridColumns).ToString)
-            .Add(CType(InquiryAcceptGridColumns.Club, InquiryAcceptGridColumns).ToString)
-            .Add(CType(InquiryAcceptGridColumns.RevisionDate, InquiryAcceptGridColumns).ToString)
+            .Add(InquiryAcceptGridColumns.GARMEREXNumber.ToString)
+            .Add(InquiryAcceptGridColumns.Name.ToString)
+            .Add(InquiryAcceptGridColumns.InquiryName.ToString)
+            .Add(InquiryAcceptGridColumns.OldHandicapIndex.ToString)
+            .Add(InquiryAcceptGridColumns.HandicapIndex.ToString)
+            .Add(InquiryAcceptGridColumns.Club.ToString)
+            .Add(InquiryAcceptGridColumns.RevisionDate.ToString)
             ' Extra field that carries the same tournament name on every row.
             .Add(mc_szFieldTournament)
         End With
@@ -165,14 +165,14 @@ Public Class rptInquiry
 
         ' Grid columns are read by fixed index, not by the enum. Columns 3, 4, 7 and 9 are not
         ' printed, and these indexes must follow any change to the grid's column layout.
-        Me.Fields(CType(InquiryAcceptGridColumns.GARMEREXNumber, InquiryAcceptGridColumns).ToString).Value = row(0)
-        Me.Fields(CType(InquiryAcceptGridColumns.Name, InquiryAcceptGridColumns).ToString).Value = row(1)
-        Me.Fields(CType(InquiryAcceptGridColumns.InquiryName, InquiryAcceptGridColumns).ToString).Value = row(2)
+        Me.Fields(InquiryAcceptGridColumns.GARMEREXNumber.ToString).Value = row(0)
+        Me.Fields(InquiryAcceptGridColumns.Name.ToString).Value = row(1)
+        Me.Fields(InquiryAcceptGridColumns.InquiryName.ToString).Value = row(2)
         ' The old index comes from column 6 and the new one from column 8.
-        Me.Fields(CType(InquiryAcceptGridColumns.OldHandicapIndex, InquiryAcceptGridColumns).ToString).Value = row(6)
-        Me.Fields(CType(InquiryAcceptGridColumns.HandicapIndex, InquiryAcceptGridColumns).ToString).Value = row(8)
-        Me.Fields(CType(InquiryAcceptGridColumns.Club, InquiryAcceptGridColumns).ToString).Value = row(5)
-        Me.Fields(CType(InquiryAcceptGridColumns.RevisionDate, InquiryAcceptGridColumns).ToString).Value = row(10)
+        Me.Fields(InquiryAcceptGridColumns.OldHandicapIndex.ToString).Value = row(6)
+        Me.Fields(InquiryAcceptGridColumns.HandicapIndex.ToString).Value = row(8)
+        Me.Fields(InquiryAcceptGridColumns.Club.ToString).Value = row(5)
+        Me.Fields(InquiryAcceptGridColumns.RevisionDate.ToString).Value = row(10)
 
         ' increment the position
         m_nPos = (m_nPos + 1)
