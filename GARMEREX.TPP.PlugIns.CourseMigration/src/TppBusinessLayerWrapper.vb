@@ -306,11 +306,11 @@ Friend Class TppBusinessLayerWrapper
 
     Private Sub ImportTeeStructure(ByVal TeeStructure As CALSAVIAInterface.CALSAVIATeeInformation, ByVal ExistingTee As TppBL.CCourseTee)
         ExistingTee.Name = CType(OLEDB.NullToValue(TeeStructure.TeeName, ""), String)
-        ExistingTee.Rating(TppInfra.TPPSide.Side18) = CType(TeeStructure.Rating18, Decimal)
+        ExistingTee.Rating(TppInfra.TPPSide.Side18) = TeeStructure.Rating18
         ExistingTee.Slope(TppInfra.TPPSide.Side18) = CType(TeeStructure.Slope18, Int16)
-        ExistingTee.Rating(TppInfra.TPPSide.Front) = CType(TeeStructure.RatingFront9, Decimal)
+        ExistingTee.Rating(TppInfra.TPPSide.Front) = TeeStructure.RatingFront9
         ExistingTee.Slope(TppInfra.TPPSide.Front) = CType(TeeStructure.SlopeFront9, Int16)
-        ExistingTee.Rating(TppInfra.TPPSide.Back) = CType(TeeStructure.RatingBack9, Decimal)
+        ExistingTee.Rating(TppInfra.TPPSide.Back) = TeeStructure.RatingBack9
         ExistingTee.Slope(TppInfra.TPPSide.Back) = CType(TeeStructure.SlopeBack9, Int16)
         ExistingTee.Gender = CType([Enum].Parse(GetType(TppInfra.TPPGender), TeeStructure.Gender.ToString), TppInfra.TPPGender)
         ExistingTee.Update(False)
