@@ -61,7 +61,7 @@ Public Class frmCourseStatistics
         m_objReport = objReport
 
         'flight group
-        If CType(GetRGConstant(objReport.Parent.ReportGroupID), TPPReportEngineRGConstants) = TPPReportEngineRGConstants.CourseStatisticsFlighted Then
+        If GetRGConstant(objReport.Parent.ReportGroupID) = TPPReportEngineRGConstants.CourseStatisticsFlighted Then
             m_objFlightGroups = m_objTPP.Tournament.FlightGroups
 
             If m_objFlightGroups Is Nothing OrElse m_objFlightGroups.Count = 0 Then
