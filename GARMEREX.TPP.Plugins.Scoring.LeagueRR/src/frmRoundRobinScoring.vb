@@ -494,7 +494,7 @@ Public Class frmRoundRobinScoring
                     ' Percentage of rows done. For example, 4 matches give Rows.Count = 5, so row
                     ' 2 reports 2*100/4 = 50 and the last row 100. With no data rows the loop does
                     ' not run, so there is no division by zero.
-                    m_objTPP.Host.SetProgressBar("Saving...", Convert.ToInt32(CDbl(nRow * 100 / (.Rows.Count - 1))))
+                    m_objTPP.Host.SetProgressBar("Saving...", Convert.ToInt32(nRow * 100 / (.Rows.Count - 1)))
                 Next nRow
             End With
 
@@ -744,7 +744,7 @@ Public Class frmRoundRobinScoring
         'change in match group round - if not OK go back to previous group round by 
         'setting the item in the combo box
 
-        If Convert.ToInt32(cboRound.SelectedIndex) >= 0 AndAlso GetMatchGroupRound.MatchGroupRoundID <> m_nMatchGroupRoundIDLast Then
+        If cboRound.SelectedIndex >= 0 AndAlso GetMatchGroupRound.MatchGroupRoundID <> m_nMatchGroupRoundIDLast Then
             If PromptChanges() Then
                 LoadMatches()
                 m_nMatchGroupRoundIDLast = Convert.ToInt32(cboRound.Value)
