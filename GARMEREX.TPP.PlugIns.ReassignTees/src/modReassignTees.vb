@@ -25,8 +25,7 @@ Module modReassignTees
 
   Public Function FormatTimeString(ByVal dtTime As Date) As String
     ' For example, 2:05 PM becomes "2:05 pm". The hour is not zero-padded.
-    Dim szTime As String = dtTime.ToString("h:mm tt").ToLower
-    Return szTime
+    Return dtTime.ToString("h:mm tt").ToLower
   End Function
 
   Public Function RoundDescription(ByVal objTR As CTournamentRound) As String
