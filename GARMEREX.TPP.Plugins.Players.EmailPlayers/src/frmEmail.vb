@@ -371,7 +371,6 @@ Partial Public Class frmEmail
 
 		Dim szMailTo As String = GetMailToString()
 		Dim nLength As Integer = 0
-		Dim bRetVal As Boolean
 
 		If Not StringEmpty(szMailTo) Then
 			' The length is the character count of the text as built, with the subject
@@ -383,9 +382,7 @@ Partial Public Class frmEmail
 		''# Outlook (and theoritically all email systems) for the mailto buffer is 2048)
 		''# OLE limit of 1024 is too small.  We'll subtract 21 characters from the 2048 limit
 		''# just to be sure we don't fail on any system....
-		bRetVal = (nLength <= 2027)
-
-		Return bRetVal
+		Return (nLength <= 2027)
 	End Function
 
 
