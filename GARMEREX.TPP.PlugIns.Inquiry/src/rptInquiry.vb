@@ -163,16 +163,15 @@ Public Class rptInquiry
 
         row = m_grdData.Rows(m_nPos)
 
-        ' Grid columns are read by fixed index, not by the enum. Columns 3, 4, 7 and 9 are not
-        ' printed, and these indexes must follow any change to the grid's column layout.
-        Me.Fields(InquiryAcceptGridColumns.GARMEREXNumber.ToString).Value = row(0)
-        Me.Fields(InquiryAcceptGridColumns.Name.ToString).Value = row(1)
-        Me.Fields(InquiryAcceptGridColumns.InquiryName.ToString).Value = row(2)
-        ' The old index comes from column 6 and the new one from column 8.
-        Me.Fields(InquiryAcceptGridColumns.OldHandicapIndex.ToString).Value = row(6)
-        Me.Fields(InquiryAcceptGridColumns.HandicapIndex.ToString).Value = row(8)
-        Me.Fields(InquiryAcceptGridColumns.Club.ToString).Value = row(5)
-        Me.Fields(InquiryAcceptGridColumns.RevisionDate.ToString).Value = row(10)
+        ' Each field reads the grid column of the same name. The Gender, ClubNumber, sort and
+        ' ListIndex columns are not printed.
+        Me.Fields(InquiryAcceptGridColumns.GARMEREXNumber.ToString).Value = row(InquiryAcceptGridColumns.GARMEREXNumber)
+        Me.Fields(InquiryAcceptGridColumns.Name.ToString).Value = row(InquiryAcceptGridColumns.Name)
+        Me.Fields(InquiryAcceptGridColumns.InquiryName.ToString).Value = row(InquiryAcceptGridColumns.InquiryName)
+        Me.Fields(InquiryAcceptGridColumns.OldHandicapIndex.ToString).Value = row(InquiryAcceptGridColumns.OldHandicapIndex)
+        Me.Fields(InquiryAcceptGridColumns.HandicapIndex.ToString).Value = row(InquiryAcceptGridColumns.HandicapIndex)
+        Me.Fields(InquiryAcceptGridColumns.Club.ToString).Value = row(InquiryAcceptGridColumns.Club)
+        Me.Fields(InquiryAcceptGridColumns.RevisionDate.ToString).Value = row(InquiryAcceptGridColumns.RevisionDate)
 
         ' increment the position
         m_nPos = (m_nPos + 1)
