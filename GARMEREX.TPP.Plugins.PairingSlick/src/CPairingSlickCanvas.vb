@@ -459,8 +459,8 @@ Public Class CPairingSlickCanvas
                                     ByVal bMarkAmateur As Boolean)
         'set up the variables to deal with the page
         Dim nPage As Integer = 0
-        ' Starting at 4 forces a page on the first player.
-        Dim nNumCols As Integer = 4
+        ' Starting at mc_nAlphaCols forces a page on the first player.
+        Dim nNumCols As Integer = mc_nAlphaCols
 
         Dim nV As Integer
         Dim nH As Integer
@@ -476,7 +476,7 @@ Public Class CPairingSlickCanvas
             szName = modTPPPairingSlick.PairingSlickName(objPlayer.Player, nName, False)
             nNumberPrint = modTPPPairingSlick.PairingSlickNumber(objPlayer, nNumber)
             'Create a page
-            If nNumCols = 4 Then
+            If nNumCols = mc_nAlphaCols Then
                 ' Pages made by the pairing pass are reused in order. A header page is added
                 ' only when the listing outruns them.
                 If rpt.Document.Pages.Count <= nPage Then
@@ -488,21 +488,21 @@ Public Class CPairingSlickCanvas
 
 
                 'DRAW FIXED LINES
-                objPage.DrawLine(TwipsToInches(720), TwipsToInches(11000), TwipsToInches(4620), TwipsToInches(11000))
+                objPage.DrawLine(TwipsToInches(720), TwipsToInches(mc_nAlphaStart), TwipsToInches(4620), TwipsToInches(mc_nAlphaStart))
                 ' The rules at y = 11000 leave a 3000-twip gap from 4620 to 7620 for the
                 ' centred title. The rule at 14760 closes the listing area. 11520 is 8.5 in
                 ' less the 0.5 in right margin.
-                objPage.DrawLine(TwipsToInches(7620), TwipsToInches(11000), TwipsToInches(mc_nPageWidth312), TwipsToInches(11000))
+                objPage.DrawLine(TwipsToInches(7620), TwipsToInches(mc_nAlphaStart), TwipsToInches(mc_nPageWidth312), TwipsToInches(mc_nAlphaStart))
                 objPage.DrawLine(TwipsToInches(720), TwipsToInches(mc_nAlphaEnd), TwipsToInches(mc_nPageWidth312), TwipsToInches(mc_nAlphaEnd))
 
-                SetFont(objPage, 6, False, False, False)
+                SetFont(objPage, mc_nFontSizeAlpha, False, False, False)
                 PrintText(objPage, "ALPHABETICAL DIRECTORY OF PLAYERS", 4620, 10940, 3000, 0, DataDynamics.ActiveReports.TextAlignment.Center)
 
                 'INITIAL SEARCH
                 nNumCols = 0
                 nH = 720
                 nV = 11150
-                SetFont(objPage, 6, False, False, False)
+                SetFont(objPage, mc_nFontSizeAlpha, False, False, False)
             End If
 
             ' szLastLetter starts as Nothing, and String.Compare ranks any string above
@@ -511,15 +511,15 @@ Public Class CPairingSlickCanvas
             ' so every name needs at least one character.
             If (String.Compare(szName.Substring(0, 1), szLastLetter, True) <> 0) Then
                 szLastLetter = szName.Substring(0, 1)
-                SetFont(objPage, 6, False, False, True)
-                nIncr = PrintText(objPage, szLastLetter, nH + 450, nV, mc_nAlphaWidthCol2, 225, DataDynamics.ActiveReports.TextAlignment.Left)
+                SetFont(objPage, mc_nFontSizeAlpha, False, False, True)
+                nIncr = PrintText(objPage, szLastLetter, nH + mc_nAlphaOffsetCol2, nV, mc_nAlphaWidthCol2, 225, DataDynamics.ActiveReports.TextAlignment.Left)
                 nV += nIncr
-                SetFont(objPage, 6, False, False, False)
+                SetFont(objPage, mc_nFontSizeAlpha, False, False, False)
             End If
             'print number
-            PrintText(objPage, nNumberPrint.ToString, nH, nV, 450, 225, DataDynamics.ActiveReports.TextAlignment.Left)
+            PrintText(objPage, nNumberPrint.ToString, nH, nV, mc_nAlphaWidthCol1, 225, DataDynamics.ActiveReports.TextAlignment.Left)
             'print name
-            nIncr = PrintText(objPage, szName, nH + 450, nV, mc_nAlphaWidthCol2, 225, DataDynamics.ActiveReports.TextAlignment.Left)
+            nIncr = PrintText(objPage, szName, nH + mc_nAlphaOffsetCol2, nV, mc_nAlphaWidthCol2, 225, DataDynamics.ActiveReports.TextAlignment.Left)
             nV += nIncr
 
             'check for end of page
@@ -547,7 +547,7 @@ Public Class CPairingSlickCanvas
         Dim tTime As DateTime = New DateTime
         ' Starting at mc_nPairingCols makes the first group open a page rather than a second
         ' column.
-        Dim nNumCols As Integer = 2
+        Dim nNumCols As Integer = mc_nPairingCols
         Dim nNewTop As Integer
         Dim nNewLeft As Integer
         Dim bNewPair As Boolean
@@ -1133,24 +1133,24 @@ Public Class CPairingSlickCanvas
         ' Here nV carries the x position and nH the y position, the reverse of
         ' SlickReportAlpha.
         nV = 360
-        nH = 900
+        nH = mc_nAlphaStart312
         For Each objPlayer In objResults
             szName = modTPPPairingSlick.PairingSlickName(objPlayer.Player, nName, False)
             nNumberPrint = modTPPPairingSlick.PairingSlickNumber(objPlayer, nNumber)
             'print letter
             If (String.Compare(szName.Substring(0, 1), szLastLetter, True) <> 0) Then
                 szLastLetter = szName.Substring(0, 1)
-                SetFont(objPage, 6, True, False, True)
-                nIncr = PrintText(objPage, szLastLetter, nV + 360, nH, mc_nAlpha312WidthCol2, _
+                SetFont(objPage, mc_nFontSize312Alpha, True, False, True)
+                nIncr = PrintText(objPage, szLastLetter, nV + mc_nAlpha312OffsetCol2, nH, mc_nAlpha312WidthCol2, _
                     mc_nPairing312Height, DataDynamics.ActiveReports.TextAlignment.Left)
                 nH += nIncr
-                SetFont(objPage, 6, False, False, False)
+                SetFont(objPage, mc_nFontSize312Alpha, False, False, False)
             End If
             'print number
-            PrintText(objPage, nNumberPrint.ToString, nV, nH, 360, _
+            PrintText(objPage, nNumberPrint.ToString, nV, nH, mc_nAlpha312WidthCol1, _
                     mc_nPairing312Height, DataDynamics.ActiveReports.TextAlignment.Left)
             'print name
-            nIncr = PrintText(objPage, szName, nV + 360, nH, mc_nAlpha312WidthCol2, _
+            nIncr = PrintText(objPage, szName, nV + mc_nAlpha312OffsetCol2, nH, mc_nAlpha312WidthCol2, _
                 mc_nPairing312Height, DataDynamics.ActiveReports.TextAlignment.Left)
             nH += nIncr
 
@@ -1163,10 +1163,10 @@ Public Class CPairingSlickCanvas
                 If nNumCols >= mc_nAlpha312Cols Then
                     nNumCols = 0
                     objPage = AddPage312(rpt)
-                    SetFont(objPage, 6, False, False, False)
+                    SetFont(objPage, mc_nFontSize312Alpha, False, False, False)
                 End If
                 nV = System.Convert.ToInt32(360 + (nNumCols * 1920.0))
-                nH = 900
+                nH = mc_nAlphaStart312
             End If
         Next
     End Sub
