@@ -214,7 +214,7 @@ Friend Class frmResolve
             .Rows.Count = 1
             .Cols.Fixed = 1
             ' Must stay equal to the number of GARMEREXGridColumns members.
-            .Cols.Count = 3
+            .Cols.Count = mc_nCols
 
             'Setup AllowEditing, etc
             .AllowDragging = AllowDraggingEnum.None
