@@ -62,9 +62,9 @@ Public Class frmSelectMasterPlayer
    Public ReadOnly Property Player() As CPlayer
       Get
          If grdPlayer.Row >= grdPlayer.Rows.Fixed Then
-            ' Column 0 holds the PlayerID even after sorting, because whole rows move together.
+            ' The PlayerID column matches its row even after sorting, because whole rows move together.
             ' When no data row is selected the property returns Nothing.
-            Return m_objMasterPlayers.Find(Integer.Parse(grdPlayer(grdPlayer.Row, 0).ToString), _
+            Return m_objMasterPlayers.Find(Integer.Parse(grdPlayer(grdPlayer.Row, GARMEREXGridColumns.PlayerID).ToString), _
                TPPPlayerFindMethod.ID)
          End If
       End Get
@@ -123,11 +123,9 @@ Public Class frmSelectMasterPlayer
       Dim nGender As TPPGender
 
       With grdPlayer
-         ' Columns 4 and 5 are read by number and must stay equal to GARMEREXGridColumns.Member
-         ' and GARMEREXGridColumns.Gender, or the filter reads the wrong cells.
-         blnMember = Convert.ToBoolean(.Item(nRow, 4))
+         blnMember = Convert.ToBoolean(.Item(nRow, GARMEREXGridColumns.Member))
          ' Gender is stored as the enum name text, so it is parsed back here rather than cast.
-         nGender = CType([Enum].Parse(GetType(TPPGender), .Item(nRow, 5).ToString), TPPGender)
+         nGender = CType([Enum].Parse(GetType(TPPGender), .Item(nRow, GARMEREXGridColumns.Gender).ToString), TPPGender)
 
          FilterExistingRow = PlayerFilterIsOK(blnMember, nGender, nFilter)
       End With
@@ -196,7 +194,7 @@ Public Class frmSelectMasterPlayer
 
          style = Nothing
 
-         col = .Cols(0)
+         col = .Cols(GARMEREXGridColumns.PlayerID)
          col.Visible = False
          col.DataType = GetType(System.Int32)
          col = Nothing
