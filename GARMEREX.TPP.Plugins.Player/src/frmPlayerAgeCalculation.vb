@@ -238,11 +238,11 @@ Public Class frmPlayerAgeCalculation
         For Each objItem As SelectionItem In gsPlayers.Selected
             Dim objPlayer As CTournamentPlayer
             Dim dtmBirthday As Date
-            Dim nTPPID As Integer = Convert.ToInt32(objItem(0))
+            Dim nTPPID As Integer = Convert.ToInt32(objItem(GARMEREXGridColumns.ID))
 
             objPlayer = m_objTPlayers.Find(nTPPID, TPPTournamentPlayerFind.ID)
             ' The birth date comes from the grid cell loaded in PopulateGrid.
-            dtmBirthday = Convert.ToDateTime(objItem(2))
+            dtmBirthday = Convert.ToDateTime(objItem(GARMEREXGridColumns.BirthDate))
 
             objPlayer.Age = GARMEREX.Infrastructure.Utilities.General.CalculateAge(dtmBirthday, dtmCalculation)
             objPlayer.Update()
