@@ -318,7 +318,7 @@ Public Class frmVerification
 
             For nRow = 0 To nCount - 1
 
-                nData = System.Convert.ToInt32(gsVerified.Available.Item(nRow, 0))
+                nData = System.Convert.ToInt32(gsVerified.Available.Item(nRow, GARMEREXGridColumns.ID))
 
                 ' Hashtable returns Nothing for a missing key rather than throwing, which the next
                 ' check relies on.
@@ -344,7 +344,7 @@ Public Class frmVerification
 
             For nRow = 0 To nCount - 1
 
-                nData = System.Convert.ToInt32(gsVerified.Selected.Item(nRow, 0))
+                nData = System.Convert.ToInt32(gsVerified.Selected.Item(nRow, GARMEREXGridColumns.ID))
 
                 objTPR = m_objHashTPR(nData)
 
