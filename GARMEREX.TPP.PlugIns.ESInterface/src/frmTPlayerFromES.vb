@@ -147,7 +147,7 @@ Public Class frmTPlayerFromES
 
             ' Stretches the Name column to use the remaining width. This is repeated on every
             ' resize.
-            GARMEREX.Infrastructure.FlexGrid.Functions.SizeOneColumn(grdAdded, 0)
+            GARMEREX.Infrastructure.FlexGrid.Functions.SizeOneColumn(grdAdded, GARMEREXGridColumns.Name)
             .Redraw = True
         End With
     End Sub
@@ -412,7 +412,7 @@ Public Class frmTPlayerFromES
     End Sub
 
     Private Sub grdAdded_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles grdAdded.Resize
-        GARMEREX.Infrastructure.FlexGrid.Functions.SizeOneColumn(grdAdded, 0)
+        GARMEREX.Infrastructure.FlexGrid.Functions.SizeOneColumn(grdAdded, GARMEREXGridColumns.Name)
     End Sub
 
     Private Sub frmTPlayerFromES_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
@@ -424,7 +424,7 @@ Public Class frmTPlayerFromES
     Private Sub cmdDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDelete.Click
         ' Row 0 is the fixed header, so nothing is deleted unless a data row is selected.
         If grdAdded.Row >= grdAdded.Rows.Fixed Then
-            If MessageBox.Show(String.Format("Would you like to delete {0} from the list to be added?", grdAdded.Item(grdAdded.Row, 0)), m_objTPP.Host().ApplicationName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
+            If MessageBox.Show(String.Format("Would you like to delete {0} from the list to be added?", grdAdded.Item(grdAdded.Row, GARMEREXGridColumns.Name)), m_objTPP.Host().ApplicationName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
                 Dim nGARMEREX As Integer = CInt(grdAdded.Item(grdAdded.Row, GARMEREXGridColumns.GARMEREXNumber))
                 ' Walks backwards so RemoveAt does not shift entries not yet visited. Every entry
                 ' with this number is removed. Rows for existing players have no entry, so only
