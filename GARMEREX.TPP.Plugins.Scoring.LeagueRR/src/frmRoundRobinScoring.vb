@@ -677,7 +677,7 @@ Public Class frmRoundRobinScoring
     Private Sub grdScoring_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles grdScoring.Resize
         'overrides base method and sets size to a default value - specific to grid object
 
-        SizeOneColumn(grdScoring, 3)
+        SizeOneColumn(grdScoring, GARMEREXGridColumns.Winner)
 
     End Sub
 
