@@ -178,7 +178,7 @@ Friend Class frmReassignTeesPrompt
         .Rows.Count = nRow
       End If
       ' Sorts by the visible name column.
-      .Sort(C1.Win.C1FlexGrid.SortFlags.Ascending, 0)
+      .Sort(C1.Win.C1FlexGrid.SortFlags.Ascending, GARMEREXGridColumns.DisplayColumn)
       .Redraw() = True
     End With
     ' In match play the user can only acknowledge the list, not decline it.
