@@ -154,7 +154,7 @@ Public Class ReportLeftoversTests
     For Each szKind As String In New String() {"Gross", "Net"}
       Dim objGroup As CReportGroup = m_objEngine.ReportGroups().Find(15)
       Dim objReport As New CReport(objGroup)
-      Dim objDetail As CSection = objReport.Sections().Find(MelviLorSection.Detail)
+      Dim objDetail As CSection = objReport.Sections().Find(ReportSectionType.Detail)
       For Each szField As String In New String() {szKind & " Position", "Last Name"}
         objDetail.Fields().Add(New CFieldDatabase(objDetail, objGroup.AvailableFields().Find(szField, False)))
       Next

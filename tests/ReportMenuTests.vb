@@ -63,7 +63,7 @@ Public Class ReportMenuTests
     For Each objGroup As CReportGroup In m_objEngine.ReportGroups()
       If objGroup.FromClause Is Nothing Then Continue For
       Dim objReport As New CReport(objGroup)
-      Dim objDetail As CSection = objReport.Sections().Find(MelviLorSection.Detail)
+      Dim objDetail As CSection = objReport.Sections().Find(ReportSectionType.Detail)
       For Each objField As CAvailableField In objGroup.AvailableFields()
         If objField.Database Then objDetail.Fields().Add(New CFieldDatabase(objDetail, objField))
       Next

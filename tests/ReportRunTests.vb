@@ -61,7 +61,7 @@ Public Class ReportRunTests
   Private Shared Function PageText(ByVal objPage As DataDynamics.ActiveReports.Document.Page, ByVal szFile As String) As String
     Dim objDocument As New DataDynamics.ActiveReports.Document.Document()
     objDocument.Pages.Add(objPage)
-    CType(GlobalField("g_objTPPRE").GetValue(Nothing), CTPPReportEngine).ReportEngine.ExportReportToFile(objDocument, szFile, MelviLorExportFormats.Text)
+    CType(GlobalField("g_objTPPRE").GetValue(Nothing), CTPPReportEngine).ReportEngine.ExportReportToFile(objDocument, szFile, ReportExportFormats.Text)
     Return File.ReadAllText(szFile)
   End Function
 
@@ -97,7 +97,7 @@ Public Class ReportRunTests
     StringAssert.DoesNotContain("Oak Hills", szPages(1))
     StringAssert.Contains("River Bend - Gold", szPages(2))
 
-    CType(GlobalField("g_objTPPRE").GetValue(Nothing), CTPPReportEngine).ReportEngine.ExportReportToFile(rpt.Document, szPdf, MelviLorExportFormats.PDF)
+    CType(GlobalField("g_objTPPRE").GetValue(Nothing), CTPPReportEngine).ReportEngine.ExportReportToFile(rpt.Document, szPdf, ReportExportFormats.PDF)
     Dim szPdfText As String = System.Text.Encoding.ASCII.GetString(File.ReadAllBytes(szPdf))
     Assert.IsTrue(szPdfText.StartsWith("%PDF-"))
     Assert.AreEqual(3, Regex.Matches(szPdfText, "/Type /Page\b").Count)

@@ -104,18 +104,18 @@ Public Class ReportsTests
     objReport.Sections.Add(objHeaderInner, New CSectionGroupFooter(objReport), 1)
     objHeaderOuter.AvailableField = Players().AvailableFields.Find("LastName", False)
     objHeaderInner.AvailableField = Players().AvailableFields.Find("FirstName", False)
-    objReport.Sections.Find(MelviLorSection.GroupFooter, 0).Height = 0.25F
-    objReport.Sections.Find(MelviLorSection.GroupFooter, 1).Height = 0.75F
+    objReport.Sections.Find(ReportSectionType.GroupFooter, 0).Height = 0.25F
+    objReport.Sections.Find(ReportSectionType.GroupFooter, 1).Height = 0.75F
     Players().Reports.Add(objReport)
 
     StartEngine()
     With Players().Reports.Find("By name").Sections
-      Assert.AreEqual(New Integer() {2, 3, 4, 5, 6}, New Integer() {.IndexOf(MelviLorSection.GroupHeader, 0), .IndexOf(MelviLorSection.GroupHeader, 1), _
-        .IndexOf(MelviLorSection.Detail), .IndexOf(MelviLorSection.GroupFooter, 1), .IndexOf(MelviLorSection.GroupFooter, 0)})
-      Assert.AreEqual("LastName", CType(.Find(MelviLorSection.GroupHeader, 0), CSectionGroupHeader).AvailableField.Name)
-      Assert.AreEqual("FirstName", CType(.Find(MelviLorSection.GroupHeader, 1), CSectionGroupHeader).AvailableField.Name)
-      Assert.AreEqual(0.25F, .Find(MelviLorSection.GroupFooter, 0).Height)
-      Assert.AreEqual(0.75F, .Find(MelviLorSection.GroupFooter, 1).Height)
+      Assert.AreEqual(New Integer() {2, 3, 4, 5, 6}, New Integer() {.IndexOf(ReportSectionType.GroupHeader, 0), .IndexOf(ReportSectionType.GroupHeader, 1), _
+        .IndexOf(ReportSectionType.Detail), .IndexOf(ReportSectionType.GroupFooter, 1), .IndexOf(ReportSectionType.GroupFooter, 0)})
+      Assert.AreEqual("LastName", CType(.Find(ReportSectionType.GroupHeader, 0), CSectionGroupHeader).AvailableField.Name)
+      Assert.AreEqual("FirstName", CType(.Find(ReportSectionType.GroupHeader, 1), CSectionGroupHeader).AvailableField.Name)
+      Assert.AreEqual(0.25F, .Find(ReportSectionType.GroupFooter, 0).Height)
+      Assert.AreEqual(0.75F, .Find(ReportSectionType.GroupFooter, 1).Height)
     End With
   End Sub
 
@@ -127,8 +127,8 @@ Public Class ReportsTests
     StartEngine()
     objReport = New CReport(Players())
     With objReport.Sections
-      Assert.IsNull(.Find(MelviLorSection.GroupHeader, 0))
-      Assert.AreEqual(-1, .IndexOf(MelviLorSection.GroupFooter, 0))
+      Assert.IsNull(.Find(ReportSectionType.GroupHeader, 0))
+      Assert.AreEqual(-1, .IndexOf(ReportSectionType.GroupFooter, 0))
       .Remove(0)
       Assert.AreEqual(5, .Count)
     End With
@@ -142,18 +142,18 @@ Public Class ReportsTests
     Dim objField As CFieldDatabase
 
     Execute(m_szTemplate, "INSERT INTO AvailableFields (GroupID, Name, [Column], [Database], DataTable, DataType, [Format], CustomFormat) VALUES (?, ?, ?, ?, ?, ?, ?, ?)", _
-      1, "TeeTime", "TeeTime", True, "Players", CInt(MelviLorDataTypes.Time), CInt(MelviLorFormats.Custom), "hh:mm")
+      1, "TeeTime", "TeeTime", True, "Players", CInt(ReportDataTypes.Time), CInt(ReportFormats.Custom), "hh:mm")
     StartEngine()
     objReport = New CReport(Players())
     objReport.Name = "Tee times"
-    objDetail = objReport.Sections.Find(MelviLorSection.Detail)
+    objDetail = objReport.Sections.Find(ReportSectionType.Detail)
     objField = New CFieldDatabase(objDetail, Players().AvailableFields.Find("TeeTime", False))
     objField.FormatCustom = "HH:mm"
     objDetail.Fields.Add(objField)
     Players().Reports.Add(objReport)
 
     StartEngine()
-    objField = CType(Players().Reports.Find("Tee times").Sections.Find(MelviLorSection.Detail).Fields(0), CFieldDatabase)
+    objField = CType(Players().Reports.Find("Tee times").Sections.Find(ReportSectionType.Detail).Fields(0), CFieldDatabase)
     Assert.AreEqual("HH:mm", objField.FormatCustom)
   End Sub
 
@@ -181,7 +181,7 @@ Public Class ReportsTests
 
     StartEngine()
     objReport = New CReport(Players())
-    objField = New CFieldFreeText(objReport.Sections.Find(MelviLorSection.Detail), "")
+    objField = New CFieldFreeText(objReport.Sections.Find(ReportSectionType.Detail), "")
     objField.FreeText = New String("x"c, 300)
 
     Assert.AreEqual(255, objField.FreeText.Length)
@@ -205,7 +205,7 @@ Public Class ReportsTests
     Dim objItem As CFieldConcatItem
 
     StartEngine()
-    objDetail = New CReport(Players()).Sections.Find(MelviLorSection.Detail)
+    objDetail = New CReport(Players()).Sections.Find(ReportSectionType.Detail)
     objConcat = New CFieldConcat(objDetail)
     objItem = New CFieldConcatItem(objConcat)
     objItem.AvailableField = Players().AvailableFields.Find("LastName", False)
@@ -235,7 +235,7 @@ Public Class ReportsTests
     StartEngine()
     objReport = New CReport(Players())
     objReport.Name = "Names"
-    objDetail = objReport.Sections.Find(MelviLorSection.Detail)
+    objDetail = objReport.Sections.Find(ReportSectionType.Detail)
     objDetail.Fields.Add(New CFieldDatabase(objDetail, Players().AvailableFields.Find("LastName", False)))
     frm = New frmReportDesigner(objReport)
     frm.Show()
@@ -252,7 +252,7 @@ Public Class ReportsTests
     frm.Close()
 
     Assert.AreEqual(0, nResized)
-    Assert.AreEqual(1, Players().Reports.Find("Names").Sections.Find(MelviLorSection.Detail).Fields.Count)
+    Assert.AreEqual(1, Players().Reports.Find("Names").Sections.Find(ReportSectionType.Detail).Fields.Count)
   End Sub
 
   ''' <summary>Export and import as Reports > Export and Import run them (CImportExport is the forms' Friend class).</summary>
@@ -267,7 +267,7 @@ Public Class ReportsTests
     StartEngine()
     objReport = New CReport(Players())
     objReport.Name = "Names"
-    objDetail = objReport.Sections.Find(MelviLorSection.Detail)
+    objDetail = objReport.Sections.Find(ReportSectionType.Detail)
     objDetail.Fields.Add(New CFieldDatabase(objDetail, Players().AvailableFields.Find("LastName", False)))
     Players().Reports.Add(objReport)
     alIDs.Add(CInt(OLEDB.ExecuteScalar("SELECT ReportID FROM Report WHERE Name = 'Names'", Connect(m_szReports), 0)))
@@ -277,7 +277,7 @@ Public Class ReportsTests
     Assert.IsNull(Players().Reports.Find("Names"))
     Assert.IsTrue(objZip.ImportFromFile(szZip, m_objEngine.ReportDatabaseConnectionString, m_objEngine.ReportGroups, alIDs, False, Nothing))
 
-    objDetail = Players().Reports.Find("Names").Sections.Find(MelviLorSection.Detail)
+    objDetail = Players().Reports.Find("Names").Sections.Find(ReportSectionType.Detail)
     Assert.AreEqual("LastName", CType(objDetail.Fields(0), CFieldDatabase).AvailableField.Name)
   End Sub
 

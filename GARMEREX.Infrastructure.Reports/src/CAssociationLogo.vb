@@ -1,5 +1,5 @@
 ''' <summary>
-''' Holds one image per MelviLorAssociationLogo value, indexed 0 (Combined) to 4 (Association4).
+''' Holds one image per ReportAssociationLogo value, indexed 0 (Combined) to 4 (Association4).
 ''' Images stored here are disposed along with this object.
 ''' </summary>
 Public Class CAssociationLogo
@@ -24,11 +24,11 @@ Public Class CAssociationLogo
     ''' Disposes every stored image, Combined included, and drops the engine reference.
     ''' </summary>
     Friend Sub Dispose()
-        Dim intLogo As MelviLorAssociationLogo
+        Dim intLogo As ReportAssociationLogo
 
         m_objEngine = Nothing
 
-        For intLogo = MelviLorAssociationLogo.Combined To MelviLorAssociationLogo.Association4
+        For intLogo = ReportAssociationLogo.Combined To ReportAssociationLogo.Association4
             If m_objLogo(intLogo) IsNot Nothing Then Call m_objLogo(intLogo).Dispose()
             m_objLogo(intLogo) = Nothing
         Next
@@ -42,16 +42,16 @@ Public Class CAssociationLogo
     ''' An enum argument can hold any integer, so a position outside 0 to 4 is ignored on set and
     ''' reads as Nothing.
     ''' </summary>
-    Default Public Property Logo(ByVal Position As MelviLorAssociationLogo) As Drawing.Image
+    Default Public Property Logo(ByVal Position As ReportAssociationLogo) As Drawing.Image
         Get
-            If Position >= 0 And Position <= MelviLorAssociationLogo.Association4 Then Return m_objLogo(Position)
+            If Position >= 0 And Position <= ReportAssociationLogo.Association4 Then Return m_objLogo(Position)
         End Get
         Set(value As Drawing.Image)
-            If Position >= 0 And Position <= MelviLorAssociationLogo.Association4 Then m_objLogo(Position) = value
+            If Position >= 0 And Position <= ReportAssociationLogo.Association4 Then m_objLogo(Position) = value
         End Set
     End Property
 
-    Public Function ReportLogo(ByVal Position As MelviLorAssociationLogo, Optional ByVal Transparent As Boolean = False) As Drawing.Image
+    Public Function ReportLogo(ByVal Position As ReportAssociationLogo, Optional ByVal Transparent As Boolean = False) As Drawing.Image
         Dim objReturn As Drawing.Image
 
         If Position >= 0 And Position <= 4 Then
@@ -65,12 +65,12 @@ Public Class CAssociationLogo
     Public ReadOnly Property Count() As Integer
         Get
             Dim intCount As Integer
-            Dim intLogo As MelviLorAssociationLogo
+            Dim intLogo As ReportAssociationLogo
 
             intCount = 0
 
             ' Combined is left out, so this counts only the separate association logos, 0 to 4.
-            For intLogo = MelviLorAssociationLogo.Association1 To MelviLorAssociationLogo.Association4
+            For intLogo = ReportAssociationLogo.Association1 To ReportAssociationLogo.Association4
                 If m_objLogo(intLogo) IsNot Nothing Then intCount += 1
             Next
 

@@ -68,7 +68,7 @@ Public Class CAvailableFields
             End If
 
         Catch objException As Exception
-            Throw New MelviLorException(objException)
+            Throw New ReportEngineException(objException)
         End Try
 
     End Function
@@ -93,9 +93,9 @@ Public Class CAvailableFields
             Dim szFunction As String
             Dim szFunctionSort As String
             Dim szFormatCustom As String
-            Dim objFieldFormat As MelviLorFormats
+            Dim objFieldFormat As ReportFormats
             Dim nDecimalPlaces As Integer
-            Dim nDataType As MelviLorDataTypes
+            Dim nDataType As ReportDataTypes
             Dim bOld As Boolean
 
             Dim szPreviewValue As String
@@ -114,13 +114,13 @@ Public Class CAvailableFields
 
             If dr.Table.Columns.Contains("DataType") Then
                 ' A null DataType is read as 0.
-                nDataType = CType(Convert.ToInt32(ADO.OLEDB.NullToValue(dr.Item("DataType"), 0)), MelviLorDataTypes)
+                nDataType = CType(Convert.ToInt32(ADO.OLEDB.NullToValue(dr.Item("DataType"), 0)), ReportDataTypes)
             End If
 
             If (dr.Table().Columns.Contains("Format")) Then
-                ' A null Format becomes MelviLorFormats.General. A missing Format column leaves
+                ' A null Format becomes ReportFormats.General. A missing Format column leaves
                 ' the type default instead.
-                objFieldFormat = CType(ADO.OLEDB.NullToValue(dr.Item("Format"), MelviLorFormats.General), MelviLorFormats)
+                objFieldFormat = CType(ADO.OLEDB.NullToValue(dr.Item("Format"), ReportFormats.General), ReportFormats)
             End If
 
             If (dr.Table.Columns.Contains("DecimalPlaces")) Then
@@ -161,7 +161,7 @@ Public Class CAvailableFields
             Return objAField
 
         Catch objException As Exception
-            Throw New MelviLorException(objException)
+            Throw New ReportEngineException(objException)
         End Try
 
     End Function
@@ -361,8 +361,8 @@ Public Class CAvailableField
     Private m_bDatabase As Boolean
     Private m_bPivotValue As Boolean
     Private m_bPivotValueNumeric As Boolean
-    Private m_nDataType As MelviLorDataTypes
-    Private m_nFormat As MelviLorFormats
+    Private m_nDataType As ReportDataTypes
+    Private m_nFormat As ReportFormats
     Private m_nDecimalPlaces As Integer
     Private m_szFormatCustom As String
     Private m_bOld As Boolean
@@ -379,13 +379,13 @@ Public Class CAvailableField
     End Property
 
 
-    Public ReadOnly Property Format() As MelviLorFormats
+    Public ReadOnly Property Format() As ReportFormats
         Get
             Return m_nFormat
         End Get
     End Property
 
-    Public ReadOnly Property DataType() As MelviLorDataTypes
+    Public ReadOnly Property DataType() As ReportDataTypes
         Get
             Return m_nDataType
         End Get
@@ -496,8 +496,8 @@ Public Class CAvailableField
     Friend Sub LoadValues(ByVal nID As Integer, ByVal szName As String, ByVal szColumn As String, ByVal szSort As String, _
     ByVal bDatabase As Boolean, ByVal szDataTable As String, ByVal bPivotValue As Boolean, ByVal bPivotValueNumeric As Boolean, _
     ByVal szPivotColumnName As String, ByVal szFunction As String, _
-    ByVal szFunctionSort As String, ByVal nDataType As MelviLorDataTypes, _
-    ByVal nFormat As MelviLorFormats, ByVal nDecimalPlaces As Integer, ByVal szCustom As String, ByVal szPreviewValue As String, ByVal bOld As Boolean)
+    ByVal szFunctionSort As String, ByVal nDataType As ReportDataTypes, _
+    ByVal nFormat As ReportFormats, ByVal nDecimalPlaces As Integer, ByVal szCustom As String, ByVal szPreviewValue As String, ByVal bOld As Boolean)
 
         m_nID = nID
 

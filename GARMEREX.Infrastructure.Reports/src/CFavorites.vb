@@ -96,7 +96,7 @@ Public Class CFavorites
                 Return Nothing
             End If
         Catch objException As Exception
-            Throw New MelviLorException(objException)
+            Throw New ReportEngineException(objException)
         End Try
     End Function
 
@@ -234,7 +234,7 @@ Public Class CFavorites
             MyBase.Add(obj, obj.ID)
             Return obj
         Catch objException As Exception
-            Throw New MelviLorException(objException)
+            Throw New ReportEngineException(objException)
         End Try
     End Function
 
@@ -625,7 +625,7 @@ Public MustInherit Class CFavoriteItem
                 End If
             End If
         Catch objException As Exception
-            Throw New MelviLorException(objException)
+            Throw New ReportEngineException(objException)
         End Try
     End Sub
 

@@ -19,7 +19,7 @@ Imports DataDynamics.ActiveReports
   Private m_nID As Integer
   Private m_objLocation As PointF
   Private m_bVisible As Boolean
-  Private m_nFieldType As MelviLorFieldTypes
+  Private m_nFieldType As ReportFieldTypes
   Private m_nZOrder As Integer
 #End Region
 
@@ -34,7 +34,7 @@ Imports DataDynamics.ActiveReports
   Protected Sub New(ByVal info As System.Runtime.Serialization.SerializationInfo, ByVal context As System.Runtime.Serialization.StreamingContext)
     m_objLocation = CType(info.GetValue("Location", GetType(PointF)), PointF)
     m_bVisible = info.GetBoolean("Visible")
-    m_nFieldType = CType(info.GetValue("FieldType", GetType(MelviLorFieldTypes)), MelviLorFieldTypes)
+    m_nFieldType = CType(info.GetValue("FieldType", GetType(ReportFieldTypes)), ReportFieldTypes)
     m_nZOrder = info.GetInt32("ZOrder")
   End Sub
 #End Region
@@ -186,13 +186,13 @@ Imports DataDynamics.ActiveReports
     End Set
   End Property
 
-  Friend Sub SetFieldType(ByVal nType As MelviLorFieldTypes)
+  Friend Sub SetFieldType(ByVal nType As ReportFieldTypes)
     m_nFieldType = nType
   End Sub
 
   <TypeConverter(GetType(GARMEREXEnumConverter)), _
     CategoryAttribute("(Type)")> _
-  Public ReadOnly Property FieldType() As MelviLorFieldTypes
+  Public ReadOnly Property FieldType() As ReportFieldTypes
     Get
       Return m_nFieldType
     End Get
@@ -252,8 +252,8 @@ Imports DataDynamics.ActiveReports
 
     Catch ex As Exception
       ' Every failure, including one from UpdateChildren, reaches the caller as a
-      ' MelviLorException.
-      Throw New MelviLorException(ex)
+      ' ReportEngineException.
+      Throw New ReportEngineException(ex)
 
     End Try
   End Sub
@@ -357,13 +357,13 @@ Imports DataDynamics.ActiveReports
       .Parameters("nZOrder").Value = m_nZOrder
       .Parameters("szPivotColumnValue").Value = ""
       .Parameters("nBorderTopColor").Value = GARMEREX.Infrastructure.Utilities.Drawing.FromColor(System.Drawing.Color.Black)
-      .Parameters("nBorderTopStyle").Value = MelviLorBorderStyle.None
+      .Parameters("nBorderTopStyle").Value = ReportBorderStyle.None
       .Parameters("nBorderBottomColor").Value = GARMEREX.Infrastructure.Utilities.Drawing.FromColor(System.Drawing.Color.Black)
-      .Parameters("nBorderBottomStyle").Value = MelviLorBorderStyle.None
+      .Parameters("nBorderBottomStyle").Value = ReportBorderStyle.None
       .Parameters("nBorderLeftColor").Value = GARMEREX.Infrastructure.Utilities.Drawing.FromColor(System.Drawing.Color.Black)
-      .Parameters("nBorderLeftStyle").Value = MelviLorBorderStyle.None
+      .Parameters("nBorderLeftStyle").Value = ReportBorderStyle.None
       .Parameters("nBorderRightColor").Value = GARMEREX.Infrastructure.Utilities.Drawing.FromColor(System.Drawing.Color.Black)
-      .Parameters("nBorderRightStyle").Value = MelviLorBorderStyle.None
+      .Parameters("nBorderRightStyle").Value = ReportBorderStyle.None
       If m_objParent.Parent.Parent.Parent.DataTypeFieldExists Then
         .Parameters("nFormat").Value = -1
         .Parameters("nDecimalPlaces").Value = -1
@@ -380,13 +380,13 @@ Imports DataDynamics.ActiveReports
 
   ' Reads from the Data Reader, and should initialize data upon creation of a new instance.
   Protected Friend Overridable Sub LoadData(ByVal dr As DataRow)
-    Dim nType As MelviLorFieldTypes
+    Dim nType As ReportFieldTypes
     Dim dtCols As DataColumnCollection
     Dim ex As Exception
     Try
       ' FieldType is read without a Contains check, so the row must have that column. Every
       ' other column is optional.
-      nType = CType(dr("FieldType"), MelviLorFieldTypes)
+      nType = CType(dr("FieldType"), ReportFieldTypes)
       dtCols = dr.Table.Columns
 
       If dtCols.Contains("SectionFieldID") Then
@@ -407,8 +407,8 @@ Imports DataDynamics.ActiveReports
       End If
       dtCols = Nothing
     Catch ex
-      ' Any failure in reading the row reaches the caller as a MelviLorException.
-      Throw New MelviLorException(ex)
+      ' Any failure in reading the row reaches the caller as a ReportEngineException.
+      Throw New ReportEngineException(ex)
     End Try
   End Sub
 #End Region
@@ -430,9 +430,9 @@ Imports DataDynamics.ActiveReports
 
 
     Select Case m_nFieldType
-      Case MelviLorFieldTypes.Database, MelviLorFieldTypes.FreeText, MelviLorFieldTypes.Specialty
+      Case ReportFieldTypes.Database, ReportFieldTypes.FreeText, ReportFieldTypes.Specialty
       objARField = New DataDynamics.ActiveReports.TextBox
-      Case MelviLorFieldTypes.Concatenation
+      Case ReportFieldTypes.Concatenation
       ' A Concatenation field must be a CFieldConcat. Its RTF flag picks a rich text box over a
       ' plain one.
       optc = CType(Me, CFieldConcat).RTF
@@ -441,11 +441,11 @@ Imports DataDynamics.ActiveReports
       Else
         objARField = New DataDynamics.ActiveReports.TextBox
       End If
-      Case MelviLorFieldTypes.Logo
+      Case ReportFieldTypes.Logo
       objARField = New DataDynamics.ActiveReports.Picture
-      Case MelviLorFieldTypes.Line
+      Case ReportFieldTypes.Line
       objARField = New DataDynamics.ActiveReports.Line
-      Case MelviLorFieldTypes.Shape
+      Case ReportFieldTypes.Shape
       objARField = New DataDynamics.ActiveReports.Shape
     End Select
 
@@ -665,18 +665,18 @@ Imports DataDynamics.ActiveReports
           Case "System.Drawing.Color"
             objValue = GARMEREX.Infrastructure.Utilities.Drawing.ToColor(System.Convert.ToInt32(szRemainder))
           Case _
-        "GARMEREX.Infrastructure.Reports.MelviLorTextAlignment",
-        "GARMEREX.Infrastructure.Reports.MelviLorVerticalAlignment",
-        "GARMEREX.Infrastructure.Reports.MelviLorBorderStyle",
-        "GARMEREX.Infrastructure.Reports.MelviLorLogoField",
-        "GARMEREX.Infrastructure.Reports.MelviLorFieldSubTypes",
-        "GARMEREX.Infrastructure.Reports.MelviLorLineStyle",
-        "GARMEREX.Infrastructure.Reports.MelviLorLogoAlign",
-        "GARMEREX.Infrastructure.Reports.MelviLorLogoSize",
-        "GARMEREX.Infrastructure.Reports.MelviLorShapeStyle",
-        "GARMEREX.Infrastructure.Reports.MelviLorBorderStyle",
-        "GARMEREX.Infrastructure.Reports.MelviLorFieldTypes",
-        "GARMEREX.Infrastructure.Reports.MelviLorFormats"
+        "GARMEREX.Infrastructure.Reports.ReportTextAlignment",
+        "GARMEREX.Infrastructure.Reports.ReportVerticalAlignment",
+        "GARMEREX.Infrastructure.Reports.ReportBorderStyle",
+        "GARMEREX.Infrastructure.Reports.ReportLogoField",
+        "GARMEREX.Infrastructure.Reports.ReportFieldSubTypes",
+        "GARMEREX.Infrastructure.Reports.ReportLineStyle",
+        "GARMEREX.Infrastructure.Reports.ReportLogoAlign",
+        "GARMEREX.Infrastructure.Reports.ReportLogoSize",
+        "GARMEREX.Infrastructure.Reports.ReportShapeStyle",
+        "GARMEREX.Infrastructure.Reports.ReportBorderStyle",
+        "GARMEREX.Infrastructure.Reports.ReportFieldTypes",
+        "GARMEREX.Infrastructure.Reports.ReportFormats"
 
             ' Enum.Parse is case-sensitive, so values must match the member names that ToString
             ' wrote.
@@ -684,7 +684,7 @@ Imports DataDynamics.ActiveReports
 
           ' These types are written by ToString but not read back. For example, position comes
           ' back through LeftValue and TopValue, not Location.
-          Case "System.Drawing.SizeF", "System.Drawing.PointF", "System.Drawing.Font", "GARMEREX.Infrastructure.Reports.MelviLorDataTypes"
+          Case "System.Drawing.SizeF", "System.Drawing.PointF", "System.Drawing.Font", "GARMEREX.Infrastructure.Reports.ReportDataTypes"
             bSkipSimple = True
 
         End Select
@@ -706,7 +706,7 @@ Imports DataDynamics.ActiveReports
     ' not.
     info.AddValue("Location", m_objLocation, GetType(PointF))
     info.AddValue("Visible", m_bVisible)
-    info.AddValue("FieldType", m_nFieldType, GetType(MelviLorFieldTypes))
+    info.AddValue("FieldType", m_nFieldType, GetType(ReportFieldTypes))
     info.AddValue("ZOrder", m_nZOrder)
   End Sub
 #End Region

@@ -80,7 +80,7 @@ Public Class CFieldConcat
         Get
 
             ' True as soon as at least one item is a database item.
-            Return (m_objItems.CountFieldType(MelviLorConcatFieldType.Database) > 0)
+            Return (m_objItems.CountFieldType(ReportConcatFieldType.Database) > 0)
 
         End Get
 
@@ -125,7 +125,7 @@ Public Class CFieldConcat
 
     Public Sub New(ByVal Section As CSection)
 
-        Me.New(Section, modMelviLor.CreateFont())
+        Me.New(Section, modReports.CreateFont())
 
 
     End Sub
@@ -137,7 +137,7 @@ Public Class CFieldConcat
         ' The font is set before the field type so the parameters built from it see this font.
         Me.Font = Font 'need to do this so that SQL Parms are created based on this font
 
-        SetFieldType(MelviLorFieldTypes.Concatenation)
+        SetFieldType(ReportFieldTypes.Concatenation)
 
     End Sub
 
@@ -189,8 +189,8 @@ Public Class CFieldConcat
         Catch ex As Exception
 
             ' Any failure while loading, including in the base load, is rethrown wrapped in a
-            ' MelviLorException.
-            Throw New MelviLorException(ex)
+            ' ReportEngineException.
+            Throw New ReportEngineException(ex)
 
         End Try
 

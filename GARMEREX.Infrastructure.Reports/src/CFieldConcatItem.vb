@@ -21,20 +21,20 @@ Public Class CFieldConcatItem
   Implements System.Runtime.Serialization.ISerializable
 
   '====================================================================
-  Private m_nConcatType As MelviLorConcatFieldType
+  Private m_nConcatType As ReportConcatFieldType
   Private m_objParent As CFieldConcat
-  Private m_nDisplayFreeTextWhen As MelviLorConcatText
+  Private m_nDisplayFreeTextWhen As ReportConcatText
   Private m_nID As Integer
   Private m_nPosition As Integer
   Private m_objField As CAvailableField
   Private m_szPivotValue As String
   Private m_szFreeText As String
-  Private m_nSpecialty As MelviLorConcatSpecialty = MelviLorConcatSpecialty.CurrentDate
+  Private m_nSpecialty As ReportConcatSpecialty = ReportConcatSpecialty.CurrentDate
   Private m_objFont As Font
   Private m_objForeColor As Color = Color.Black
   Private m_szFormatCustom As String
   Private m_nDecimalPlaces As Integer
-  Private m_nFormat As MelviLorFormats
+  Private m_nFormat As ReportFormats
   Private m_decCharOffset As Decimal
   Private m_nPendingFieldID As Integer
 
@@ -43,28 +43,28 @@ Public Class CFieldConcatItem
 
     Dim bIsBrowsable As Boolean
     Dim bIsValid As Boolean
-    Dim nFieldType As MelviLorDataTypes
+    Dim nFieldType As ReportDataTypes
 
     Select Case objProp.Name.ToUpper
       Case "AVAILABLEFIELD"
-        bIsBrowsable = (m_nConcatType <> MelviLorConcatFieldType.Database)
+        bIsBrowsable = (m_nConcatType <> ReportConcatFieldType.Database)
       Case "PIVOTVALUE"
         ' With the negation at the end, PivotValue is shown only for a Database item whose chosen
         ' field is a pivot field.
         bIsValid = (Not m_objField Is Nothing AndAlso m_objField.PivotValue)
-        bIsBrowsable = (m_nConcatType <> MelviLorConcatFieldType.Database OrElse Not bIsValid)
+        bIsBrowsable = (m_nConcatType <> ReportConcatFieldType.Database OrElse Not bIsValid)
       Case "SPECIALTY"
-        bIsBrowsable = (m_nConcatType <> MelviLorConcatFieldType.Specialty)
+        bIsBrowsable = (m_nConcatType <> ReportConcatFieldType.Specialty)
       Case "FREETEXT"
         bIsBrowsable = False
       Case "DISPLAYFREETEXTWHEN"
-        bIsBrowsable = (m_nConcatType = MelviLorConcatFieldType.FreeText)
+        bIsBrowsable = (m_nConcatType = ReportConcatFieldType.FreeText)
       Case "FORMAT"
-        bIsValid = (m_nConcatType = MelviLorConcatFieldType.Database AndAlso Not m_objField Is Nothing)
+        bIsValid = (m_nConcatType = ReportConcatFieldType.Database AndAlso Not m_objField Is Nothing)
         If bIsValid Then
           nFieldType = m_objField.DataType
           Select Case nFieldType
-            Case MelviLorDataTypes.Fixed
+            Case ReportDataTypes.Fixed
               bIsValid = False
             Case Else
               bIsValid = True
@@ -72,18 +72,18 @@ Public Class CFieldConcatItem
         End If
         Return bIsValid
       Case "FORMATCUSTOM"
-        If m_nConcatType <> MelviLorConcatFieldType.Database OrElse m_objField Is Nothing Then
+        If m_nConcatType <> ReportConcatFieldType.Database OrElse m_objField Is Nothing Then
           Return False
         End If
 
         Select Case m_objField.DataType
-          Case MelviLorDataTypes.Fixed, MelviLorDataTypes.String
+          Case ReportDataTypes.Fixed, ReportDataTypes.String
             Return False
           Case Else
-            Return (m_nFormat = MelviLorFormats.Custom)
+            Return (m_nFormat = ReportFormats.Custom)
         End Select
       Case "DECIMALPLACES"
-        Return (Not m_objField Is Nothing AndAlso m_objField.DataType = MelviLorDataTypes.Decimal)
+        Return (Not m_objField Is Nothing AndAlso m_objField.DataType = ReportDataTypes.Decimal)
       Case "FONT", "FORECOLOR", "CHAROFFSET"
         ' With the negation at the end, Font, ForeColor and CharOffset are shown only when the
         ' parent's RTF flag is set.
@@ -122,16 +122,16 @@ Public Class CFieldConcatItem
 
     Select Case objProp.Name.ToUpper
       Case "AVAILABLEFIELD"
-        bIsReadOnly = (m_nConcatType <> MelviLorConcatFieldType.Database)
+        bIsReadOnly = (m_nConcatType <> ReportConcatFieldType.Database)
       Case "PIVOTVALUE"
         bIsValid = (Not m_objField Is Nothing AndAlso m_objField.PivotValue)
-        bIsReadOnly = (m_nConcatType <> MelviLorConcatFieldType.Database OrElse Not bIsValid)
+        bIsReadOnly = (m_nConcatType <> ReportConcatFieldType.Database OrElse Not bIsValid)
       Case "SPECIALTY"
-        bIsReadOnly = (m_nConcatType <> MelviLorConcatFieldType.Specialty)
+        bIsReadOnly = (m_nConcatType <> ReportConcatFieldType.Specialty)
       Case "FREETEXT"
         bIsReadOnly = False
       Case "DISPLAYFREETEXTWHEN"
-        bIsReadOnly = (m_nConcatType = MelviLorConcatFieldType.FreeText)
+        bIsReadOnly = (m_nConcatType = ReportConcatFieldType.FreeText)
       Case Else
         bIsReadOnly = False
     End Select
@@ -233,36 +233,36 @@ Public Class CFieldConcatItem
   '====================================================================
   <Category("(Type)")> _
   <TypeConverter(GetType(GARMEREXEnumAlphabeticalConverter))> _
-  Public Property DisplayFreeTextWhen() As GARMEREX.Infrastructure.Reports.MelviLorConcatText
+  Public Property DisplayFreeTextWhen() As GARMEREX.Infrastructure.Reports.ReportConcatText
     Get
       Return m_nDisplayFreeTextWhen
     End Get
-    Set(ByVal nWhen As GARMEREX.Infrastructure.Reports.MelviLorConcatText)
+    Set(ByVal nWhen As GARMEREX.Infrastructure.Reports.ReportConcatText)
       m_nDisplayFreeTextWhen = nWhen
     End Set
   End Property
 
   '====================================================================
   <Category("(Type)")> _
-  Public Property ConcatenationType() As MelviLorConcatFieldType
+  Public Property ConcatenationType() As ReportConcatFieldType
     Get
       Return m_nConcatType
     End Get
-    Set(ByVal nConcatType As MelviLorConcatFieldType)
+    Set(ByVal nConcatType As ReportConcatFieldType)
       ' Members that do not apply to the new type are cleared or reset. Refresh makes the property
       ' grid ask again for browsability and read-only state.
       m_nConcatType = nConcatType
       Select Case nConcatType
-        Case MelviLorConcatFieldType.Database
-          m_nSpecialty = MelviLorConcatSpecialty.CurrentDate
-        Case MelviLorConcatFieldType.Specialty
+        Case ReportConcatFieldType.Database
+          m_nSpecialty = ReportConcatSpecialty.CurrentDate
+        Case ReportConcatFieldType.Specialty
           m_objField = Nothing
           m_szPivotValue = Nothing
-        Case MelviLorConcatFieldType.FreeText
+        Case ReportConcatFieldType.FreeText
           m_objField = Nothing
           m_szPivotValue = Nothing
-          m_nSpecialty = MelviLorConcatSpecialty.CurrentDate
-          m_nDisplayFreeTextWhen = MelviLorConcatText.Always
+          m_nSpecialty = ReportConcatSpecialty.CurrentDate
+          m_nDisplayFreeTextWhen = ReportConcatText.Always
       End Select
       TypeDescriptor.Refresh(Me)
     End Set
@@ -318,11 +318,11 @@ Public Class CFieldConcatItem
 
   '====================================================================
   <Category("Multiple Field Item")> _
-  <TypeConverter(GetType(GARMEREXEnumAlphabeticalConverter))> Public Property Specialty() As MelviLorConcatSpecialty
+  <TypeConverter(GetType(GARMEREXEnumAlphabeticalConverter))> Public Property Specialty() As ReportConcatSpecialty
     Get
       Specialty = m_nSpecialty
     End Get
-    Set(ByVal Value As MelviLorConcatSpecialty)
+    Set(ByVal Value As ReportConcatSpecialty)
       If m_objParent.Parent.Parent.ReadOnly Then Exit Property
       m_nSpecialty = Value
     End Set
@@ -385,11 +385,11 @@ Public Class CFieldConcatItem
 
   '====================================================================
   <Category("Data Format") _
-  , TypeConverter(GetType(GARMEREXEnumAlphabeticalConverter))> Public ReadOnly Property DataType() As MelviLorDataTypes
+  , TypeConverter(GetType(GARMEREXEnumAlphabeticalConverter))> Public ReadOnly Property DataType() As ReportDataTypes
     Get
       ' With no field, the item reports String.
       If m_objField Is Nothing Then
-        Return MelviLorDataTypes.String
+        Return ReportDataTypes.String
       Else
         Return m_objField.DataType
       End If
@@ -399,15 +399,15 @@ Public Class CFieldConcatItem
   '====================================================================
   <Category("Data Format") _
   , RefreshProperties(RefreshProperties.All) _
-  , TypeConverter(GetType(MelviLorFormatsConverter))> Public Property Format() As MelviLorFormats
+  , TypeConverter(GetType(ReportFormatsConverter))> Public Property Format() As ReportFormats
     Get
       Return m_nFormat
     End Get
-    Set(ByVal Value As MelviLorFormats)
+    Set(ByVal Value As ReportFormats)
       m_nFormat = Value
       ' Leaving Custom discards the custom string, and FormatCustom accepts a value only while
       ' Format is Custom, so Format must be set first.
-      If m_nFormat <> MelviLorFormats.Custom Then
+      If m_nFormat <> ReportFormats.Custom Then
         m_szFormatCustom = Nothing
       End If
     End Set
@@ -419,7 +419,7 @@ Public Class CFieldConcatItem
       Return m_szFormatCustom
     End Get
     Set(ByVal Value As String)
-      If m_nFormat = MelviLorFormats.Custom Then
+      If m_nFormat = ReportFormats.Custom Then
         m_szFormatCustom = Value
       End If
     End Set
@@ -463,8 +463,8 @@ Public Class CFieldConcatItem
         OLEDB.ExecuteStoredProc(objCmd, objTrans)
       End If
     Catch e As Exception
-      ' Any failure, including from the database, is rethrown wrapped in MelviLorException.
-      Throw New MelviLorException(e)
+      ' Any failure, including from the database, is rethrown wrapped in ReportEngineException.
+      Throw New ReportEngineException(e)
     End Try
 
   End Sub
@@ -544,7 +544,7 @@ Public Class CFieldConcatItem
           .Item("szPivotColumnValue").Value = m_szPivotValue
         End If
 
-        If m_nConcatType = MelviLorConcatFieldType.Specialty Then
+        If m_nConcatType = ReportConcatFieldType.Specialty Then
           .Item("nFieldSubType").Value = m_nSpecialty
         Else
           ' The subtype only has meaning for Specialty items. Every other type stores -1.
@@ -568,7 +568,7 @@ Public Class CFieldConcatItem
               .Item("nFormat").Value = m_nFormat
             End If
             Select Case m_objField.DataType
-              Case MelviLorDataTypes.Integer, MelviLorDataTypes.Decimal
+              Case ReportDataTypes.Integer, ReportDataTypes.Decimal
                 ' Decimal places are stored only for Integer and Decimal fields, and only when
                 ' they differ from the field's.
                 If m_objField.DecimalPlaces = m_nDecimalPlaces Then
@@ -581,10 +581,10 @@ Public Class CFieldConcatItem
             End Select
 
             Select Case m_objField.DataType
-              Case MelviLorDataTypes.Fixed, MelviLorDataTypes.String
+              Case ReportDataTypes.Fixed, ReportDataTypes.String
                 bViewFormatCustom = False
               Case Else
-                bViewFormatCustom = (m_nFormat = MelviLorFormats.Custom)
+                bViewFormatCustom = (m_nFormat = ReportFormats.Custom)
             End Select
 
             ' The custom format is stored only when Custom is selected, the string is not empty,
@@ -622,7 +622,7 @@ Public Class CFieldConcatItem
   Protected Friend Overridable Sub LoadData(ByVal dr As DataRow)
 
     Dim gCols As DataColumnCollection
-    Dim nFormat As MelviLorFormats
+    Dim nFormat As ReportFormats
     Dim aFormats As ArrayList
 
     Try
@@ -642,7 +642,7 @@ Public Class CFieldConcatItem
       ' SectionFieldID.
       If gCols.Contains("ConcatFieldID") Then m_nID = Convert.ToInt32(dr("ConcatFieldID"))
       ' A null subtype defaults to CurrentDate, the same default used elsewhere in this class.
-      If gCols.Contains("FieldSubType") Then m_nSpecialty = ADO.OLEDB.NullToValue(dr("FieldSubType"), MelviLorConcatSpecialty.CurrentDate)
+      If gCols.Contains("FieldSubType") Then m_nSpecialty = ADO.OLEDB.NullToValue(dr("FieldSubType"), ReportConcatSpecialty.CurrentDate)
       ' A DBNull value becomes an empty string through ToString.
       If gCols.Contains("FreeText") Then m_szFreeText = dr("FreeText").ToString()
       If gCols.Contains("FieldID") Then
@@ -666,10 +666,10 @@ Public Class CFieldConcatItem
         If aFormats.Contains(nFormat) Then
           m_nFormat = nFormat
         Else
-          m_nFormat = MelviLorFormats.General
+          m_nFormat = ReportFormats.General
         End If
       ElseIf m_objField Is Nothing Then
-        m_nFormat = MelviLorFormats.General
+        m_nFormat = ReportFormats.General
       Else
         m_nFormat = m_objField.Format
       End If
@@ -705,7 +705,7 @@ Public Class CFieldConcatItem
       If gCols.Contains("CharOffset") AndAlso Not dr.IsNull("CharOffset") Then m_decCharOffset = Convert.ToDecimal(dr("CharOffset"))
 
     Catch e As Exception
-      Throw New MelviLorException(e)
+      Throw New ReportEngineException(e)
     End Try
 
   End Sub
@@ -807,14 +807,14 @@ Public Class CFieldConcatItem
           oValue = Convert.ToDecimal(szValue)
         Case "GARMEREX.Infrastructure.Reports.CAvailableField"
           oValue = m_objParent.Parent.Parent.Parent.AvailableFields.Find(Convert.ToInt32(szValue))
-        Case "GARMEREX.Infrastructure.Reports.MelviLorConcatFieldType", _
-              "GARMEREX.Infrastructure.Reports.MelviLorConcatText", _
-              "GARMEREX.Infrastructure.Reports.MelviLorConcatSpecialty", _
-              "GARMEREX.Infrastructure.Reports.MelviLorFormats"
+        Case "GARMEREX.Infrastructure.Reports.ReportConcatFieldType", _
+              "GARMEREX.Infrastructure.Reports.ReportConcatText", _
+              "GARMEREX.Infrastructure.Reports.ReportConcatSpecialty", _
+              "GARMEREX.Infrastructure.Reports.ReportFormats"
           oValue = System.Enum.Parse(System.Type.GetType(szType), szValue)
         Case "System.Drawing.Color"
           oValue = Drawing.ToColor(Convert.ToInt32(szValue))
-        Case "GARMEREX.Infrastructure.Reports.MelviLorDataTypes", _
+        Case "GARMEREX.Infrastructure.Reports.ReportDataTypes", _
              "System.Drawing.SizeF", _
              "System.Drawing.PointF", _
              "System.Drawing.Font"
@@ -866,7 +866,7 @@ Public Class CFieldConcatItem
     ' Determine the text that this database/freetext/specialty item will generate
     '----------------------------------------------------------------------------------------
     Select Case m_nConcatType
-      Case MelviLorConcatFieldType.Database
+      Case ReportConcatFieldType.Database
         ' Description mode shows a bracketed placeholder for the designer instead of row data.
         If bDescription Then
           sbSpecial.Append("[")
@@ -888,14 +888,14 @@ Public Class CFieldConcatItem
               'Format with no-datatype (General Textual)
               szText = dr(m_szDataTableField).ToString()
               Select Case m_nFormat
-                Case MelviLorFormats.GeneralUpper : szText = szText.ToUpper
-                Case MelviLorFormats.GeneralLower : szText = szText.ToLower
-                Case MelviLorFormats.GeneralFirstOnly : If szText.Length > 0 Then szText = szText.Substring(0, 1)
-                Case MelviLorFormats.GeneralFirstOnlyLower : If szText.Length > 0 Then szText = szText.Substring(0, 1).ToLower
-                Case MelviLorFormats.GeneralFirstOnlyUpper : If szText.Length > 0 Then szText = szText.Substring(0, 1).ToUpper()
-                Case MelviLorFormats.GeneralRemoveFirst : If szText.Length > 0 Then szText = szText.Substring(1, szText.Length - 1)
-                Case MelviLorFormats.GeneralRemoveFirstLower : If szText.Length > 0 Then szText = szText.Substring(1, szText.Length - 1).ToLower()
-                Case MelviLorFormats.GeneralRemoveFirstUpper : If szText.Length > 0 Then szText = szText.Substring(1, szText.Length - 1).ToUpper()
+                Case ReportFormats.GeneralUpper : szText = szText.ToUpper
+                Case ReportFormats.GeneralLower : szText = szText.ToLower
+                Case ReportFormats.GeneralFirstOnly : If szText.Length > 0 Then szText = szText.Substring(0, 1)
+                Case ReportFormats.GeneralFirstOnlyLower : If szText.Length > 0 Then szText = szText.Substring(0, 1).ToLower
+                Case ReportFormats.GeneralFirstOnlyUpper : If szText.Length > 0 Then szText = szText.Substring(0, 1).ToUpper()
+                Case ReportFormats.GeneralRemoveFirst : If szText.Length > 0 Then szText = szText.Substring(1, szText.Length - 1)
+                Case ReportFormats.GeneralRemoveFirstLower : If szText.Length > 0 Then szText = szText.Substring(1, szText.Length - 1).ToLower()
+                Case ReportFormats.GeneralRemoveFirstUpper : If szText.Length > 0 Then szText = szText.Substring(1, szText.Length - 1).ToUpper()
               End Select
             Else
               'Format with a valid Data Type
@@ -906,13 +906,13 @@ Public Class CFieldConcatItem
               Try
                 Select Case m_objField.DataType
                   ' A boolean is formatted as an Int32, so True formats from 1 and False from 0.
-                  Case MelviLorDataTypes.Boolean : szText = Convert.ToInt32(dr.Item(m_szDataTableField)).ToString(szFormat)
-                  Case MelviLorDataTypes.Date : dtValue = Convert.ToDateTime(dr.Item(m_szDataTableField)) : szText = dtValue.ToString(szFormat)
-                  Case MelviLorDataTypes.Decimal : decValue = Convert.ToDecimal(dr.Item(m_szDataTableField)) : szText = decValue.ToString(szFormat)
-                  Case MelviLorDataTypes.Integer : szText = Convert.ToInt32(dr.Item(m_szDataTableField)).ToString(szFormat)
+                  Case ReportDataTypes.Boolean : szText = Convert.ToInt32(dr.Item(m_szDataTableField)).ToString(szFormat)
+                  Case ReportDataTypes.Date : dtValue = Convert.ToDateTime(dr.Item(m_szDataTableField)) : szText = dtValue.ToString(szFormat)
+                  Case ReportDataTypes.Decimal : decValue = Convert.ToDecimal(dr.Item(m_szDataTableField)) : szText = decValue.ToString(szFormat)
+                  Case ReportDataTypes.Integer : szText = Convert.ToInt32(dr.Item(m_szDataTableField)).ToString(szFormat)
                   ' Int64 lets values above 2,147,483,647 still be formatted.
-                  Case MelviLorDataTypes.Phone, MelviLorDataTypes.GARMEREXNumber, MelviLorDataTypes.ZipCodes : nValue = Convert.ToInt64(dr.Item(m_szDataTableField)) : szText = nValue.ToString(szFormat)
-                  Case MelviLorDataTypes.Time : dtValue = Convert.ToDateTime(dr.Item(m_szDataTableField)) : szText = dtValue.ToString(szFormat)
+                  Case ReportDataTypes.Phone, ReportDataTypes.GARMEREXNumber, ReportDataTypes.ZipCodes : nValue = Convert.ToInt64(dr.Item(m_szDataTableField)) : szText = nValue.ToString(szFormat)
+                  Case ReportDataTypes.Time : dtValue = Convert.ToDateTime(dr.Item(m_szDataTableField)) : szText = dtValue.ToString(szFormat)
                 End Select
               Catch ex
                 ' If conversion or formatting fails, the raw text is shown instead.
@@ -930,22 +930,22 @@ Public Class CFieldConcatItem
         ' Database and Specialty items use m_szFreeText as a conditional prefix. FreeText items
         ' put that text into sbSpecial instead, so it is not added twice.
         bDisplayFreeText = True
-      Case MelviLorConcatFieldType.FreeText
+      Case ReportConcatFieldType.FreeText
         sbSpecial.Append(m_szFreeText)
         bDisplayFreeText = False
-      Case MelviLorConcatFieldType.Specialty
+      Case ReportConcatFieldType.Specialty
         If bDescription Then
           sbSpecial.Append("<")
           sbSpecial.Append(General.EnumeratedTypeGetDescription(m_nSpecialty))
           sbSpecial.Append(">")
         Else
           Select Case m_nSpecialty
-            Case MelviLorConcatSpecialty.ApplicationTitle : sbSpecial.Append(m_objParent.Parent.Parent.Parent.Parent.ApplicationName)
+            Case ReportConcatSpecialty.ApplicationTitle : sbSpecial.Append(m_objParent.Parent.Parent.Parent.Parent.ApplicationName)
             ' These use the current culture's short formats and the time of the call.
-            Case MelviLorConcatSpecialty.CurrentDate : sbSpecial.Append(DateTime.Now.ToShortDateString)
-            Case MelviLorConcatSpecialty.CurrentDateAndTime : sbSpecial.Append(DateTime.Now.ToShortDateString) : sbSpecial.Append(" ") : sbSpecial.Append(DateTime.Now.ToShortTimeString)
-            Case MelviLorConcatSpecialty.CurrentTime : sbSpecial.Append(DateTime.Now.ToShortTimeString)
-            Case MelviLorConcatSpecialty.TotalRows
+            Case ReportConcatSpecialty.CurrentDate : sbSpecial.Append(DateTime.Now.ToShortDateString)
+            Case ReportConcatSpecialty.CurrentDateAndTime : sbSpecial.Append(DateTime.Now.ToShortDateString) : sbSpecial.Append(" ") : sbSpecial.Append(DateTime.Now.ToShortTimeString)
+            Case ReportConcatSpecialty.CurrentTime : sbSpecial.Append(DateTime.Now.ToShortTimeString)
+            Case ReportConcatSpecialty.TotalRows
               ' Without a row, the parent's RowCount is used. Otherwise the count of the row's
               ' table is used.
               If dr Is Nothing Then sbSpecial.Append(m_objParent.RowCount) Else sbSpecial.Append(dr.Table.Rows.Count)
@@ -963,15 +963,15 @@ Public Class CFieldConcatItem
       ' example, with sbText "Smith", free text ", " and value "John", CurrentAndPreviousPopulated
       ' gives "Smith, John", while an empty value gives just "Smith". A value not listed here
       ' leaves bDisplaySpecial False.
-      Case MelviLorConcatText.Always : bDisplaySpecial = True
-      Case MelviLorConcatText.CurrentAndPreviousEmpty : bDisplaySpecial = (sbText.Length = 0 AndAlso sbSpecial.Length = 0)
-      Case MelviLorConcatText.CurrentAndPreviousPopulated : bDisplaySpecial = (sbText.Length > 0 AndAlso sbSpecial.Length > 0)
-      Case MelviLorConcatText.CurrentEmpty : bDisplaySpecial = (sbSpecial.Length = 0)
-      Case MelviLorConcatText.CurrentOrPreviousEmpty : bDisplaySpecial = (sbText.Length = 0 OrElse sbSpecial.Length = 0)
-      Case MelviLorConcatText.CurrentOrPreviousPopulated : bDisplaySpecial = (sbText.Length > 0 OrElse sbSpecial.Length > 0)
-      Case MelviLorConcatText.CurrentPopulated : bDisplaySpecial = (sbSpecial.Length > 0)
-      Case MelviLorConcatText.PreviousEmpty : bDisplaySpecial = (sbText.Length = 0)
-      Case MelviLorConcatText.PreviousPopulated : bDisplaySpecial = (sbText.Length > 0)
+      Case ReportConcatText.Always : bDisplaySpecial = True
+      Case ReportConcatText.CurrentAndPreviousEmpty : bDisplaySpecial = (sbText.Length = 0 AndAlso sbSpecial.Length = 0)
+      Case ReportConcatText.CurrentAndPreviousPopulated : bDisplaySpecial = (sbText.Length > 0 AndAlso sbSpecial.Length > 0)
+      Case ReportConcatText.CurrentEmpty : bDisplaySpecial = (sbSpecial.Length = 0)
+      Case ReportConcatText.CurrentOrPreviousEmpty : bDisplaySpecial = (sbText.Length = 0 OrElse sbSpecial.Length = 0)
+      Case ReportConcatText.CurrentOrPreviousPopulated : bDisplaySpecial = (sbText.Length > 0 OrElse sbSpecial.Length > 0)
+      Case ReportConcatText.CurrentPopulated : bDisplaySpecial = (sbSpecial.Length > 0)
+      Case ReportConcatText.PreviousEmpty : bDisplaySpecial = (sbText.Length = 0)
+      Case ReportConcatText.PreviousPopulated : bDisplaySpecial = (sbText.Length > 0)
     End Select
 
     '----------------------------------------------------------------------------------
@@ -1039,10 +1039,10 @@ Public Class CFieldConcatItem
       m_objForeColor = CType(.GetValue("ForeColor", GetType(System.Drawing.Color)), System.Drawing.Color)
       m_szPivotValue = .GetString("PivotValue")
       m_szFreeText = .GetString("FreeText")
-      m_nSpecialty = CType(.GetInt32("Specialty"), MelviLorConcatSpecialty)
-      m_nConcatType = CType(.GetInt32("ConcatenationType"), MelviLorConcatFieldType)
-      m_nDisplayFreeTextWhen = CType(.GetInt32("ConcatenationText"), MelviLorConcatText)
-      m_nFormat = CType(.GetInt32("Format"), MelviLorFormats)
+      m_nSpecialty = CType(.GetInt32("Specialty"), ReportConcatSpecialty)
+      m_nConcatType = CType(.GetInt32("ConcatenationType"), ReportConcatFieldType)
+      m_nDisplayFreeTextWhen = CType(.GetInt32("ConcatenationText"), ReportConcatText)
+      m_nFormat = CType(.GetInt32("Format"), ReportFormats)
       m_nDecimalPlaces = CType(.GetInt32("DecimalPlaces"), Integer)
       m_szFormatCustom = .GetString("CustomFormat")
     End With

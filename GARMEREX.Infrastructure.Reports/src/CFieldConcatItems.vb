@@ -79,7 +79,7 @@ Public Class CFieldConcatItems
         MyBase.Add(obj)
     End Sub
 
-    Public Function CountFieldType(ByVal FieldType As MelviLorConcatFieldType) As Integer
+    Public Function CountFieldType(ByVal FieldType As ReportConcatFieldType) As Integer
 
         'Define local variables
         Dim nReturn As Integer = 0

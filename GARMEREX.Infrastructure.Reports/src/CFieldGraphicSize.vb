@@ -142,7 +142,7 @@ Imports GARMEREX.Infrastructure.ADO.OLEDB
                 End If
             End With
         Catch Errors As Exception
-            Throw New MelviLorException(Errors)
+            Throw New ReportEngineException(Errors)
         End Try
     End Sub
 
@@ -181,7 +181,7 @@ End Class
     ''' These are the starting values for a new field. LoadData sets the line colour to Black
     ''' and the weight to 1 when their columns are null, while LineStyle has no null default.
     ''' </summary>
-    Private m_nLineStyle As MelviLorLineStyle = MelviLorLineStyle.Solid
+    Private m_nLineStyle As ReportLineStyle = ReportLineStyle.Solid
     Private m_nLineWeight As Integer = 1
     Private m_objLineColor As Color = Color.Transparent
 
@@ -192,7 +192,7 @@ End Class
         MyBase.New(Parent)
         ' Every graphic field starts as a Line. Subclasses such as CFieldShape set their own
         ' type after this call.
-        SetFieldType(MelviLorFieldTypes.Line)
+        SetFieldType(ReportFieldTypes.Line)
     End Sub
 
     Public Overloads Sub Dispose()
@@ -202,13 +202,13 @@ End Class
     ''' <summary>
     ''' The line style of the Field.
     ''' </summary>
-    <System.ComponentModel.DefaultValue(GetType(MelviLorLineStyle), "Solid")> _
+    <System.ComponentModel.DefaultValue(GetType(ReportLineStyle), "Solid")> _
     <System.ComponentModel.Category("Appearance")> _
-    Public Property LineStyle() As MelviLorLineStyle
+    Public Property LineStyle() As ReportLineStyle
         Get
             Return m_nLineStyle
         End Get
-        Set(ByVal Value As MelviLorLineStyle)
+        Set(ByVal Value As ReportLineStyle)
             ' Unlike the size and colour setters of CFieldGraphicSize, the line settings are
             ' not blocked on a read-only report.
             m_nLineStyle = Value
@@ -275,13 +275,13 @@ End Class
                 m_objLineColor = Color.Black
                 If .Contains("ForeColor") AndAlso Not IsDBNull(dr("ForeColor")) Then m_objLineColor = Drawing.ToColor(Convert.ToInt32(dr("ForeColor")))
                 ' There is no null check here: a null LineStyle makes the cast throw, which
-                ' surfaces as a MelviLorException. A missing column keeps the current style.
-                If .Contains("LineStyle") Then m_nLineStyle = CType(dr("LineStyle"), MelviLorLineStyle)
+                ' surfaces as a ReportEngineException. A missing column keeps the current style.
+                If .Contains("LineStyle") Then m_nLineStyle = CType(dr("LineStyle"), ReportLineStyle)
                 ' A null weight loads as 1.
                 If .Contains("LineWeight") Then m_nLineWeight = Convert.ToInt32(NullToValue(dr("LineWeight"), 1))
             End With
         Catch Errors As Exception
-            Throw New MelviLorException(Errors)
+            Throw New ReportEngineException(Errors)
         End Try
     End Sub
 
@@ -296,7 +296,7 @@ End Class
     Public Overrides Sub GetObjectData(ByVal info As SerializationInfo, ByVal context As System.Runtime.Serialization.StreamingContext)
 
         With info
-            .AddValue("LineStyle", m_nLineStyle, GetType(MelviLorLineStyle))
+            .AddValue("LineStyle", m_nLineStyle, GetType(ReportLineStyle))
             ' Stored as a plain Int32, while the enum and the Color keep their types.
             .AddValue("LineWeight", m_nLineWeight)
             .AddValue("LineColor", m_objLineColor, GetType(Color))
@@ -317,7 +317,7 @@ End Class
     Protected Sub New(ByVal Info As SerializationInfo, ByVal Context As StreamingContext)
         MyBase.New(Info, Context)
         With Info
-            m_nLineStyle = CType(.GetInt32("LineStyle"), MelviLorLineStyle)
+            m_nLineStyle = CType(.GetInt32("LineStyle"), ReportLineStyle)
             m_nLineWeight = .GetInt32("LineWeight")
             ' The colour is read back with GetValue because it was stored as a Color, not as
             ' an Int32.

@@ -188,13 +188,13 @@ Imports GARMEREX.Infrastructure.ADO.OLEDB
             MyBase.LoadData(dr)
             With dr.Table.Columns
                 ' Both columns must be present, or the end point keeps its value. A null in
-                ' either makes Convert.ToSingle throw, which surfaces as a MelviLorException.
+                ' either makes Convert.ToSingle throw, which surfaces as a ReportEngineException.
                 If .Contains("X2") And .Contains("Y2") Then
                     m_objLocationOther = New PointF(Convert.ToSingle(dr("X2")), Convert.ToSingle(dr("Y2")))
                 End If
             End With
         Catch Errors As Exception
-            Throw New MelviLorException(Errors)
+            Throw New ReportEngineException(Errors)
         End Try
     End Sub
 

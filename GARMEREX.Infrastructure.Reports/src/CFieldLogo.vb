@@ -18,9 +18,9 @@ Imports GARMEREX.Infrastructure.ADO.OLEDB
     ''' Not initialized, so a new logo starts at the enum's zero value, while LoadData maps a
     ''' null alignment to Center.
     ''' </summary>
-    Private m_nPictureAlign As MelviLorLogoAlign
-    Private m_nSizeMode As MelviLorLogoSize = MelviLorLogoSize.Stretch
-    Private m_nLogo As MelviLorLogoField = MelviLorLogoField.AssociationCombined
+    Private m_nPictureAlign As ReportLogoAlign
+    Private m_nSizeMode As ReportLogoSize = ReportLogoSize.Stretch
+    Private m_nLogo As ReportLogoField = ReportLogoField.AssociationCombined
 
     ''' <summary>
     ''' Default Constructor
@@ -35,17 +35,17 @@ Imports GARMEREX.Infrastructure.ADO.OLEDB
     ''' <summary>
     ''' Overloaded Constructor
     ''' </summary>
-    Public Sub New(ByVal Parent As CSection, ByVal Logo As MelviLorLogo, ByVal X As Integer, ByVal Y As Integer, ByVal Width As Integer, ByVal Height As Integer)
+    Public Sub New(ByVal Parent As CSection, ByVal Logo As ReportLogoPosition, ByVal X As Integer, ByVal Y As Integer, ByVal Width As Integer, ByVal Height As Integer)
         MyClass.New(Parent)
         Size = New SizeF(Width, Height)
         Location = New PointF(X, Y)
-        m_nLogo = CType(Logo, MelviLorLogoField)
+        m_nLogo = CType(Logo, ReportLogoField)
     End Sub
 
     ''' <summary>
     ''' Overloaded Constructor
     ''' </summary>
-    Public Sub New(ByVal Parent As CSection, ByVal Logo As MelviLorLogo, ByVal X As Integer, ByVal Y As Integer, ByVal Width As Integer, ByVal Height As Integer, ByVal SizeMode As MelviLorLogoSize, ByVal PictureAlignment As MelviLorLogoAlign)
+    Public Sub New(ByVal Parent As CSection, ByVal Logo As ReportLogoPosition, ByVal X As Integer, ByVal Y As Integer, ByVal Width As Integer, ByVal Height As Integer, ByVal SizeMode As ReportLogoSize, ByVal PictureAlignment As ReportLogoAlign)
         MyClass.New(Parent, Logo, X, Y, Width, Height)
         ' Written to the fields directly, so these apply even on a read-only report, unlike
         ' the property setters.
@@ -57,13 +57,13 @@ Imports GARMEREX.Infrastructure.ADO.OLEDB
     ''' The type of Logo. Users Logos or Logos managed by GARMEREX
     ''' </summary>
     <System.ComponentModel.Category("Appearance")> _
-    <System.ComponentModel.DefaultValue(GetType(MelviLorLogoField), "AssociationCombined")> _
+    <System.ComponentModel.DefaultValue(GetType(ReportLogoField), "AssociationCombined")> _
     <System.ComponentModel.TypeConverter(GetType(GARMEREXEnumAlphabeticalConverter))> _
-    Public Property Logo() As MelviLorLogoField
+    Public Property Logo() As ReportLogoField
         Get
             Return m_nLogo
         End Get
-        Set(ByVal Value As MelviLorLogoField)
+        Set(ByVal Value As ReportLogoField)
             m_nLogo = Value
         End Set
     End Property
@@ -72,12 +72,12 @@ Imports GARMEREX.Infrastructure.ADO.OLEDB
     ''' Specifies the position of the Picture in the Field.
     ''' </summary>
     <System.ComponentModel.Category("Appearance")> _
-    <System.ComponentModel.DefaultValue(GetType(MelviLorLogoAlign), "TopLeft")> _
-    Public Property PictureAlignment() As MelviLorLogoAlign
+    <System.ComponentModel.DefaultValue(GetType(ReportLogoAlign), "TopLeft")> _
+    Public Property PictureAlignment() As ReportLogoAlign
         Get
             Return m_nPictureAlign
         End Get
-        Set(ByVal Value As MelviLorLogoAlign)
+        Set(ByVal Value As ReportLogoAlign)
             ' Ignored without error when the section's parent is read-only. SizeMode follows
             ' the same rule.
             If Parent.Parent.ReadOnly Then Exit Property
@@ -88,13 +88,13 @@ Imports GARMEREX.Infrastructure.ADO.OLEDB
     ''' <summary>
     ''' Defines how a Logo should be sized when it is placed into a Field.
     ''' </summary>
-    <System.ComponentModel.DefaultValue(GetType(MelviLorLogoSize), "Stretch")> _
+    <System.ComponentModel.DefaultValue(GetType(ReportLogoSize), "Stretch")> _
     <System.ComponentModel.Category("Appearance")> _
-    Public Property SizeMode() As MelviLorLogoSize
+    Public Property SizeMode() As ReportLogoSize
         Get
             Return m_nSizeMode
         End Get
-        Set(ByVal Value As MelviLorLogoSize)
+        Set(ByVal Value As ReportLogoSize)
             If Parent.Parent.ReadOnly Then Exit Property
             m_nSizeMode = Value
         End Set
@@ -132,12 +132,12 @@ Imports GARMEREX.Infrastructure.ADO.OLEDB
                 ' Null defaults differ from a new field's: a null Logo loads as Association1,
                 ' not AssociationCombined. A null SizeMode loads as Stretch. Missing columns
                 ' keep the current values.
-                If .Contains("Logo") Then m_nLogo = CType(NullToValue(dr("Logo"), MelviLorLogoField.Association1), MelviLorLogoField)
-                If .Contains("SizeMode") Then m_nSizeMode = CType(NullToValue(dr("SizeMode"), MelviLorLogoSize.Stretch), MelviLorLogoSize)
-                If .Contains("Alignment") Then m_nPictureAlign = CType(NullToValue(dr("Alignment"), MelviLorLogoAlign.Center), MelviLorLogoAlign)
+                If .Contains("Logo") Then m_nLogo = CType(NullToValue(dr("Logo"), ReportLogoField.Association1), ReportLogoField)
+                If .Contains("SizeMode") Then m_nSizeMode = CType(NullToValue(dr("SizeMode"), ReportLogoSize.Stretch), ReportLogoSize)
+                If .Contains("Alignment") Then m_nPictureAlign = CType(NullToValue(dr("Alignment"), ReportLogoAlign.Center), ReportLogoAlign)
             End With
         Catch Errors As Exception
-            Throw New MelviLorException(Errors)
+            Throw New ReportEngineException(Errors)
         End Try
     End Sub
 
@@ -179,15 +179,15 @@ Imports GARMEREX.Infrastructure.ADO.OLEDB
         ' Images come from the object four Parent levels up from the section. AssociationN
         ' values read the association logos, and UserDefinedLogoN values read the user logos.
         Select Case m_nLogo
-            Case MelviLorLogoField.Association1 : GetImage = Parent.Parent.Parent.Parent.AssociationLogos(MelviLorAssociationLogo.Association1)
-            Case MelviLorLogoField.Association2 : GetImage = Parent.Parent.Parent.Parent.AssociationLogos(MelviLorAssociationLogo.Association2)
-            Case MelviLorLogoField.Association3 : GetImage = Parent.Parent.Parent.Parent.AssociationLogos(MelviLorAssociationLogo.Association3)
-            Case MelviLorLogoField.Association4 : GetImage = Parent.Parent.Parent.Parent.AssociationLogos(MelviLorAssociationLogo.Association4)
-            Case MelviLorLogoField.AssociationCombined : GetImage = Parent.Parent.Parent.Parent.AssociationLogos(MelviLorAssociationLogo.Combined)
-            Case MelviLorLogoField.UserDefinedLogo1 : GetImage = Parent.Parent.Parent.Parent.Logos(MelviLorLogo.Logo1)
-            Case MelviLorLogoField.UserDefinedLogo2 : GetImage = Parent.Parent.Parent.Parent.Logos(MelviLorLogo.Logo2)
-            Case MelviLorLogoField.UserDefinedLogo3 : GetImage = Parent.Parent.Parent.Parent.Logos(MelviLorLogo.Logo3)
-            Case MelviLorLogoField.UserDefinedLogo4 : GetImage = Parent.Parent.Parent.Parent.Logos(MelviLorLogo.Logo4)
+            Case ReportLogoField.Association1 : GetImage = Parent.Parent.Parent.Parent.AssociationLogos(ReportAssociationLogo.Association1)
+            Case ReportLogoField.Association2 : GetImage = Parent.Parent.Parent.Parent.AssociationLogos(ReportAssociationLogo.Association2)
+            Case ReportLogoField.Association3 : GetImage = Parent.Parent.Parent.Parent.AssociationLogos(ReportAssociationLogo.Association3)
+            Case ReportLogoField.Association4 : GetImage = Parent.Parent.Parent.Parent.AssociationLogos(ReportAssociationLogo.Association4)
+            Case ReportLogoField.AssociationCombined : GetImage = Parent.Parent.Parent.Parent.AssociationLogos(ReportAssociationLogo.Combined)
+            Case ReportLogoField.UserDefinedLogo1 : GetImage = Parent.Parent.Parent.Parent.Logos(ReportLogoPosition.Logo1)
+            Case ReportLogoField.UserDefinedLogo2 : GetImage = Parent.Parent.Parent.Parent.Logos(ReportLogoPosition.Logo2)
+            Case ReportLogoField.UserDefinedLogo3 : GetImage = Parent.Parent.Parent.Parent.Logos(ReportLogoPosition.Logo3)
+            Case ReportLogoField.UserDefinedLogo4 : GetImage = Parent.Parent.Parent.Parent.Logos(ReportLogoPosition.Logo4)
         End Select
     End Function
 
@@ -203,11 +203,11 @@ Imports GARMEREX.Infrastructure.ADO.OLEDB
                                        ByVal context As System.Runtime.Serialization.StreamingContext)
 
         With info
-            .AddValue("Logo", m_nLogo, GetType(MelviLorLogoField))
+            .AddValue("Logo", m_nLogo, GetType(ReportLogoField))
             ' The key here is "PictureAlign", not "Alignment" as in the database. The
             ' serialization constructor reads these same keys.
-            .AddValue("PictureAlign", m_nPictureAlign, GetType(MelviLorLogoAlign))
-            .AddValue("SizeMode", m_nSizeMode, GetType(MelviLorLogoSize))
+            .AddValue("PictureAlign", m_nPictureAlign, GetType(ReportLogoAlign))
+            .AddValue("SizeMode", m_nSizeMode, GetType(ReportLogoSize))
         End With
         MyBase.GetObjectData(info, context)
     End Sub
@@ -216,9 +216,9 @@ Imports GARMEREX.Infrastructure.ADO.OLEDB
         MyBase.New(Info, Context)
         With Info
             ' Read back as Int32 because the enums were stored as their values.
-            m_nLogo = CType(.GetInt32("Logo"), MelviLorLogoField)
-            m_nPictureAlign = CType(.GetInt32("PictureAlign"), MelviLorLogoAlign)
-            m_nSizeMode = CType(.GetInt32("SizeMode"), MelviLorLogoSize)
+            m_nLogo = CType(.GetInt32("Logo"), ReportLogoField)
+            m_nPictureAlign = CType(.GetInt32("PictureAlign"), ReportLogoAlign)
+            m_nSizeMode = CType(.GetInt32("SizeMode"), ReportLogoSize)
         End With
     End Sub
 

@@ -14,7 +14,7 @@ Imports GARMEREX.Infrastructure.ADO.OLEDB
 
     Inherits CFieldGraphicSize
 
-    Private m_nShapeStyle As MelviLorShapeStyle
+    Private m_nShapeStyle As ReportShapeStyle
 
     ''' <summary>
     ''' Default Constructor
@@ -23,13 +23,13 @@ Imports GARMEREX.Infrastructure.ADO.OLEDB
         MyBase.New(Parent)
         ' The base constructor marks the field as a Line, so this call must come after it for
         ' the type to end up as Shape.
-        SetFieldType(MelviLorFieldTypes.Shape)
+        SetFieldType(ReportFieldTypes.Shape)
     End Sub
 
     ''' <summary>
     ''' Overloaded Constructor
     ''' </summary>
-    Public Sub New(ByVal Parent As CSection, ByVal ShapeStyle As MelviLorShapeStyle, ByVal X As Integer, ByVal Y As Integer, ByVal Width As Integer, ByVal Height As Integer)
+    Public Sub New(ByVal Parent As CSection, ByVal ShapeStyle As ReportShapeStyle, ByVal X As Integer, ByVal Y As Integer, ByVal Width As Integer, ByVal Height As Integer)
         MyClass.New(Parent)
         ' Size goes through its property and is dropped when the report is read-only. The
         ' style is written straight to the field and is always kept.
@@ -41,13 +41,13 @@ Imports GARMEREX.Infrastructure.ADO.OLEDB
     ''' <summary>
     ''' Defines the type of shape (Rectangle, Circle, etc)
     ''' </summary>
-    <System.ComponentModel.DefaultValue(GetType(MelviLorShapeStyle), "Rectangle")> _
+    <System.ComponentModel.DefaultValue(GetType(ReportShapeStyle), "Rectangle")> _
     <System.ComponentModel.Category("Appearance")> _
-    Public Property ShapeStyle() As MelviLorShapeStyle
+    Public Property ShapeStyle() As ReportShapeStyle
         Get
             Return m_nShapeStyle
         End Get
-        Set(ByVal Value As MelviLorShapeStyle)
+        Set(ByVal Value As ReportShapeStyle)
             ' Changes are ignored, without error, once the section's parent is read-only.
             If Parent.Parent.ReadOnly Then Exit Property
             m_nShapeStyle = Value
@@ -82,12 +82,12 @@ Imports GARMEREX.Infrastructure.ADO.OLEDB
             MyBase.LoadData(dr)
             With dr.Table.Columns
                 ' A missing column keeps the current style. A null value loads as Rectangle.
-                If .Contains("ShapeStyle") Then m_nShapeStyle = CType(NullToValue(dr("ShapeStyle"), MelviLorShapeStyle.Rectangle), MelviLorShapeStyle)
+                If .Contains("ShapeStyle") Then m_nShapeStyle = CType(NullToValue(dr("ShapeStyle"), ReportShapeStyle.Rectangle), ReportShapeStyle)
             End With
         Catch Errors As Exception
-            ' Any failure here is rethrown as a MelviLorException, including one the base load
+            ' Any failure here is rethrown as a ReportEngineException, including one the base load
             ' already wrapped.
-            Throw New MelviLorException(Errors)
+            Throw New ReportEngineException(Errors)
         End Try
     End Sub
 
@@ -129,7 +129,7 @@ Imports GARMEREX.Infrastructure.ADO.OLEDB
         With info
             ' A key name must not repeat one the base classes add, since SerializationInfo
             ' rejects duplicate names. The serialization constructor reads this same key.
-            .AddValue("ShapeStyle", m_nShapeStyle, GetType(MelviLorShapeStyle))
+            .AddValue("ShapeStyle", m_nShapeStyle, GetType(ReportShapeStyle))
         End With
         MyBase.GetObjectData(info, context)
     End Sub
@@ -146,7 +146,7 @@ Imports GARMEREX.Infrastructure.ADO.OLEDB
         MyBase.New(Info, Context)
         With Info
             ' The style was stored as the enum and is read back here as its Int32 value.
-            m_nShapeStyle = CType(.GetInt32("ShapeStyle"), MelviLorShapeStyle)
+            m_nShapeStyle = CType(.GetInt32("ShapeStyle"), ReportShapeStyle)
         End With
     End Sub
 

@@ -16,7 +16,7 @@ Public Class CFieldSpecialty
 
 #Region " Member Variables "
 
-	Private m_nFieldSubType As MelviLorFieldSubTypes
+	Private m_nFieldSubType As ReportFieldSubTypes
 	Private m_nRowCount As Integer
 
 #End Region
@@ -27,14 +27,14 @@ Public Class CFieldSpecialty
 	''' Defaults to the CurrentDate sub type with the font from CreateFont.
 	''' </summary>
 	Public Sub New(ByVal Section As CSection)
-		Me.New(Section, MelviLorFieldSubTypes.CurrentDate, CreateFont)
+		Me.New(Section, ReportFieldSubTypes.CurrentDate, CreateFont)
 	End Sub
 
-	Public Sub New(ByVal Section As CSection, ByVal FieldSubType As MelviLorFieldSubTypes)
+	Public Sub New(ByVal Section As CSection, ByVal FieldSubType As ReportFieldSubTypes)
 		Me.New(Section, FieldSubType, CreateFont)
 	End Sub
 
-	Public Sub New(ByVal Section As CSection, ByVal FieldSubType As MelviLorFieldSubTypes, ByVal Font As Font)
+	Public Sub New(ByVal Section As CSection, ByVal FieldSubType As ReportFieldSubTypes, ByVal Font As Font)
 
 		' Call the base class constructor
 		MyBase.New(Section)
@@ -46,7 +46,7 @@ Public Class CFieldSpecialty
 		Me.Font = Font
 
 		' Set member variables that will be stored in the database
-		Me.SetFieldType(MelviLorFieldTypes.Specialty)
+		Me.SetFieldType(ReportFieldTypes.Specialty)
 
 	End Sub
 
@@ -56,11 +56,11 @@ Public Class CFieldSpecialty
 
 	<CategoryAttribute("(Type)"), _
 	TypeConverterAttribute(GetType(GARMEREX.Infrastructure.Utilities.GARMEREXEnumAlphabeticalConverter))> _
-	Public Property FieldSubType() As MelviLorFieldSubTypes
+	Public Property FieldSubType() As ReportFieldSubTypes
 		Get
 			Return Me.m_nFieldSubType
 		End Get
-		Set(ByVal Value As MelviLorFieldSubTypes)
+		Set(ByVal Value As ReportFieldSubTypes)
 
 			' Check for read only mode
 			If Parent.Parent.ReadOnly = True Then
@@ -100,7 +100,7 @@ Public Class CFieldSpecialty
 
 	''' <summary>
 	''' FieldSubType is cast without a null fallback, so a DBNull in that column surfaces as
-	''' MelviLorException.
+	''' ReportEngineException.
 	''' </summary>
 	Protected Friend Overrides Sub LoadData(ByVal dr As DataRow)
 
@@ -118,12 +118,12 @@ Public Class CFieldSpecialty
 			If objColumns.Contains("FieldSubType") = True Then
 
 				' Set the sub type
-				Me.m_nFieldSubType = CType(dr.Item("FieldSubType"), MelviLorFieldSubTypes)
+				Me.m_nFieldSubType = CType(dr.Item("FieldSubType"), ReportFieldSubTypes)
 
 			End If
 
 		Catch objException As Exception
-			Throw New MelviLorException(objException)
+			Throw New ReportEngineException(objException)
 		End Try
 
 	End Sub
@@ -156,24 +156,24 @@ Public Class CFieldSpecialty
 			' Setup the text based on field sub type
 			Select Case Me.m_nFieldSubType
 
-				Case MelviLorFieldSubTypes.ApplicationTitle
+				Case ReportFieldSubTypes.ApplicationTitle
 					.Text = Me.Parent.Parent.Parent.Parent.ApplicationName
 
-				Case MelviLorFieldSubTypes.CurrentDate
+				Case ReportFieldSubTypes.CurrentDate
 					' Dates and times are taken when the control is set up, not when each page
 					' prints, and use the current culture's short formats.
 					.Text = Date.Now.ToShortDateString
 
-				Case MelviLorFieldSubTypes.CurrentDateAndTime
+				Case ReportFieldSubTypes.CurrentDateAndTime
 					' Date.Now is read twice, so the date and time parts come from two separate
 					' reads.
 					.Text = Date.Now.ToShortDateString & " " & _
 						Date.Now.ToShortTimeString
 
-				Case MelviLorFieldSubTypes.CurrentTime
+				Case ReportFieldSubTypes.CurrentTime
 					.Text = Date.Now.ToShortTimeString
 
-				Case MelviLorFieldSubTypes.PageNumber
+				Case ReportFieldSubTypes.PageNumber
 					' A running page count across the whole report gives the current page number.
 					' The "#####" text is only a placeholder for the summary value.
 					.SummaryType = DataDynamics.ActiveReports.SummaryType.PageCount
@@ -182,14 +182,14 @@ Public Class CFieldSpecialty
 					.SummaryGroup = "PageHeader"
 					.Text = "#####"
 
-				Case MelviLorFieldSubTypes.PageNumberTotal
+				Case ReportFieldSubTypes.PageNumberTotal
 					.SummaryType = DataDynamics.ActiveReports.SummaryType.PageCount
 					' With no running summary, the page count gives the total number of pages.
 					.SummaryRunning = DataDynamics.ActiveReports.SummaryRunning.None
 					.SummaryFunc = DataDynamics.ActiveReports.SummaryFunc.Count
 					.Text = "#####"
 
-				Case MelviLorFieldSubTypes.TotalRows
+				Case ReportFieldSubTypes.TotalRows
 					.Text = Me.m_nRowCount.ToString
 
 			End Select
@@ -205,7 +205,7 @@ Public Class CFieldSpecialty
 		With info
 
 			' Serialize member variables
-			.AddValue("FieldSubType", Me.m_nFieldSubType, GetType(MelviLorFieldSubTypes))
+			.AddValue("FieldSubType", Me.m_nFieldSubType, GetType(ReportFieldSubTypes))
 
 		End With
 
@@ -229,7 +229,7 @@ Public Class CFieldSpecialty
 		With Info
 			' The key must match the one written in GetObjectData. The value is read as Int32 and
 			' cast back to the enum.
-			Me.m_nFieldSubType = CType(.GetInt32("FieldSubType"), MelviLorFieldSubTypes)
+			Me.m_nFieldSubType = CType(.GetInt32("FieldSubType"), ReportFieldSubTypes)
 		End With
 
 	End Sub

@@ -13,8 +13,8 @@ Partial Public MustInherit Class CFieldText
 
 #Region " Member Variables "
 
-    Private m_nTextAlign As MelviLorTextAlignment
-    Private m_nVerticalAlign As MelviLorVerticalAlignment
+    Private m_nTextAlign As ReportTextAlignment
+    Private m_nVerticalAlign As ReportVerticalAlignment
     Private m_objFont As Font
     Private m_bWordWrap As Boolean
     Private m_bCanGrow As Boolean
@@ -31,10 +31,10 @@ Partial Public MustInherit Class CFieldText
     Private m_objTopColor As Color
     Private m_objRightColor As Color
     Private m_objBottomColor As Color
-    Private m_nLeftStyle As MelviLorBorderStyle
-    Private m_nTopStyle As MelviLorBorderStyle
-    Private m_nRightStyle As MelviLorBorderStyle
-    Private m_nBottomStyle As MelviLorBorderStyle
+    Private m_nLeftStyle As ReportBorderStyle
+    Private m_nTopStyle As ReportBorderStyle
+    Private m_nRightStyle As ReportBorderStyle
+    Private m_nBottomStyle As ReportBorderStyle
 
 #End Region
 
@@ -53,16 +53,16 @@ Partial Public MustInherit Class CFieldText
         Me.m_bCanGrow = True
         Me.m_bCanShrink = True
         Me.m_bWordWrap = True
-        Me.m_nTextAlign = MelviLorTextAlignment.Left
-        Me.m_nVerticalAlign = MelviLorVerticalAlignment.Top
+        Me.m_nTextAlign = ReportTextAlignment.Left
+        Me.m_nVerticalAlign = ReportVerticalAlignment.Top
         Me.m_objLeftColor = Color.Black
         Me.m_objTopColor = Color.Black
         Me.m_objRightColor = Color.Black
         Me.m_objBottomColor = Color.Black
-        Me.m_nLeftStyle = MelviLorBorderStyle.None
-        Me.m_nTopStyle = MelviLorBorderStyle.None
-        Me.m_nRightStyle = MelviLorBorderStyle.None
-        Me.m_nBottomStyle = MelviLorBorderStyle.None
+        Me.m_nLeftStyle = ReportBorderStyle.None
+        Me.m_nTopStyle = ReportBorderStyle.None
+        Me.m_nRightStyle = ReportBorderStyle.None
+        Me.m_nBottomStyle = ReportBorderStyle.None
     End Sub
 
     ''' <summary>
@@ -71,8 +71,8 @@ Partial Public MustInherit Class CFieldText
     Protected Sub New(ByVal Info As System.Runtime.Serialization.SerializationInfo, ByVal Context As System.Runtime.Serialization.StreamingContext)
         MyBase.New(Info, Context)
         With Info
-            Me.m_nTextAlign = CType(.GetValue("Alignment", GetType(MelviLorTextAlignment)), MelviLorTextAlignment)
-            Me.m_nVerticalAlign = CType(.GetValue("VerticalAlignment", GetType(MelviLorVerticalAlignment)), MelviLorVerticalAlignment)
+            Me.m_nTextAlign = CType(.GetValue("Alignment", GetType(ReportTextAlignment)), ReportTextAlignment)
+            Me.m_nVerticalAlign = CType(.GetValue("VerticalAlignment", GetType(ReportVerticalAlignment)), ReportVerticalAlignment)
             Me.m_objFont = CType(.GetValue("Font", GetType(System.Drawing.Font)), Font)
             Me.m_bWordWrap = .GetBoolean("WordWrap")
             Me.m_bCanGrow = .GetBoolean("CanGrow")
@@ -85,10 +85,10 @@ Partial Public MustInherit Class CFieldText
             Me.m_objTopColor = CType(.GetValue("TopColor", GetType(System.Drawing.Color)), Color)
             Me.m_objRightColor = CType(.GetValue("RightColor", GetType(System.Drawing.Color)), Color)
             Me.m_objBottomColor = CType(.GetValue("BottomColor", GetType(System.Drawing.Color)), Color)
-            Me.m_nLeftStyle = CType(.GetValue("LeftStyle", GetType(MelviLorBorderStyle)), MelviLorBorderStyle)
-            Me.m_nTopStyle = CType(.GetValue("TopStyle", GetType(MelviLorBorderStyle)), MelviLorBorderStyle)
-            Me.m_nRightStyle = CType(.GetValue("RightStyle", GetType(MelviLorBorderStyle)), MelviLorBorderStyle)
-            Me.m_nBottomStyle = CType(.GetValue("BottomStyle", GetType(MelviLorBorderStyle)), MelviLorBorderStyle)
+            Me.m_nLeftStyle = CType(.GetValue("LeftStyle", GetType(ReportBorderStyle)), ReportBorderStyle)
+            Me.m_nTopStyle = CType(.GetValue("TopStyle", GetType(ReportBorderStyle)), ReportBorderStyle)
+            Me.m_nRightStyle = CType(.GetValue("RightStyle", GetType(ReportBorderStyle)), ReportBorderStyle)
+            Me.m_nBottomStyle = CType(.GetValue("BottomStyle", GetType(ReportBorderStyle)), ReportBorderStyle)
         End With
     End Sub
 
@@ -329,14 +329,14 @@ Partial Public MustInherit Class CFieldText
     ''' <summary>
     ''' Gets and Sets the alignment of the text contained in the field
     ''' </summary>
-    ''' <value>MelviLorTextAlignment</value>
-    ''' <returns>MelviLorTextAlignment</returns>
-    <System.ComponentModel.CategoryAttribute("Appearance"), System.ComponentModel.DefaultValue(GetType(MelviLorTextAlignment), "Left")> _
-    Public Property Alignment() As MelviLorTextAlignment
+    ''' <value>ReportTextAlignment</value>
+    ''' <returns>ReportTextAlignment</returns>
+    <System.ComponentModel.CategoryAttribute("Appearance"), System.ComponentModel.DefaultValue(GetType(ReportTextAlignment), "Left")> _
+    Public Property Alignment() As ReportTextAlignment
         Get
             Return Me.m_nTextAlign
         End Get
-        Set(ByVal value As MelviLorTextAlignment)
+        Set(ByVal value As ReportTextAlignment)
 
             ' Check for read only mode
             If Parent.Parent.ReadOnly = True Then
@@ -351,14 +351,14 @@ Partial Public MustInherit Class CFieldText
     ''' <summary>
     ''' Gets and Sets the vertical alignment of the text
     ''' </summary>
-    ''' <value>MelviLorVerticalAlignment</value>
-    ''' <returns>MelviLorVerticalAlignment</returns>
-    <System.ComponentModel.CategoryAttribute("Appearance"), System.ComponentModel.DefaultValue(GetType(MelviLorVerticalAlignment), "Top")> _
-    Public Overridable Property VerticalAlignment() As MelviLorVerticalAlignment
+    ''' <value>ReportVerticalAlignment</value>
+    ''' <returns>ReportVerticalAlignment</returns>
+    <System.ComponentModel.CategoryAttribute("Appearance"), System.ComponentModel.DefaultValue(GetType(ReportVerticalAlignment), "Top")> _
+    Public Overridable Property VerticalAlignment() As ReportVerticalAlignment
         Get
             Return Me.m_nVerticalAlign
         End Get
-        Set(ByVal value As MelviLorVerticalAlignment)
+        Set(ByVal value As ReportVerticalAlignment)
 
             ' Check for read only mode
             If Parent.Parent.ReadOnly = True Then
@@ -473,14 +473,14 @@ Partial Public MustInherit Class CFieldText
     ''' <summary>
     ''' Gets and Sets the style of the left border
     ''' </summary>
-    ''' <value>MelviLorBorderStyle</value>
-    ''' <returns>MelviLorBorderStyle</returns>
-    <System.ComponentModel.CategoryAttribute("Border"), System.ComponentModel.DefaultValue(GetType(MelviLorBorderStyle), "None")> _
-    Public Property LeftStyle() As MelviLorBorderStyle
+    ''' <value>ReportBorderStyle</value>
+    ''' <returns>ReportBorderStyle</returns>
+    <System.ComponentModel.CategoryAttribute("Border"), System.ComponentModel.DefaultValue(GetType(ReportBorderStyle), "None")> _
+    Public Property LeftStyle() As ReportBorderStyle
         Get
             Return Me.m_nLeftStyle
         End Get
-        Set(ByVal value As MelviLorBorderStyle)
+        Set(ByVal value As ReportBorderStyle)
 
             If value.Equals(Color.Transparent) = False Then
                 Me.m_nLeftStyle = value
@@ -492,14 +492,14 @@ Partial Public MustInherit Class CFieldText
     ''' <summary>
     ''' Gets and Sets the style of the right border
     ''' </summary>
-    ''' <value>MelviLorBorderStyle</value>
-    ''' <returns>MelviLorBorderStyle</returns>
-    <System.ComponentModel.CategoryAttribute("Border"), System.ComponentModel.DefaultValue(GetType(MelviLorBorderStyle), "None")> _
-    Public Property RightStyle() As MelviLorBorderStyle
+    ''' <value>ReportBorderStyle</value>
+    ''' <returns>ReportBorderStyle</returns>
+    <System.ComponentModel.CategoryAttribute("Border"), System.ComponentModel.DefaultValue(GetType(ReportBorderStyle), "None")> _
+    Public Property RightStyle() As ReportBorderStyle
         Get
             Return Me.m_nRightStyle
         End Get
-        Set(ByVal value As MelviLorBorderStyle)
+        Set(ByVal value As ReportBorderStyle)
 
             Me.m_nRightStyle = value
 
@@ -509,14 +509,14 @@ Partial Public MustInherit Class CFieldText
     ''' <summary>
     ''' Gets and Sets the style of the bottom border
     ''' </summary>
-    ''' <value>MelviLorBorderStyle</value>
-    ''' <returns>MelviLorBorderStyle</returns>
-    <System.ComponentModel.CategoryAttribute("Border"), System.ComponentModel.DefaultValue(GetType(MelviLorBorderStyle), "None")> _
-    Public Property BottomStyle() As MelviLorBorderStyle
+    ''' <value>ReportBorderStyle</value>
+    ''' <returns>ReportBorderStyle</returns>
+    <System.ComponentModel.CategoryAttribute("Border"), System.ComponentModel.DefaultValue(GetType(ReportBorderStyle), "None")> _
+    Public Property BottomStyle() As ReportBorderStyle
         Get
             Return Me.m_nBottomStyle
         End Get
-        Set(ByVal value As MelviLorBorderStyle)
+        Set(ByVal value As ReportBorderStyle)
 
             Me.m_nBottomStyle = value
 
@@ -526,14 +526,14 @@ Partial Public MustInherit Class CFieldText
     ''' <summary>
     ''' Gets and Sets the style of the top border
     ''' </summary>
-    ''' <value>MelviLorBorderStyle</value>
-    ''' <returns>MelviLorBorderStyle</returns>
-    <System.ComponentModel.CategoryAttribute("Border"), System.ComponentModel.DefaultValue(GetType(MelviLorBorderStyle), "None")> _
-    Public Property TopStyle() As MelviLorBorderStyle
+    ''' <value>ReportBorderStyle</value>
+    ''' <returns>ReportBorderStyle</returns>
+    <System.ComponentModel.CategoryAttribute("Border"), System.ComponentModel.DefaultValue(GetType(ReportBorderStyle), "None")> _
+    Public Property TopStyle() As ReportBorderStyle
         Get
             Return Me.m_nTopStyle
         End Get
-        Set(ByVal value As MelviLorBorderStyle)
+        Set(ByVal value As ReportBorderStyle)
 
             Me.m_nTopStyle = value
 
@@ -599,7 +599,7 @@ Partial Public MustInherit Class CFieldText
     ''' <summary>
     ''' Loads the base class data first, then each optional column. A missing column leaves the
     ''' current value unchanged, except fore and back color, which are reset to their defaults
-    ''' first. Any failure, including one in the base class, is rethrown as MelviLorException.
+    ''' first. Any failure, including one in the base class, is rethrown as ReportEngineException.
     ''' </summary>
     Protected Friend Overrides Sub LoadData(ByVal dr As DataRow)
 
@@ -652,8 +652,8 @@ Partial Public MustInherit Class CFieldText
                 ' Set the text align
                 Me.m_nTextAlign = CType(ADO.OLEDB.NullToValue( _
                     dr.Item("Alignment"), _
-                    MelviLorTextAlignment.Left), _
-                    MelviLorTextAlignment)
+                    ReportTextAlignment.Left), _
+                    ReportTextAlignment)
 
             End If
 
@@ -663,8 +663,8 @@ Partial Public MustInherit Class CFieldText
                 ' Set the vertical text align
                 Me.m_nVerticalAlign = CType(ADO.OLEDB.NullToValue( _
                     dr.Item("VerticalAlignment"), _
-                    MelviLorVerticalAlignment.Top), _
-                    MelviLorVerticalAlignment)
+                    ReportVerticalAlignment.Top), _
+                    ReportVerticalAlignment)
 
             End If
 
@@ -703,7 +703,7 @@ Partial Public MustInherit Class CFieldText
 
                 ' Only MultiLine falls back to a default (True) on null. The WordWrap, CanGrow and
                 ' CanShrink reads above have no null fallback. A DBNull there makes
-                ' Convert.ToBoolean throw, which surfaces as MelviLorException.
+                ' Convert.ToBoolean throw, which surfaces as ReportEngineException.
                 Me.m_bMultiLine = System.Convert.ToBoolean(ADO.OLEDB.NullToValue( _
                     dr.Item("MultiLine"), True))
 
@@ -720,7 +720,7 @@ Partial Public MustInherit Class CFieldText
             ' Check for the left style column
             If objColumns.Contains("BorderLeftStyle") = True Then
                 ' A null border style becomes None.
-                Me.m_nLeftStyle = CType(ADO.OLEDB.NullToValue(dr.Item("BorderLeftStyle"), MelviLorBorderStyle.None), MelviLorBorderStyle)
+                Me.m_nLeftStyle = CType(ADO.OLEDB.NullToValue(dr.Item("BorderLeftStyle"), ReportBorderStyle.None), ReportBorderStyle)
             End If
 
             ' Check for the top color column
@@ -731,7 +731,7 @@ Partial Public MustInherit Class CFieldText
 
             ' Check for the top style column
             If objColumns.Contains("BorderTopStyle") = True Then
-                Me.m_nTopStyle = CType(ADO.OLEDB.NullToValue(dr.Item("BorderTopStyle"), MelviLorBorderStyle.None), MelviLorBorderStyle)
+                Me.m_nTopStyle = CType(ADO.OLEDB.NullToValue(dr.Item("BorderTopStyle"), ReportBorderStyle.None), ReportBorderStyle)
             End If
 
             ' Check for the bottom color column
@@ -741,7 +741,7 @@ Partial Public MustInherit Class CFieldText
 
             ' Check for the bottom style column
             If objColumns.Contains("BorderBottomStyle") = True Then
-                Me.m_nBottomStyle = CType(ADO.OLEDB.NullToValue(dr.Item("BorderBottomStyle"), MelviLorBorderStyle.None), MelviLorBorderStyle)
+                Me.m_nBottomStyle = CType(ADO.OLEDB.NullToValue(dr.Item("BorderBottomStyle"), ReportBorderStyle.None), ReportBorderStyle)
             End If
 
             ' Check for the right color column
@@ -751,13 +751,13 @@ Partial Public MustInherit Class CFieldText
 
             ' Check for the right style column
             If objColumns.Contains("BorderRightStyle") = True Then
-                Me.m_nRightStyle = CType(ADO.OLEDB.NullToValue(dr.Item("BorderRightStyle"), MelviLorBorderStyle.None), MelviLorBorderStyle)
+                Me.m_nRightStyle = CType(ADO.OLEDB.NullToValue(dr.Item("BorderRightStyle"), ReportBorderStyle.None), ReportBorderStyle)
             End If
 
         Catch objException As Exception
             ' The original exception is passed in, so callers see one exception type for any load
             ' failure.
-            Throw New MelviLorException(objException)
+            Throw New ReportEngineException(objException)
         End Try
 
     End Sub
@@ -888,8 +888,8 @@ Partial Public MustInherit Class CFieldText
         With info
 
             ' Serialize member variables
-            .AddValue("Alignment", Me.m_nTextAlign, GetType(MelviLorTextAlignment))
-            .AddValue("VerticalAlignment", Me.m_nVerticalAlign, GetType(MelviLorVerticalAlignment))
+            .AddValue("Alignment", Me.m_nTextAlign, GetType(ReportTextAlignment))
+            .AddValue("VerticalAlignment", Me.m_nVerticalAlign, GetType(ReportVerticalAlignment))
             .AddValue("Font", Me.m_objFont, GetType(System.Drawing.Font))
             .AddValue("WordWrap", Me.m_bWordWrap)
             .AddValue("CanGrow", Me.m_bCanGrow)
@@ -902,10 +902,10 @@ Partial Public MustInherit Class CFieldText
             .AddValue("TopColor", Me.m_objTopColor, GetType(System.Drawing.Color))
             .AddValue("RightColor", Me.m_objRightColor, GetType(System.Drawing.Color))
             .AddValue("BottomColor", Me.m_objBottomColor, GetType(System.Drawing.Color))
-            .AddValue("LeftStyle", Me.m_nLeftStyle, GetType(MelviLorBorderStyle))
-            .AddValue("TopStyle", Me.m_nTopStyle, GetType(MelviLorBorderStyle))
-            .AddValue("RightStyle", Me.m_nRightStyle, GetType(MelviLorBorderStyle))
-            .AddValue("BottomStyle", Me.m_nBottomStyle, GetType(MelviLorBorderStyle))
+            .AddValue("LeftStyle", Me.m_nLeftStyle, GetType(ReportBorderStyle))
+            .AddValue("TopStyle", Me.m_nTopStyle, GetType(ReportBorderStyle))
+            .AddValue("RightStyle", Me.m_nRightStyle, GetType(ReportBorderStyle))
+            .AddValue("BottomStyle", Me.m_nBottomStyle, GetType(ReportBorderStyle))
 
         End With
 

@@ -94,11 +94,11 @@ Public Class CFields
     End Sub
 
     ''' <summary>
-    ''' Gets a Count of the <see cref="CField">Fields</see> of a given <see cref="MelviLorFieldTypes">FieldType</see>.
+    ''' Gets a Count of the <see cref="CField">Fields</see> of a given <see cref="ReportFieldTypes">FieldType</see>.
     ''' </summary>
-    ''' <param name="FieldType">A <see cref="MelviLorFieldTypes">FieldType</see>.</param>
+    ''' <param name="FieldType">A <see cref="ReportFieldTypes">FieldType</see>.</param>
     ''' <returns>An Integer.</returns>
-    Public Function CountFieldType(ByVal FieldType As MelviLorFieldTypes) As Integer
+    Public Function CountFieldType(ByVal FieldType As ReportFieldTypes) As Integer
         Dim Field As CField
         ' An empty collection gives 0.
         Dim Count As Integer = 0
@@ -136,9 +136,9 @@ Public Class CFields
     ''' <summary>
     ''' Tests for the existance of a given <see cref="CField">Field</see> type.
     ''' </summary>
-    ''' <param name="FieldType">A <see cref="MelviLorFieldTypes">FieldType</see>.</param>
+    ''' <param name="FieldType">A <see cref="ReportFieldTypes">FieldType</see>.</param>
     ''' <returns>True or False.</returns>
-    Public Function Contains(ByVal FieldType As MelviLorFieldTypes) As Boolean
+    Public Function Contains(ByVal FieldType As ReportFieldTypes) As Boolean
         ' True as soon as one field of this type exists.
         Dim Find As CField = CType(MyBase.FindByProperty(FieldType, "FieldType", CallType.Get), CField)
         If Find Is Nothing Then Return False

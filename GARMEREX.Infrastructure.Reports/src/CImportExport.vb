@@ -314,9 +314,9 @@ Friend Class CImportExport
             Export = objDS
 
         Catch Exp As System.Exception
-            ' Every failure inside the export reaches the caller as a MelviLorException wrapping
+            ' Every failure inside the export reaches the caller as a ReportEngineException wrapping
             ' the original exception.
-            Throw New MelviLorException(Exp)
+            Throw New ReportEngineException(Exp)
         End Try
 
     End Function
@@ -462,8 +462,8 @@ Friend Class CImportExport
         Dim objRowField As DataRow
         Dim nRows As Integer
         Dim nCurrentRow As Integer
-        Dim nSectionType As MelviLorSection
-        Dim nFieldType As MelviLorFieldTypes
+        Dim nSectionType As ReportSectionType
+        Dim nFieldType As ReportFieldTypes
         Dim nRowCount As Integer
         Dim nPrevGroup As Integer
         Dim objAvailableField As CAvailableField
@@ -488,7 +488,7 @@ Friend Class CImportExport
         Dim szFavoritesName As String
         Dim objLogos As CLogo
         Dim objSaedi4Logo As DataRow
-        Dim objLogo As MelviLorLogo
+        Dim objLogo As ReportLogoPosition
         Dim dv As DataView
         Dim nPrevID As Integer
         Dim objRE As CReportEngine
@@ -621,11 +621,11 @@ Friend Class CImportExport
                             nRandom = Convert.ToInt32(objRowSection("SectionID"))
 
                             'Gets the SectionType from the imported dataset
-                            nSectionType = CType(objRowSection("SectionType"), MelviLorSection)
+                            nSectionType = CType(objRowSection("SectionType"), ReportSectionType)
 
                             'Creates and loads the correct section type
                             Select Case nSectionType
-                                Case MelviLorSection.GroupFooter
+                                Case ReportSectionType.GroupFooter
                                     'Creates the section called "Group Footer"
                                     objSection = New CSectionGroupFooter(objReport)
                                     objSectionGroup = CType(objSection, CSectionGroup)
@@ -638,7 +638,7 @@ Friend Class CImportExport
                                     nPrevGroup -= 1
                                     'Add the new Group Footer Section at the location of the prior group
                                     objSections.Add(objSectionGroup, nPrevGroup)
-                                Case MelviLorSection.GroupHeader
+                                Case ReportSectionType.GroupHeader
                                     'Creates the section called "Group Header"
                                     objSection = New CSectionGroupHeader(objReport)
                                     objSectionGroup = CType(objSection, CSectionGroup)
@@ -664,15 +664,15 @@ Friend Class CImportExport
                             For Each objRowField In objDRField
 
                                 'Gets the field type
-                                nFieldType = CType(objRowField("FieldType"), MelviLorFieldTypes)
+                                nFieldType = CType(objRowField("FieldType"), ReportFieldTypes)
 
                                 'Creates the Correct field object
                                 Select Case nFieldType
-                                    Case MelviLorFieldTypes.Database
+                                    Case ReportFieldTypes.Database
                                         'Creates the field
                                         objFieldDatabase = New CFieldDatabase(objSection)
                                         objField = objFieldDatabase
-                                    Case MelviLorFieldTypes.Concatenation
+                                    Case ReportFieldTypes.Concatenation
                                         'Creates the concatenation object
                                         objFieldConcat = New CFieldConcat(objSection)
                                         'Now adds all of the items which have the SectionFieldID of the field
@@ -693,24 +693,24 @@ Friend Class CImportExport
                                             Next
                                         End If
                                         objField = objFieldConcat
-                                    Case MelviLorFieldTypes.FreeText
+                                    Case ReportFieldTypes.FreeText
                                         objField = New CFieldFreeText(objSection)
-                                    Case MelviLorFieldTypes.Line
+                                    Case ReportFieldTypes.Line
                                         'Creates the line
                                         objField = New CFieldLine(objSection)
-                                    Case MelviLorFieldTypes.Logo
+                                    Case ReportFieldTypes.Logo
                                         'Creates the logo
                                         objField = New CFieldLogo(objSection)
-                                    Case MelviLorFieldTypes.Specialty
+                                    Case ReportFieldTypes.Specialty
                                         objField = New CFieldSpecialty(objSection)
-                                    Case MelviLorFieldTypes.Shape
+                                    Case ReportFieldTypes.Shape
                                         'Creates the shape
                                         objField = New CFieldShape(objSection)
                                 End Select
                                 'Loads the data (in all cases of the select case within this line of code)
                                 objField.LoadData(objRowField)
                                 'Loads the available field object
-                                If nFieldType = MelviLorFieldTypes.Database Then
+                                If nFieldType = ReportFieldTypes.Database Then
                                     'Sets the object to nothing when the CAvailableField pointer is null for database field types.
                                     'This otherwise errors in the Properties Grid which uses the object (empty) to populate the editor
                                     If CType(objField, CFieldDatabase).AvailableField Is Nothing Then
@@ -745,7 +745,7 @@ Friend Class CImportExport
                                 '---------------------------------------------------------------------
                                 szOriginalReportName = objReport.GetUniqueName()
 
-                                'Gets a Unique name by calling the function through the modMelviLor module.
+                                'Gets a Unique name by calling the function through the modReports module.
                                 '---------------------------------------------------------------------------------
                                 szReportName = ReportGetName(objReportGroup.ID, szOriginalReportName, szConnectionString)
 
@@ -796,9 +796,9 @@ Friend Class CImportExport
                 objLogos = objReportGroups.Parent.Logos
 
                 For Each objSaedi4Logo In objDTLogo.Rows
-                    ' Position is cast straight to MelviLorLogo, and a null MakeTransparent counts
+                    ' Position is cast straight to ReportLogoPosition, and a null MakeTransparent counts
                     ' as False. Update runs once, after all logos are set.
-                    objLogo = CType(Convert.ToInt32(objSaedi4Logo("Position")), MelviLorLogo)
+                    objLogo = CType(Convert.ToInt32(objSaedi4Logo("Position")), ReportLogoPosition)
                     objLogos.SetLogoUpgrade(objLogo, objSaedi4Logo("FileName").ToString, Convert.ToBoolean(ADO.OLEDB.NullToValue(objSaedi4Logo("MakeTransparent"), False)))
                 Next
                 objLogos.Update()
@@ -868,7 +868,7 @@ Friend Class CImportExport
             RaiseEvent Progress(Me, objEventArgs)
 
         Catch Exp As System.Exception
-            Throw New MelviLorException(Exp)
+            Throw New ReportEngineException(Exp)
         Finally
             ' The reset event (0, no message) is raised only when this call ends the whole range,
             ' so per-file calls from ImportFromWeb with nEndPct below 100 leave the bar where it

@@ -39,7 +39,7 @@ Public Class CLogo : Implements IDisposable
     Friend Sub New(ByVal obj As CReportEngine)
 
         ' m_objEngine must be set before LoadLogos, which reads the connection string and
-        ' LogoDirectory through it. A load failure leaves New with a MelviLorException.
+        ' LogoDirectory through it. A load failure leaves New with a ReportEngineException.
         MyBase.New()
 
         ' Store the parent object
@@ -59,7 +59,7 @@ Public Class CLogo : Implements IDisposable
         m_objEngine = Nothing
 
         ' Dispose of each of the logos
-        For n As MelviLorLogo = MelviLorLogo.Logo1 To MelviLorLogo.Logo4
+        For n As ReportLogoPosition = ReportLogoPosition.Logo1 To ReportLogoPosition.Logo4
 
             ' Dispose of the object (if it exists)
             If m_objLogo(n) IsNot Nothing Then m_objLogo(n).Dispose()
@@ -81,11 +81,11 @@ Public Class CLogo : Implements IDisposable
     ''' 
     ''' Get (Position) as Image
     ''' -----------------------------------------------------------------------------
-    Default Public ReadOnly Property Logo(ByVal LogoPosition As MelviLorLogo) As Drawing.Image
+    Default Public ReadOnly Property Logo(ByVal LogoPosition As ReportLogoPosition) As Drawing.Image
         Get
 
             ' Make sure we were passed a valid position
-            If LogoPosition >= MelviLorLogo.Logo1 And LogoPosition <= MelviLorLogo.Logo4 Then
+            If LogoPosition >= ReportLogoPosition.Logo1 And LogoPosition <= ReportLogoPosition.Logo4 Then
 
                 ' Clone the logo
                 Dim objLogo As Drawing.Image = Nothing
@@ -111,11 +111,11 @@ Public Class CLogo : Implements IDisposable
     ''' 
     ''' Get (Position) as Image
     ''' -----------------------------------------------------------------------------
-    Public ReadOnly Property RawLogo(ByVal LogoPosition As MelviLorLogo) As Drawing.Image
+    Public ReadOnly Property RawLogo(ByVal LogoPosition As ReportLogoPosition) As Drawing.Image
         Get
 
             ' Make sure we were passed a valid position
-            If LogoPosition >= MelviLorLogo.Logo1 And LogoPosition <= MelviLorLogo.Logo4 Then
+            If LogoPosition >= ReportLogoPosition.Logo1 And LogoPosition <= ReportLogoPosition.Logo4 Then
 
                 ' Clone the logo
                 Dim objLogo As Drawing.Image = Nothing
@@ -135,7 +135,7 @@ Public Class CLogo : Implements IDisposable
     ''' 
     ''' Get (Position) as boolean
     ''' -----------------------------------------------------------------------------
-    Public ReadOnly Property MakeTransparent(ByVal LogoPosition As MelviLorLogo) As Boolean
+    Public ReadOnly Property MakeTransparent(ByVal LogoPosition As ReportLogoPosition) As Boolean
         Get
 
             ' There is no range check here, so a position outside the array raises
@@ -151,11 +151,11 @@ Public Class CLogo : Implements IDisposable
     ''' 
     ''' Get (Position) as System.String
     ''' -----------------------------------------------------------------------------
-    Public ReadOnly Property LogoFileName(ByVal LogoPosition As MelviLorLogo) As System.String
+    Public ReadOnly Property LogoFileName(ByVal LogoPosition As ReportLogoPosition) As System.String
         Get
 
             ' Make sure we were passed a valid position
-            If LogoPosition >= MelviLorLogo.Logo1 And LogoPosition <= MelviLorLogo.Logo4 Then
+            If LogoPosition >= ReportLogoPosition.Logo1 And LogoPosition <= ReportLogoPosition.Logo4 Then
                 ' This name is relative to LogoDirectory, not a full path.
                 Return m_szLogo(LogoPosition)
             End If
@@ -191,7 +191,7 @@ Public Class CLogo : Implements IDisposable
             Dim n As Integer = 0
 
             ' Process each logo
-            For nLogo As System.Int32 = System.Convert.ToInt32(MelviLorLogo.Logo1) To System.Convert.ToInt32(MelviLorLogo.Logo4)
+            For nLogo As System.Int32 = System.Convert.ToInt32(ReportLogoPosition.Logo1) To System.Convert.ToInt32(ReportLogoPosition.Logo4)
 
                 ' Is there something in the collection for the item?
                 If m_szLogo(nLogo) IsNot Nothing AndAlso m_szLogo(nLogo).Length > 0 Then
@@ -217,7 +217,7 @@ Public Class CLogo : Implements IDisposable
     ''' -----------------------------------------------------------------------------
     ''' Sub    : SetLogoUpgrade
     ''' -----------------------------------------------------------------------------
-    Friend Sub SetLogoUpgrade(ByVal nLogo As MelviLorLogo, ByVal szFile As String, ByVal bMakeTransparent As Boolean)
+    Friend Sub SetLogoUpgrade(ByVal nLogo As ReportLogoPosition, ByVal szFile As String, ByVal bMakeTransparent As Boolean)
 
         ' Store the new logo 
         m_szLogo(nLogo) = szFile
@@ -230,7 +230,7 @@ Public Class CLogo : Implements IDisposable
     ''' -----------------------------------------------------------------------------
     ''' Sub    : SetLogo
     ''' -----------------------------------------------------------------------------
-    Public Sub SetLogo(ByVal nLogo As MelviLorLogo, ByVal szSourceFilePath As String, ByVal bMakeTransparent As Boolean, Optional ByVal szFileName As String = Nothing, Optional ByVal bCheckFile As Boolean = True)
+    Public Sub SetLogo(ByVal nLogo As ReportLogoPosition, ByVal szSourceFilePath As String, ByVal bMakeTransparent As Boolean, Optional ByVal szFileName As String = Nothing, Optional ByVal bCheckFile As Boolean = True)
 
         ' Copies the source file into LogoDirectory as szFileName, or under the source's own
         ' name when none is given, then loads the image from that copy. If the source already
@@ -241,7 +241,7 @@ Public Class CLogo : Implements IDisposable
         Try
 
             ' Is this a valid position type?
-            If nLogo >= MelviLorLogo.Logo1 And nLogo <= MelviLorLogo.Logo4 Then
+            If nLogo >= ReportLogoPosition.Logo1 And nLogo <= ReportLogoPosition.Logo4 Then
 
                 ' Is there a logo to load? 
                 If Not bCheckFile OrElse File.Exists(szSourceFilePath) Then
@@ -296,7 +296,7 @@ Public Class CLogo : Implements IDisposable
 
         Catch Ex As Exception
 
-            Throw New MelviLorException(Ex)
+            Throw New ReportEngineException(Ex)
 
         End Try
 
@@ -305,10 +305,10 @@ Public Class CLogo : Implements IDisposable
     ''' -----------------------------------------------------------------------------
     ''' Sub    : ClearLogo
     ''' -----------------------------------------------------------------------------
-    Public Sub ClearLogo(ByVal nLogo As MelviLorLogo)
+    Public Sub ClearLogo(ByVal nLogo As ReportLogoPosition)
 
         ' Is this a valid position type?
-        If nLogo >= MelviLorLogo.Logo1 And nLogo <= MelviLorLogo.Logo4 Then
+        If nLogo >= ReportLogoPosition.Logo1 And nLogo <= ReportLogoPosition.Logo4 Then
 
             ' Do we currently have a logo on this position?
             If m_objLogo(nLogo) IsNot Nothing Then m_objLogo(nLogo).Dispose()
@@ -354,7 +354,7 @@ Public Class CLogo : Implements IDisposable
             End With
 
             ' Process each logo
-            For nLogo As MelviLorLogo = MelviLorLogo.Logo1 To MelviLorLogo.Logo4
+            For nLogo As ReportLogoPosition = ReportLogoPosition.Logo1 To ReportLogoPosition.Logo4
 
                 ' Does the array contain a valid logo?
                 If m_szLogo(nLogo) IsNot Nothing AndAlso m_szLogo(nLogo).Length > 0 Then
@@ -375,7 +375,7 @@ Public Class CLogo : Implements IDisposable
 
         Catch exError As Exception
 
-            Throw New MelviLorException(exError)
+            Throw New ReportEngineException(exError)
 
         Finally
 
@@ -413,7 +413,7 @@ Public Class CLogo : Implements IDisposable
                 Dim nLogo As Integer = System.Convert.ToInt32(ADO.OLEDB.NullToValue(objRow("Position"), -1))
 
                 ' Make sure we got back a valid logo 
-                If nLogo >= System.Convert.ToInt32(MelviLorLogo.Logo1) And nLogo <= System.Convert.ToInt32(MelviLorLogo.Logo4) Then
+                If nLogo >= System.Convert.ToInt32(ReportLogoPosition.Logo1) And nLogo <= System.Convert.ToInt32(ReportLogoPosition.Logo4) Then
 
                     ' Get the filename
                     Dim szFilename As String = objRow("Filename").ToString()
@@ -445,7 +445,7 @@ Public Class CLogo : Implements IDisposable
 
         Catch exError As Exception
 
-            Throw New MelviLorException(exError)
+            Throw New ReportEngineException(exError)
 
         End Try
 
@@ -454,7 +454,7 @@ Public Class CLogo : Implements IDisposable
     ''' -----------------------------------------------------------------------------
     ''' Sub    : ClearOldLogo
     ''' -----------------------------------------------------------------------------
-    Private Sub ClearOldLogo(ByVal nLogo As MelviLorLogo)
+    Private Sub ClearOldLogo(ByVal nLogo As ReportLogoPosition)
 
         ' Do we have a logo file?
         If m_szLogo(nLogo) IsNot Nothing AndAlso m_szLogo(nLogo).Length > 0 Then
@@ -505,7 +505,7 @@ Public Class CLogo : Implements IDisposable
     Dim m_objLogo(3) As System.Drawing.Image
     ''' <summary>
     ''' The three arrays are parallel, one slot per logo position, indexed directly by
-    ''' MelviLorLogo values, so Logo1 through Logo4 must map onto indices 0 to 3. A slot counts
+    ''' ReportLogoPosition values, so Logo1 through Logo4 must map onto indices 0 to 3. A slot counts
     ''' as empty when its file name is Nothing or empty. Count, Update and ClearOldLogo test the
     ''' name, not the image.
     ''' </summary>

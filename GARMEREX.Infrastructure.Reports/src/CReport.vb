@@ -8,7 +8,7 @@ Public Class CReport
  Implements ICloneable
 
 #Region "Class Variables"
- Public Const gc_szMelviLorCustomSize As String = "MelviLorCustomPaper"
+ Public Const gc_szReportCustomSize As String = "MelviLorCustomPaper"
  Public Const DateNull As Date = #12/30/1899#
 #End Region
 
@@ -547,7 +547,7 @@ Public Class CReport
            End If
         End With
      Catch ex As Exception
-        Throw New MelviLorException(ex)
+        Throw New ReportEngineException(ex)
      End Try
   End Sub
 
@@ -555,7 +555,7 @@ Public Class CReport
   Public Sub Update()
      Try
         Dim dtUpdated As Date = m_dtUpdated 'in case of error, make sure the date updated is not changed!
-        If Not Me.IsUnique() Then Throw New MelviLorException(New UniqueIndexException("Report Name")) 'Name must be unique; NO NULLS!
+        If Not Me.IsUnique() Then Throw New ReportEngineException(New UniqueIndexException("Report Name")) 'Name must be unique; NO NULLS!
         Dim szCnn As String
         szCnn = m_objParent.Parent().ReportDatabaseConnectionString
         Dim objcnn As New OleDb.OleDbConnection(szCnn)
@@ -656,13 +656,13 @@ Public Class CReport
               ' that must be kept in the database.
               For Each objSection As CSection In Me.Sections
                  Select Case objSection.Section
-                    Case MelviLorSection.GroupFooter
+                    Case ReportSectionType.GroupFooter
                        nSection -= 1
                        With CType(objSection, CSectionGroup)
                           .Position = nSection
                           .Update(objTrans)
                        End With
-                    Case MelviLorSection.GroupHeader
+                    Case ReportSectionType.GroupHeader
                        With CType(objSection, CSectionGroup)
                           .Position = nSection
                           .Update(objTrans)
@@ -731,7 +731,7 @@ Public Class CReport
               objTrans.Rollback()
            Catch 'ignore rollback errors, just throw original error.
            End Try
-           Throw New MelviLorException(ex)
+           Throw New ReportEngineException(ex)
         Finally
            objTrans = Nothing
            objcnn.Close()
@@ -739,7 +739,7 @@ Public Class CReport
            objcnn = Nothing
         End Try
      Catch ex As Exception
-        Throw New MelviLorException(ex)
+        Throw New ReportEngineException(ex)
      End Try
   End Sub
 
@@ -787,13 +787,13 @@ Public Class CReport
               ' For Group Headers and Footers, the position value will be kept by adjusting the level.
               ' Group Footers will start at the lowest level of group; the sub GroupHeaders will increment
               ' the Group Header level in the Footers as necessary.
-              Select Case CType(dr("SectionType"), MelviLorSection)
-                 Case MelviLorSection.GroupFooter
+              Select Case CType(dr("SectionType"), ReportSectionType)
+                 Case ReportSectionType.GroupFooter
                     objSection = New CSectionGroupFooter(Me)
                     objSectionGroup = CType(objSection, CSectionGroup)
                     nSectionPosition -= 1
                     m_objSections.Add(objSectionGroup, nSectionPosition)
-                 Case MelviLorSection.GroupHeader
+                 Case ReportSectionType.GroupHeader
                     objSection = New CSectionGroupHeader(Me)
                     objSectionGroup = CType(objSection, CSectionGroup)
                     m_objSections.Add(objSectionGroup, nSectionPosition)
@@ -802,7 +802,7 @@ Public Class CReport
                     ' All other "Single Section per Report" (i.e., Detail, PT, PH, RT, RF, PF) will already
                     ' exist in the collection. Retrieve the object by Type.
                     ' The use of this Find routine will set the report pointer for each object.
-                    objSection = m_objSections.Find(CType(dr("SectionType"), MelviLorSection), 0)
+                    objSection = m_objSections.Find(CType(dr("SectionType"), ReportSectionType), 0)
               End Select
               objSection.LoadData(dr)
            Next
@@ -832,20 +832,20 @@ Public Class CReport
                     objSection = Me.Sections.Find(CType(dr("SectionID"), Integer))
                  End If
                  objField = Nothing
-                 Select Case CType(dr("FieldType"), MelviLorFieldTypes)
-                    Case MelviLorFieldTypes.Database, MelviLorFieldTypes.Calculated
+                 Select Case CType(dr("FieldType"), ReportFieldTypes)
+                    Case ReportFieldTypes.Database, ReportFieldTypes.Calculated
                        objField = New CFieldDatabase(objSection)
-                    Case MelviLorFieldTypes.FreeText
+                    Case ReportFieldTypes.FreeText
                        objField = New CFieldFreeText(objSection)
-                    Case MelviLorFieldTypes.Line
+                    Case ReportFieldTypes.Line
                        objField = New CFieldLine(objSection)
-                    Case MelviLorFieldTypes.Logo
+                    Case ReportFieldTypes.Logo
                        objField = New CFieldLogo(objSection)
-                    Case MelviLorFieldTypes.Specialty
+                    Case ReportFieldTypes.Specialty
                        objField = New CFieldSpecialty(objSection)
-                    Case MelviLorFieldTypes.Shape
+                    Case ReportFieldTypes.Shape
                        objField = New CFieldShape(objSection)
-                    Case MelviLorFieldTypes.Concatenation
+                    Case ReportFieldTypes.Concatenation
                        objField = New CFieldConcat(objSection)
                        ' Store the object (with ID as the key for the Hashtable) for any concatenation field.
                        ' The Hashtable is used during the 2nd step of loading the Concatenated Options.
@@ -926,7 +926,7 @@ Public Class CReport
            For Each objSection In Me.Sections
               For Each objField In objSection.Fields
                  objField.ID = Nothing
-                 If objField.FieldType = MelviLorFieldTypes.Concatenation Then
+                 If objField.FieldType = ReportFieldTypes.Concatenation Then
                     With CType(objField, CFieldConcat)
                        For Each objConcatField As CFieldConcatItem In .Items
                           objConcatField.ID = Nothing
@@ -938,7 +938,7 @@ Public Class CReport
            Next
         End If
      Catch ex As Exception
-        Throw New MelviLorException(ex)
+        Throw New ReportEngineException(ex)
      Finally
         If Not objCnn Is Nothing Then
            objCnn.Close()
@@ -954,7 +954,7 @@ Public Class CReport
         If szName Is Nothing Then szName = m_szName
         Return ReportIsUnique(szName, m_nID, m_objParent.ID, m_objParent.Parent.ReportDatabaseConnectionString)
      Catch ex As Exception
-        Throw New MelviLorException(ex)
+        Throw New ReportEngineException(ex)
      End Try
   End Function
 
@@ -1240,7 +1240,7 @@ Public Class CReport
      Dim dtJoinDS As DataTable
      Dim colJoin(), colJoinDS() As DataColumn
      Dim nLevel As Integer
-     Dim nJoinType As MelviLorJoinType
+     Dim nJoinType As ReportJoinType
      For Each dr As DataRow In dtJoin.Rows
         Dim szDataTableNew As String = dr("DataTable").ToString
         If String.Compare(szDataTableNew, szDataTable, True) <> 0 Then
@@ -1250,7 +1250,7 @@ Public Class CReport
            dtJoinDS = Nothing
            If dsObject.Tables.Contains(szDataTable.ToUpper) Then
               dtJoinDS = dsObject.Tables(szDataTable.ToUpper)
-              nJoinType = CType(dr("JoinType"), MelviLorJoinType)
+              nJoinType = CType(dr("JoinType"), ReportJoinType)
            End If
         End If
         If Not dtJoinDS Is Nothing Then
@@ -1273,15 +1273,15 @@ Public Class CReport
   ''' <remarks> Datatable rows are only returned if they also exist in another table.</remarks>
   Private Function JoinDataTables(ByVal dtSource As DataTable, ByVal dtDatatable As DataTable, _
                                   ByVal dcSource() As DataColumn, ByVal dcDataTable() As DataColumn, _
-                                  ByVal nJoinType As MelviLorJoinType) As DataTable
-     'Translates the MelviLorJoinType to ADOJoinTable type.
+                                  ByVal nJoinType As ReportJoinType) As DataTable
+     'Translates the ReportJoinType to ADOJoinTable type.
      Dim nADOJoinType As GARMEREX.Infrastructure.ADO.DataTableFunctions.JoinDataTablesType
      Dim dtReturn As DataTable
-     If nJoinType = MelviLorJoinType.RightJoin Then
+     If nJoinType = ReportJoinType.RightJoin Then
         nADOJoinType = GARMEREX.Infrastructure.ADO.DataTableFunctions.JoinDataTablesType.LeftJoin
         dtReturn = GARMEREX.Infrastructure.ADO.DataTableFunctions.JoinDataTables(dtDatatable, dtSource, dcDataTable, dcSource, nADOJoinType, True, False)
      Else
-        If nJoinType = MelviLorJoinType.LeftJoin Then
+        If nJoinType = ReportJoinType.LeftJoin Then
            nADOJoinType = GARMEREX.Infrastructure.ADO.DataTableFunctions.JoinDataTablesType.LeftJoin
         Else
            nADOJoinType = GARMEREX.Infrastructure.ADO.DataTableFunctions.JoinDataTablesType.InnerJoin
@@ -1344,7 +1344,7 @@ Public Class CReport
      Dim nSections As Integer = Me.Sections.Count
      For Each objSection As CSection In Me.Sections
         Select Case objSection.Section
-           Case MelviLorSection.GroupHeader
+           Case ReportSectionType.GroupHeader
               With CType(objSection, CSectionGroupHeader)
                  Dim objField As CGHINReportField
                  objField = Me.RunReportAddFieldToQuery(objRep.ReportFields, .AvailableField, True, .SortAscending, objRep.DataTableList, .PivotValue, nPosition, True)
@@ -1362,7 +1362,7 @@ Public Class CReport
         End Select
         For Each objField As CField In objSection.Fields
            Select Case objField.FieldType
-              Case MelviLorFieldTypes.Database
+              Case ReportFieldTypes.Database
                  With CType(objField, CFieldDatabase)
                     Dim objRepField As CGHINReportField
                     objRepField = Me.RunReportAddFieldToQuery(objRep.ReportFields, .AvailableField, False, False, objRep.DataTableList, .PivotValue, 0, Not objSection.GetType Is GetType(CSectionDetail))
@@ -1372,17 +1372,17 @@ Public Class CReport
                        CType(objField, CFieldDatabase).DataTableField = objRepField.FullName
                     End If
                  End With
-              Case MelviLorFieldTypes.Specialty
+              Case ReportFieldTypes.Specialty
                  With CType(objField, CFieldSpecialty)
-                    If .FieldSubType = MelviLorFieldSubTypes.TotalRows Then
+                    If .FieldSubType = ReportFieldSubTypes.TotalRows Then
                        objRep.SpecialtyRowCount.Add(objField)
                     End If
                  End With
-              Case MelviLorFieldTypes.Concatenation
+              Case ReportFieldTypes.Concatenation
                  With CType(objField, CFieldConcat)
                     If .DatabaseUsed Then
                        For Each objConcat As CFieldConcatItem In .Items
-                          If objConcat.ConcatenationType = MelviLorConcatFieldType.Database Then
+                          If objConcat.ConcatenationType = ReportConcatFieldType.Database Then
                              Dim objRepField As CGHINReportField
                              objRepField = Me.RunReportAddFieldToQuery(objRep.ReportFields, objConcat.AvailableField, False, False, objRep.DataTableList, objConcat.PivotValue, 0, Not objSection.GetType Is GetType(CSectionDetail))
                              If objRepField Is Nothing Then
@@ -2328,9 +2328,9 @@ Public Class CReport
               If bPrinterExists AndAlso System.Environment.OSVersion.Platform = PlatformID.Win32NT Then
                  Try
                     CPrinterForm.AddCustomPaperSize(BuildActiveReport.Document.Printer.PrinterName, _
-                       gc_szMelviLorCustomSize, m_sPaperWidth, m_sPaperHeight)
+                       gc_szReportCustomSize, m_sPaperWidth, m_sPaperHeight)
                     For Each objSize As Printing.PaperSize In BuildActiveReport.Document.Printer.PaperSizes
-                       If String.Compare(objSize.PaperName, gc_szMelviLorCustomSize, True) = 0 Then
+                       If String.Compare(objSize.PaperName, gc_szReportCustomSize, True) = 0 Then
                           BuildActiveReport.Document.Printer.PaperSize = objSize
                           bPaperSize = True
                           Exit For
@@ -2363,7 +2363,7 @@ Public Class CReport
      End If
      ' The Detail Section must be available in all reports,
      ' set its section properties first.
-     With CType(Me.Sections.Find(MelviLorSection.Detail, Nothing), CSectionDetail)
+     With CType(Me.Sections.Find(ReportSectionType.Detail, Nothing), CSectionDetail)
         .SetSectionProperties(BuildActiveReport, -1)
      End With
 
@@ -2376,19 +2376,19 @@ Public Class CReport
      For Each objSection As CSection In Me.Sections
         Dim szSection As String
         Select Case objSection.Section
-           Case MelviLorSection.Detail
+           Case ReportSectionType.Detail
               szSection = "Detail"
-           Case MelviLorSection.GroupHeader
+           Case ReportSectionType.GroupHeader
               objSection.SetSectionProperties(BuildActiveReport, nSectionCount)
-              szSection = CType(objSection.Section, MelviLorSection).ToString & nSectionCount
+              szSection = CType(objSection.Section, ReportSectionType).ToString & nSectionCount
               nColumn += 1
               nSectionCount += 1
-           Case MelviLorSection.GroupFooter
+           Case ReportSectionType.GroupFooter
               nSectionCount -= 1
               objSection.SetSectionProperties(BuildActiveReport, nSectionCount)
-              szSection = CType(objSection.Section, MelviLorSection).ToString & nSectionCount
+              szSection = CType(objSection.Section, ReportSectionType).ToString & nSectionCount
            Case Else
-              szSection = CType(objSection.Section, MelviLorSection).ToString
+              szSection = CType(objSection.Section, ReportSectionType).ToString
               objSection.SetSectionProperties(BuildActiveReport, -1)
         End Select
 
@@ -2399,14 +2399,14 @@ Public Class CReport
               'to go through the Fetch Data sections of the report.
               For Each objField As CField In objSection.Fields
                  Select Case objField.FieldType
-                    Case MelviLorFieldTypes.Database
+                    Case ReportFieldTypes.Database
                        With CType(objField, CFieldDatabase)
                           If .HideDuplicates Then
                              bHideDuplicates = True
                              Exit For
                           End If
                        End With
-                    Case MelviLorFieldTypes.Concatenation
+                    Case ReportFieldTypes.Concatenation
                        With CType(objField, CFieldConcat)
                           If .HideDuplicates Then
                              bHideDuplicates = True
@@ -2480,22 +2480,22 @@ Public Class CReport
               Dim szProperty As String
               szProperty = CField.FromStringProperty("Format", objct.Tag.ToString)
               If Not GARMEREX.Infrastructure.Utilities.General.StringEmpty(szProperty) AndAlso Not GARMEREX.Infrastructure.Utilities.General.StringEmpty(.Text) Then
-                 Select Case CType(System.Enum.Parse(GetType(MelviLorFormats), szProperty), MelviLorFormats)
-                    Case MelviLorFormats.GeneralLower
+                 Select Case CType(System.Enum.Parse(GetType(ReportFormats), szProperty), ReportFormats)
+                    Case ReportFormats.GeneralLower
                        .Text = .Text.ToLower
-                    Case MelviLorFormats.GeneralUpper
+                    Case ReportFormats.GeneralUpper
                        .Text = .Text.ToUpper
-                    Case MelviLorFormats.GeneralFirstOnly
+                    Case ReportFormats.GeneralFirstOnly
                        If .Text.Length > 0 Then .Text = .Text.Substring(0, 1)
-                    Case MelviLorFormats.GeneralFirstOnlyLower
+                    Case ReportFormats.GeneralFirstOnlyLower
                        If .Text.Length > 0 Then .Text = .Text.Substring(0, 1).ToLower
-                    Case MelviLorFormats.GeneralFirstOnlyUpper
+                    Case ReportFormats.GeneralFirstOnlyUpper
                        If .Text.Length > 0 Then .Text = .Text.Substring(0, 1).ToUpper
-                    Case MelviLorFormats.GeneralRemoveFirst
+                    Case ReportFormats.GeneralRemoveFirst
                        If .Text.Length > 0 Then .Text = .Text.Substring(1, .Text.Length - 1)
-                    Case MelviLorFormats.GeneralRemoveFirstLower
+                    Case ReportFormats.GeneralRemoveFirstLower
                        If .Text.Length > 0 Then .Text = .Text.Substring(1, .Text.Length - 1).ToLower
-                    Case MelviLorFormats.GeneralRemoveFirstUpper
+                    Case ReportFormats.GeneralRemoveFirstUpper
                        If .Text.Length > 0 Then .Text = .Text.Substring(1, .Text.Length - 1).ToUpper
                  End Select
               End If
@@ -2567,7 +2567,7 @@ Public Class CReport
         Dim objsd As CSectionDetail
         objParent = CType(sender, DataDynamics.ActiveReports.ActiveReport)
 
-        objsd = CType(Me.Sections.Find(MelviLorSection.Detail, 0), CSectionDetail)
+        objsd = CType(Me.Sections.Find(ReportSectionType.Detail, 0), CSectionDetail)
         objsd.DuplicatesSetValue(objParent.Fields)
         Dim objSection As DataDynamics.ActiveReports.Section
         For Each objSection In objParent.Sections

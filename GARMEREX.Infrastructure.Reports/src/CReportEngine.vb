@@ -578,19 +578,19 @@ Public Class CReportEngine
 
 
 	Public Sub ExportReportToFile(ByVal ARDocument As DataDynamics.ActiveReports.Document.Document, _
-		ByVal Filename As String, ByVal nFormat As MelviLorExportFormats, _
+		ByVal Filename As String, ByVal nFormat As ReportExportFormats, _
 		Optional ByVal Title As String = Nothing)
 
 		Try
 
 			' A format not listed here writes no file and raises no error.
 			Select Case nFormat
-				Case MelviLorExportFormats.PDF
+				Case ReportExportFormats.PDF
 					Dim pdf As New DataDynamics.ActiveReports.Export.Pdf.PdfExport
 					pdf.Export(ARDocument, Filename)
 					pdf = Nothing
 
-				Case MelviLorExportFormats.Excel
+				Case ReportExportFormats.Excel
 					Dim xls As New DataDynamics.ActiveReports.Export.Xls.XlsExport
 					With xls
 						.AutoRowHeight = True
@@ -598,13 +598,13 @@ Public Class CReportEngine
 					End With
 					xls = Nothing
 
-				Case MelviLorExportFormats.Text, MelviLorExportFormats.CSV
+				Case ReportExportFormats.Text, ReportExportFormats.CSV
 					Dim text As New DataDynamics.ActiveReports.Export.Text.TextExport
 					With text
 						Select Case nFormat
-							Case MelviLorExportFormats.Text
+							Case ReportExportFormats.Text
 								.TextDelimiter = vbTab
-							Case MelviLorExportFormats.CSV
+							Case ReportExportFormats.CSV
 								.TextDelimiter = ","
 						End Select
 						.SupressEmptyLines = True
@@ -612,7 +612,7 @@ Public Class CReportEngine
 					End With
 					text = Nothing
 
-				Case MelviLorExportFormats.HTML
+				Case ReportExportFormats.HTML
 					Dim html As New DataDynamics.ActiveReports.Export.Html.HtmlExport
 					With html
 						.OutputType = DataDynamics.ActiveReports.Export.Html.HtmlOutputType.DynamicHtml
@@ -623,14 +623,14 @@ Public Class CReportEngine
 					html = Nothing
 
 				' Word output uses the same RTF export.
-				Case MelviLorExportFormats.Word, MelviLorExportFormats.RTF
+				Case ReportExportFormats.Word, ReportExportFormats.RTF
 					Dim rtf As New DataDynamics.ActiveReports.Export.Rtf.RtfExport
 					With rtf
 						.Export(ARDocument, Filename)
 					End With
 					rtf = Nothing
 
-				Case MelviLorExportFormats.TIFF
+				Case ReportExportFormats.TIFF
 					Dim tiff As New DataDynamics.ActiveReports.Export.Tiff.TiffExport
 					With tiff
 						.Export(ARDocument, Filename)
@@ -639,8 +639,8 @@ Public Class CReportEngine
 
 			End Select
 		Catch ex As Exception
-			' Any export failure reaches the caller wrapped in MelviLorException.
-			Throw New MelviLorException(ex)
+			' Any export failure reaches the caller wrapped in ReportEngineException.
+			Throw New ReportEngineException(ex)
 		End Try
 	End Sub
 

@@ -16,7 +16,7 @@ Public Class CReportGroup
 	'***************************************************************
 	'Date Created: 3/19/03 
 	'FileName: CReportGroup.cls
-	'Object added to MelviLor Module or Class
+	'Object added to GARMEREX.Infrastructure.Reports
 	'Used by: CReportEngine 
 
 	'Us this class as a skeleton to add basic properies.

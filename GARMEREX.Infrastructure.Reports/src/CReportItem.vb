@@ -1,4 +1,4 @@
-Public Enum MelviLorExportFormats
+Public Enum ReportExportFormats
     HTML
     PDF
     Excel
@@ -18,14 +18,14 @@ End Enum
 ''' <summary>
 ''' With no access modifier this enum is Friend and visible only inside this assembly.
 ''' </summary>
-Enum MelviLorJoinType
+Enum ReportJoinType
     None
     InnerJoin
     LeftJoin
     RightJoin
 End Enum
 
-Public Enum MelviLorSection
+Public Enum ReportSectionType
     ReportHeader
     PageHeader
     GroupHeader
@@ -35,7 +35,7 @@ Public Enum MelviLorSection
     ReportFooter
 End Enum
 
-Public Enum MelviLorFieldTypes
+Public Enum ReportFieldTypes
     <ComponentModel.Description("Data Field")> Database
     <ComponentModel.Description("Free Text")> FreeText
     <ComponentModel.Description("Line")> Line
@@ -47,7 +47,7 @@ Public Enum MelviLorFieldTypes
     <ComponentModel.Description("Calculated Field")> Calculated
 End Enum
 
-Public Enum MelviLorFieldSubTypes
+Public Enum ReportFieldSubTypes
     <ComponentModel.Description("Current Page Number")> PageNumber
     <ComponentModel.Description("Total Page Count")> PageNumberTotal
     <ComponentModel.Description("Current Date")> CurrentDate
@@ -57,25 +57,25 @@ Public Enum MelviLorFieldSubTypes
     <ComponentModel.Description("Application Title")> ApplicationTitle
 End Enum
 
-Public Enum MelviLorConcatFieldType
+Public Enum ReportConcatFieldType
     <ComponentModel.Description("Data Field")> Database
     <ComponentModel.Description("Speciality Field")> Specialty
     <ComponentModel.Description("Free Text")> FreeText
 End Enum
 
-Public Enum MelviLorConcatSpecialty
+Public Enum ReportConcatSpecialty
     ''' <summary>
-    ''' Each value equals its MelviLorFieldSubTypes counterpart, so the two convert by casting. The
+    ''' Each value equals its ReportFieldSubTypes counterpart, so the two convert by casting. The
     ''' page number subtypes have no counterpart here.
     ''' </summary>
-    <ComponentModel.Description("Current Date")> CurrentDate = MelviLorFieldSubTypes.CurrentDate
-    <ComponentModel.Description("Current Time")> CurrentTime = MelviLorFieldSubTypes.CurrentTime
-    <ComponentModel.Description("Current Date and Time")> CurrentDateAndTime = MelviLorFieldSubTypes.CurrentDateAndTime
-    <ComponentModel.Description("Total Number of Rows")> TotalRows = MelviLorFieldSubTypes.TotalRows
-    <ComponentModel.Description("Application Title")> ApplicationTitle = MelviLorFieldSubTypes.ApplicationTitle
+    <ComponentModel.Description("Current Date")> CurrentDate = ReportFieldSubTypes.CurrentDate
+    <ComponentModel.Description("Current Time")> CurrentTime = ReportFieldSubTypes.CurrentTime
+    <ComponentModel.Description("Current Date and Time")> CurrentDateAndTime = ReportFieldSubTypes.CurrentDateAndTime
+    <ComponentModel.Description("Total Number of Rows")> TotalRows = ReportFieldSubTypes.TotalRows
+    <ComponentModel.Description("Application Title")> ApplicationTitle = ReportFieldSubTypes.ApplicationTitle
 End Enum
 
-Public Enum MelviLorConcatText
+Public Enum ReportConcatText
     <ComponentModel.Description("Always")> Always
     <ComponentModel.Description("If Populated")> CurrentPopulated
     <ComponentModel.Description("If Empty")> CurrentEmpty
@@ -87,10 +87,10 @@ Public Enum MelviLorConcatText
     <ComponentModel.Description("If Current or Previous Item Empty")> CurrentOrPreviousEmpty
 End Enum
 
-Public Enum MelviLorDataTypes
+Public Enum ReportDataTypes
     ''' <summary>
     ''' With Fixed at -1, String is 0 and GARMEREXNumber is 8. These numbers match the format blocks
-    ''' in MelviLorFormats.
+    ''' in ReportFormats.
     ''' </summary>
     <ComponentModel.Description("System Data Types")> Fixed = -1
     <ComponentModel.Description("Text")> [String]
@@ -105,11 +105,11 @@ Public Enum MelviLorDataTypes
 End Enum
 
 ''' <summary>
-''' Each data type's formats sit in a block of 10000 whose number is the MelviLorDataTypes value.
+''' Each data type's formats sit in a block of 10000 whose number is the ReportDataTypes value.
 ''' For example, DateMediumDate4 is 30010, 30010 \ 10000 = 3, and 3 is Date. The General formats
 ''' form block 0, which is String. Custom lies outside every block.
 ''' </summary>
-Public Enum MelviLorFormats
+Public Enum ReportFormats
     <ComponentModel.Description("No Formatting")> General = 0
     <ComponentModel.Description("Upper Case")> GeneralUpper
     <ComponentModel.Description("Lower Case")> GeneralLower
@@ -183,22 +183,22 @@ Public Enum MelviLorFormats
     <ComponentModel.Description("Custom")> Custom = 99999999
 End Enum
 
-Public Enum MelviLorTextAlignment
+Public Enum ReportTextAlignment
     Left
     Center
     Right
     Justify
 End Enum
 
-Public Enum MelviLorVerticalAlignment
+Public Enum ReportVerticalAlignment
     Top
     Middle
     Bottom
 End Enum
 
-Public Enum MelviLorLineStyle
+Public Enum ReportLineStyle
     ''' <summary>
-    ''' Shares values with MelviLorBorderStyle, where Transparent and None are both 0. A line style
+    ''' Shares values with ReportBorderStyle, where Transparent and None are both 0. A line style
     ''' therefore converts to the border style of the same name by casting.
     ''' </summary>
     Solid = 1
@@ -209,7 +209,7 @@ Public Enum MelviLorLineStyle
     Transparent = 0
 End Enum
 
-Public Enum MelviLorPageBreak
+Public Enum ReportPageBreak
     <ComponentModel.Description("None")> None
     ''' <summary>
     ''' BeforeAfter equals Before Or After, so each direction can be tested as a bit.
@@ -219,27 +219,27 @@ Public Enum MelviLorPageBreak
     <ComponentModel.Description("Before and After Group")> BeforeAfter = 3
 End Enum
 
-Public Enum MelviLorGroupTogether
+Public Enum ReportGroupTogether
     <ComponentModel.Description("None")> None
     <ComponentModel.Description("First Data Item")> FirstDetail = 1
     <ComponentModel.Description("Entire Group")> All = 2
 End Enum
 
-Public Enum MelviLorRepeat
+Public Enum ReportRepeat
     <ComponentModel.Description("Never")> None
     <ComponentModel.Description("On Page Break")> RepeatPage
     <ComponentModel.Description("On Column Break")> RepeatColumn
     <ComponentModel.Description("On Page or Column Break")> RepeatBoth
 End Enum
 
-Public Enum MelviLorLogo
+Public Enum ReportLogoPosition
     <ComponentModel.Description("Logo 1")> Logo1
     <ComponentModel.Description("Logo 2")> Logo2
     <ComponentModel.Description("Logo 3")> Logo3
     <ComponentModel.Description("Logo 4")> Logo4
 End Enum
 
-Public Enum MelviLorAssociationLogo
+Public Enum ReportAssociationLogo
     Combined
     Association1
     Association2
@@ -247,27 +247,27 @@ Public Enum MelviLorAssociationLogo
     Association4
 End Enum
 
-Public Enum MelviLorLogoField
+Public Enum ReportLogoField
     ''' <summary>
-    ''' The user-defined logos keep the MelviLorLogo values 0 to 3.
+    ''' The user-defined logos keep the ReportLogoPosition values 0 to 3.
     ''' </summary>
-    <ComponentModel.Description("User-Defined 1")> UserDefinedLogo1 = MelviLorLogo.Logo1
-    <ComponentModel.Description("User-Defined 2")> UserDefinedLogo2 = MelviLorLogo.Logo2
-    <ComponentModel.Description("User-Defined 3")> UserDefinedLogo3 = MelviLorLogo.Logo3
-    <ComponentModel.Description("User-Defined 4")> UserDefinedLogo4 = MelviLorLogo.Logo4
+    <ComponentModel.Description("User-Defined 1")> UserDefinedLogo1 = ReportLogoPosition.Logo1
+    <ComponentModel.Description("User-Defined 2")> UserDefinedLogo2 = ReportLogoPosition.Logo2
+    <ComponentModel.Description("User-Defined 3")> UserDefinedLogo3 = ReportLogoPosition.Logo3
+    <ComponentModel.Description("User-Defined 4")> UserDefinedLogo4 = ReportLogoPosition.Logo4
     ''' <summary>
     ''' Association1 is 1 + 3 = 4 and the next ones run to 7, so subtracting 3 gives the
-    ''' MelviLorAssociationLogo value. AssociationCombined is 8, which does not map onto Combined
+    ''' ReportAssociationLogo value. AssociationCombined is 8, which does not map onto Combined
     ''' (0) that way.
     ''' </summary>
-    <ComponentModel.Description("Association 1")> Association1 = MelviLorAssociationLogo.Association1 + 3
+    <ComponentModel.Description("Association 1")> Association1 = ReportAssociationLogo.Association1 + 3
     <ComponentModel.Description("Association 2")> Association2
     <ComponentModel.Description("Association 3")> Association3
     <ComponentModel.Description("Association 4")> Association4
     <ComponentModel.Description("Association(s) Combined")> AssociationCombined
 End Enum
 
-Public Enum MelviLorLogoAlign
+Public Enum ReportLogoAlign
     TopLeft
     TopRight
     Center
@@ -275,24 +275,24 @@ Public Enum MelviLorLogoAlign
     BottomRight
 End Enum
 
-Public Enum MelviLorLogoSize
+Public Enum ReportLogoSize
     Clip
     Stretch
     Zoom
 End Enum
 
-Public Enum MelviLorShapeStyle
+Public Enum ReportShapeStyle
     Rectangle
     Ellipse
     RoundRect
 End Enum
 
-Public Enum MelviLorColumnDirection
+Public Enum ReportColumnDirection
     DownAcross
     AcrossDown
 End Enum
 
-Public Enum MelviLorBorderStyle
+Public Enum ReportBorderStyle
     ''' <summary>
     ''' Each thick style is its plain style plus 6: Dash is 2 and ThickDash is 8, Double is 6 and
     ''' ThickDouble is 12. ExtraThickSolid is 13.

@@ -37,7 +37,7 @@ Imports System.Data.OleDb
     ''' transparent back color. This Select overrides them per type. GroupHeader is not listed,
     ''' so it keeps the general defaults.
     ''' </summary>
-    Friend Sub New(ByVal obj As CReport, ByVal nSection As MelviLorSection)
+    Friend Sub New(ByVal obj As CReport, ByVal nSection As ReportSectionType)
         MyBase.New()
         ' Set Parent Object
         m_objParent = obj
@@ -46,8 +46,8 @@ Imports System.Data.OleDb
         Select Case nSection
             ' Report header and footer start at height 0 and fixed size. GetSetReadOnly keeps
             ' CanGrow and CanShrink read-only for them.
-            Case MelviLorSection.ReportHeader, _
-                MelviLorSection.ReportFooter
+            Case ReportSectionType.ReportHeader, _
+                ReportSectionType.ReportFooter
                 ' Default Height to 0
                 ' Default CanShrink to False
                 ' Default CanGrow to False
@@ -55,7 +55,7 @@ Imports System.Data.OleDb
                 m_bCanShrink = False
                 m_bCanGrow = False
 
-            Case MelviLorSection.PageFooter
+            Case ReportSectionType.PageFooter
                 ' Default Height to .5
                 ' Default CanShrink to False
                 ' Default CanGrow to False
@@ -63,15 +63,15 @@ Imports System.Data.OleDb
                 m_bCanShrink = False
                 m_bCanGrow = False
 
-            Case MelviLorSection.PageHeader
+            Case ReportSectionType.PageHeader
                 ' Default Height to .5
                 m_sHeight = 0.5F
 
-            Case MelviLorSection.Detail
+            Case ReportSectionType.Detail
                 ' Default Height to 1
                 m_sHeight = 1
 
-            Case MelviLorSection.GroupFooter
+            Case ReportSectionType.GroupFooter
                 ' Default Height to .5 inch 
                 m_sHeight = 0.5F
         End Select
@@ -99,7 +99,7 @@ Imports System.Data.OleDb
             m_nID = value
         End Set
     End Property
-    Private m_nSection As MelviLorSection               ' Section Type
+    Private m_nSection As ReportSectionType               ' Section Type
     Private m_sHeight As Single = 0.5F                                     ' Section Height
     Private m_bVisible As Boolean = True                                   ' Visible Flag
     Private m_bCanGrow As Boolean = True                                   ' Can Grow flag
@@ -143,7 +143,7 @@ Imports System.Data.OleDb
         End Get
     End Property
 
-    <CategoryAttribute("(Type)")> Public ReadOnly Property Section() As MelviLorSection
+    <CategoryAttribute("(Type)")> Public ReadOnly Property Section() As ReportSectionType
         Get
             Return m_nSection
         End Get
@@ -187,7 +187,7 @@ Imports System.Data.OleDb
     ''' longer in Fields. The order matters: the section must have its ID before the delete,
     ''' which is keyed on SectionID, and each field must be saved before its ID is added to the
     ''' keep list. All work runs on the caller's transaction, so the caller decides commit or
-    ''' rollback. Any failure is rethrown wrapped in MelviLorException.
+    ''' rollback. Any failure is rethrown wrapped in ReportEngineException.
     ''' </summary>
     Friend Sub Update(ByVal objTrans As System.Data.OleDb.OleDbTransaction)
         ' Update Section
@@ -235,7 +235,7 @@ Imports System.Data.OleDb
             ExecuteSQL(objCmd2.ToString, objTrans)
         Catch ex As Exception
             ' Rethrow the error
-            Throw New MelviLorException(ex)
+            Throw New ReportEngineException(ex)
         End Try
     End Sub
 
@@ -303,14 +303,14 @@ Imports System.Data.OleDb
             .Parameters("nGroupTogether").Value = False
             ' Settings this class has no property for are sent with fixed values, so each
             ' procedure gets its full parameter list.
-            .Parameters("nPageBreak").Value = MelviLorPageBreak.None
-            .Parameters("nRepeat").Value = MelviLorRepeat.None
+            .Parameters("nPageBreak").Value = ReportPageBreak.None
+            .Parameters("nRepeat").Value = ReportRepeat.None
             .Parameters("bSortAscending").Value = False
             .Parameters("nPosition").Value = -1
             .Parameters("nFieldID").Value = 0
-            .Parameters("nPageBreak").Value = MelviLorPageBreak.None
-            .Parameters("nColumnBreak").Value = MelviLorPageBreak.None
-            .Parameters("nGroupTogether").Value = MelviLorGroupTogether.None
+            .Parameters("nPageBreak").Value = ReportPageBreak.None
+            .Parameters("nColumnBreak").Value = ReportPageBreak.None
+            .Parameters("nGroupTogether").Value = ReportGroupTogether.None
             .Parameters("bPrintAtBottom").Value = False
             .Parameters("nColumnCount").Value = -1
             .Parameters("nColumnSpacing").Value = -1
@@ -359,7 +359,7 @@ Imports System.Data.OleDb
             objCols = Nothing
         Catch ex As Exception
             ' Rethrow the error
-            Throw New MelviLorException(ex)
+            Throw New ReportEngineException(ex)
         End Try
     End Sub
 
@@ -420,26 +420,26 @@ Imports System.Data.OleDb
 
         ' Depending on our section type, Add the section
         Select Case m_nSection
-            Case MelviLorSection.Detail
+            Case ReportSectionType.Detail
                 ' Set our Section type
                 sectionType = DataDynamics.ActiveReports.SectionType.Detail
-            Case MelviLorSection.GroupFooter
+            Case ReportSectionType.GroupFooter
                 sectionType = DataDynamics.ActiveReports.SectionType.GroupFooter
             ' Only the header cases call an Insert method; the footer cases just look up a
             ' section by name or add one.
-            Case MelviLorSection.GroupHeader
+            Case ReportSectionType.GroupHeader
                 sectionType = DataDynamics.ActiveReports.SectionType.GroupHeader
                 ' Need to Insert the Section into the Object
                 objARReport.Sections.InsertGroupHF()
-            Case MelviLorSection.PageFooter
+            Case ReportSectionType.PageFooter
                 sectionType = DataDynamics.ActiveReports.SectionType.PageFooter
-            Case MelviLorSection.PageHeader
+            Case ReportSectionType.PageHeader
                 sectionType = DataDynamics.ActiveReports.SectionType.PageHeader
                 ' Need to Insert the Section into the Object
                 objARReport.Sections.InsertPageHF()
-            Case MelviLorSection.ReportFooter
+            Case ReportSectionType.ReportFooter
                 sectionType = DataDynamics.ActiveReports.SectionType.ReportFooter
-            Case MelviLorSection.ReportHeader
+            Case ReportSectionType.ReportHeader
                 sectionType = DataDynamics.ActiveReports.SectionType.ReportHeader
                 ' Need to Insert the Section into the Object
                 objARReport.Sections.InsertReportHF()
@@ -487,8 +487,8 @@ Imports System.Data.OleDb
         ' What type of section are we?
         Dim bReadOnly As Boolean
         Select Case m_nSection
-            Case MelviLorSection.ReportHeader, MelviLorSection.PageFooter, _
-                 MelviLorSection.ReportFooter
+            Case ReportSectionType.ReportHeader, ReportSectionType.PageFooter, _
+                 ReportSectionType.ReportFooter
                 ' Can Only set Visible and Height
                 bReadOnly = True
             Case Else
@@ -570,7 +570,7 @@ Public Class CReports
             End If
         Catch ex As Exception
             ' Rethrow the error
-            Throw New MelviLorException(ex)
+            Throw New ReportEngineException(ex)
         End Try
     End Function
     ' LoadDataObject Function
@@ -594,7 +594,7 @@ Public Class CReports
             LoadDataObject = objReport
         Catch ex As Exception
             ' Rethrow the error
-            Throw New MelviLorException(ex)
+            Throw New ReportEngineException(ex)
         End Try
     End Function
     ' TableName Property
@@ -640,7 +640,7 @@ Public Class CReports
     Function Add(ByVal obj As CReport, ByVal Index As Integer) As CReport
         ' Checks run in order: same report group, a non-empty name, no report with the same
         ' ID, no report with the same name. Every failure reaches the caller as
-        ' MelviLorException, not as the inner exception type.
+        ' ReportEngineException, not as the inner exception type.
         Try
             ' Set the Parent
             If obj.Parent.ID <> m_objParent.ID Then
@@ -678,7 +678,7 @@ Public Class CReports
             Add = obj
         Catch ex As Exception
             ' Rethrow the error
-            Throw New MelviLorException(ex)
+            Throw New ReportEngineException(ex)
         End Try
     End Function
     Function Add(ByVal obj As CReport) As CReport
@@ -886,7 +886,7 @@ Public Class CReportGroups
             End If
         Catch ex As Exception
             ' Rethrow the error
-            Throw New MelviLorException(ex)
+            Throw New ReportEngineException(ex)
         End Try
     End Function
     ' LoadDataObject Function
@@ -1006,7 +1006,7 @@ Public Class CReportGroups
             LoadDataObject = objGroup
         Catch ex As Exception
             ' Rethrow the error
-            Throw New MelviLorException(ex)
+            Throw New ReportEngineException(ex)
         End Try
     End Function
     ' TableName Property

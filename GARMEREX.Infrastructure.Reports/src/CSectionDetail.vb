@@ -19,7 +19,7 @@ Public Class CSectionDetail
     '
     Private m_nColumnCount As Integer
     Private m_sColumnSpacing As Single
-    Private m_nColumnDirection As MelviLorColumnDirection
+    Private m_nColumnDirection As ReportColumnDirection
     Private m_bKeepTogether As Boolean
 
     ''' <summary>
@@ -35,12 +35,12 @@ Public Class CSectionDetail
 
     Friend Sub New(ByVal objReport As CReport)
 
-        MyBase.New(objReport, MelviLorSection.Detail)
+        MyBase.New(objReport, ReportSectionType.Detail)
         ' Specified by ActiveReports
         m_nColumnCount = 1
         ' These defaults match the DefaultValue attributes on the properties.
         m_sColumnSpacing = 0
-        m_nColumnDirection = MelviLorColumnDirection.DownAcross
+        m_nColumnDirection = ReportColumnDirection.DownAcross
         m_bKeepTogether = True
     End Sub
 
@@ -72,13 +72,13 @@ Public Class CSectionDetail
     End Property
 
 
-    <System.ComponentModel.DefaultValue(GetType(MelviLorColumnDirection), "DownAcross"), _
+    <System.ComponentModel.DefaultValue(GetType(ReportColumnDirection), "DownAcross"), _
      System.ComponentModel.Category("Columns")> _
-       Public Property ColumnDirection() As MelviLorColumnDirection
+       Public Property ColumnDirection() As ReportColumnDirection
         Get
             Return m_nColumnDirection
         End Get
-        Set(ByVal Value As MelviLorColumnDirection)
+        Set(ByVal Value As ReportColumnDirection)
             m_nColumnDirection = Value
         End Set
     End Property
@@ -128,7 +128,7 @@ Public Class CSectionDetail
                 m_sColumnSpacing = Convert.ToSingle(NullToValue(dr.Item("ColumnSpacing"), 0))
             End If
             If dc.Contains("ColumnDirection") Then
-                m_nColumnDirection = CType(NullToValue(dr.Item("ColumnDirection"), MelviLorColumnDirection.DownAcross), MelviLorColumnDirection)
+                m_nColumnDirection = CType(NullToValue(dr.Item("ColumnDirection"), ReportColumnDirection.DownAcross), ReportColumnDirection)
             End If
 
             If dc.Contains("KeepTogetherDetail") Then
@@ -138,7 +138,7 @@ Public Class CSectionDetail
 
 
         Catch e As Exception
-            Throw New MelviLorException(e)
+            Throw New ReportEngineException(e)
         End Try
 
     End Sub ' LoadData

@@ -25,7 +25,7 @@ Public MustInherit Class CSectionGroup
         End Set
     End Property
 
-    Public Sub New(ByVal Report As CReport, ByVal SectionType As MelviLorSection)
+    Public Sub New(ByVal Report As CReport, ByVal SectionType As ReportSectionType)
 
         MyBase.New(Report, SectionType)
     End Sub
@@ -42,54 +42,54 @@ Public MustInherit Class CSectionGroup
         End Set
     End Property
 
-    Private m_nPageBreak As MelviLorPageBreak
+    Private m_nPageBreak As ReportPageBreak
     ''' <summary>
-    ''' Column breaks reuse the MelviLorPageBreak enum; subclasses cast it to NewColumn by
+    ''' Column breaks reuse the ReportPageBreak enum; subclasses cast it to NewColumn by
     ''' numeric value.
     ''' </summary>
-    Private m_nColumnBreak As MelviLorPageBreak
-    Private m_nRepeat As MelviLorRepeat
+    Private m_nColumnBreak As ReportPageBreak
+    Private m_nRepeat As ReportRepeat
     ''' <summary>
     ''' This initializer matches DefaultValue(True) on ColumnLayout.
     ''' </summary>
     Private m_bColumnLayout As Boolean = True
 
     <System.ComponentModel.Category("Group Section"), _
-    System.ComponentModel.DefaultValue(GetType(MelviLorPageBreak), "None"), _
+    System.ComponentModel.DefaultValue(GetType(ReportPageBreak), "None"), _
     System.ComponentModel.TypeConverter(GetType(GARMEREXEnumAlphabeticalConverter))> _
-     Public Property PageBreak() As MelviLorPageBreak
+     Public Property PageBreak() As ReportPageBreak
         Get
             Return m_nPageBreak
         End Get
-        Set(ByVal Value As MelviLorPageBreak)
+        Set(ByVal Value As ReportPageBreak)
             ' Ignored while the report is read-only.
             If Parent().ReadOnly Then Return
             m_nPageBreak = Value
         End Set
     End Property
 
-    <System.ComponentModel.DefaultValue(GetType(MelviLorPageBreak), "None"), _
+    <System.ComponentModel.DefaultValue(GetType(ReportPageBreak), "None"), _
     System.ComponentModel.Category("Group Section"), _
     System.ComponentModel.TypeConverter(GetType(GARMEREXEnumAlphabeticalConverter))> _
-    Public Property ColumnBreak() As MelviLorPageBreak
+    Public Property ColumnBreak() As ReportPageBreak
         Get
             Return m_nColumnBreak
         End Get
-        Set(ByVal Value As MelviLorPageBreak)
+        Set(ByVal Value As ReportPageBreak)
             If Parent().ReadOnly Then Return
             m_nColumnBreak = Value
         End Set
     End Property
 
 
-    <System.ComponentModel.DefaultValue(GetType(MelviLorRepeat), "None"), _
+    <System.ComponentModel.DefaultValue(GetType(ReportRepeat), "None"), _
      System.ComponentModel.TypeConverter(GetType(GARMEREXEnumAlphabeticalConverter)), _
      System.ComponentModel.Category("Group Section")> _
-      Public Property Repeat() As MelviLorRepeat
+      Public Property Repeat() As ReportRepeat
         Get
             Return m_nRepeat
         End Get
-        Set(ByVal Value As MelviLorRepeat)
+        Set(ByVal Value As ReportRepeat)
             If Parent().ReadOnly Then Return
             m_nRepeat = Value
         End Set
@@ -142,13 +142,13 @@ Public MustInherit Class CSectionGroup
             MyBase.LoadData(dr)
             dc = dr.Table.Columns
             If dc.Contains("PageBreak") Then
-                m_nPageBreak = CType(NullToValue(dr.Item("PageBreak"), MelviLorPageBreak.None), MelviLorPageBreak)
+                m_nPageBreak = CType(NullToValue(dr.Item("PageBreak"), ReportPageBreak.None), ReportPageBreak)
             End If
             If dc.Contains("ColumnBreak") Then
-                m_nColumnBreak = CType(NullToValue(dr.Item("ColumnBreak"), MelviLorPageBreak.None), MelviLorPageBreak)
+                m_nColumnBreak = CType(NullToValue(dr.Item("ColumnBreak"), ReportPageBreak.None), ReportPageBreak)
             End If
             If dc.Contains("Repeat") Then
-                m_nRepeat = CType(NullToValue(dr.Item("Repeat"), MelviLorRepeat.None), MelviLorRepeat)
+                m_nRepeat = CType(NullToValue(dr.Item("Repeat"), ReportRepeat.None), ReportRepeat)
             End If
             If dc.Contains("ColumnLayout") Then
                 m_bColumnLayout = Convert.ToBoolean(NullToValue(dr.Item("ColumnLayout"), True))
@@ -156,8 +156,8 @@ Public MustInherit Class CSectionGroup
 
 
         Catch e As Exception
-            ' Any load failure is rethrown wrapped in MelviLorException.
-            Throw New MelviLorException(e)
+            ' Any load failure is rethrown wrapped in ReportEngineException.
+            Throw New ReportEngineException(e)
         End Try
 
     End Sub ' LoadData

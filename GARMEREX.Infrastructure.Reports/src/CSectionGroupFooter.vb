@@ -23,7 +23,7 @@ Public Class CSectionGroupFooter
 
     Public Sub New(ByVal Report As CReport)
 
-        MyBase.New(Report, MelviLorSection.GroupFooter)
+        MyBase.New(Report, ReportSectionType.GroupFooter)
         ' Specified by ActiveReports
         Height = 0
     End Sub
@@ -78,7 +78,7 @@ Public Class CSectionGroupFooter
             End If
 
         Catch e As Exception
-            Throw New MelviLorException(e)
+            Throw New ReportEngineException(e)
         End Try
 
     End Sub ' LoadData

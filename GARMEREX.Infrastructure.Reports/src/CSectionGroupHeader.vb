@@ -20,7 +20,7 @@ Public Class CSectionGroupHeader
     '
 
     Private m_objAvailableField As CAvailableField 'Available database field for group
-    Private m_nGroupTogether As MelviLorGroupTogether 'How should group be kept together
+    Private m_nGroupTogether As ReportGroupTogether 'How should group be kept together
     Private m_bSortAscending As Boolean 'Sort ascending or decending in group
     Private m_szPivotColumnValue As String 'if group is based on a pivottable, this holds the value the group is for
     Private m_szDataTableField As String    ' the name of the field in the datatable corresponding to the available field, pivot column appended if required
@@ -59,7 +59,7 @@ Public Class CSectionGroupHeader
 
     Public Sub New(ByVal Report As CReport)
 
-        MyBase.New(Report, MelviLorSection.GroupHeader)
+        MyBase.New(Report, ReportSectionType.GroupHeader)
         ' Matches DefaultValue(True) on SortAscending.
         m_bSortAscending = True ' Default Ascending Order
     End Sub
@@ -120,13 +120,13 @@ Public Class CSectionGroupHeader
 
 
     <System.ComponentModel.Category("Group Section"), _
-     System.ComponentModel.DefaultValue(GetType(MelviLorGroupTogether), "None"), _
+     System.ComponentModel.DefaultValue(GetType(ReportGroupTogether), "None"), _
      System.ComponentModel.TypeConverter(GetType(GARMEREXEnumAlphabeticalConverter))> _
-     Public Property GroupTogether() As MelviLorGroupTogether
+     Public Property GroupTogether() As ReportGroupTogether
         Get
             Return m_nGroupTogether
         End Get
-        Set(ByVal Value As MelviLorGroupTogether)
+        Set(ByVal Value As ReportGroupTogether)
             If Parent().ReadOnly Then Return
             m_nGroupTogether = Value
         End Set
@@ -182,7 +182,7 @@ Public Class CSectionGroupHeader
             dc = dr.Table.Columns
 
             If dc.Contains("GroupTogether") Then
-                m_nGroupTogether = CType(NullToValue(dr.Item("GroupTogether"), MelviLorGroupTogether.None), MelviLorGroupTogether)
+                m_nGroupTogether = CType(NullToValue(dr.Item("GroupTogether"), ReportGroupTogether.None), ReportGroupTogether)
             End If
 
             If dc.Contains("SortAscending") Then
@@ -197,8 +197,8 @@ Public Class CSectionGroupHeader
             End If
 
         Catch e As Exception
-            ' Any load failure is rethrown wrapped in MelviLorException.
-            Throw New MelviLorException(e)
+            ' Any load failure is rethrown wrapped in ReportEngineException.
+            Throw New ReportEngineException(e)
         End Try
 
     End Sub ' LoadData
@@ -218,7 +218,7 @@ Public Class CSectionGroupHeader
             ' The group breaks on the data table column name, not on the field itself, so
             ' DataTableField must be set before this runs.
             .DataField = m_szDataTableField
-            ' These CType casts convert enums by numeric value, so the MelviLor enums must
+            ' These CType casts convert enums by numeric value, so the report's own enums must
             ' keep the same numbers as the ActiveReports ones.
             .RepeatStyle = CType(Repeat, ARDataDynamic.RepeatStyle)
             .NewPage = CType(PageBreak, ARDataDynamic.NewPage)

@@ -34,16 +34,16 @@ Public Class CSections
         m_objParent = obj
 
         ' The order of these adds sets the fixed indexes IndexOf relies on.
-        Add(New CSection(m_objParent, MelviLorSection.ReportHeader))
-        Add(New CSection(m_objParent, MelviLorSection.PageHeader))
+        Add(New CSection(m_objParent, ReportSectionType.ReportHeader))
+        Add(New CSection(m_objParent, ReportSectionType.PageHeader))
         Add(New CSectionDetail(m_objParent))
-        Add(New CSection(m_objParent, MelviLorSection.PageFooter))
-        Add(New CSection(m_objParent, MelviLorSection.ReportFooter))
+        Add(New CSection(m_objParent, ReportSectionType.PageFooter))
+        Add(New CSection(m_objParent, ReportSectionType.ReportFooter))
 
         ' Must do after adding to collection
-        Find(MelviLorSection.PageFooter).Height = 0
-        Find(MelviLorSection.ReportFooter).Height = 0
-        Find(MelviLorSection.ReportHeader).Height = 0
+        Find(ReportSectionType.PageFooter).Height = 0
+        Find(ReportSectionType.ReportFooter).Height = 0
+        Find(ReportSectionType.ReportHeader).Height = 0
 
     End Sub
 
@@ -63,8 +63,8 @@ Public Class CSections
         Else
             ' nFoot holds the header's index, so the header for this position must already be in
             ' the collection.
-            Dim nFoot As Integer = IndexOf(MelviLorSection.GroupHeader, nPosition)
-            Dim nDetail As Integer = IndexOf(MelviLorSection.Detail)
+            Dim nFoot As Integer = IndexOf(ReportSectionType.GroupHeader, nPosition)
+            Dim nDetail As Integer = IndexOf(ReportSectionType.Detail)
             Return nDetail + (nDetail - nFoot)
         End If
     End Function
@@ -72,7 +72,7 @@ Public Class CSections
     ''' <summary>
     ''' Returns 0 when no section has the type.
     ''' </summary>
-    Private Function SectionCount(ByVal SectionType As MelviLorSection) As Integer
+    Private Function SectionCount(ByVal SectionType As ReportSectionType) As Integer
         For Each objSection As CSection In Me
             If objSection.Section = SectionType Then
                 SectionCount += 1
@@ -95,9 +95,9 @@ Public Class CSections
 
         ' Sections other than group headers and footers are ignored.
         Select Case objSectionGroup.Section
-            Case MelviLorSection.GroupFooter
+            Case ReportSectionType.GroupFooter
                 MyBase.Insert(objSectionGroup, DeterminePosition(Position, False))
-            Case MelviLorSection.GroupHeader
+            Case ReportSectionType.GroupHeader
                 MyBase.Insert(objSectionGroup, DeterminePosition(Position, True))
         End Select
 
@@ -118,8 +118,8 @@ Public Class CSections
 
         Dim nGroupHeader As Integer, nGroupFooter As Integer
 
-        nGroupHeader = IndexOf(MelviLorSection.GroupHeader, Position)
-        nGroupFooter = IndexOf(MelviLorSection.GroupFooter, Position)
+        nGroupHeader = IndexOf(ReportSectionType.GroupHeader, Position)
+        nGroupFooter = IndexOf(ReportSectionType.GroupFooter, Position)
 
         ' The footer comes after the header, so remove it first to keep the header index valid
         If nGroupFooter > -1 Then
@@ -154,7 +154,7 @@ Public Class CSections
     ''' <summary>
     ''' Position counts groups from 0 and matters only for group headers and footers.
     ''' </summary>
-    Default Public ReadOnly Property Item(ByVal SectionType As MelviLorSection, _
+    Default Public ReadOnly Property Item(ByVal SectionType As ReportSectionType, _
                                           Optional ByVal Position As Integer = 0) As CSection
         Get
 
@@ -175,45 +175,45 @@ Public Class CSections
         Return MyBase.IndexOf(objSection)
     End Function
 
-    Private Function IndexOfHelper(ByVal SectionType As MelviLorSection) As Integer
+    Private Function IndexOfHelper(ByVal SectionType As ReportSectionType) As Integer
     End Function
 
     ''' <summary>
     ''' Fixed sections are looked up at their fixed slots, group sections at their computed slot;
     ''' returns -1 when the section there is not of the requested type.
     ''' </summary>
-    Public Overloads Function IndexOf(ByVal SectionType As MelviLorSection, _
+    Public Overloads Function IndexOf(ByVal SectionType As ReportSectionType, _
                             Optional ByVal Position As Integer = 0) As Integer
 
         Dim objSection As CSection, nIndex As Integer = -1, i As Integer
 
         Select Case SectionType
 
-            Case MelviLorSection.GroupFooter
+            Case ReportSectionType.GroupFooter
                 nIndex = DeterminePosition(Position, False)
 
-            Case MelviLorSection.GroupHeader
+            Case ReportSectionType.GroupHeader
                 nIndex = DeterminePosition(Position, True)
 
-            Case MelviLorSection.Detail
+            Case ReportSectionType.Detail
                 For i = 0 To Count - 1
-                    If (Item(i).Section = MelviLorSection.Detail) Then
+                    If (Item(i).Section = ReportSectionType.Detail) Then
                         nIndex = i
                         Exit For
                     End If
                 Next
 
-            Case MelviLorSection.PageFooter
+            Case ReportSectionType.PageFooter
                 ' PageFooter must come before the Report footer
                 nIndex = Count - 2
 
-            Case MelviLorSection.PageHeader
+            Case ReportSectionType.PageHeader
                 nIndex = 1
 
-            Case MelviLorSection.ReportHeader
+            Case ReportSectionType.ReportHeader
                 nIndex = 0
 
-            Case MelviLorSection.ReportFooter
+            Case ReportSectionType.ReportFooter
                 nIndex = Count - 1
 
         End Select
@@ -230,7 +230,7 @@ Public Class CSections
 
     End Function
 
-    Public Overloads Function Find(ByVal SectionType As MelviLorSection, _
+    Public Overloads Function Find(ByVal SectionType As ReportSectionType, _
                          Optional ByVal Position As Integer = 0) As CSection
         Return Item(SectionType, Position)
     End Function

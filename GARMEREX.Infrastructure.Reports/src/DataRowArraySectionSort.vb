@@ -10,16 +10,16 @@ Friend Class DataRowArraySectionSort
         Dim drSecond As DataRow
         Dim nFirstPosition As Integer
         Dim nSecondPosition As Integer
-        Dim nFirstSectionType As MelviLorSection
-        Dim nSecondSectionType As MelviLorSection
+        Dim nFirstSectionType As ReportSectionType
+        Dim nSecondSectionType As ReportSectionType
         Dim nResult As Integer
 
         ' Initialize variables
         drFirst = CType(x, DataRow)
         drSecond = CType(y, DataRow)
 
-        nFirstSectionType = CType(drFirst.Item("SectionType"), MelviLorSection)
-        nSecondSectionType = CType(drSecond.Item("SectionType"), MelviLorSection)
+        nFirstSectionType = CType(drFirst.Item("SectionType"), ReportSectionType)
+        nSecondSectionType = CType(drSecond.Item("SectionType"), ReportSectionType)
 
         ' Compare sections by type
         nResult = nFirstSectionType.CompareTo(nSecondSectionType)
@@ -44,7 +44,7 @@ Friend Class DataRowArraySectionSort
             End If
 
             ' Compare the positions
-            If nFirstSectionType = MelviLorSection.GroupHeader Then
+            If nFirstSectionType = ReportSectionType.GroupHeader Then
                 nResult = nFirstPosition.CompareTo(nSecondPosition)
             Else
                 ' Sections other than group headers sort by descending position; positions 1 and 3

@@ -65,9 +65,9 @@ Friend Class CFieldConcatItemsEditor
                 Return MyBase.EditValue(context, provider, value)
             End If
         Catch ex As Exception
-            ' Any failure, including a missing editor service, surfaces as a MelviLorException
+            ' Any failure, including a missing editor service, surfaces as a ReportEngineException
             ' wrapping the original.
-            Throw New MelviLorException(ex)
+            Throw New ReportEngineException(ex)
         End Try
     End Function 'EditValue
 

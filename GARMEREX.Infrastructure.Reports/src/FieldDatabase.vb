@@ -33,7 +33,7 @@ DefaultProperty("AvailableField")> Public Class CFieldDatabase
     Private m_szFormatCustom As String
     Private m_nDecimalPlaces As Integer
 
-    Private m_nFormat As MelviLorFormats
+    Private m_nFormat As ReportFormats
 
     'Determines the browseability of an intelligent name returned from GetIntelligentName
     '
@@ -53,7 +53,7 @@ DefaultProperty("AvailableField")> Public Class CFieldDatabase
             Case "FORMAT"
                 If Not m_objField Is Nothing Then
                     Select Case m_objField.DataType
-                        Case MelviLorDataTypes.Fixed
+                        Case ReportDataTypes.Fixed
                             Return False
                         Case Else
                             Return True
@@ -68,10 +68,10 @@ DefaultProperty("AvailableField")> Public Class CFieldDatabase
                     Return False
                 Else
                     Select Case m_objField.DataType
-                        Case MelviLorDataTypes.Fixed, MelviLorDataTypes.String
+                        Case ReportDataTypes.Fixed, ReportDataTypes.String
                             Return False
                         Case Else
-                            If m_nFormat <> MelviLorFormats.Custom Then
+                            If m_nFormat <> ReportFormats.Custom Then
                                 Return False
                             Else
                                 Return True
@@ -80,7 +80,7 @@ DefaultProperty("AvailableField")> Public Class CFieldDatabase
                 End If
 
             Case "DECIMALPLACES"
-                If m_objField Is Nothing OrElse m_objField.DataType() <> MelviLorDataTypes.Decimal Then
+                If m_objField Is Nothing OrElse m_objField.DataType() <> ReportDataTypes.Decimal Then
                     Return False
                 Else
                     Return True
@@ -110,7 +110,7 @@ DefaultProperty("AvailableField")> Public Class CFieldDatabase
                 Return ("Data Type")
 
             Case Else
-                szReturn = modMelviLor.GetDescriptionWithAvailableField(objProp, m_objField)
+                szReturn = modReports.GetDescriptionWithAvailableField(objProp, m_objField)
                 If szReturn Is Nothing Then
                     szReturn = MyBase.GetIntelligentName(objProp)
                 End If
@@ -154,7 +154,7 @@ DefaultProperty("AvailableField")> Public Class CFieldDatabase
 
         Me.Font = Font
 
-        SetFieldType(MelviLorFieldTypes.Database)
+        SetFieldType(ReportFieldTypes.Database)
     End Sub
 
     Public Sub New(ByVal Section As CSection, ByVal AvailableField As CAvailableField, ByVal PivotColumnValue As String)
@@ -177,7 +177,7 @@ DefaultProperty("AvailableField")> Public Class CFieldDatabase
 
         Me.Font = Font
 
-        SetFieldType(MelviLorFieldTypes.Database)
+        SetFieldType(ReportFieldTypes.Database)
     End Sub
 
     ''' <summary>
@@ -260,10 +260,10 @@ DefaultProperty("AvailableField")> Public Class CFieldDatabase
 
     'Alphabetizing TypeConverter for the DataType property
     '
-    <Category("Data Format"), TypeConverter(GetType(GARMEREXEnumAlphabeticalConverter))> Public ReadOnly Property DataType() As MelviLorDataTypes
+    <Category("Data Format"), TypeConverter(GetType(GARMEREXEnumAlphabeticalConverter))> Public ReadOnly Property DataType() As ReportDataTypes
         Get
             If m_objField Is Nothing Then
-                Return (MelviLorDataTypes.String)
+                Return (ReportDataTypes.String)
             Else
                 Return m_objField.DataType
             End If
@@ -271,18 +271,18 @@ DefaultProperty("AvailableField")> Public Class CFieldDatabase
     End Property
 
     <Category("Data Format"), _
-    TypeConverter(GetType(MelviLorFormatsConverter)), _
-    RefreshProperties(System.ComponentModel.RefreshProperties.All)> Public Property Format() As MelviLorFormats
+    TypeConverter(GetType(ReportFormatsConverter)), _
+    RefreshProperties(System.ComponentModel.RefreshProperties.All)> Public Property Format() As ReportFormats
         Get
             Return m_nFormat
         End Get
-        Set(ByVal Value As MelviLorFormats)
+        Set(ByVal Value As ReportFormats)
             ' RefreshProperties.All makes the grid re-query browsability, so FormatCustom
             ' appears or disappears with this value.
             m_nFormat = Value
 
             'Reset the format custom property
-            If m_nFormat <> MelviLorFormats.Custom Then
+            If m_nFormat <> ReportFormats.Custom Then
                 m_szFormatCustom = Nothing
             End If
         End Set
@@ -298,7 +298,7 @@ DefaultProperty("AvailableField")> Public Class CFieldDatabase
         Set(ByVal Value As String)
 
             'Only set the custom format if the Format is set to custom
-            If m_nFormat = MelviLorFormats.Custom Then
+            If m_nFormat = ReportFormats.Custom Then
                 m_szFormatCustom = Value
             End If
         End Set
@@ -360,7 +360,7 @@ DefaultProperty("AvailableField")> Public Class CFieldDatabase
                 ' Decimal places are stored only for Integer and Decimal fields, and only when
                 ' they differ from the field's default; otherwise -1.
                 Select Case m_objField.DataType()
-                    Case MelviLorDataTypes.Integer, MelviLorDataTypes.Decimal       'type must be integer OR decimal
+                    Case ReportDataTypes.Integer, ReportDataTypes.Decimal       'type must be integer OR decimal
                         'Only save the DecimalPlaces value if it differs from the field's default
                         If m_objField.DecimalPlaces = m_nDecimalPlaces Then
                             .Parameters("nDecimalPlaces").Value = -1
@@ -380,10 +380,10 @@ DefaultProperty("AvailableField")> Public Class CFieldDatabase
                 ' the text is non-empty and it differs from the field's default, case included.
                 ' For example, 'mm/dd' against a default of 'MM/DD' is saved as 'mm/dd'.
                 Select Case m_objField.DataType()
-                    Case MelviLorDataTypes.Fixed, MelviLorDataTypes.String
+                    Case ReportDataTypes.Fixed, ReportDataTypes.String
                         bAllowCustomFormat = False
                     Case Else
-                        bAllowCustomFormat = (m_nFormat = MelviLorFormats.Custom)
+                        bAllowCustomFormat = (m_nFormat = ReportFormats.Custom)
                 End Select
 
                 'Only save the custom format value is custom formatting is allowed
@@ -430,19 +430,19 @@ DefaultProperty("AvailableField")> Public Class CFieldDatabase
                 'Set the format value if the value in the database is both not null and
                 'a valid format for the field's datatype. There will be cases where 0:Fixed
                 'is set from the database, but a 13:Integer field is present. For those cases
-                'the Format value will be defaulted to MelviLorFormats.General.
+                'the Format value will be defaulted to ReportFormats.General.
                 '
                 If .Contains("Format") AndAlso Not dr.IsNull("Format") Then
-                    Dim nFormat As MelviLorFormats = CType(dr("Format"), MelviLorFormats)
+                    Dim nFormat As ReportFormats = CType(dr("Format"), ReportFormats)
 
                     ColSuggestedFormats = FormatListingByDatatype(m_objField)
                     If ColSuggestedFormats.Contains(nFormat) Then
                         m_nFormat = nFormat
                     Else
-                        m_nFormat = MelviLorFormats.General
+                        m_nFormat = ReportFormats.General
                     End If
                 ElseIf m_objField Is Nothing Then   'need to default format if m_objField is nothing
-                    m_nFormat = MelviLorFormats.General
+                    m_nFormat = ReportFormats.General
                 Else
                     m_nFormat = m_objField.Format()
                 End If
@@ -471,7 +471,7 @@ DefaultProperty("AvailableField")> Public Class CFieldDatabase
             End With
 
         Catch e As Exception
-            Throw New MelviLorException(e)
+            Throw New ReportEngineException(e)
         End Try
 
     End Sub
@@ -541,7 +541,7 @@ DefaultProperty("AvailableField")> Public Class CFieldDatabase
             m_bHideDups = .GetBoolean("HideDuplicates")
 
             m_szPivotColumnValue = .GetString("PivotValue")
-            m_nFormat = CType(.GetInt32("Format"), MelviLorFormats)
+            m_nFormat = CType(.GetInt32("Format"), ReportFormats)
             m_szFormatCustom = .GetString("CustomFormat")
             m_nDecimalPlaces = .GetInt32("DecimalPlaces")
         End With

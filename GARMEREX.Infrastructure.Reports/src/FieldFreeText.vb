@@ -42,7 +42,7 @@ Imports GARMEREX.Infrastructure.ADO.OLEDB
 
         Me.Font = Font
 
-        SetFieldType(MelviLorFieldTypes.FreeText)
+        SetFieldType(ReportFieldTypes.FreeText)
     End Sub
 
     <CategoryAttribute("(Type)")> Public Property FreeText() As String
@@ -104,7 +104,7 @@ Imports GARMEREX.Infrastructure.ADO.OLEDB
             End With
 
         Catch e As Exception
-            Throw New MelviLorException(e)
+            Throw New ReportEngineException(e)
         End Try
 
     End Sub

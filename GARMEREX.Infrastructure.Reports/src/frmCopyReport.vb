@@ -209,7 +209,7 @@ Public Class frmCopyReport
             For Each objSection In objNewReport.Sections
                 '1) Remove Report Field(s) that are not available in the destination group
                 '---------------------------------------------------------------------------
-                If objSection.Section = MelviLorSection.GroupHeader Then
+                If objSection.Section = ReportSectionType.GroupHeader Then
                     ' Only a group header's grouping field is checked. Clearing it keeps the
                     ' section and counts it in intRemovedAF.
                     objSRG = DirectCast(objSection, CSectionGroupHeader)
@@ -225,7 +225,7 @@ Public Class frmCopyReport
                 x = 0
                 Do While x < objSection.Fields.Count
                     Select Case objSection.Fields.Item(x).FieldType
-                        Case MelviLorFieldTypes.Database
+                        Case ReportFieldTypes.Database
                             objRFDB = DirectCast(objSection.Fields.Item(x), CFieldDatabase)
                             If AvailableFieldExists(objRG, objRFDB.AvailableField) Then
                                 'This field and therefore this report can be copied into 
@@ -236,7 +236,7 @@ Public Class frmCopyReport
                                 intRemovedRF = intRemovedRF + 1
                                 objSection.Fields.RemoveAt(x)
                             End If
-                        Case MelviLorFieldTypes.Concatenation
+                        Case ReportFieldTypes.Concatenation
                             objConcat = DirectCast(objSection.Fields.Item(x), CFieldConcat)
                             y = 0
                             ' z keeps the item count before stripping, so a partial loss can be
@@ -246,7 +246,7 @@ Public Class frmCopyReport
                                 objConcatItem = objConcat.Items()(y)
                                 ' Only database items are checked against the destination group;
                                 ' other item kinds are always kept.
-                                If objConcatItem.ConcatenationType = MelviLorConcatFieldType.Database Then
+                                If objConcatItem.ConcatenationType = ReportConcatFieldType.Database Then
                                     If AvailableFieldExists(objRG, objConcatItem.AvailableField) Then
                                         'This field and therefore this report can be copied into the destination group
                                         y = y + 1

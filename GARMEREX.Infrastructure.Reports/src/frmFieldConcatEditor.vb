@@ -228,7 +228,7 @@ Friend Class frmFieldConcatEditor
             objConcatItem = CType(grdItem.Item(nRow, GARMEREXGridColumns.FieldObject), CFieldConcatItem)
             ' Only Database items are checked. A pivot value is required only when the chosen
             ' Available Field is a pivot field, and both Nothing and an empty string are rejected.
-            If objConcatItem.ConcatenationType = MelviLorConcatFieldType.Database Then
+            If objConcatItem.ConcatenationType = ReportConcatFieldType.Database Then
                 If objConcatItem.AvailableField Is Nothing Then
                     ' The failing row is selected before the message so its properties are on
                     ' screen while the user reads it.
@@ -268,9 +268,9 @@ Friend Class frmFieldConcatEditor
         If String.Compare(e.ChangedItem.PropertyDescriptor.Name, "ConcatenationType", True) = 0 Then
 
             'We need to change the text for our enumerated type so that it displays properly
-            Dim objConcat As MelviLorConcatFieldType
+            Dim objConcat As ReportConcatFieldType
 
-            objConcat = CType(e.ChangedItem.Value, MelviLorConcatFieldType)
+            objConcat = CType(e.ChangedItem.Value, ReportConcatFieldType)
             ' The edited object belongs to the current row, so grdItem.Row identifies the cells to
             ' update.
             grdItem.Item(grdItem.Row, GARMEREXGridColumns.FieldName) = objConcat.ToString

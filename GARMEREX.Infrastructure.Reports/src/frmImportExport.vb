@@ -113,8 +113,8 @@ Public Class frmImportExport
                     Me.pnlUnique.Visible = True
             End Select
         Catch ex As System.Exception
-            ' Any setup failure reaches the caller wrapped in a MelviLorException.
-            Throw New MelviLorException(ex)
+            ' Any setup failure reaches the caller wrapped in a ReportEngineException.
+            Throw New ReportEngineException(ex)
         End Try
     End Sub
 
@@ -247,7 +247,7 @@ Public Class frmImportExport
         Catch ex As System.Exception
             ' Redraw is switched back on before rethrowing so the grid is not left frozen.
             gsReport.Redraw = True
-            Throw New MelviLorException(ex)
+            Throw New ReportEngineException(ex)
         End Try
     End Function
     ' Purpose : Populate the import control grid from available report groups
@@ -296,7 +296,7 @@ Public Class frmImportExport
             oGrid = Nothing
         Catch ex
             gsReport.Redraw = True
-            Throw New MelviLorException(ex)
+            Throw New ReportEngineException(ex)
         End Try
     End Function
     ' Purpose : Populate the export control grid
@@ -342,7 +342,7 @@ Public Class frmImportExport
             oGrid.Redraw = True
             oGrid = Nothing
         Catch ex
-            Throw New MelviLorException(ex)
+            Throw New ReportEngineException(ex)
         End Try
     End Sub
 

@@ -35,13 +35,13 @@ Public Class frmLogo
   Private Sub SetupForm(ByVal objLogo As CLogo)
     ' this called to initialize the items in the list
 
-    Dim eLogo As MelviLorLogo
+    Dim eLogo As ReportLogoPosition
 
     m_objLogo = objLogo
 
     ' Slots are indexed both by Convert.ToInt32(eLogo) and by cboLogo.SelectedIndex, so Logo1 to
     ' Logo4 must convert to 0 to 3 in combo order.
-    For eLogo = MelviLorLogo.Logo1 To MelviLorLogo.Logo4
+    For eLogo = ReportLogoPosition.Logo1 To ReportLogoPosition.Logo4
       Dim iLogo As Integer = Convert.ToInt32(eLogo)
       m_objLogoItem(iLogo).Logo = m_objLogo.RawLogo(eLogo)
       m_objLogoItem(iLogo).MakeTransparent = m_objLogo.MakeTransparent(eLogo)
@@ -61,10 +61,10 @@ Public Class frmLogo
 
   Private Sub SetupDisplay()
 
-    Dim eLogo As MelviLorLogo
+    Dim eLogo As ReportLogoPosition
 
     ' Populate the combo box
-    For eLogo = MelviLorLogo.Logo1 To MelviLorLogo.Logo4
+    For eLogo = ReportLogoPosition.Logo1 To ReportLogoPosition.Logo4
       cboLogo.AddItem(eLogo.ToString, Convert.ToString(CInt(eLogo)))
     Next
 
@@ -117,10 +117,10 @@ Public Class frmLogo
   End Sub
 
   Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
-    Dim eLogo As MelviLorLogo
+    Dim eLogo As ReportLogoPosition
     Dim iLogo As Integer
 
-    For eLogo = MelviLorLogo.Logo1 To MelviLorLogo.Logo4
+    For eLogo = ReportLogoPosition.Logo1 To ReportLogoPosition.Logo4
       iLogo = Convert.ToInt32(eLogo)
       ' Only slots emptied by Clear Logo have no filename and reach ClearLogo.
       If m_objLogoItem(iLogo).Filename Is Nothing OrElse m_objLogoItem(iLogo).Filename.Length = 0 Then

@@ -1,7 +1,6 @@
 Imports GARMEREX.Infrastructure.Utilities
 Imports GARMEREX.Infrastructure.Utilities.General
 Imports GARMEREX.Infrastructure.Utilities.Drawing
-Imports GARMEREX.Infrastructure.Reports.MelviLor
 Imports DataDynamics
 Imports DataDynamics.ActiveReports.Design
 Imports DataDynamics.ActiveReports
@@ -31,11 +30,11 @@ Partial Public Class frmReportDesigner
 
         Try
             ' Any other field type leaves objARField unset. Setting its name below then throws,
-            ' and that is rethrown as MelviLorException.
+            ' and that is rethrown as ReportEngineException.
             Select Case objGARMEREXField.FieldType
                 Case _
-                    MelviLorFieldTypes.Database, MelviLorFieldTypes.Specialty, _
-                    MelviLorFieldTypes.Concatenation, MelviLorFieldTypes.FreeText
+                    ReportFieldTypes.Database, ReportFieldTypes.Specialty, _
+                    ReportFieldTypes.Concatenation, ReportFieldTypes.FreeText
 
                     Dim objTextCode As New ActiveReports.TextBox
                     Dim objTextGARMEREX As CFieldText
@@ -84,7 +83,7 @@ Partial Public Class frmReportDesigner
 
                     objARField = objTextCode
 
-                Case MelviLorFieldTypes.Line
+                Case ReportFieldTypes.Line
                     Dim objLineCode As New ActiveReports.Line
                     Dim objLineGARMEREX As CFieldLine
 
@@ -103,7 +102,7 @@ Partial Public Class frmReportDesigner
 
                     objARField = objLineCode
 
-                Case MelviLorFieldTypes.Logo
+                Case ReportFieldTypes.Logo
                     Dim objLogoCode As New ActiveReports.Picture
                     Dim objLogoGARMEREX As CFieldLogo
 
@@ -128,7 +127,7 @@ Partial Public Class frmReportDesigner
 
                     objARField = objLogoCode
 
-                Case MelviLorFieldTypes.Shape
+                Case ReportFieldTypes.Shape
                     Dim objShapeCode As New ActiveReports.Shape
                     Dim objShapeGARMEREX As CFieldShape
 
@@ -164,7 +163,7 @@ Partial Public Class frmReportDesigner
             objARField.BringToFront()
 
         Catch ex As Exception
-            Throw New MelviLorException(ex)
+            Throw New ReportEngineException(ex)
 
         End Try
 
@@ -359,7 +358,7 @@ Partial Public Class frmReportDesigner
                             objARField.Height = objNewValue
                         ' X1 to Y2 assume the control is a Line. On any other control objARLine is
                         ' Nothing, the assignment throws, and the error is rethrown as
-                        ' MelviLorException. The same holds for the other single-type cases below.
+                        ' ReportEngineException. The same holds for the other single-type cases below.
                         Case "X1"
                             objARLine.X1 = objNewValue
                         Case "X2"
@@ -542,9 +541,9 @@ Partial Public Class frmReportDesigner
             Next
 
         Catch ex As Exception
-            ' Every failure in the loop is rethrown as MelviLorException. Objects after the
+            ' Every failure in the loop is rethrown as ReportEngineException. Objects after the
             ' failing one are not updated.
-            Throw New MelviLorException(ex)
+            Throw New ReportEngineException(ex)
 
         End Try
 

@@ -136,7 +136,7 @@ Partial Public Class frmReportDesigner
                 bFieldCreated = False
 
                 Select Case m_nGarmerexFieldType
-                    Case MelviLorFieldTypes.Database, MelviLorFieldTypes.FreeText, MelviLorFieldTypes.Specialty, MelviLorFieldTypes.Concatenation
+                    Case ReportFieldTypes.Database, ReportFieldTypes.FreeText, ReportFieldTypes.Specialty, ReportFieldTypes.Concatenation
                         ctlTextBox = CType(ctlAR, DataDynamics.ActiveReports.TextBox)
                         ctlTextBox.ForeColor = Color.Black
                         ' The text is cleared before any dialog opens. If a field is created, the
@@ -145,7 +145,7 @@ Partial Public Class frmReportDesigner
                         ctlTextBox.Text = ""
 
                         Select Case m_nGarmerexFieldType
-                            Case MelviLorFieldTypes.Database
+                            Case ReportFieldTypes.Database
                                 ' The wait cursor covers only the construction of the selection
                                 ' form. It is reset before the modal dialog is shown.
                                 SetWaitCursor(True)
@@ -166,7 +166,7 @@ Partial Public Class frmReportDesigner
                                 frmSelect.Dispose()
                                 frmSelect = Nothing
 
-                            Case MelviLorFieldTypes.Concatenation
+                            Case ReportFieldTypes.Concatenation
                                 SetWaitCursor(True)
                                 objConcat = New CFieldConcat(objSection)
                                 frmConcat = New frmFieldConcatEditor(objConcat)
@@ -184,20 +184,20 @@ Partial Public Class frmReportDesigner
                                     objTextField = objConcat
                                 End If
 
-                            Case MelviLorFieldTypes.FreeText
+                            Case ReportFieldTypes.FreeText
                                 bFieldCreated = True
                                 ' A free-text field needs no dialog, so it is always created.
                                 objTextField = New CFieldFreeText(objSection, Nothing)
 
-                            Case MelviLorFieldTypes.Specialty
+                            Case ReportFieldTypes.Specialty
                                 SetWaitCursor(True)
                                 frmSelect = New frmSelectDBField()
                                 SetWaitCursor(False)
                                 If SetupModalDialog(frmSelect, False, Me) = DialogResult.OK Then
                                     ' ItemValue must be a name or number of a
-                                    ' MelviLorFieldSubTypes member. Otherwise Enum.Parse throws
+                                    ' ReportFieldSubTypes member. Otherwise Enum.Parse throws
                                     ' ArgumentException.
-                                    objSpecialty = New CFieldSpecialty(objSection, CType([Enum].Parse(GetType(MelviLorFieldSubTypes), frmSelect.ItemValue), MelviLorFieldSubTypes))
+                                    objSpecialty = New CFieldSpecialty(objSection, CType([Enum].Parse(GetType(ReportFieldSubTypes), frmSelect.ItemValue), ReportFieldSubTypes))
                                     objTextField = objSpecialty
                                     bFieldCreated = True
                                 End If
@@ -214,8 +214,8 @@ Partial Public Class frmReportDesigner
                             With objTextField
                                 ctlTextBox.Text = BuildFieldDisplayName(objTextField)
                                 .Size = ctlAR.Size
-                                .VerticalAlignment = CType(ctlTextBox.VerticalAlignment, MelviLorVerticalAlignment)
-                                .Alignment = CType(ctlTextBox.Alignment, MelviLorTextAlignment)
+                                .VerticalAlignment = CType(ctlTextBox.VerticalAlignment, ReportVerticalAlignment)
+                                .Alignment = CType(ctlTextBox.Alignment, ReportTextAlignment)
                                 .BackColor = ctlTextBox.BackColor
                                 .Font = fntField
                                 .ForeColor = ctlTextBox.ForeColor
@@ -226,7 +226,7 @@ Partial Public Class frmReportDesigner
                             objField = objTextField
                         End If
 
-                    Case MelviLorFieldTypes.Line
+                    Case ReportFieldTypes.Line
                         bFieldCreated = True
                         objLine = New CFieldLine(objSection)
                         objField = objLine
@@ -254,7 +254,7 @@ Partial Public Class frmReportDesigner
                             .Y1 = ctlLine.Y1
                             .Y2 = ctlLine.Y2
                             .LineColor = ctlLine.LineColor
-                            .LineStyle = CType(ctlLine.LineStyle, MelviLorLineStyle)
+                            .LineStyle = CType(ctlLine.LineStyle, ReportLineStyle)
                             ' Convert.ToInt32 on a Single rounds to the nearest whole number, with
                             ' halves going to the even one. For example, 1.5 becomes 2, 2.5
                             ' becomes 2 and 0.4 becomes 0, so the stored weight can differ from
@@ -262,7 +262,7 @@ Partial Public Class frmReportDesigner
                             .LineWeight = Convert.ToInt32(ctlLine.LineWeight)
                         End With
 
-                    Case MelviLorFieldTypes.Logo
+                    Case ReportFieldTypes.Logo
                         bFieldCreated = True
                         objLogo = New CFieldLogo(objSection)
                         objField = objLogo
@@ -274,22 +274,22 @@ Partial Public Class frmReportDesigner
                         With objLogo
                             .Size = ctlPicture.Size
                             .LineColor = ctlPicture.LineColor
-                            .LineStyle = CType(ctlPicture.LineStyle, MelviLorLineStyle)
+                            .LineStyle = CType(ctlPicture.LineStyle, ReportLineStyle)
                             .LineWeight = Convert.ToInt32(ctlPicture.LineWeight)
                             ctlPicture.SizeMode = CType(.SizeMode, SizeModes)
                         End With
 
-                    Case MelviLorFieldTypes.Shape
+                    Case ReportFieldTypes.Shape
                         bFieldCreated = True
                         objShape = New CFieldShape(objSection)
                         ' New shapes always start as rectangles.
-                        objShape.ShapeStyle = MelviLorShapeStyle.Rectangle
+                        objShape.ShapeStyle = ReportShapeStyle.Rectangle
                         objField = objShape
                         ctlShape = CType(ctlAR, DataDynamics.ActiveReports.Shape)
                         With objShape
                             .Size = ctlShape.Size
                             .LineColor = ctlShape.LineColor
-                            .LineStyle = CType(ctlShape.LineStyle, MelviLorLineStyle)
+                            .LineStyle = CType(ctlShape.LineStyle, ReportLineStyle)
                             .LineWeight = Convert.ToInt32(ctlShape.LineWeight)
                         End With
                 End Select
@@ -298,7 +298,7 @@ Partial Public Class frmReportDesigner
                     With objField
                         ' Lines are placed by their X1/Y1/X2/Y2 end points, which were copied
                         ' above. Writing Location as well would set their position a second time.
-                        If .FieldType <> MelviLorFieldTypes.Line Then
+                        If .FieldType <> ReportFieldTypes.Line Then
                             .Location = ctlAR.Location
                         End If
                         .ARName = ctlAR.Name
@@ -347,7 +347,7 @@ Partial Public Class frmReportDesigner
                                 ' the values held in the tag text.
                                 objField.LeftValue = ctlAR.Left
                                 objField.TopValue = ctlAR.Top
-                                If objField.FieldType = MelviLorFieldTypes.Line Then
+                                If objField.FieldType = ReportFieldTypes.Line Then
                                     objLine = CType(objField, CFieldLine)
                                     ctlLine = CType(ctlAR, DataDynamics.ActiveReports.Line)
                                     objLine.X2 = ctlLine.X2
@@ -437,8 +437,8 @@ Partial Public Class frmReportDesigner
                                 objField = GetGARMEREXField(ctlAR)
                                 ' Every selected control is expected to carry a field here. A
                                 ' Nothing result throws, and the Catch below wraps that exception
-                                ' in a MelviLorException.
-                                If objField.FieldType = MelviLorFieldTypes.Line Then
+                                ' in a ReportEngineException.
+                                If objField.FieldType = ReportFieldTypes.Line Then
                                     objLine = CType(objField, CFieldLine)
                                     ctlLine = CType(ctlAR, DataDynamics.ActiveReports.Line)
                                     With ctlLine
@@ -487,15 +487,15 @@ Partial Public Class frmReportDesigner
                                     ctlAR.Top = 0
                                 End If
                                 Select Case objField.FieldType
-                                    Case MelviLorFieldTypes.Database, MelviLorFieldTypes.FreeText, MelviLorFieldTypes.Specialty, MelviLorFieldTypes.Concatenation
+                                    Case ReportFieldTypes.Database, ReportFieldTypes.FreeText, ReportFieldTypes.Specialty, ReportFieldTypes.Concatenation
                                         objTextField = CType(objField, CFieldText)
                                         objTextField.Size = ctlAR.Size
                                         objTextField.Location = ctlAR.Location
-                                    Case MelviLorFieldTypes.Logo, MelviLorFieldTypes.Shape
+                                    Case ReportFieldTypes.Logo, ReportFieldTypes.Shape
                                         objGraphic = CType(objField, CFieldGraphicSize)
                                         objGraphic.Size = ctlAR.Size
                                         objGraphic.Location = ctlAR.Location
-                                    Case MelviLorFieldTypes.Line
+                                    Case ReportFieldTypes.Line
                                         objSizeLine = CType(objField, CFieldLine)
                                         ctlSizeLine = CType(ctlAR, DataDynamics.ActiveReports.Line)
                                         With ctlSizeLine
@@ -551,8 +551,8 @@ Partial Public Class frmReportDesigner
                 tbbPointer.Pushed = True
             End If
         Catch ex As Exception
-            ' Any failure is passed on as a MelviLorException that wraps the original exception.
-            Throw New MelviLorException(ex)
+            ' Any failure is passed on as a ReportEngineException that wraps the original exception.
+            Throw New ReportEngineException(ex)
         End Try
     End Sub
 

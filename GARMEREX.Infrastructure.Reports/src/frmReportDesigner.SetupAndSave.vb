@@ -49,25 +49,25 @@ Partial Public Class frmReportDesigner : Inherits GARMEREX.Infrastructure.Utilit
                 ' GroupHeader1, GroupHeader2, GroupFooter2, GroupFooter1.
                 For Each objGARMEREXSection In m_objReport.Sections()
                     Select Case objGARMEREXSection.Section
-                        Case MelviLorSection.Detail
+                        Case ReportSectionType.Detail
                             SetupARSection(.Sections.Item("Detail"), objGARMEREXSection)
-                        Case MelviLorSection.GroupFooter
+                        Case ReportSectionType.GroupFooter
                             nGroupCount = nGroupCount - 1
                             SetupARSection(.Sections("GroupFooter" & CStr(nGroupCount)), objGARMEREXSection)
-                        Case MelviLorSection.GroupHeader
+                        Case ReportSectionType.GroupHeader
                             ' Each group header inserts a whole header/footer pair. The footer
                             ' half is filled later, when the matching footer comes up in the
                             ' loop.
                             .Sections.InsertGroupHF()
                             SetupARSection(.Sections("GroupHeader" & CStr(nGroupCount)), objGARMEREXSection)
                             nGroupCount = nGroupCount + 1
-                        Case MelviLorSection.PageFooter
+                        Case ReportSectionType.PageFooter
                             SetupARSection(.Sections.Item("PageFooter"), objGARMEREXSection)
-                        Case MelviLorSection.PageHeader
+                        Case ReportSectionType.PageHeader
                             SetupARSection(.Sections.Item("PageHeader"), objGARMEREXSection)
-                        Case MelviLorSection.ReportFooter
+                        Case ReportSectionType.ReportFooter
                             SetupARSection(.Sections.Item("ReportFooter"), objGARMEREXSection)
-                        Case MelviLorSection.ReportHeader
+                        Case ReportSectionType.ReportHeader
                             SetupARSection(.Sections.Item("ReportHeader"), objGARMEREXSection)
                     End Select
                 Next objGARMEREXSection
@@ -113,7 +113,7 @@ Partial Public Class frmReportDesigner : Inherits GARMEREX.Infrastructure.Utilit
             dsgnAR.IsDirty = False
 
         Catch ex As Exception
-            Throw New MelviLorException(ex)
+            Throw New ReportEngineException(ex)
         End Try
     End Sub
 
@@ -136,13 +136,13 @@ Partial Public Class frmReportDesigner : Inherits GARMEREX.Infrastructure.Utilit
                 objARSection = GetARSection(objGARMEREXSection)
                 If objARSection Is Nothing Then
                     Select Case objGARMEREXSection.Section
-                        Case MelviLorSection.GroupFooter, _
-                            MelviLorSection.GroupHeader
+                        Case ReportSectionType.GroupFooter, _
+                            ReportSectionType.GroupHeader
                             ' Group sections are dropped from the model. nLoop is not advanced
                             ' because RemoveAt shifts the next section into this index.
                             m_objReport.Sections.RemoveAt(nLoop)
                             Continue While
-                        Case MelviLorSection.PageHeader
+                        Case ReportSectionType.PageHeader
                             ' Page header/footer pairs are not dropped. The pair is inserted
                             ' again and both halves are refilled from the model, so their
                             ' stored values survive the delete.
@@ -151,10 +151,10 @@ Partial Public Class frmReportDesigner : Inherits GARMEREX.Infrastructure.Utilit
                                 dsgnAR.Report.Sections("PageHeader"), objGARMEREXSection)
                             SetupARSection( _
                                 dsgnAR.Report.Sections("PageFooter"), _
-                                m_objReport.Sections.Find(MelviLorSection.PageFooter, 0))
+                                m_objReport.Sections.Find(ReportSectionType.PageFooter, 0))
                             nLoop = nLoop + 1
                             Continue While
-                        Case MelviLorSection.ReportHeader
+                        Case ReportSectionType.ReportHeader
                             ' Report header/footer pairs are restored the same way as page
                             ' header/footer pairs.
                             dsgnAR.Report.Sections.InsertReportHF()
@@ -162,7 +162,7 @@ Partial Public Class frmReportDesigner : Inherits GARMEREX.Infrastructure.Utilit
                                 dsgnAR.Report.Sections("ReportHeader"), objGARMEREXSection)
                             SetupARSection( _
                                 dsgnAR.Report.Sections("ReportFooter"), _
-                                m_objReport.Sections.Find(MelviLorSection.ReportFooter, 0))
+                                m_objReport.Sections.Find(ReportSectionType.ReportFooter, 0))
                             nLoop = nLoop + 1
                             Continue While
                     End Select
@@ -174,7 +174,7 @@ Partial Public Class frmReportDesigner : Inherits GARMEREX.Infrastructure.Utilit
             m_bLoading = False
 
         Catch ex As Exception
-            Throw New MelviLorException(ex)
+            Throw New ReportEngineException(ex)
         End Try
     End Sub
 
@@ -263,7 +263,7 @@ Partial Public Class frmReportDesigner : Inherits GARMEREX.Infrastructure.Utilit
             ' the desired name
             For Each objSection In m_objReport.Sections
                 Select Case objSection.Section
-                    Case MelviLorSection.GroupHeader
+                    Case ReportSectionType.GroupHeader
                         ' Pass one gives every group section a temporary name. The counter
                         ' rises on each header and falls before each footer, so a footer gets
                         ' the same number as the header it closes. Example: H, H, F, F become
@@ -276,7 +276,7 @@ Partial Public Class frmReportDesigner : Inherits GARMEREX.Infrastructure.Utilit
                         ' later lookups by ARName depend on them matching.
                         objSection.ARName = szSectionFullName
                         nCounter = nCounter + 1
-                    Case MelviLorSection.GroupFooter
+                    Case ReportSectionType.GroupFooter
                         nCounter = nCounter - 1
                         szSectionFullName = "Footer_____TEMP" & nCounter
                         objARSection = dsgnAR.Report.Sections(objSection.ARName)
@@ -288,7 +288,7 @@ Partial Public Class frmReportDesigner : Inherits GARMEREX.Infrastructure.Utilit
             ' Pass 2 - create the real section names
             For Each objSection In m_objReport.Sections
                 Select Case objSection.Section
-                    Case MelviLorSection.GroupHeader
+                    Case ReportSectionType.GroupHeader
 
                         ' Build a group header section's name
                         objFieldName = New StringBuilder
@@ -374,7 +374,7 @@ Partial Public Class frmReportDesigner : Inherits GARMEREX.Infrastructure.Utilit
                         objSectionNameStack.Push(szSectionFullName.Substring( _
                             mc_szGroupHeaderPrefix.Length))
 
-                    Case MelviLorSection.GroupFooter
+                    Case ReportSectionType.GroupFooter
 
                         ' Build a group footer section's name -
                         ' pop the stack to get the corresponding group header's name
@@ -388,7 +388,7 @@ Partial Public Class frmReportDesigner : Inherits GARMEREX.Infrastructure.Utilit
             Next objSection
 
         Catch ex As Exception
-            Throw New MelviLorException(ex)
+            Throw New ReportEngineException(ex)
         End Try
 
     End Sub
@@ -520,9 +520,9 @@ Partial Public Class frmReportDesigner : Inherits GARMEREX.Infrastructure.Utilit
 
                 ' Test for "At least one DB or Concat field in report"
                 If objSection.Fields.CountFieldType( _
-                        MelviLorFieldTypes.Database) + _
+                        ReportFieldTypes.Database) + _
                     objSection.Fields.CountFieldType( _
-                        MelviLorFieldTypes.Concatenation) > 0 Then
+                        ReportFieldTypes.Concatenation) > 0 Then
                     bValid = True
                     Exit For
                 End If
@@ -554,7 +554,7 @@ Partial Public Class frmReportDesigner : Inherits GARMEREX.Infrastructure.Utilit
             For Each objSection As CSection In m_objReport.Sections
 
                 ' Total the height of all of the sections other than the detail section
-                If Not (objSection.Section = MelviLorSection.Detail) Then
+                If Not (objSection.Section = ReportSectionType.Detail) Then
                     ' Every section except Detail counts, including group, page and report
                     ' sections. The total is complete only when this loop runs to the end,
                     ' which is exactly when bValid is still True and the height check below
@@ -601,14 +601,14 @@ Partial Public Class frmReportDesigner : Inherits GARMEREX.Infrastructure.Utilit
                     objDesignerField = GetARField(objField)
 
                     Select Case objField.FieldType
-                        Case MelviLorFieldTypes.Database
+                        Case ReportFieldTypes.Database
 
                             Dim objFieldDatabase As CFieldDatabase
                             objFieldDatabase = CType(objField, CFieldDatabase)
                             objAvailableField = objFieldDatabase.AvailableField
                             ' Results other than the three handled below leave bValid
                             ' unchanged.
-                            Select Case modMelviLor.DatabaseFieldValid( _
+                            Select Case modReports.DatabaseFieldValid( _
                                     objAvailableField, objFieldDatabase.PivotValue, _
                                     False)
                                 Case GARMEREXDatabaseFieldValidConstants.PivotNonNumeric
@@ -638,7 +638,7 @@ Partial Public Class frmReportDesigner : Inherits GARMEREX.Infrastructure.Utilit
                                         MessageBoxIcon.Warning)
                             End Select
 
-                        Case MelviLorFieldTypes.Concatenation
+                        Case ReportFieldTypes.Concatenation
                             Dim objFieldConcat As CFieldConcat
                             objFieldConcat = CType(objField, CFieldConcat)
 
@@ -655,9 +655,9 @@ Partial Public Class frmReportDesigner : Inherits GARMEREX.Infrastructure.Utilit
                                 For Each objConcatItem As CFieldConcatItem In objFieldConcat.Items
                                     ' Only database-type items are checked. Other item types
                                     ' always pass.
-                                    If objConcatItem.ConcatenationType = MelviLorConcatFieldType.Database Then
+                                    If objConcatItem.ConcatenationType = ReportConcatFieldType.Database Then
                                         objAvailableField = objConcatItem.AvailableField
-                                        Select Case modMelviLor.DatabaseFieldValid( _
+                                        Select Case modReports.DatabaseFieldValid( _
                                                 objAvailableField, objConcatItem.PivotValue, _
                                                 False)
                                             Case GARMEREXDatabaseFieldValidConstants.PivotNonNumeric
@@ -726,7 +726,7 @@ Partial Public Class frmReportDesigner : Inherits GARMEREX.Infrastructure.Utilit
 
                 Dim decDetailHeight As Decimal
                 decDetailHeight = Convert.ToDecimal( _
-                    m_objReport.Sections.Find(MelviLorSection.Detail, 0).Height)
+                    m_objReport.Sections.Find(ReportSectionType.Detail, 0).Height)
                 ' A detail height of 0 is not checked.
                 If decDetailHeight > 0 AndAlso _
                         decTopBottomSectionsHeight < decDetailHeight Then
@@ -782,7 +782,7 @@ Partial Public Class frmReportDesigner : Inherits GARMEREX.Infrastructure.Utilit
             SaveReport = bValid
 
         Catch ex As Exception
-            Throw New MelviLorException(ex)
+            Throw New ReportEngineException(ex)
         End Try
 
     End Function
@@ -827,10 +827,10 @@ Partial Public Class frmReportDesigner : Inherits GARMEREX.Infrastructure.Utilit
         For Each objARSection In dsgnAR.Report.Sections
             objGARMEREXSection = m_objReport.Sections.Find(objARSection.Name)
             Select Case objGARMEREXSection.Section
-                Case MelviLorSection.GroupHeader
+                Case ReportSectionType.GroupHeader
                     m_objReport.Sections.Move(objGARMEREXSection, nHeaderCount, True)
                     nHeaderCount = nHeaderCount + 1
-                Case MelviLorSection.GroupFooter
+                Case ReportSectionType.GroupFooter
                     nHeaderCount = nHeaderCount - 1
                     m_objReport.Sections.Move(objGARMEREXSection, nHeaderCount, False)
             End Select
@@ -893,7 +893,7 @@ Partial Public Class frmReportDesigner : Inherits GARMEREX.Infrastructure.Utilit
             dsgnAR_SelectionChanged()
 
         Catch ex As Exception
-            Throw New MelviLorException(ex)
+            Throw New ReportEngineException(ex)
         End Try
     End Sub
 
@@ -959,7 +959,7 @@ Partial Public Class frmReportDesigner : Inherits GARMEREX.Infrastructure.Utilit
             Next
 
         Catch ex As Exception
-            Throw New MelviLorException(ex)
+            Throw New ReportEngineException(ex)
         End Try
     End Sub
 

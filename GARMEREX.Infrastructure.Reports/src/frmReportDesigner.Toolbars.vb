@@ -67,10 +67,10 @@ Partial Public Class frmReportDesigner
                         ' Only the four text kinds carry a font; lines, logos and shapes are
                         ' skipped.
                         Select Case fieldInfo.FieldType
-                            Case MelviLorFieldTypes.Database, _
-                                 MelviLorFieldTypes.FreeText, _
-                                 MelviLorFieldTypes.Specialty, _
-                                 MelviLorFieldTypes.Concatenation
+                            Case ReportFieldTypes.Database, _
+                                 ReportFieldTypes.FreeText, _
+                                 ReportFieldTypes.Specialty, _
+                                 ReportFieldTypes.Concatenation
 
                                 garmerexFX = CType(GetGARMEREXField(selControl), CFieldText)
                                 ' Bold, underline and italic come from the first text field found
@@ -145,7 +145,7 @@ Partial Public Class frmReportDesigner
 
 
         Catch oEx As Exception
-            Throw New MelviLorException(oEx)
+            Throw New ReportEngineException(oEx)
         Finally
             m_bSettingFontBoxes = False
         End Try
@@ -219,7 +219,7 @@ Partial Public Class frmReportDesigner
             End If
 
         Catch oEx As Exception
-            Throw New MelviLorException(oEx)
+            Throw New ReportEngineException(oEx)
         End Try
 
     End Sub
@@ -248,18 +248,18 @@ Partial Public Class frmReportDesigner
             dsgnAR.ToolBoxItem = Nothing
         Else
             'determine whether logo, free text, database, textbox, etc.
-            m_nGarmerexFieldType = CType(nValue, MelviLorFieldTypes)
+            m_nGarmerexFieldType = CType(nValue, ReportFieldTypes)
             Select Case m_nGarmerexFieldType
-                Case MelviLorFieldTypes.Database, _
-                    MelviLorFieldTypes.FreeText, _
-                    MelviLorFieldTypes.Specialty, _
-                    MelviLorFieldTypes.Concatenation
+                Case ReportFieldTypes.Database, _
+                    ReportFieldTypes.FreeText, _
+                    ReportFieldTypes.Specialty, _
+                    ReportFieldTypes.Concatenation
                     dsgnAR.ToolBoxItem = "Textbox"
-                Case MelviLorFieldTypes.Line
+                Case ReportFieldTypes.Line
                     dsgnAR.ToolBoxItem = "Line"
-                Case MelviLorFieldTypes.Logo
+                Case ReportFieldTypes.Logo
                     dsgnAR.ToolBoxItem = "Picture"
-                Case MelviLorFieldTypes.Shape
+                Case ReportFieldTypes.Shape
                     dsgnAR.ToolBoxItem = "Shape"
             End Select
 
@@ -347,7 +347,7 @@ Partial Public Class frmReportDesigner
             End Select
 
         Catch oEx As Exception
-            Throw New MelviLorException(oEx)
+            Throw New ReportEngineException(oEx)
         End Try
     End Sub
 
@@ -430,7 +430,7 @@ Partial Public Class frmReportDesigner
                         oSelection = dsgnAR.Selection.Item(nIndex)
                         ' Every selected item must be a control whose Parent is a Section.
                         ' Otherwise DirectCast throws, and the error is wrapped in
-                        ' MelviLorException.
+                        ' ReportEngineException.
                         selControl = DirectCast(oSelection, ARControl)
                         selSection = DirectCast(selControl.Parent, DataDynamics.ActiveReports.Section)
                         selSection.Controls.Remove(selControl)
@@ -459,8 +459,8 @@ Partial Public Class frmReportDesigner
                                 garmerexField = GetGARMEREXField(selTextBox)
                                 garmerexFT = CType(garmerexField, CFieldText)
                                 garmerexFT.Font = selTextBox.Font
-                                garmerexFT.Alignment = CType(selTextBox.Alignment(), MelviLorTextAlignment)
-                                garmerexFT.VerticalAlignment = CType(selTextBox.VerticalAlignment, MelviLorVerticalAlignment)
+                                garmerexFT.Alignment = CType(selTextBox.Alignment(), ReportTextAlignment)
+                                garmerexFT.VerticalAlignment = CType(selTextBox.VerticalAlignment, ReportVerticalAlignment)
                             End If
 
                         End If
@@ -471,7 +471,7 @@ Partial Public Class frmReportDesigner
             pgProperty.Refresh()
 
         Catch oEx As Exception
-            Throw New MelviLorException(oEx)
+            Throw New ReportEngineException(oEx)
         End Try
 
 
@@ -571,7 +571,7 @@ Partial Public Class frmReportDesigner
 
 
         Catch oEx As Exception
-            Throw New MelviLorException(oEx)
+            Throw New ReportEngineException(oEx)
         End Try
     End Sub
 

@@ -1,5 +1,4 @@
 #Region "Imports"
-Imports MelviLor
 
 Imports DataDynamics.ActiveReports.Toolbox
 #End Region
@@ -9,7 +8,7 @@ Partial Public Class frmReportDesigner
 
 
 #Region "Variables"
-    Private m_nGarmerexFieldType As MelviLorFieldTypes
+    Private m_nGarmerexFieldType As ReportFieldTypes
     'Used to signify that user has clicked drawn a control using the menu or alternate method.
     Private m_bLoading As Boolean
     'Defines the report being designed

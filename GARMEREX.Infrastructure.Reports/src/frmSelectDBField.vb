@@ -72,7 +72,7 @@ Partial Friend Class frmSelectDBField
 
     Public Sub SetupForm()
         Me.Text = "Please Select a Specialty Field..."
-        lstItem.LoadFromEnum(GetType(MelviLorFieldSubTypes), True)
+        lstItem.LoadFromEnum(GetType(ReportFieldSubTypes), True)
         ' Specialty fields take no pivot value.
         pnlPivot.Visible = False
 

@@ -117,7 +117,7 @@ Public Class frmViewer
 
     Private Sub arViewer_ToolClick(ByVal sender As Object, ByVal e As DataDynamics.ActiveReports.Toolbar.ToolClickEventArgs) Handles arViewer.ToolClick
 
-        Dim objFormat As MelviLorExportFormats
+        Dim objFormat As ReportExportFormats
         Dim szFileName As String
         Dim sbFilter As System.Text.StringBuilder
         Dim c As Char
@@ -164,10 +164,10 @@ Public Class frmViewer
                     If .ShowDialog = System.Windows.Forms.DialogResult.OK Then
 
                         szFileName = .FileName
-                        ' FilterIndex is 1-based, so the filters map to MelviLorExportFormats by
+                        ' FilterIndex is 1-based, so the filters map to ReportExportFormats by
                         ' position minus one, giving HTML 0 and TIFF 7. The filter order above
                         ' must match that enum.
-                        objFormat = CType(.FilterIndex - 1, MelviLorExportFormats)
+                        objFormat = CType(.FilterIndex - 1, ReportExportFormats)
                         m_objEngine.ExportReportToFile(arViewer.Document, szFileName, objFormat, m_szCaption)
 
                         ' Shown only when ExportReportToFile returns without throwing.

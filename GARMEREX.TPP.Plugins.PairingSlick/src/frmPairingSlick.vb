@@ -376,8 +376,8 @@ Partial Public Class frmPairingSlick
 
         objCanvas = New CPairingSlickCanvas
         With objLogos
-            imgELDETIALogo = .Logo(MelviLorLogo.Logo1)
-            imgPrivoniaLogo = .Logo(MelviLorLogo.Logo2)
+            imgELDETIALogo = .Logo(ReportLogoPosition.Logo1)
+            imgPrivoniaLogo = .Logo(ReportLogoPosition.Logo2)
         End With
 
         nFirstRoundID = Convert.ToInt32(Me.cboFirst156Round.Value)

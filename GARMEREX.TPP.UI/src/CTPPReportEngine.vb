@@ -150,14 +150,14 @@ Public Class CTPPReportEngine
         Dim bRunScoring As Boolean = False
 
         For Each objSection In objReport.Sections
-            If objSection.Section = MelviLorSection.GroupHeader Then
+            If objSection.Section = ReportSectionType.GroupHeader Then
                 bRunScoring = ScoringRequired(CType(objSection, CSectionGroupHeader).AvailableField, nCheckType)
             End If
 
             If Not bRunScoring Then
                 For Each objFField In objSection.Fields
                     Select Case objFField.FieldType
-                        Case MelviLorFieldTypes.Database
+                        Case ReportFieldTypes.Database
                             bRunScoring = ScoringRequired(CType(objFField, CFieldDatabase).AvailableField, nCheckType)
                     End Select
 
@@ -193,7 +193,7 @@ Public Class CTPPReportEngine
         For Each objSection In objReport.Sections
             For Each objFField In objSection.Fields
                 Select Case objFField.FieldType
-                    Case MelviLorFieldTypes.Database
+                    Case ReportFieldTypes.Database
                         objFDatabase = CType(objFField, CFieldDatabase)
                         objAField = objFDatabase.AvailableField
                         If objAField.PivotValue Then
@@ -202,7 +202,7 @@ Public Class CTPPReportEngine
                                 If Not arRounds.Contains(nRound) Then arRounds.Add(nRound)
                             End If
                         End If
-                    Case MelviLorFieldTypes.Concatenation
+                    Case ReportFieldTypes.Concatenation
                         objFConcat = CType(objFField, CFieldConcat)
                         For Each objFConcatItem In objFConcat.Items
                             objAField = objFConcatItem.AvailableField
@@ -414,14 +414,14 @@ Public Class CTPPReportEngine
     End Sub
     Public Sub SetupLogos()
         ' The left and combined logo slots are always filled from the current logo settings.
-        m_objRE.AssociationLogos.Logo(MelviLorAssociationLogo.Combined) = g_objLogo.AssociationCombined
-        m_objRE.AssociationLogos.Logo(MelviLorAssociationLogo.Association1) = g_objLogo.Association1
+        m_objRE.AssociationLogos.Logo(ReportAssociationLogo.Combined) = g_objLogo.AssociationCombined
+        m_objRE.AssociationLogos.Logo(ReportAssociationLogo.Association1) = g_objLogo.Association1
         ' With no second association logo, the right slot repeats the first logo so both sides are
         ' filled.
         If g_objLogo.Association2 Is Nothing Then
-            m_objRE.AssociationLogos.Logo(MelviLorAssociationLogo.Association2) = g_objLogo.Association1
+            m_objRE.AssociationLogos.Logo(ReportAssociationLogo.Association2) = g_objLogo.Association1
         Else
-            m_objRE.AssociationLogos.Logo(MelviLorAssociationLogo.Association2) = g_objLogo.Association2
+            m_objRE.AssociationLogos.Logo(ReportAssociationLogo.Association2) = g_objLogo.Association2
         End If
     End Sub
     ''' <summary>

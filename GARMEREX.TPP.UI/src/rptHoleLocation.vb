@@ -194,8 +194,8 @@ Public Class rptHoleLocation
         m_bBlank = bBlank
 
         With g_objTPPRE.ReportEngine.Logos
-            picLogo1.Image = .Logo(MelviLorLogo.Logo1)
-            picLogo2.Image = .Logo(MelviLorLogo.Logo2)
+            picLogo1.Image = .Logo(ReportLogoPosition.Logo1)
+            picLogo2.Image = .Logo(ReportLogoPosition.Logo2)
         End With
         picLogo1.Size = New System.Drawing.SizeF(sLLogoWidth, sLLogoHeight)
         picLogo2.Size = New System.Drawing.SizeF(sRLogoWidth, sRLogoHeight)

@@ -15,7 +15,7 @@ namespace DataDynamics.ActiveReports
 {
     public enum TextAlignment { Left = 0, Center = 1, Right = 2, Justify = 3 }
     public enum VerticalTextAlignment { Top = 0, Middle = 1, Bottom = 2 }
-    // Numbers as the project's MelviLorLineStyle / MelviLorBorderStyle keep them.
+    // Numbers as the project's ReportLineStyle / ReportBorderStyle keep them.
     public enum LineStyle { Transparent = 0, Solid = 1, Dash = 2, Dot = 3, DashDot = 4, DashDotDot = 5 }
     public enum BorderLineStyle
     {

@@ -15,7 +15,7 @@ namespace DataDynamics.ActiveReports.Document
 {
     public enum PageOrientation { Portrait = 0, Landscape = 1 }
 
-    // Numbers as the project's own MelviLorLineStyle keeps them (0 draws no line).
+    // Numbers as the project's own ReportLineStyle keeps them (0 draws no line).
     public enum PenStyles { Transparent = 0, None = 0, Solid = 1, Dash = 2, Dot = 3, DashDot = 4, DashDotDot = 5 }
 
     public class Margins

@@ -14,7 +14,7 @@ using System.Drawing;
 namespace DataDynamics.ActiveReports
 {
     public enum SectionType { ReportHeader = 0, PageHeader = 1, GroupHeader = 2, Detail = 3, GroupFooter = 4, PageFooter = 5, ReportFooter = 6 }
-    // Numbers as the project's MelviLor enums keep them (CSectionGroup casts by value).
+    // Numbers as the project's own report enums keep them (CSectionGroup casts by value).
     public enum NewPage { None = 0, Before = 1, After = 2, BeforeAfter = 3 }
     public enum NewColumn { None = 0, Before = 1, After = 2, BeforeAfter = 3 }
     public enum RepeatStyle { None = 0, OnPage = 1, OnColumn = 2, All = 3, OnPageIncludeNoDetail = 4 }

@@ -1,4 +1,4 @@
-Public Class MelviLorException
+Public Class ReportEngineException
     Inherits System.ApplicationException
 
     Public Sub New()

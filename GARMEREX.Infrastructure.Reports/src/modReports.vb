@@ -19,7 +19,7 @@ Imports GARMEREX.Infrastructure.ADO.OLEDB
 Imports GARMEREX.Infrastructure.Utilities
 
 
-Module modMelviLor
+Module modReports
 
 #Region "Enums"
 
@@ -315,7 +315,7 @@ Module modMelviLor
     ''' Names only clash within the same GroupID. The report's own row is excluded by ReportID, so
     ''' saving a report under its current name passes. An ID matching no row checks against every
     ''' report in the group. Empty or Nothing names are never unique. Any failure is rethrown as
-    ''' MelviLorException.
+    ''' ReportEngineException.
     ''' </summary>
     Public Function ReportIsUnique(ByVal szName As String, _
                                    ByVal nReportID As Integer, _
@@ -345,7 +345,7 @@ Module modMelviLor
             nItemsFound = Convert.ToInt32(ExecuteScalar(sbSQL.ToString, szConnection, 0))
             ReportIsUnique = (nItemsFound = 0)
         Catch err As Exception
-            Throw New MelviLorException(err)
+            Throw New ReportEngineException(err)
         End Try
 
     End Function
@@ -801,7 +801,7 @@ Module modMelviLor
             nEndValue = ((CInt(objAvailableField.DataType) + 1) * 10000) - 1
 
             'Check for legal enumeration values
-            For Each obj As MelviLorFormats In [Enum].GetValues(GetType(MelviLorFormats))
+            For Each obj As ReportFormats In [Enum].GetValues(GetType(ReportFormats))
 
                 'Convert the enumeration value to the correct datatype
                 Dim nValue As Integer = CInt(obj)
@@ -812,12 +812,12 @@ Module modMelviLor
                 'Check the enumeration value against the range of possible values for this datatype
                 If nValue >= nBeginValue AndAlso nValue <= nEndValue Then
                     bIsValid = True
-                ElseIf obj = MelviLorFormats.General Then
+                ElseIf obj = ReportFormats.General Then
                     bIsValid = True
-                ElseIf obj = MelviLorFormats.Custom Then
+                ElseIf obj = ReportFormats.Custom Then
                     'Not valid to add Custom to the listing for Fixed or String data
                     Select Case objAvailableField.DataType
-                        Case MelviLorDataTypes.Fixed, MelviLorDataTypes.String
+                        Case ReportDataTypes.Fixed, ReportDataTypes.String
                             'Falls through below
                         Case Else
                             bIsValid = True
@@ -831,7 +831,7 @@ Module modMelviLor
 
         Else
             'Default to General if no field specified
-            listValues.Add(MelviLorFormats.General)
+            listValues.Add(ReportFormats.General)
         End If
 
         Return listValues
@@ -844,104 +844,104 @@ Module modMelviLor
     ''' reading objField. Every other format reads objField.DataType, so objField must be set.
     ''' </summary>
     Public Function FormatStringFromField(ByVal objField As CAvailableField, _
-                                          ByVal nFormat As MelviLorFormats, _
+                                          ByVal nFormat As ReportFormats, _
                                           ByVal nDecimalPlaces As Integer, _
                                           ByVal szCustomFormat As String) As String
 
         'General is the default
         FormatStringFromField = Nothing
 
-        If nFormat = MelviLorFormats.Custom Then
+        If nFormat = ReportFormats.Custom Then
             'Just use the custom format
             FormatStringFromField = szCustomFormat
         Else
             Select Case objField.DataType
 
-                Case MelviLorDataTypes.Boolean
+                Case ReportDataTypes.Boolean
                     Select Case nFormat
-                        Case MelviLorFormats.BooleanOffOn
+                        Case ReportFormats.BooleanOffOn
                             'Off;On
                             FormatStringFromField = "Off;On"
-                        Case MelviLorFormats.BooleanFalseTrue
+                        Case ReportFormats.BooleanFalseTrue
                             'False;True
                             FormatStringFromField = "False;True"
-                        Case MelviLorFormats.BooleanNoYes
+                        Case ReportFormats.BooleanNoYes
                             'No;Yes
                             FormatStringFromField = "No;Yes"
-                        Case MelviLorFormats.BooleanAmPro
+                        Case ReportFormats.BooleanAmPro
                             '(a); 
                             FormatStringFromField = "(a); "
                     End Select
 
-                Case MelviLorDataTypes.Date
+                Case ReportDataTypes.Date
                     Select Case nFormat
 
-                        Case MelviLorFormats.DateLongDate
+                        Case ReportFormats.DateLongDate
 
                             FormatStringFromField = "dddd, MMMM d, yyyy"
 
-                        Case MelviLorFormats.DateLongDateNoYear
+                        Case ReportFormats.DateLongDateNoYear
 
                             FormatStringFromField = "dddd, MMMM d"
 
-                        Case MelviLorFormats.DateLongDateNoYearShort
+                        Case ReportFormats.DateLongDateNoYearShort
 
                             FormatStringFromField = "ddd, MMM d"
 
-                        Case MelviLorFormats.DateLongDateShort
+                        Case ReportFormats.DateLongDateShort
 
                             FormatStringFromField = "ddd, MMM d, yyyy"
 
-                        Case MelviLorFormats.DateMediumDate4
+                        Case ReportFormats.DateMediumDate4
 
                             FormatStringFromField = "MMMM d, yyyy"
 
-                        Case MelviLorFormats.DateMediumDate4Short
+                        Case ReportFormats.DateMediumDate4Short
 
                             FormatStringFromField = "MMM d, yyyy"
 
-                        Case MelviLorFormats.DateMediumDateNoYear
+                        Case ReportFormats.DateMediumDateNoYear
 
                             FormatStringFromField = "MMMM d"
 
-                        Case MelviLorFormats.DateMediumDateNoYearShort
+                        Case ReportFormats.DateMediumDateNoYearShort
 
                             FormatStringFromField = "MMM d"
 
-                        Case MelviLorFormats.DateShortDate0
+                        Case ReportFormats.DateShortDate0
 
                             FormatStringFromField = "MM/dd"
 
-                        Case MelviLorFormats.DateShortDate0_1
+                        Case ReportFormats.DateShortDate0_1
 
                             FormatStringFromField = "M/d"
 
-                        Case MelviLorFormats.DateShortDate2
+                        Case ReportFormats.DateShortDate2
 
                             FormatStringFromField = "MM/dd/yy"
 
-                        Case MelviLorFormats.DateShortDate2_1
+                        Case ReportFormats.DateShortDate2_1
 
                             FormatStringFromField = "M/d/yy"
 
-                        Case MelviLorFormats.DateShortDate4
+                        Case ReportFormats.DateShortDate4
 
                             FormatStringFromField = "MM/dd/yyyy"
 
-                        Case MelviLorFormats.DateShortDate4_1
+                        Case ReportFormats.DateShortDate4_1
 
                             FormatStringFromField = "M/d/yyyy"
 
                     End Select
 
 
-                Case MelviLorDataTypes.Decimal, MelviLorDataTypes.Integer
+                Case ReportDataTypes.Decimal, ReportDataTypes.Integer
 
                     Dim szDecimalPlaces As String
 
                     'Fix the decimal place part of the number format string in case
                     'this is a decimal data type
-                    If nDecimalPlaces > 0 AndAlso objField.DataType = MelviLorDataTypes.Decimal Then
+                    If nDecimalPlaces > 0 AndAlso objField.DataType = ReportDataTypes.Decimal Then
                         ' Only Decimal fields get a fraction part: 2 places gives ".00", so
                         ' WithCommas becomes "#,##0.00". For Integer fields, or for 0 or fewer
                         ' places, szDecimalPlaces stays Nothing and String.Format inserts nothing.
@@ -950,35 +950,35 @@ Module modMelviLor
                     'Was givena blank value before if nothing selected
                     Select Case nFormat
 
-                        Case MelviLorFormats.DecimalPlusMinus, MelviLorFormats.IntegerPlusMinus
+                        Case ReportFormats.DecimalPlusMinus, ReportFormats.IntegerPlusMinus
 
                             ' The three sections are positive;negative;zero. With 2 places, 1.5
                             ' shows "+1.50", -1.5 shows "-1.50" and zero shows "0.00".
                             FormatStringFromField = String.Format("+0{0};-0{0};0{0}", szDecimalPlaces)
 
-                        Case MelviLorFormats.DecimalPlusMinusEven, MelviLorFormats.IntegerPlusMinusEven
+                        Case ReportFormats.DecimalPlusMinusEven, ReportFormats.IntegerPlusMinusEven
 
                             ' As above, but zero prints the literal text Even.
                             FormatStringFromField = String.Format("+0{0};-0{0};Even", szDecimalPlaces)
 
-                        Case MelviLorFormats.DecimalWithCommas, MelviLorFormats.IntegerWithCommas
+                        Case ReportFormats.DecimalWithCommas, ReportFormats.IntegerWithCommas
 
                             FormatStringFromField = String.Format("#,##0{0}", szDecimalPlaces)
 
-                        Case MelviLorFormats.DecimalWithoutCommas, MelviLorFormats.IntegerWithoutCommas
+                        Case ReportFormats.DecimalWithoutCommas, ReportFormats.IntegerWithoutCommas
 
                             FormatStringFromField = String.Format("#0{0}", szDecimalPlaces)
 
-                        Case MelviLorFormats.DecimalCurrency, _
-                                MelviLorFormats.IntegerCurrency
+                        Case ReportFormats.DecimalCurrency, _
+                                ReportFormats.IntegerCurrency
 
                             ' The standard currency format uses the current culture's symbol and
                             ' decimal count. nDecimalPlaces is ignored here and in C0, which shows
                             ' no fractional digits.
                             FormatStringFromField = "C"
 
-                        Case MelviLorFormats.DecimalCurrencyWhole, _
-                                MelviLorFormats.IntegerCurrencyWhole
+                        Case ReportFormats.DecimalCurrencyWhole, _
+                                ReportFormats.IntegerCurrencyWhole
 
                             'Need this to avoid a problem with currency and decimal places
                             'Simpler method than formatting a number
@@ -986,23 +986,23 @@ Module modMelviLor
 
                     End Select
 
-                Case MelviLorDataTypes.Phone
+                Case ReportDataTypes.Phone
 
                     Select Case nFormat
 
-                        Case MelviLorFormats.PhoneLongFormat12
+                        Case ReportFormats.PhoneLongFormat12
 
                             'The String.Format calls are used to be language 
                             'independent of the "-"
                             FormatStringFromField = String.Format("000-000-0000")
 
-                        Case MelviLorFormats.PhoneLongFormat14
+                        Case ReportFormats.PhoneLongFormat14
 
                             'The String.Format calls are used to be language 
                             'independent of the "()"
                             FormatStringFromField = String.Format("(000) 000-0000")
 
-                        Case MelviLorFormats.PhoneShortFormat
+                        Case ReportFormats.PhoneShortFormat
 
                             'The String.Format calls are used to be language 
                             'independent of the "-"
@@ -1010,76 +1010,76 @@ Module modMelviLor
 
                     End Select
 
-                Case MelviLorDataTypes.ZipCodes
+                Case ReportDataTypes.ZipCodes
 
                     'Default general format
                     Select Case nFormat
 
-                        Case MelviLorFormats.ZipCode
+                        Case ReportFormats.ZipCode
 
                             ' The custom numeric pattern pads with leading zeros, e.g. 501 gives
                             ' "00501".
                             FormatStringFromField = "00000"
 
-                        Case MelviLorFormats.ZipCodePlus4
+                        Case ReportFormats.ZipCodePlus4
 
                             FormatStringFromField = "00000-0000"
 
                     End Select
 
-                Case MelviLorDataTypes.GARMEREXNumber
+                Case ReportDataTypes.GARMEREXNumber
 
                     'Default general format
                     Select Case nFormat
 
-                        Case MelviLorFormats.GARMEREXNumber
+                        Case ReportFormats.GARMEREXNumber
 
                             ' Pads to seven digits. The dashed form puts the dash after the fourth
                             ' digit, e.g. 1234567 gives "1234-567".
                             FormatStringFromField = "0000000"
 
-                        Case MelviLorFormats.GARMEREXNumberDash
+                        Case ReportFormats.GARMEREXNumberDash
 
                             FormatStringFromField = "0000-000"
 
                     End Select
 
-                Case MelviLorDataTypes.Time
+                Case ReportDataTypes.Time
 
                     Select Case nFormat
 
                         ' Capital H is 24-hour; lowercase h in the cases below is 12-hour.
-                        Case MelviLorFormats.TimeH24MM
+                        Case ReportFormats.TimeH24MM
 
                             FormatStringFromField = "H:mm"
 
-                        Case MelviLorFormats.TimeHH24MM
+                        Case ReportFormats.TimeHH24MM
 
                             FormatStringFromField = "HH:mm"
 
-                        Case MelviLorFormats.TimeHHMM
+                        Case ReportFormats.TimeHHMM
 
                             FormatStringFromField = "hh:mm"
 
-                        Case MelviLorFormats.TimeHHMMAMPM
+                        Case ReportFormats.TimeHHMMAMPM
 
                             FormatStringFromField = "hh:mm tt"
 
-                        Case MelviLorFormats.TimeHMM
+                        Case ReportFormats.TimeHMM
 
                             FormatStringFromField = "h:mm"
 
-                        Case MelviLorFormats.TimeHMMAMPM
+                        Case ReportFormats.TimeHMMAMPM
 
                             FormatStringFromField = "h:mm tt"
 
-                        Case MelviLorFormats.TimeHHMMAP
+                        Case ReportFormats.TimeHHMMAP
 
                             ' A single t gives only the first character of the culture's AM/PM
                             ' designator.
                             FormatStringFromField = "hh:mm t"
 
-                        Case MelviLorFormats.TimeHMMAP
+                        Case ReportFormats.TimeHMMAP
 
                             FormatStringFromField = "h:mm t"
 

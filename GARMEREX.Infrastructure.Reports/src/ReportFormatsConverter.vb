@@ -2,14 +2,14 @@ Imports GARMEREX.Infrastructure.Utilities
 
 
 ''' <summary>
-''' Narrows the MelviLorFormats drop-down to the formats FormatListingByDatatype returns for the
+''' Narrows the ReportFormats drop-down to the formats FormatListingByDatatype returns for the
 ''' edited field's available field.
 ''' </summary>
-Public Class MelviLorFormatsConverter
+Public Class ReportFormatsConverter
     Inherits GARMEREXEnumConverter
 
     Public Sub New()
-        MyBase.New(GetType(MelviLorFormats))
+        MyBase.New(GetType(ReportFormats))
     End Sub
 
     Public Overrides Function GetStandardValues(ByVal context As System.ComponentModel.ITypeDescriptorContext) As System.ComponentModel.TypeConverter.StandardValuesCollection
