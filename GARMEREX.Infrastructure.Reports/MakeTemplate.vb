@@ -1,4 +1,4 @@
-' Build step of 048 (not part of its assembly): makes the report database template from its Jet SQL
+' Build step of GARMEREX.Infrastructure.Reports (not part of its assembly): makes the report database template from its Jet SQL
 ' script through the OleDb stand-in, one batch between GO lines at a time. The stand-in keeps an .mdb
 ' as a SQLite file, so an empty file is an empty database.
 Imports System.Data.OleDb

@@ -1,6 +1,6 @@
 -- The report database template (Reports_Template.mdb), in Jet SQL, one statement a batch, batches
--- split by GO lines. Tables hold the report definitions that 048 reads and writes; each procedure
--- is a saved parameter query that 048 runs by name, its parameters in the order the code adds them
+-- split by GO lines. Tables hold the report definitions that GARMEREX.Infrastructure.Reports reads and writes; each procedure
+-- is a saved parameter query that it runs by name, its parameters in the order the code adds them
 -- (Jet binds them by position). Deleting a report or section removes what hangs on it.
 CREATE TABLE Version (Version LONG NOT NULL)
 GO
@@ -248,8 +248,8 @@ GO
 CREATE PROCEDURE FavoritesDelete (nFavoriteID Long) AS
   DELETE FROM Favorites WHERE FavoriteID = nFavoriteID
 GO
--- The report groups the program's code names (055 TPPReportEngineRGConstants and the groups of the
--- plug-ins 027, 040 and 057), each over a view or function of database/TPP_0880_Reports.sql, with
+-- The report groups the program's code names (TPPReportEngineRGConstants of GARMEREX.TPP.UI and the groups of the
+-- plug-ins GARMEREX.TPP.Plugins.CourseStatistics, GARMEREX.TPP.Plugins.Merchandise and GARMEREX.TPP.PlugIns.RealTime), each over a view or function of database/TPP_0880_Reports.sql, with
 -- the criteria form that filters it and the fields a report can show; a plug-in's group and report
 -- carry its namespace as the condition on which they are listed. SortOrder is the place among the
 -- group's siblings. The static reports, which their criteria forms build, come after the groups.
