@@ -681,7 +681,6 @@ Friend Class CAvailableFieldTypeConverter
     Public Overloads Overrides Function ConvertFrom(ByVal context As System.ComponentModel.ITypeDescriptorContext, ByVal culture As System.Globalization.CultureInfo, ByVal value As Object) As Object
         Dim objInstance As Object = GetObjectInstance(context.Instance)
         Dim objAFields As CAvailableFields = GetAvailableFields(objInstance)
-        Dim objAField As CAvailableField
         Dim bPivot As Boolean
 
         If (value IsNot Nothing AndAlso value.GetType Is GetType(System.String)) Then
@@ -698,9 +697,7 @@ Friend Class CAvailableFieldTypeConverter
                 szAFieldName = szAFieldName.Substring(0, szAFieldName.Length - " (+)".Length)
             End If
 
-            objAField = objAFields.Find(szAFieldName, bPivot)
-
-            Return objAField
+            Return objAFields.Find(szAFieldName, bPivot)
 
         ElseIf (value IsNot Nothing AndAlso value.GetType Is GetType(CAvailableField)) Then
 

@@ -1034,7 +1034,7 @@ Public Class CFieldConcatItem
 
     With Info
       m_objFont = CType(.GetValue("Font", GetType(Font)), Font)
-      nAvailableFieldID = CInt(.GetInt32("AvailableField"))
+      nAvailableFieldID = .GetInt32("AvailableField")
       m_nPendingFieldID = nAvailableFieldID
       m_objForeColor = CType(.GetValue("ForeColor", GetType(System.Drawing.Color)), System.Drawing.Color)
       m_szPivotValue = .GetString("PivotValue")
@@ -1043,7 +1043,7 @@ Public Class CFieldConcatItem
       m_nConcatType = CType(.GetInt32("ConcatenationType"), ReportConcatFieldType)
       m_nDisplayFreeTextWhen = CType(.GetInt32("ConcatenationText"), ReportConcatText)
       m_nFormat = CType(.GetInt32("Format"), ReportFormats)
-      m_nDecimalPlaces = CType(.GetInt32("DecimalPlaces"), Integer)
+      m_nDecimalPlaces = .GetInt32("DecimalPlaces")
       m_szFormatCustom = .GetString("CustomFormat")
     End With
 

@@ -151,9 +151,9 @@ Public Class CFieldConcatItems
 
                         objRichText.SelectionStart = nPosition
                         objRichText.SelectionLength = rtfItems(i).Length
-                        If Not bFound Then objRichText.Font = CType(oConcatItem.Font, System.Drawing.Font)
+                        If Not bFound Then objRichText.Font = oConcatItem.Font
                         bFound = True
-                        objRichText.SelectionFont = CType(oConcatItem.Font, System.Drawing.Font)
+                        objRichText.SelectionFont = oConcatItem.Font
                         objRichText.SelectionColor = oConcatItem.ForeColor
                         objRichText.SelectionCharOffset = oConcatItem.CharOffset
                     End If

@@ -59,14 +59,11 @@ Friend Class CPaperKindTypeConverter
 
     Public Overloads Overrides Function ConvertFrom(ByVal context As System.ComponentModel.ITypeDescriptorContext, ByVal culture As System.Globalization.CultureInfo, ByVal Value As Object) As Object
 
-        Dim objPaperKind As PaperKind
-
         If Not Value Is Nothing AndAlso (Value.GetType() Is GetType(System.String)) Then
             Try
                 ' Parsing is case-sensitive. An unknown name is caught, and the function then ends
                 ' without a value, returning Nothing.
-                objPaperKind = CType([Enum].Parse(GetType(PaperKind), Convert.ToString(Value)), System.Drawing.Printing.PaperKind)
-                Return objPaperKind
+                Return CType([Enum].Parse(GetType(PaperKind), Convert.ToString(Value)), System.Drawing.Printing.PaperKind)
             Catch
             End Try
 

@@ -2380,15 +2380,15 @@ Public Class CReport
               szSection = "Detail"
            Case ReportSectionType.GroupHeader
               objSection.SetSectionProperties(BuildActiveReport, nSectionCount)
-              szSection = CType(objSection.Section, ReportSectionType).ToString & nSectionCount
+              szSection = objSection.Section.ToString & nSectionCount
               nColumn += 1
               nSectionCount += 1
            Case ReportSectionType.GroupFooter
               nSectionCount -= 1
               objSection.SetSectionProperties(BuildActiveReport, nSectionCount)
-              szSection = CType(objSection.Section, ReportSectionType).ToString & nSectionCount
+              szSection = objSection.Section.ToString & nSectionCount
            Case Else
-              szSection = CType(objSection.Section, ReportSectionType).ToString
+              szSection = objSection.Section.ToString
               objSection.SetSectionProperties(BuildActiveReport, -1)
         End Select
 

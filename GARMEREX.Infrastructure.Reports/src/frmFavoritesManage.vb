@@ -129,7 +129,7 @@ Public Class frmFavoritesManage
         End If
         If MessageBox.Show(szWarning, m_objEngine.ApplicationName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = MsgBoxResult.Yes Then
           nFavId = objItem.ID
-          objParent = CType(objItem.ParentFavorite, CFavoriteItemFolder)
+          objParent = objItem.ParentFavorite
           objParent.Items.Remove(nFavId)
           nodFavorite = tvGroup.SelectedNode
           nodFavoriteParent = nodFavorite.Parent
@@ -188,7 +188,7 @@ Public Class frmFavoritesManage
           ' The ID is kept because Items.Remove takes an ID, not the item.
           nFavId = objItem.ID
           objItem.Name = szNewName
-          objFolderParent = CType(objItem.ParentFavorite, CFavoriteItemFolder)
+          objFolderParent = objItem.ParentFavorite
           objFolderParent.Items.Remove(nFavId)
           objFolderTo.Items.Add(objItem)
           ' The whole tree is rebuilt because the item's node changes branch. The moved node is

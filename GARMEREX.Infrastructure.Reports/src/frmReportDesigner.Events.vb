@@ -270,7 +270,7 @@ Partial Public Class frmReportDesigner
                         ' For logos the image and SizeMode go from the field to the control, the
                         ' reverse of the size and line settings, which go from the control to the
                         ' field.
-                        ctlPicture.Image = CType(objLogo.GetImage(), Image)
+                        ctlPicture.Image = objLogo.GetImage()
                         With objLogo
                             .Size = ctlPicture.Size
                             .LineColor = ctlPicture.LineColor
@@ -779,8 +779,8 @@ Partial Public Class frmReportDesigner
     '
     '*****************************************************************************************************************
     Private Sub cmdRun_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdRun.Click
-        ' The result of CopyObjects, cast to CReport, is run instead of m_objReport itself.
-        m_objReport.Parent.Parent.RaiseRunDynamic(CType(m_objReport.CopyObjects, CReport))
+        ' The result of CopyObjects is run instead of m_objReport itself.
+        m_objReport.Parent.Parent.RaiseRunDynamic(m_objReport.CopyObjects)
     End Sub
 
 #End Region

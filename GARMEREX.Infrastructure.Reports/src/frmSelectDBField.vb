@@ -64,7 +64,7 @@ Partial Friend Class frmSelectDBField
         IsOK = (lstItem.SelectedIndex >= 0)
         If IsOK AndAlso Not m_objAFields Is Nothing Then
             ' Items store the field ID as text, so it is converted back for the lookup.
-            objField = CType(m_objAFields.Find(Convert.ToInt32(lstItem.Value)), CAvailableField)
+            objField = m_objAFields.Find(Convert.ToInt32(lstItem.Value))
             IsOK = (DatabaseFieldValid(objField, txtPivot.Text, False) = GARMEREXDatabaseFieldValidConstants.Valid)
         End If
 
