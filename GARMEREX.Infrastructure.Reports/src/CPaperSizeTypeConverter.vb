@@ -44,7 +44,7 @@ Friend Class CPaperSizeTypeConverter
             For Each objPaperSize In .PaperSizes
                 'add the PaperSize to the collection if the kind is custom
                 If objPaperSize.Kind = System.Drawing.Printing.PaperKind.Custom AndAlso _
-                   (0 <> [String].Compare(objPaperSize.PaperName, "MelviLorCustomPaper", True)) Then
+                   (0 <> [String].Compare(objPaperSize.PaperName, CReport.gc_szReportCustomSize, True)) Then
                     objPaperSizeArray.Add(objPaperSize)
                 End If
             Next

@@ -71,10 +71,10 @@ Public Class CReport
   Private m_szOptionalCondition As String
   Private m_szOptionFormNamespace As String
   Private m_bLandscape As Boolean
-  Private m_sMarginLeft As Single = 0.5
-  Private m_sMarginRight As Single = 0.5
-  Private m_sMarginTop As Single = 0.5
-  Private m_sMarginBottom As Single = 0.5
+  Private m_sMarginLeft As Single = gc_sMarginDefault
+  Private m_sMarginRight As Single = gc_sMarginDefault
+  Private m_sMarginTop As Single = gc_sMarginDefault
+  Private m_sMarginBottom As Single = gc_sMarginDefault
   Private m_objPaperSize As Printing.PaperSize
   Private m_nPaperKind As Printing.PaperKind = Printing.PaperKind.Letter
   Private m_szPrinter As String
@@ -389,7 +389,7 @@ Public Class CReport
   End Property
 
   ''' <summary>Report Layout (Margin Left) </summary>
-  <System.ComponentModel.DefaultValueAttribute(0.5F)> _
+  <System.ComponentModel.DefaultValueAttribute(gc_sMarginDefault)> _
   <System.ComponentModel.CategoryAttribute("Page Layout")> _
   <System.ComponentModel.RefreshProperties(System.ComponentModel.RefreshProperties.All)> _
   Public Property MarginLeft() As Single
@@ -402,7 +402,7 @@ Public Class CReport
   End Property
 
   ''' <summary>Report Layout (Margin Right) </summary>
-  <System.ComponentModel.DefaultValueAttribute(0.5F)> _
+  <System.ComponentModel.DefaultValueAttribute(gc_sMarginDefault)> _
   <System.ComponentModel.CategoryAttribute("Page Layout")> _
   <System.ComponentModel.RefreshProperties(System.ComponentModel.RefreshProperties.All)> _
   Public Property MarginRight() As Single
@@ -415,7 +415,7 @@ Public Class CReport
   End Property
 
   ''' <summary>Report Layout (Margin Top) </summary>
-  <System.ComponentModel.DefaultValueAttribute(0.5F)> _
+  <System.ComponentModel.DefaultValueAttribute(gc_sMarginDefault)> _
   <System.ComponentModel.CategoryAttribute("Page Layout")> _
   <System.ComponentModel.RefreshProperties(System.ComponentModel.RefreshProperties.All)> _
   Public Property MarginTop() As Single
@@ -428,7 +428,7 @@ Public Class CReport
   End Property
 
   ''' <summary>Report Layout (Margin Bottom) </summary>
-  <System.ComponentModel.DefaultValueAttribute(0.5F)> _
+  <System.ComponentModel.DefaultValueAttribute(gc_sMarginDefault)> _
   <System.ComponentModel.CategoryAttribute("Page Layout")> _
   <System.ComponentModel.RefreshProperties(System.ComponentModel.RefreshProperties.All)> _
   Public Property MarginBottom() As Single
@@ -535,14 +535,14 @@ Public Class CReport
               If m_nPaperKind <> Nothing Then
                  m_sPaperWidth = Me.PaperWidth
               Else
-                 m_sPaperWidth = 8.5
+                 m_sPaperWidth = gc_sPaperWidth
               End If
            End If
            If m_sPaperHeight = Nothing Then
               If m_nPaperKind <> Nothing Then
                  m_sPaperHeight = Me.PaperHeight
               Else
-                 m_sPaperHeight = 11
+                 m_sPaperHeight = gc_sPaperHeight
               End If
            End If
         End With
@@ -1098,10 +1098,10 @@ Public Class CReport
      m_szName = Nothing
      m_szOptionForm = Nothing
      m_bLandscape = False
-     m_sMarginLeft = 0.5
-     m_sMarginRight = 0.5
-     m_sMarginTop = 0.5
-     m_sMarginBottom = 0.5
+     m_sMarginLeft = gc_sMarginDefault
+     m_sMarginRight = gc_sMarginDefault
+     m_sMarginTop = gc_sMarginDefault
+     m_sMarginBottom = gc_sMarginDefault
      If Not m_nPaperKind = Printing.PaperKind.Letter Then
         m_nPaperKind = Printing.PaperKind.Letter
         m_objPaperSize = Nothing
@@ -1753,7 +1753,7 @@ Public Class CReport
            Dim m_objDANY As DataDynamics.ActiveReports.ActiveReport
            m_objDANY = Me.RunReportRun(New CReportEngine.RunReportProgressEventArgs, dvResult, False, Nothing, 0, 0, False)
            m_objDANY.Run()
-           Dim rect As New System.Drawing.RectangleF(0, 0, CSng(nWidth / 96), CSng(nHeight / 96))
+           Dim rect As New System.Drawing.RectangleF(0, 0, CSng(nWidth / gc_nPixelsPerInch), CSng(nHeight / gc_nPixelsPerInch))
            m_objDANY.Document.Pages(0).Draw(image, rect)
            m_objDANY.Dispose()
            m_objDANY = Nothing

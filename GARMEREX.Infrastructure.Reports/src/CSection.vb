@@ -59,13 +59,13 @@ Imports System.Data.OleDb
                 ' Default Height to .5
                 ' Default CanShrink to False
                 ' Default CanGrow to False
-                m_sHeight = 0.5F
+                m_sHeight = gc_decSectionHeightDefault
                 m_bCanShrink = False
                 m_bCanGrow = False
 
             Case ReportSectionType.PageHeader
                 ' Default Height to .5
-                m_sHeight = 0.5F
+                m_sHeight = gc_decSectionHeightDefault
 
             Case ReportSectionType.Detail
                 ' Default Height to 1
@@ -73,7 +73,7 @@ Imports System.Data.OleDb
 
             Case ReportSectionType.GroupFooter
                 ' Default Height to .5 inch 
-                m_sHeight = 0.5F
+                m_sHeight = gc_decSectionHeightDefault
         End Select
     End Sub
 
@@ -100,7 +100,7 @@ Imports System.Data.OleDb
         End Set
     End Property
     Private m_nSection As ReportSectionType               ' Section Type
-    Private m_sHeight As Single = 0.5F                                     ' Section Height
+    Private m_sHeight As Single = gc_decSectionHeightDefault               ' Section Height
     Private m_bVisible As Boolean = True                                   ' Visible Flag
     Private m_bCanGrow As Boolean = True                                   ' Can Grow flag
     Private m_bCanShrink As Boolean = True                                   ' Can Shrink flag
@@ -176,7 +176,7 @@ Imports System.Data.OleDb
         ' Delete any child fields
         Fields.Clear()
         ' Set Default Values
-        m_sHeight = 0.5F
+        m_sHeight = gc_decSectionHeightDefault
         m_bVisible = True
         m_bCanGrow = True
         m_bCanShrink = True
