@@ -1,5 +1,5 @@
 ''' -----------------------------------------------------------------------------
-''' Project	 : ElnoTix
+''' Project	 : GARMEREX.Infrastructure.Internet
 ''' Class	 : GHINFTPTransferProgressArgs
 ''' 
 ''' -----------------------------------------------------------------------------

@@ -5,7 +5,7 @@ Imports System.IO
 Imports System.Runtime.InteropServices
 
 ''' -----------------------------------------------------------------------------
-''' Project	 : ElnoTix
+''' Project	 : GARMEREX.Infrastructure.Internet
 ''' Class	 : CIPAddress
 ''' 
 ''' -----------------------------------------------------------------------------
