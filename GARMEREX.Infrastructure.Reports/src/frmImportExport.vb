@@ -40,7 +40,7 @@ Public Class frmImportExport
     Private WithEvents m_objImportExport As New CImportExport
     Private m_nMode As ImportExportModes
     Private m_bLoadedOK As Boolean
-    Private m_objConnect As Infrastructure.Internet.CCyraVia
+    Private m_objConnect As Infrastructure.Internet.CInternetConnection
     Private m_nClub As Integer
     Private m_nAssoc As Integer
     Private m_szPassword As String
@@ -99,7 +99,7 @@ Public Class frmImportExport
                     ' otherwise...assume file
                     If m_nMode = ImportExportModes.ImportFromWeb Then
                         ' First, connect to the Internet
-                        m_objConnect = New Infrastructure.Internet.CCyraVia(nConnectMethod, szDUN)
+                        m_objConnect = New Infrastructure.Internet.CInternetConnection(nConnectMethod, szDUN)
                         ' LoadedOK goes False if the connection check fails. The server is only
                         ' queried after a successful check.
                         m_bLoadedOK = m_objConnect.CheckConnection

@@ -117,7 +117,7 @@ Public Class CClubDataViaWeb
             Return Nothing
         End If
 
-        Dim objInternet As New CCyraVia(eConnMethod, szATTDialer)
+        Dim objInternet As New CInternetConnection(eConnMethod, szATTDialer)
 
         If Not objInternet.CheckConnection() Then
             ' Internet connection could not be established

@@ -42,7 +42,7 @@ Public Class frmTPlayerFromES
     Private m_objArrayInquiryList As ArrayList
     Private m_objInquiry As CGHINInquiry
     Private m_objTPP As TPPInterfaceES
-    Private m_objConnect As CCyraVia
+    Private m_objConnect As CInternetConnection
 
     Public Sub New(ByVal objTPP As TPPInterfaceES)
         MyBase.New()
@@ -256,7 +256,7 @@ Public Class frmTPlayerFromES
                     ' Created on first use and reused for later lookups. It is disposed when the
                     ' form closes.
                     If m_objConnect Is Nothing Then
-                        m_objConnect = New CCyraVia(ConnectMethod, szConnect)
+                        m_objConnect = New CInternetConnection(ConnectMethod, szConnect)
                     End If
 
                     If m_objConnect.CheckConnection() Then

@@ -203,7 +203,7 @@ Public Class frmTPlayerHIUpdateInquiry
 
         'Perform inquiry
         Dim objInquiry As New CGHINInquiry(m_objClubInfo.AssociationNumber1, m_objClubInfo.ClubNumber1, m_objClubInfo.Password)
-        Dim objConnect As New CCyraVia(ConnectMethod, TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetDUNConnection))
+        Dim objConnect As New CInternetConnection(ConnectMethod, TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetDUNConnection))
         If objConnect.CheckConnection Then
             Dim objReturn As CGHINInquiryList
             Dim bCancelled As Boolean

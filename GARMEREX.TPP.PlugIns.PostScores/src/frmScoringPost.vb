@@ -274,7 +274,7 @@ Public Class frmScoringPost
             Dim nRoundID As Integer
             Dim bScoreX As Boolean 'flag that the score has an X by it
             Dim nScore As Integer
-            Dim objInternet As CCyraVia = Nothing
+            Dim objInternet As CInternetConnection = Nothing
             Dim nPostingMethod As GARMEREXConnectionMethod
             Dim nErrorType As PostError.ErrorTypes
             Dim bFrontX As Boolean 'flag that the front score has an X by it
@@ -310,7 +310,7 @@ Public Class frmScoringPost
                 'verify that the posting method is setup correctly
                 If m_nMode = PostingMode.ES Then
                     nPostingMethod = ConnectMethod
-                    objInternet = New GARMEREX.Infrastructure.Internet.CCyraVia(nPostingMethod, PreferenceGlobal(TPPGlobalStringPreferences.InternetDUNConnection))
+                    objInternet = New GARMEREX.Infrastructure.Internet.CInternetConnection(nPostingMethod, PreferenceGlobal(TPPGlobalStringPreferences.InternetDUNConnection))
                     'verify that we have a connection to the internet
                     If objInternet.CheckConnection() Then
                         'establish the web object

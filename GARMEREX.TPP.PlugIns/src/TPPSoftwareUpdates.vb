@@ -42,10 +42,10 @@ Public Class TPPSoftwareUpdates
     Private Sub StartUpdate(ByVal bOptional As Boolean)
         Dim objGenericFunctions As New TPPGenericFunctions
         Dim szURL As String = CStr(Configuration.ConfigurationSettings.AppSettings(mc_szAppSettingsURL))
-        Dim objGARMEREXInternet As CCyraVia
+        Dim objGARMEREXInternet As CInternetConnection
         Dim bNewVersion As Boolean
 
-        objGARMEREXInternet = New CCyraVia(ConnectMethod, TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetDUNConnection))
+        objGARMEREXInternet = New CInternetConnection(ConnectMethod, TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetDUNConnection))
         If objGARMEREXInternet.CheckConnection Then
             If szURL Is Nothing OrElse szURL.Length = 0 Then szURL = mc_szURL
 

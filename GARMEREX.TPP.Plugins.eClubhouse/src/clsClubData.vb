@@ -226,7 +226,7 @@ Public Class CClubDataViaWeb
   ) As CClubDataViaWeb
 
     Dim connMethod As GARMEREXConnectionMethod
-    Dim garmerexConnect As CCyraVia
+    Dim garmerexConnect As CInternetConnection
     Dim garmerexWeb As CGHINWeb
     Dim objClubNumber As CClubNumber
     Dim msData As MemoryStream
@@ -243,7 +243,7 @@ Public Class CClubDataViaWeb
       objClubData = New CClubDataViaWeb()
       m_delIndicator = delProgress
 
-      garmerexConnect = New CCyraVia(connMethod, szISPName)
+      garmerexConnect = New CInternetConnection(connMethod, szISPName)
       If garmerexConnect.CheckConnection Then
         Try
           delProgress("Downloading Club Info", 0)

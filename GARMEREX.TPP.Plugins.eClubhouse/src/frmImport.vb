@@ -196,13 +196,13 @@ Public Class frmImport
 
         Import = False
         Dim dsEvent As DataSet = Nothing
-        Dim objInternet As CCyraVia = Nothing
+        Dim objInternet As CInternetConnection = Nothing
 
         Try
 
             pnlButtons.Enabled = False
             cboMethod.Enabled = False
-            objInternet = New CCyraVia(ConnectMethod, TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetDUNConnection))
+            objInternet = New CInternetConnection(ConnectMethod, TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetDUNConnection))
             If objInternet.CheckConnection Then
                 Dim nTournamentID As Integer = m_objTPP.SelectTournament()
                 If nTournamentID > 0 Then

@@ -35,7 +35,7 @@ Public Class frmImportExport
 	Dim m_nMode As ImportExportModes
 	Dim m_objImportTypes As CScorecardTypes
 
-	Dim m_objConnect As CCyraVia
+	Dim m_objConnect As CInternetConnection
 
 	Dim m_bLoadedOK As Boolean
 
@@ -82,7 +82,7 @@ Public Class frmImportExport
                         Me.Text = "Import Score Cards from GARMEREX Server"
                     End If
                     If m_nMode = ImportExportModes.ImportFromWeb Then
-                        m_objConnect = New CCyraVia(ConnectMethod, TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetDUNConnection))
+                        m_objConnect = New CInternetConnection(ConnectMethod, TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetDUNConnection))
                         m_bLoadedOK = m_objConnect.CheckConnection
                     End If
                     If m_bLoadedOK Then
@@ -335,7 +335,7 @@ Public Class frmImportExport
 				' In web mode the connection is created if absent and always rechecked before any
 				' download starts.
 				If m_objConnect Is Nothing Then
-					m_objConnect = New CCyraVia(ConnectMethod, TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetDUNConnection))
+					m_objConnect = New CInternetConnection(ConnectMethod, TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetDUNConnection))
                 End If
                 bOK = m_objConnect.CheckConnection
 			End If

@@ -354,10 +354,10 @@ Public Class CTournamentImportExport
     ''' </summary>
     Private Shared Function TournamentExportFTP(ByVal szFile As String, ByVal szServer As String, ByVal szUser As String, ByVal szPassword As String, ByVal nPort As Integer, ByVal nMode As GARMEREX.Infrastructure.Internet.CGHINFTPWindows.GHINFTPPassiveType, ByVal szPath As String) As String
         Dim ftp As CGHINFTPWindows
-        Dim objConnectInternet As CCyraVia
+        Dim objConnectInternet As CInternetConnection
         Dim szResult As String
 
-        objConnectInternet = New CCyraVia(GARMEREXConnectionMethod.ATT)
+        objConnectInternet = New CInternetConnection(GARMEREXConnectionMethod.ATT)
 
         Try
             SetWaitCursor(False)
@@ -365,7 +365,7 @@ Public Class CTournamentImportExport
             Dim szName As String
 
             SetProgressBar("Sending File", 0)
-            objConnectInternet = New CCyraVia(ConnectMethod, PreferenceGlobal(TPPGlobalStringPreferences.InternetDUNConnection))
+            objConnectInternet = New CInternetConnection(ConnectMethod, PreferenceGlobal(TPPGlobalStringPreferences.InternetDUNConnection))
 
             If objConnectInternet.CheckConnection() Then
                 ftp = New CGHINFTPWindows

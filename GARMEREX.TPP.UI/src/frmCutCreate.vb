@@ -1,4 +1,4 @@
-Imports CyraVia
+Imports InternetConnection
 Imports GARMEREX.Infrastructure.Interfaces
 Imports GARMEREX.TPP.Scoring
 Imports GARMEREX.TPP.Infrastructure.CTPPPlugin

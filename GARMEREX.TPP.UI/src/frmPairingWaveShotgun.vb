@@ -1,4 +1,4 @@
-Imports CyraVia
+Imports InternetConnection
 Imports GARMEREXErrorHandling
 Imports GARMEREX.Infrastructure.Utilities
 Imports GARMEREX.TPP.BusinessLayer

@@ -11,7 +11,7 @@ End Enum
 ''' Holds the chosen way online, the dial-up entry name for DUN and a flag saying whether that
 ''' way is connected. Dispose hangs up.
 ''' </summary>
-Public Class CCyraVia
+Public Class CInternetConnection
     Implements IDisposable
 
     Private WithEvents m_objConnect As CATTConnect
