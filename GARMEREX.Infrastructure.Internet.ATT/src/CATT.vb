@@ -34,7 +34,7 @@ Friend Class CATT : Implements IDisposable
     ''' </summary>
     Public Delegate Function DelegateStatus(ByVal nStatus As Integer) As Integer
 
-    Public Event StatusChanged(ByVal sender As Object, ByVal e As TeldaDexStatusChanges)
+    Public Event StatusChanged(ByVal sender As Object, ByVal e As ATTStatusChanges)
     Private WithEvents m_objTimerAsync As Timers.Timer
 
     Private Const mc_szModemTypeAsync As String = "AX"
@@ -62,7 +62,7 @@ Friend Class CATT : Implements IDisposable
     Private m_bStarted As Boolean
     Private m_bPhoneBook As Boolean
     Private ReadOnly m_objPhoneBookLock As New Object
-    Private m_objStatus As TeldaDexStatusChanges
+    Private m_objStatus As ATTStatusChanges
     Private m_nLibraryPointer As Integer
     Friend Const RegistryATTKey As String = "Software\ELDETIA\GARMEREX Communications"
     Private Const mc_szRegistryATTValue As String = "DataPathInstall"
@@ -411,7 +411,7 @@ Friend Class CATT : Implements IDisposable
 
 #Region "Properties"
 
-    Public ReadOnly Property Status() As TeldaDexStatusChanges
+    Public ReadOnly Property Status() As ATTStatusChanges
         Get
             Return m_objStatus
         End Get

@@ -56,7 +56,7 @@ Public Class CATTConnect
     ''' stop waiting, because the flag is passed ByRef.
     ''' </summary>
     Public Event AttServerWaitConnect As AttServerWaitConnectEventHandler
-    Public Delegate Sub AttServerStatusChangedEventHandler(ByVal sender As Object, ByVal e As TeldaDexStatusChanges)
+    Public Delegate Sub AttServerStatusChangedEventHandler(ByVal sender As Object, ByVal e As ATTStatusChanges)
     ''' <summary>
     ''' This forwards each status from the dialer and also the synthetic "Cancelled" status
     ''' built in Dial.
@@ -243,7 +243,7 @@ Public Class CATTConnect
                 Optional ByVal ModemToUse As String = Nothing) As Boolean
         Dim szNumber As String
         Dim bCancel As Boolean
-        Dim objStatus As TeldaDexStatusChanges
+        Dim objStatus As ATTStatusChanges
 
         '***** Hang up if already connected.
         HangUp()
@@ -417,7 +417,7 @@ Public Class CATTConnect
     '***** Event support
     '*****
     Private Sub m_objATT_StatusChanged(ByVal sender As Object, _
-                ByVal e As TeldaDexStatusChanges) Handles m_objATT.StatusChanged
+                ByVal e As ATTStatusChanges) Handles m_objATT.StatusChanged
 
         '***** If the AttServerStatusChanged event is set, then fire it
         '***** Forward the Status changed event to the user.

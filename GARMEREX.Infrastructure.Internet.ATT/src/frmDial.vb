@@ -258,7 +258,7 @@ Public Class frmDial
 
 #Region " AT&T Events  "
 
-    Private Sub m_objATT_AttServerStatusChanged(ByVal sender As Object, ByVal e As TeldaDexStatusChanges) Handles m_objATT.AttServerStatusChanged
+    Private Sub m_objATT_AttServerStatusChanged(ByVal sender As Object, ByVal e As ATTStatusChanges) Handles m_objATT.AttServerStatusChanged
         If e.Connected Then
             'Update screen with connected information
             Me.lblStatus.Text = "Connected, Acquiring Settings..."

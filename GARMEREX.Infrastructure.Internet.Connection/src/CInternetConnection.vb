@@ -192,7 +192,7 @@ Public Class CInternetConnection
     End Function
 
     Private Sub m_objConnect_AttServerStatusChanged(ByVal sender As Object, _
-                                                    ByVal e As TeldaDexStatusChanges) _
+                                                    ByVal e As ATTStatusChanges) _
                                                     Handles m_objConnect.AttServerStatusChanged
         ' Keeps the flag in step with the dialer, so a dropped line makes the next check dial
         ' again.

@@ -1,6 +1,6 @@
 #Region " Structures "
 
-Public Structure TeldaDexStatusChanges
+Public Structure ATTStatusChanges
     Public Connected As Boolean
     Public Disconnected As Boolean
     Public Downloaded As Boolean
