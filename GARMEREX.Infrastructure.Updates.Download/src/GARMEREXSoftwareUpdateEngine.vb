@@ -408,11 +408,11 @@ Public Class CGHINSoftwareUpdateEngine
 #Region "Shared GARMEREX Software Update Code"
 
     Public Sub PathVariablesAdd(ByVal Variable As String, ByVal Path As String)
-        modCalraRia.PathVariablesAdd(m_objPaths, Variable, Path)
+        modUpdateFiles.PathVariablesAdd(m_objPaths, Variable, Path)
     End Sub
 
     Public Sub PathVariableRemove(ByVal Variable As String)
-        modCalraRia.PathVariableRemove(m_objPaths, Variable)
+        modUpdateFiles.PathVariableRemove(m_objPaths, Variable)
     End Sub
 
     '
@@ -508,7 +508,7 @@ Public Class CGHINSoftwareUpdateEngine
     '   ($VariableName$ -> Absolute Path)
     '
     Private Function ResolvePath(ByVal szPath As String) As String
-        Return modCalraRia.ResolvePath(m_objPaths, szPath)
+        Return modUpdateFiles.ResolvePath(m_objPaths, szPath)
     End Function
 
     '
@@ -626,12 +626,12 @@ Public Class CGHINSoftwareUpdateEngine
                 frm.SetProgressFile(objFileUpdate.File, 0)
                 frm.SetProgressOverallValue(objFileUpdate.Percentage)
 
-                nCheck = modCalraRia.CheckFile(szFilePath, szVersion, dtFileDate)
+                nCheck = modUpdateFiles.CheckFile(szFilePath, szVersion, dtFileDate)
                 If nCheck = CheckFileStatus.NonExistant AndAlso szFilePathAlt IsNot Nothing Then _
-                    nCheck = modCalraRia.CheckFile(szFilePathAlt, szVersion, dtFileDate)
+                    nCheck = modUpdateFiles.CheckFile(szFilePathAlt, szVersion, dtFileDate)
                 If nCheck <> CheckFileStatus.UpToDate Then
                     bDownloaded = False
-                    If modCalraRia.CheckFile(szPathUpdate, szVersion, dtFileDate) <> CheckFileStatus.UpToDate Then
+                    If modUpdateFiles.CheckFile(szPathUpdate, szVersion, dtFileDate) <> CheckFileStatus.UpToDate Then
                         'Download the file from the server
                         '(Since these can be fairly large files, we downloaded them as .zips and then extract)
                         szZipFile = String.Format("{0}.zip", szFile)

@@ -3,7 +3,7 @@ Imports System.Windows.Forms
 Imports System.IO
 Imports System.Reflection
 
-Module modCalraRia
+Module modUpdateFiles
 
   Public Function ResolvePath(ByVal objPaths As Hashtable, ByVal szPath As String) As String
     Dim szFullPath As String
