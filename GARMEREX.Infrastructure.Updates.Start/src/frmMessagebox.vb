@@ -126,7 +126,7 @@ Public Class frmMessagebox
         Dim i As Integer = 0
         While (i < Me.m_objArrayInUse.Count)
             Dim objInfo As Updates.Start.UpdateFileInformation = DirectCast(Me.m_objArrayInUse(i), UpdateFileInformation)
-            If (modBelleMex.IsFileInUse(objInfo.DestinationFile)) Then
+            If (modSoftwareStarter.IsFileInUse(objInfo.DestinationFile)) Then
                 ' The index only advances for files still in use, because RemoveAt shifts the
                 ' later items down one place.
                 i += 1

@@ -7,7 +7,7 @@ Imports System.IO
 Imports Microsoft.Win32
 Imports System.Data
 
-Module modBelleMex
+Module modSoftwareStarter
 
 #Region "Module Level Variables"
 
