@@ -73,7 +73,7 @@ Public Class frmDial
             Me.lblPhone.Text = .Number
             ' Combo keys are enum member names, so the stored format is converted to its name
             ' before selecting.
-            Me.cboFormat.Value = CType(.NumberFormat, GARMEREXAttNumberFormat).ToString()
+            Me.cboFormat.Value = .NumberFormat.ToString()
             Me.txtPrefix.Text = .Prefix
 
             If bSettingsOnly Then

@@ -295,7 +295,7 @@ Public Class CGHINFTPWindows : Implements IDisposable
         ' FormatMessage writes into this 256-character buffer. Unused space stays as blanks,
         ' which Trim removes below.
         sBuff = New String(CChar(" "), 256)
-        nFMFlags = CInt(FORMAT_MESSAGE_FROM_HMODULE)
+        nFMFlags = FORMAT_MESSAGE_FROM_HMODULE
         ' Messages are looked up in wininet.dll because its error codes are not in the system
         ' message table.
         ModuleHandle = GetModuleHandle(sModule)
@@ -307,8 +307,8 @@ Public Class CGHINFTPWindows : Implements IDisposable
         ' For this code the server's own response text replaces the formatted message. The
         ' buffer length reuses FORMAT_MESSAGE_FROM_HMODULE, so it is &H800 = 2048 characters.
         If nError = 12003 Then
-            sBuff = New String(CChar(" "), CInt(FORMAT_MESSAGE_FROM_HMODULE))
-            nLength = CInt(FORMAT_MESSAGE_FROM_HMODULE)
+            sBuff = New String(CChar(" "), FORMAT_MESSAGE_FROM_HMODULE)
+            nLength = FORMAT_MESSAGE_FROM_HMODULE
             nRetVal = If(InternetGetLastResponseInfo(nErr, sBuff, nLength), -1, 0)
             sFinalMessage = sBuff.Trim
         End If
@@ -510,7 +510,7 @@ Public Class CGHINFTPWindows : Implements IDisposable
         If hFile.Equals(IntPtr.Zero) Then
             ' No match is reported as 0, so a missing file and an empty file give the same
             ' result.
-            If (dwError = CInt(ERROR_NO_MORE_FILES)) Then
+            If (dwError = ERROR_NO_MORE_FILES) Then
                 Return 0
             Else
                 RaiseError(dwError)
@@ -552,7 +552,7 @@ Public Class CGHINFTPWindows : Implements IDisposable
                 ' FileMode.Open requires the local file to exist. It is opened before the
                 ' remote file.
                 Dim objLocal As New System.IO.FileStream(LocalFile, System.IO.FileMode.Open, System.IO.FileAccess.Read)
-                m_hFile = FtpOpenFile(m_hConnection, RemoteFile, CInt(GENERIC_WRITE),
+                m_hFile = FtpOpenFile(m_hConnection, RemoteFile, GENERIC_WRITE,
                                     CInt(m_nType), 0)
                 If m_hFile.Equals(IntPtr.Zero) Then
                     dwError = Marshal.GetLastWin32Error()
@@ -622,7 +622,7 @@ Public Class CGHINFTPWindows : Implements IDisposable
 
         ' A first search that fails with ERROR_NO_MORE_FILES means nothing matched. That gives
         ' an empty array, and any other error throws.
-        If hFind.Equals(IntPtr.Zero) AndAlso (dwError <> CInt(ERROR_NO_MORE_FILES)) Then
+        If hFind.Equals(IntPtr.Zero) AndAlso (dwError <> ERROR_NO_MORE_FILES) Then
             RaiseError(Marshal.GetLastWin32Error())
         End If
 
@@ -655,7 +655,7 @@ Public Class CGHINFTPWindows : Implements IDisposable
             lReturn = InternetFindNextFile(hFind, PassiveV)
             If Not lReturn Then
                 dwError = Marshal.GetLastWin32Error()
-                If dwError = CInt(ERROR_NO_MORE_FILES) Then
+                If dwError = ERROR_NO_MORE_FILES Then
                     Exit Do
                 Else
                     ' The search handle is closed before throwing so the error path does not

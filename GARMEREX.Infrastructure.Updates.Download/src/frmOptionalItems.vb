@@ -177,7 +177,7 @@ Public Class frmOptionalItems
             Next
 
             'Set the no optional semaphore
-            m_bNoOptional = CBool(nRow = .Rows.Fixed)
+            m_bNoOptional = (nRow = .Rows.Fixed)
 
             .AutoSizeRows()
             .Redraw = True
@@ -233,7 +233,7 @@ Public Class frmOptionalItems
                     If Not drInfo Is Nothing Then
                         ' Once any row's stored OptionalUsed differs from its grid selection,
                         ' m_bChanges stays True for the rest of the loop.
-                        m_bChanges = CBool(If(m_bChanges = False AndAlso CBool(drInfo.Item(FilesTableColumns.OptionalUsed.ToString)) = grdRow.Selected, False, True))
+                        m_bChanges = If(m_bChanges = False AndAlso CBool(drInfo.Item(FilesTableColumns.OptionalUsed.ToString)) = grdRow.Selected, False, True)
                         ' This is written only after the comparison above, which needs the old
                         ' value.
                         drInfo.Item(FilesTableColumns.OptionalUsed.ToString) = grdRow.Selected
@@ -287,7 +287,7 @@ Public Class frmOptionalItems
 
     Private Sub grdComponents_StartEdit(ByVal sender As System.Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles grdComponents.StartEdit
         ' Only the Check column can be edited; the name and description stay read-only.
-        e.Cancel = CBool(If(e.Col <> CInt(GARMEREXGridColumns.Check), True, False))
+        e.Cancel = If(e.Col <> CInt(GARMEREXGridColumns.Check), True, False)
     End Sub
 
     Private Sub grdComponents_RowColChange(ByVal sender As Object, ByVal e As System.EventArgs) Handles grdComponents.RowColChange

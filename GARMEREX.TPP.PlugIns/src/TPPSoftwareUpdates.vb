@@ -41,7 +41,7 @@ Public Class TPPSoftwareUpdates
 
     Private Sub StartUpdate(ByVal bOptional As Boolean)
         Dim objGenericFunctions As New TPPGenericFunctions
-        Dim szURL As String = CStr(Configuration.ConfigurationSettings.AppSettings(mc_szAppSettingsURL))
+        Dim szURL As String = Configuration.ConfigurationSettings.AppSettings(mc_szAppSettingsURL)
         Dim objGARMEREXInternet As CInternetConnection
         Dim bNewVersion As Boolean
 

@@ -32,7 +32,7 @@ Module modTPPDBCopy
         End Get
         Set(ByVal Value As GARMEREXConnectionMethod)
             ' Stored as the member name, which the getter parses back.
-            TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetConnectionMethod) = CStr(Value.ToString)
+            TPPGlobalPreferences.PreferenceGlobal(TPPGlobalStringPreferences.InternetConnectionMethod) = Value.ToString
         End Set
     End Property
 
