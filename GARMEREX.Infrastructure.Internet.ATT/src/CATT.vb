@@ -289,8 +289,7 @@ Friend Class CATT : Implements IDisposable
         ' This returns Nothing if the code has no description.
         Try
             objError = NetAPI5_Error(nStatus)
-            Dim szError As String = EnumeratedTypeGetDescription(objError)
-            Return szError
+            Return EnumeratedTypeGetDescription(objError)
         Catch
         End Try
 

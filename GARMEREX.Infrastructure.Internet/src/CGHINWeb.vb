@@ -291,8 +291,7 @@ Public Class CGHINWeb
                 objHttpRequest.Method = "GET"
             End If
             Dim objWebResponse As Net.WebResponse = objHttpRequest.GetResponse
-            Dim objStream As Stream = objWebResponse.GetResponseStream()
-            Return objStream
+            Return objWebResponse.GetResponseStream()
         Catch ex As Exception
             Throw ex
         Finally

@@ -184,13 +184,11 @@ Public Class CGHINSoftwareUpdateEngine
     End Sub
 
     Private Function InformationTableValue(ByVal dsInfo As DataSet, ByVal nField As InformationTableColumns) As String
-        Dim szResult As String
         Dim dtInfo As DataTable
         If dsInfo Is Nothing Then Return Nothing
         dtInfo = dsInfo.Tables(UpdateFileTables.Information.ToString)
         If Not dtInfo Is Nothing AndAlso dtInfo.Rows.Count > 0 Then
-            szResult = Convert.ToString(SQLServer.NullToValue(dtInfo.Rows(0)(nField.ToString), Nothing))
-            Return szResult
+            Return Convert.ToString(SQLServer.NullToValue(dtInfo.Rows(0)(nField.ToString), Nothing))
         End If
     End Function
 

@@ -84,11 +84,9 @@ Public Class CRealTimeCourseStats
     Private Function FindHoleRow(ByVal nCourseID As Integer, ByVal nHole As Integer) As DataRow
         If Not Me.m_dtInfoHole Is Nothing Then
             Dim aKeys(1) As Object
-            Dim dr As DataRow
             aKeys(0) = nCourseID
             aKeys(1) = nHole
-            dr = Me.m_dtInfoHole.Rows.Find(aKeys)
-            Return dr
+            Return Me.m_dtInfoHole.Rows.Find(aKeys)
         End If
     End Function
     ''' <summary>
@@ -199,10 +197,8 @@ Public Class CRealTimeCourseStats
     End Function
     Private Function FindRow(ByVal nCourseID As Integer) As DataRow
         If Not Me.m_dtInfo Is Nothing Then
-            Dim dr As DataRow
             ' Single-column key on CourseID, as set in GetData.
-            dr = Me.m_dtInfo.Rows.Find(nCourseID)
-            Return dr
+            Return Me.m_dtInfo.Rows.Find(nCourseID)
         End If
     End Function
     Private Function GetIntegerValue(ByVal nCourseID As Integer, ByVal szCol As String) As Integer
