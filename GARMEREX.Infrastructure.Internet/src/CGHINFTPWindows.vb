@@ -346,7 +346,7 @@ Public Class CGHINFTPWindows : Implements IDisposable
     ''' <param name="Port">FTP Port (default 21)</param>
     ''' <returns>True if connected successfully, False if unsuccessful</returns>
     Public Function OpenConnection(ByVal Server As String, ByVal User As String, _
-        ByVal Password As String, Optional ByVal Port As Integer = 21) As Boolean
+        ByVal Password As String, Optional ByVal Port As Integer = INTERNET_DEFAULT_FTP_PORT) As Boolean
 
         ' Any earlier connection handle is released first, so calling OpenConnection again
         ' does not keep the old one open.
@@ -400,7 +400,7 @@ Public Class CGHINFTPWindows : Implements IDisposable
         ' The False argument lets an existing local file be overwritten. INTERNET_FLAG_RELOAD
         ' makes the data come from the server rather than a local cache.
         lReturn = FTPGetFile(m_hConnection, RemoteFile, LocalFile, False, _
-                128,
+                FILE_ATTRIBUTE_NORMAL,
                 CInt(m_nType) Or INTERNET_FLAG_RELOAD, 0)
 
 

@@ -223,7 +223,7 @@ Public Class CRealTimeSend
                     ' The top list page is the base name plus 25 plus the extension, e.g.
                     ' "leaders.html" gives "leaders25.html". A flight suffix then gives
                     ' "leaders25_3.html".
-                    szPlayerTopTens = String.Format("{0}{1}{2}", System.IO.Path.GetFileNameWithoutExtension(objInfoPlayerHTML.Filename), 25, IO.Path.GetExtension(objInfoPlayerHTML.Filename))
+                    szPlayerTopTens = String.Format("{0}{1}{2}", System.IO.Path.GetFileNameWithoutExtension(objInfoPlayerHTML.Filename), CRealTimeBuild.mc_nStrokeTop, IO.Path.GetExtension(objInfoPlayerHTML.Filename))
                     br.Add(szPlayerTopTens)
                 End If
                 If objInfoPlayerCard.Include = TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.BuildPush Then
@@ -277,7 +277,7 @@ Public Class CRealTimeSend
 
                 If objInfoTeamHTML.Include = TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.BuildPush Then
                     br.Add(objInfoTeamHTML.Filename)
-                    szTeamTopTens = String.Format("{0}{1}{2}", System.IO.Path.GetFileNameWithoutExtension(objInfoTeamHTML.Filename), 25, IO.Path.GetExtension(objInfoTeamHTML.Filename))
+                    szTeamTopTens = String.Format("{0}{1}{2}", System.IO.Path.GetFileNameWithoutExtension(objInfoTeamHTML.Filename), CRealTimeBuild.mc_nStrokeTop, IO.Path.GetExtension(objInfoTeamHTML.Filename))
                     br.Add(szTeamTopTens)
                 End If
                 If objInfoTeamCard.Include = TPP.Infrastructure.RealTimeSettings.TPPRealTimeHTMLInclude.BuildPush Then

@@ -37,7 +37,7 @@ Public Class frmMatchTreeSelection
         rptEngine = CType(m_objTPP.Host.ReportEngine, GARMEREX.Infrastructure.Reports.CReportEngine)
         ' Teams read report group 43 and individuals group 42, so the combo lists only that
         ' group's reports.
-        If bTeams Then rptGroup = rptEngine.ReportGroups.Find(43) Else rptGroup = rptEngine.ReportGroups.Find(42)
+        If bTeams Then rptGroup = rptEngine.ReportGroups.Find(TPPReportEngineRGConstants.MatchTeamTree) Else rptGroup = rptEngine.ReportGroups.Find(TPPReportEngineRGConstants.MatchPlayerTree)
         reports = rptGroup.Reports
         lblGroupName.Text = rptGroup.FullName
 

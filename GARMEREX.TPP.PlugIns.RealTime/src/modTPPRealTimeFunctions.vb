@@ -74,9 +74,9 @@ Module modTPPRealTimeFunctions
         Dim objRGS As GARMEREX.Infrastructure.Reports.CReportGroups = objTR.ReportGroups
         ' Team match reports are looked up in group 43 and individual match reports in group 42.
         If bTeams Then
-            objRG = objRGS.Find(43)
+            objRG = objRGS.Find(TPPReportEngineRGConstants.MatchTeamTree)
         Else
-            objRG = objRGS.Find(42)
+            objRG = objRGS.Find(TPPReportEngineRGConstants.MatchPlayerTree)
         End If
         Dim objRs As GARMEREX.Infrastructure.Reports.CReports
         objRs = objRG.Reports
