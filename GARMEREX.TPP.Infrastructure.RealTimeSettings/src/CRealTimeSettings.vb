@@ -648,7 +648,7 @@ Public Class CRealTimeSettings
                         If field IsNot Nothing Then
                             Select Case field.FieldType()
                                 Case GetType(Int32)
-                                    field.SetValue(objOptions, Convert.ToInt32(objPreference.ValueInteger))
+                                    field.SetValue(objOptions, objPreference.ValueInteger)
                                 Case GetType(Boolean)
                                     field.SetValue(objOptions, Convert.ToBoolean(objPreference.ValueInteger))
                                 Case GetType(TPPRealTimeHTMLScorecards)

@@ -77,7 +77,7 @@ Partial Public Class frmSelectRounds
             For Each objRound In m_objRounds
                 .Item(nRow, GARMEREXGridColumns.Round) = objRound.Round
                 .Item(nRow, GARMEREXGridColumns.RoundID) = objRound.TournamentRoundID
-                .Item(nRow, GARMEREXGridColumns.Holes) = Convert.ToInt32(CInt(objRound.RoundLength))
+                .Item(nRow, GARMEREXGridColumns.Holes) = CInt(objRound.RoundLength)
                 .Item(nRow, GARMEREXGridColumns.DatePlayed) = objRound.DatePlayedBegin
                 .Item(nRow, GARMEREXGridColumns.Description) = modTPPRealTimeFunctions.RoundDescription(objRound)
                 .Item(nRow, GARMEREXGridColumns.Type) = objRound.RoundType.ToString
