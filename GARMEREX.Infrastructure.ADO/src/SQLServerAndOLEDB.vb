@@ -805,7 +805,7 @@ Public Class OLEDB
   End Function
 End Class
 
-Module modGalsaDex
+Module modDataReader
   ''' <summary>
   ''' Reads every result set in the reader, one DataTable per set, named Table0, Table1 and so on in
   ''' order. The reader is left open for the caller to close. Any exception, including one from a
