@@ -1,4 +1,3 @@
-Imports InternetConnection
 Imports GARMEREX.Infrastructure.Interfaces
 Imports GARMEREX.TPP.Scoring
 Imports GARMEREX.TPP.Infrastructure.CTPPPlugin

@@ -1,4 +1,3 @@
-Imports InternetConnection
 Imports GARMEREXErrorHandling
 Imports GARMEREX.Infrastructure.Utilities
 Imports GARMEREX.TPP.BusinessLayer
