@@ -457,7 +457,7 @@ Friend Class CImportExport
         Dim objDRSection As DataRow()
         Dim objDRField As DataRow()
         Dim objRow As DataRow
-        Dim objRowSaedi4 As DataRow
+        Dim objRowSort As DataRow
         Dim objRowSection As DataRow
         Dim objRowField As DataRow
         Dim nRows As Integer
@@ -487,7 +487,7 @@ Friend Class CImportExport
         Dim objFavorites As CFavorites
         Dim szFavoritesName As String
         Dim objLogos As CLogo
-        Dim objSaedi4Logo As DataRow
+        Dim objRowLogo As DataRow
         Dim objLogo As ReportLogoPosition
         Dim dv As DataView
         Dim nPrevID As Integer
@@ -595,15 +595,15 @@ Friend Class CImportExport
                             'Loads the sort fields
                             '---------------------
                             objSortFields = objReport.SortFields
-                            For Each objRowSaedi4 In objDRSort
+                            For Each objRowSort In objDRSort
                                 'Gets the available field for the Field
-                                objAvailableField = objReportGroup.AvailableFields.Find(Convert.ToInt32(objRowSaedi4("FieldID")))
+                                objAvailableField = objReportGroup.AvailableFields.Find(Convert.ToInt32(objRowSort("FieldID")))
                                 ' Sort fields whose FieldID is not among the group's available
                                 ' fields are dropped. A null SortAscending is read as 0, which
                                 ' means not ascending.
                                 If objAvailableField IsNot Nothing Then
                                     'Sets the object values
-                                    objSortFields.Add(objAvailableField, Convert.ToBoolean(ADO.OLEDB.NullToValue(objRowSaedi4("SortAscending"), 0)), objRowSaedi4("PivotValue").ToString)
+                                    objSortFields.Add(objAvailableField, Convert.ToBoolean(ADO.OLEDB.NullToValue(objRowSort("SortAscending"), 0)), objRowSort("PivotValue").ToString)
                                 End If
                             Next
                         End If
@@ -795,11 +795,11 @@ Friend Class CImportExport
             If objDTLogo IsNot Nothing AndAlso objDTLogo.Rows.Count > 0 Then
                 objLogos = objReportGroups.Parent.Logos
 
-                For Each objSaedi4Logo In objDTLogo.Rows
+                For Each objRowLogo In objDTLogo.Rows
                     ' Position is cast straight to ReportLogoPosition, and a null MakeTransparent counts
                     ' as False. Update runs once, after all logos are set.
-                    objLogo = CType(Convert.ToInt32(objSaedi4Logo("Position")), ReportLogoPosition)
-                    objLogos.SetLogoUpgrade(objLogo, objSaedi4Logo("FileName").ToString, Convert.ToBoolean(ADO.OLEDB.NullToValue(objSaedi4Logo("MakeTransparent"), False)))
+                    objLogo = CType(Convert.ToInt32(objRowLogo("Position")), ReportLogoPosition)
+                    objLogos.SetLogoUpgrade(objLogo, objRowLogo("FileName").ToString, Convert.ToBoolean(ADO.OLEDB.NullToValue(objRowLogo("MakeTransparent"), False)))
                 Next
                 objLogos.Update()
             End If

@@ -1750,13 +1750,13 @@ Public Class CReport
            dvResult = Me.RunReportSetupSort(New CReportEngine.RunReportProgressEventArgs, dtResult, objFields, 0, False)
 
            ' Build the Report.
-           Dim m_objDANY As DataDynamics.ActiveReports.ActiveReport
-           m_objDANY = Me.RunReportRun(New CReportEngine.RunReportProgressEventArgs, dvResult, False, Nothing, 0, 0, False)
-           m_objDANY.Run()
+           Dim objActiveReport As DataDynamics.ActiveReports.ActiveReport
+           objActiveReport = Me.RunReportRun(New CReportEngine.RunReportProgressEventArgs, dvResult, False, Nothing, 0, 0, False)
+           objActiveReport.Run()
            Dim rect As New System.Drawing.RectangleF(0, 0, CSng(nWidth / gc_nPixelsPerInch), CSng(nHeight / gc_nPixelsPerInch))
-           m_objDANY.Document.Pages(0).Draw(image, rect)
-           m_objDANY.Dispose()
-           m_objDANY = Nothing
+           objActiveReport.Document.Pages(0).Draw(image, rect)
+           objActiveReport.Dispose()
+           objActiveReport = Nothing
         Else
            ' using a Static Display; determine first text and center it.
            Dim myBrushText As System.Drawing.SolidBrush
