@@ -1,7 +1,6 @@
 Option Strict On
 Imports GARMEREX.Infrastructure.ADO.OLEDB
 Imports GARMEREX.TPP.Infrastructure
-Imports SmallScoringLedger = GARMEREX.TPP.BusinessLayer
 
 ''' <summary>
 ''' Scoring settings of one tournament round in a list. The round itself is looked up by ID when
