@@ -366,7 +366,7 @@ Partial Public Class CTournamentScores
 	''' set, team tables otherwise. Gross is always added before Net.
 	''' </summary>
 	Public Function GetSkins() As DataSet
-		' Has to always be a Gross/Net with a Team for skin calculation ( #151 )
+		' Has to always be a Gross/Net with a Team for skin calculation
 
 		Dim ds As DataSet
 		Dim dsSkin As DataSet
