@@ -33,7 +33,7 @@ Public Class CPairingGroups
 
 #End Region
 
-#Region " ITvCollection implementation "
+#Region " GARMEREXDataCollection overrides "
 
     ''' <summary>
     ''' While a handed-in group table is pending, or no wave is set, this returns True without

@@ -14,7 +14,7 @@ Public Class CPairingRounds
 
 #End Region
 
-#Region " CTourneyObjects overrides "
+#Region " TPPList overrides "
 
     Protected Overrides ReadOnly Property IDParameterName() As String
         Get

@@ -32,7 +32,7 @@ Public Class CPairings
 
 #End Region
 
-#Region " CGHINDataCollection overrides "
+#Region " GARMEREXDataCollection overrides "
 
     ''' <summary>
     ''' Defers to the engine-wide check for the Pairing table and passes the last load time by
@@ -390,7 +390,7 @@ Public Class CPairings
 
 #End Region
 
-#Region " CTourantDataCollection overrides "
+#Region " GARMEREXCollection overrides "
 
     ''' <summary>
     ''' The ID is read before the pairing is disposed, because the delete call needs it afterwards.
