@@ -92,7 +92,7 @@ Public Class CCourseClubs
             If CourseAddressObj Is Nothing Then nAddressID = 0 Else nAddressID = CourseAddressObj.AddressID
             If TournamentChairAddressObj Is Nothing Then nTournamentChairAddressID = 0 Else nTournamentChairAddressID = TournamentChairAddressObj.AddressID
             ' New clubs start with ID 0. An omitted nARCDBID is 0.
-            .LoadValues(CInt(0), szName, szShortName, szProName, szTournamentChair, nAddressID, nTournamentChairAddressID, nARCDBID)
+            .LoadValues(0, szName, szShortName, szProName, szTournamentChair, nAddressID, nTournamentChairAddressID, nARCDBID)
             ' With CreateUniqueName True, the name may be replaced by the one the database
             ' returns. The returned club's Name can then differ from szName.
             .Update(CreateUniqueName)

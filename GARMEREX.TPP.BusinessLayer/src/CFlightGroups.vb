@@ -212,7 +212,7 @@ Public Class CFlightMember
         ' The player wins: the team is looked up only when there is no player ID. The team lookup
         ' goes through the flight group's TeamGroup, so that must already be assigned.
         If nTournamentPlayerID > 0 Then
-            m_objTournamentPlayer = m_objFlight.FlightGroup.Tournament.Players.Find(CType(m_nTournamentPlayerID, Integer), TPPTournamentPlayerFind.ID)
+            m_objTournamentPlayer = m_objFlight.FlightGroup.Tournament.Players.Find(m_nTournamentPlayerID, TPPTournamentPlayerFind.ID)
         ElseIf m_nTeamId > 0 Then
             m_objTeam = m_objFlight.FlightGroup.TeamGroup.Teams.Find(m_nTeamId)
         End If

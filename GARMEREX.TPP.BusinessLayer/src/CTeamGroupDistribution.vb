@@ -111,8 +111,8 @@ Public Class CTeamGroupDistribution
             objCmd = New SqlCommand("TeamGroupDistributionUpdate")
             With objCmd
                 .Parameters.Add("@nTeamGroupID", CType(m_objTG.ID, Integer))
-                .Parameters.Add("@nTournamentRoundID", CType(m_nRoundID, Integer))
-                .Parameters.Add("@nPosition", CType(m_nPosition, Integer))
+                .Parameters.Add("@nTournamentRoundID", m_nRoundID)
+                .Parameters.Add("@nPosition", m_nPosition)
                 .Parameters.Add("@szGender", SqlDbType.Char, 1)
                 .Parameters.Add("@sDistribution", m_decDistribution)
                 ' The gender parameter is declared above as Char(1) and takes the one-character

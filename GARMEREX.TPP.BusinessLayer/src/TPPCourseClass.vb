@@ -252,7 +252,7 @@ Public Class CCourse
                .Item("@nCourseID").Value = m_nID
                ' The False only types this output as a bit; the real result is read back after the
                ' call.
-               .Add("@bUnique", CBool(False))
+               .Add("@bUnique", False)
             End With
             .Parameters("@bUnique").Direction = ParameterDirection.Output
             TPPDatabase.ExecuteStoredProc(objCommand)
@@ -342,7 +342,7 @@ Public Class CCourse
             With .Parameters
                .Add("@nCourseID", SqlDbType.Int)
                .Item("@nCourseID").Value = m_nID
-               .Add("@bUsed", CBool(False))
+               .Add("@bUsed", False)
             End With
             .Parameters("@bUsed").Direction = ParameterDirection.Output
             TPPDatabase.ExecuteStoredProc(objCommand)
@@ -858,7 +858,7 @@ Public Class CAddress
             .CommandText = "AddressUpdate"
             .CommandType = CommandType.StoredProcedure
 
-            .Parameters.Add("@nAddressID", CInt(m_nID))
+            .Parameters.Add("@nAddressID", m_nID)
             .Parameters.Item("@nAddressID").Direction = ParameterDirection.InputOutput
             .Parameters.Add("@szAddress", m_szAddress)
             .Parameters.Add("@szCity", m_szCity)
@@ -929,7 +929,7 @@ Public Class CAddress
             .CommandText = "AddressDelete"
             .CommandType = CommandType.StoredProcedure
 
-            .Parameters.Add("@nAddressID", CInt(m_nID))
+            .Parameters.Add("@nAddressID", m_nID)
 
             TPPDatabase.ExecuteStoredProc(cmd)
 

@@ -356,7 +356,7 @@ Public Class CTeamGroupDistributionFoursome
             objCmd = New SqlCommand("TeamGroupDistributionFoursomeUpdate")
             With objCmd
                 .Parameters.Add("@nTeamGroupID", CType(m_objTG.ID, Integer))
-                .Parameters.Add("@nTournamentRoundID", CType(m_nRoundID, Integer))
+                .Parameters.Add("@nTournamentRoundID", m_nRoundID)
                 .Parameters.Add("@sDistribution", m_decDistribution)
                 .Parameters.Add("@bUseFoursome", m_bUseFoursome)
                 Try
