@@ -470,8 +470,7 @@ Public Class CCourseClub
                 GARMEREX.TPP.Infrastructure.TPPDatabase.ExecuteStoredProc(cmSelect)
 
                 ' A null @bUnique makes CBool throw, and the error is wrapped.
-                Dim b As Boolean = CBool(.Parameters("@bUnique").Value)
-                Return b
+                Return CBool(.Parameters("@bUnique").Value)
             End With
 
         Catch ex As Exception
@@ -550,8 +549,7 @@ Public Class CCourseClub
                 .Parameters("@bUsed").Direction() = ParameterDirection.Output
                 GARMEREX.TPP.Infrastructure.TPPDatabase.ExecuteStoredProc(cmSelect)
 
-                Dim b As Boolean = CBool(.Parameters("@bUsed").Value)
-                Return b
+                Return CBool(.Parameters("@bUsed").Value)
             End With
 
         Catch ex As Exception

@@ -192,8 +192,7 @@ Public Class CCourseHole
                 GARMEREX.TPP.Infrastructure.TPPDatabase.ExecuteStoredProc(cmSelect)
 
                 ' A null @bUnique makes CBool throw, and that error is wrapped like any other.
-                Dim b As Boolean = CBool(.Parameters("@bUnique").Value)
-                Return b
+                Return CBool(.Parameters("@bUnique").Value)
 
             End With
 

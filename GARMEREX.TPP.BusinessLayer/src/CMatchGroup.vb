@@ -305,8 +305,7 @@ Public Class CMatchGroup
                 End With
                 .Parameters("@bUnique").Direction = ParameterDirection.Output
                 GARMEREX.TPP.Infrastructure.TPPDatabase.ExecuteStoredProc(objcmd)
-                Dim bIsUnique As Boolean = CBool(.Parameters("@bUnique").Value)
-                IsUnique = bIsUnique
+                IsUnique = CBool(.Parameters("@bUnique").Value)
             End With
         Catch ex As Exception
             Throw New TPPBusinessLayerException(ex)

@@ -24,9 +24,7 @@ Public Class CCourseTees
     End Function 'IsUpdateRequired
 
     Protected Overrides Function LoadDataTable() As DataTable
-        Dim dt As DataTable
-        dt = GetCourseTeeDataTable(m_objCourse, 0)
-        Return dt
+        Return GetCourseTeeDataTable(m_objCourse, 0)
     End Function 'LoadDataTable
 
     Protected Overrides Function LoadDataObject( _
@@ -361,9 +359,7 @@ Public Class CCourseTeeMapTees
     End Function 'IsUpdateRequired
 
     Protected Overrides Function LoadDataTable() As DataTable
-        Dim dt As DataTable
-        dt = GetCourseTeeMapTeeDataTable(m_objCCourseTeeMap, 0)
-        Return dt
+        Return GetCourseTeeMapTeeDataTable(m_objCCourseTeeMap, 0)
     End Function 'LoadDataTable
 
     Protected Overrides Function LoadDataObject( _
@@ -585,9 +581,7 @@ Public Class CCourseTeeMaps
     End Function 'IsUpdateRequired
 
     Protected Overrides Function LoadDataTable() As DataTable
-        Dim dt As DataTable
-        dt = GetCourseTeeMapDataTable(m_objCourse, 0)
-        Return dt
+        Return GetCourseTeeMapDataTable(m_objCourse, 0)
     End Function 'LoadDataTable
 
     Protected Overrides Function LoadDataObject( _

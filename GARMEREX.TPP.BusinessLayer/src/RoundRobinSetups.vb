@@ -362,8 +362,7 @@ Public Class CRoundRobinSetup
         .Parameters("@bUnique").Direction = ParameterDirection.Output
       End With
       TPPDatabase.ExecuteStoredProc(cmdUnique)
-      Dim bUnique As Boolean = CType(cmdUnique.Parameters("@bUnique").Value, Boolean)
-      Return bUnique
+      Return CType(cmdUnique.Parameters("@bUnique").Value, Boolean)
     Catch ex As Exception
       Throw New TPPBusinessLayerException(ex)
     End Try

@@ -18,9 +18,7 @@ Friend Module modPlayerFunctions
                                     " ORDER BY LastName, FirstName, MiddleName, EntryNumber, PlayerID"
 
             'Populate the datatable by executing the sql string
-            Dim dt As DataTable = TPPDatabase.PopulateDataTable(strSQL)
-
-            Return dt
+            Return TPPDatabase.PopulateDataTable(strSQL)
         Catch ex As Exception
             Throw New TPPBusinessLayerException(ex)
         End Try
@@ -130,9 +128,7 @@ Friend Module modPlayerFunctions
         End With
 
         'Populate the datatable by executing the sql string
-        Dim dt As DataTable = TPPDatabase.PopulateDataTable(sb.ToString)
-
-        Return dt
+        Return TPPDatabase.PopulateDataTable(sb.ToString)
     End Function
 
     Public Sub LoadPlayerRoundObject(ByVal objTPR As CTournamentPlayerRound, ByVal dr As DataRow)

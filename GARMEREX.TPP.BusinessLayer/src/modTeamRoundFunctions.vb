@@ -24,9 +24,7 @@ Friend Module modTeamRoundFunctions
         End With
 
         'Populate the datatable by executing the sql string
-        Dim dt As DataTable = TPPDatabase.PopulateDataTable(sb.ToString)
-
-        Return dt
+        Return TPPDatabase.PopulateDataTable(sb.ToString)
     End Function
 
     Public Sub LoadTeamRoundObject(ByVal objTR As CTeamRound, ByVal dr As DataRow)
