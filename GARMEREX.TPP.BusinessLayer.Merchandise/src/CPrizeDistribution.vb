@@ -523,8 +523,8 @@ Public Class CGiftCertificates
   ''' Saves to the database at once. #12/31/1899# is the same no-date value used when loading
   ''' nulls.
   ''' </summary>
-  Public Function Add(Optional ByVal nNumber As Integer = CInt(0), _
-                      Optional ByVal nScore As Integer = CInt(0), _
+  Public Function Add(Optional ByVal nNumber As Integer = 0, _
+                      Optional ByVal nScore As Integer = 0, _
                       Optional ByVal decValue As Decimal = CDec(0), _
                       Optional ByVal dtIssued As Date = #12/31/1899#, _
                       Optional ByVal dtExpired As Date = #12/31/1899#, _
