@@ -129,7 +129,7 @@ Partial Public Class CTournamentScores
 
                     m_objPlayoffHolesRezized = New CPlayoffHoles(m_nTournamentID, nMaxPlayoffRequested, _
                                         CType(tblRound.Rows(0)("MenTournamentTeeID"), Integer), _
-                                        CType(tblRound.Rows(0)("WomenTournamentTeeID"), Integer), CType(nSide, TPPSide))
+                                        CType(tblRound.Rows(0)("WomenTournamentTeeID"), Integer), nSide)
 
                 End If
             Else

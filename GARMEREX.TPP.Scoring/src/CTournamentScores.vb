@@ -788,14 +788,14 @@ Partial Public Class CTournamentScores
 		If bStart Then
 			GetNineHole = 10
 			nSide = 1
-			drSides = dt.Select(String.Format("Side = {0}", Convert.ToInt32(nSide)))
+			drSides = dt.Select(String.Format("Side = {0}", nSide))
 			If drSides IsNot Nothing AndAlso drSides.Length > 0 Then
 				GetNineHole = 1
 			End If
 		Else
 			GetNineHole = 9
 			nSide = 2
-			drSides = dt.Select(String.Format("Side = {0}", Convert.ToInt32(nSide)))
+			drSides = dt.Select(String.Format("Side = {0}", nSide))
 			If drSides IsNot Nothing AndAlso drSides.Length > 0 Then
 				GetNineHole = 18
 			End If
