@@ -454,10 +454,7 @@ Partial Public Class CTournamentScores
 	End Function
 
 	Public Function GetTournamentScores() As DataSet
-		Dim dsReturnValue As DataSet
-
-		dsReturnValue = MyClass.GetTournamentScoresP(False)
-		Return dsReturnValue
+		Return MyClass.GetTournamentScoresP(False)
 
 	End Function
 
