@@ -784,14 +784,14 @@ Partial Public Class CTournamentScores
 
 		If bStart Then
 			GetNineHole = 10
-			nSide = 1
+			nSide = TPPSide.Front
 			drSides = dt.Select(String.Format("Side = {0}", nSide))
 			If drSides IsNot Nothing AndAlso drSides.Length > 0 Then
 				GetNineHole = 1
 			End If
 		Else
 			GetNineHole = 9
-			nSide = 2
+			nSide = TPPSide.Back
 			drSides = dt.Select(String.Format("Side = {0}", nSide))
 			If drSides IsNot Nothing AndAlso drSides.Length > 0 Then
 				GetNineHole = 18
@@ -815,7 +815,7 @@ Partial Public Class CTournamentScores
 			dr("Hole") = nHole
 			' A Side of 2 means the row stores the back nine in columns 1-9. Hole 14 reads
 			' Hole5.
-			If CType(dvr("Side"), Integer) = 2 Then
+			If CType(dvr("Side"), Integer) = TPPSide.Back Then
 				dr("Score") = dvr("Hole" & (nHole - 9).ToString)
 			Else
 				dr("Score") = dvr("Hole" & nHole.ToString)
