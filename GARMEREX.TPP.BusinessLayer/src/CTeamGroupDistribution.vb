@@ -110,7 +110,7 @@ Public Class CTeamGroupDistribution
         Try
             objCmd = New SqlCommand("TeamGroupDistributionUpdate")
             With objCmd
-                .Parameters.Add("@nTeamGroupID", CType(m_objTG.ID, Integer))
+                .Parameters.Add("@nTeamGroupID", m_objTG.ID)
                 .Parameters.Add("@nTournamentRoundID", m_nRoundID)
                 .Parameters.Add("@nPosition", m_nPosition)
                 .Parameters.Add("@szGender", SqlDbType.Char, 1)

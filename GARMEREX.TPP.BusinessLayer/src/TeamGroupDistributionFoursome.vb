@@ -355,7 +355,7 @@ Public Class CTeamGroupDistributionFoursome
         Try
             objCmd = New SqlCommand("TeamGroupDistributionFoursomeUpdate")
             With objCmd
-                .Parameters.Add("@nTeamGroupID", CType(m_objTG.ID, Integer))
+                .Parameters.Add("@nTeamGroupID", m_objTG.ID)
                 .Parameters.Add("@nTournamentRoundID", m_nRoundID)
                 .Parameters.Add("@sDistribution", m_decDistribution)
                 .Parameters.Add("@bUseFoursome", m_bUseFoursome)
