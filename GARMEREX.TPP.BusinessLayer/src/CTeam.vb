@@ -368,24 +368,24 @@ Public Class CTeam
 
                     ' Once the sum reaches 999 it stops accumulating and stays at the no-index
                     ' value.
-                    If decSumHI < 999 AndAlso decSumHI < 999 Then
-                        If decHI < 999 Then
+                    If decSumHI < gc_decNoIndex AndAlso decSumHI < gc_decNoIndex Then
+                        If decHI < gc_decNoIndex Then
                             'if one guy doesn't have an index, no one on the team has a sum
                             decSumHI = decSumHI + decHI
                         Else
-                            decSumHI = 999
+                            decSumHI = gc_decNoIndex
                         End If
                     End If
                 Next i
                 ' Caps a sum that crossed 999 through ordinary addition. For example, 600 + 500 =
                 ' 1100 becomes 999.
-                If decSumHI > 999 Then
-                    decSumHI = 999
+                If decSumHI > gc_decNoIndex Then
+                    decSumHI = gc_decNoIndex
                 End If
             Else
-                decSumHI = 999
-                decHighHI = 999
-                decLowHI = 999
+                decSumHI = gc_decNoIndex
+                decHighHI = gc_decNoIndex
+                decLowHI = gc_decNoIndex
             End If
         End With
 
@@ -398,7 +398,7 @@ Public Class CTeam
                 decHI = decLowHI
             Case HandicapDisplayOptions.Average
                 ' A team without a full set of indexes keeps the no-index value 999.
-                decHI = If(decSumHI >= 999, 999D, Math.Round(decSumHI / objTeamMembers.Count, 1))
+                decHI = If(decSumHI >= gc_decNoIndex, gc_decNoIndex, Math.Round(decSumHI / objTeamMembers.Count, 1))
         End Select
 
         Return decHI
