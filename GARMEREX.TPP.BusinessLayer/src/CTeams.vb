@@ -518,27 +518,27 @@ Public Class CTeamRounds
                             dr("ReturnSequence") = .ReturnSequence
                         End If
 
-                        If .GrossScore <> 9999 Then
+                        If .GrossScore <> gc_nNoScore Then
                             dr("GrossScore") = .GrossScore
                         End If
 
-                        If .GrossScoreFront <> 9999 Then
+                        If .GrossScoreFront <> gc_nNoScore Then
                             ' The property names differ from the column names here: Front and
                             ' Back map to Front9 and Back9.
                             dr("GrossScoreFront9") = .GrossScoreFront
                         End If
 
-                        If .GrossScoreBack <> 9999 Then
+                        If .GrossScoreBack <> gc_nNoScore Then
                             dr("GrossScoreBack9") = .GrossScoreBack
                         End If
 
-                        If .NetScore <> 9999 Then
+                        If .NetScore <> gc_nNoScore Then
                             dr("NetScore") = .NetScore
                         End If
-                        If .NetScoreFront <> 9999 Then
+                        If .NetScoreFront <> gc_nNoScore Then
                             dr("NetScoreFront9") = .NetScoreFront
                         End If
-                        If .NetScoreBack <> 9999 Then
+                        If .NetScoreBack <> gc_nNoScore Then
                             dr("NetScoreBack9") = .NetScoreBack
                         End If
 
