@@ -88,7 +88,7 @@ Public Class CTournamentPlayerSort
         Return objP1.EntryNumber.CompareTo(objP2.EntryNumber)
       Case TPPTeamMethod.HandicapIndex
         Dim decHI As Decimal = objP1.HandicapIndex
-        Return decHI.CompareTo(CType(objP2.HandicapIndex, System.Decimal))
+        Return decHI.CompareTo(objP2.HandicapIndex)
       Case TPPTeamMethod.School
         Return String.Compare(objP1.School, objP2.School)
       Case TPPTeamMethod.SortSequence1
