@@ -599,7 +599,7 @@ Partial Public Class CTournamentScores
 
 		' m_objRounds must be set, and every round in it needs at least one row in dtScores,
 		' because dv(0) is read below without a count check.
-		rounds = CType(MyClass.m_objRounds, CRounds)
+		rounds = MyClass.m_objRounds
 		nCourseIDs = GetCourseIDs(dtScores)
 		' nFlightIDs is only filled on this path. Otherwise it stays Nothing.
 		If m_bRankFlightsIndividually = True Then
