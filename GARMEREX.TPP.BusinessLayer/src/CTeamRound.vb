@@ -352,13 +352,13 @@ Public Class CTeamRound
 
                     ' The procedure's recalculated scores replace the local ones. A null
                     ' becomes 9999, the same value LoadValues uses when no score is given.
-                    m_nGrossScore = CInt(NullToValue(objParms.Item("@nGrossScore").Value, 9999))
-                    m_nGrossScoreFront = CInt(NullToValue(objParms.Item("@nGrossScoreFront9").Value, 9999))
-                    m_nGrossScoreBack = CInt(NullToValue(objParms.Item("@nGrossScoreBack9").Value, 9999))
+                    m_nGrossScore = CInt(NullToValue(objParms.Item("@nGrossScore").Value, gc_nNoScore))
+                    m_nGrossScoreFront = CInt(NullToValue(objParms.Item("@nGrossScoreFront9").Value, gc_nNoScore))
+                    m_nGrossScoreBack = CInt(NullToValue(objParms.Item("@nGrossScoreBack9").Value, gc_nNoScore))
 
-                    m_nNetScore = CInt(NullToValue(objParms.Item("@nNetScore").Value, 9999))
-                    m_nNetScoreFront = CInt(NullToValue(objParms.Item("@nNetScoreFront9").Value, 9999))
-                    m_nNetScoreBack = CInt(NullToValue(objParms.Item("@nNetScoreBack9").Value, 9999))
+                    m_nNetScore = CInt(NullToValue(objParms.Item("@nNetScore").Value, gc_nNoScore))
+                    m_nNetScoreFront = CInt(NullToValue(objParms.Item("@nNetScoreFront9").Value, gc_nNoScore))
+                    m_nNetScoreBack = CInt(NullToValue(objParms.Item("@nNetScoreBack9").Value, gc_nNoScore))
 
                     ' A null cut comes back as False.
                     m_bCut = CBool(NullToValue(objParms.Item("@bCut").Value, False))
@@ -383,15 +383,15 @@ Public Class CTeamRound
                                     ByVal nTeamID As Integer,
                                     ByVal nTournamentRoundID As Integer,
                                     ByVal nReturnSequence As Integer,
-                                    Optional ByVal decHandicapIndex As Decimal = 999,
+                                    Optional ByVal decHandicapIndex As Decimal = gc_decNoIndex,
                                     Optional ByVal decTotalDifferential As Decimal = 9999,
                                     Optional ByVal decCourseHandicap As Decimal = 999,
-                                    Optional ByVal nGrossScore As Integer = 9999,
-                                    Optional ByVal nGrossScoreFront9 As Integer = 9999,
-                                    Optional ByVal nGrossScoreBack9 As Integer = 9999,
-                                    Optional ByVal nNetScore As Integer = 9999,
-                                    Optional ByVal nNetScoreFront9 As Integer = 9999,
-                                    Optional ByVal nNetScoreBack9 As Integer = 9999,
+                                    Optional ByVal nGrossScore As Integer = gc_nNoScore,
+                                    Optional ByVal nGrossScoreFront9 As Integer = gc_nNoScore,
+                                    Optional ByVal nGrossScoreBack9 As Integer = gc_nNoScore,
+                                    Optional ByVal nNetScore As Integer = gc_nNoScore,
+                                    Optional ByVal nNetScoreFront9 As Integer = gc_nNoScore,
+                                    Optional ByVal nNetScoreBack9 As Integer = gc_nNoScore,
                                     Optional ByVal bGrossSkins As Boolean = False,
                                     Optional ByVal bNetSkins As Boolean = False,
                                     Optional ByVal decScheid As Decimal = 999,

@@ -617,14 +617,14 @@ Public Class CTournamentPlayerRound
                     ' defaults that LoadValues uses, rather than zero.
                     m_nCH = SQLServer.NullToValue(.Parameters("@nCourseHandicap").Value, 999D)
                     m_nCHRaw = SQLServer.NullToValue(.Parameters("@nCourseHandicapRaw").Value, 999D)
-                    m_nGrossScore = SQLServer.NullToValue(.Parameters("@nGrossScore").Value, 9999)
-                    m_nGrossScoreFront = SQLServer.NullToValue(.Parameters("@nGrossScoreFront9").Value, 9999)
+                    m_nGrossScore = SQLServer.NullToValue(.Parameters("@nGrossScore").Value, gc_nNoScore)
+                    m_nGrossScoreFront = SQLServer.NullToValue(.Parameters("@nGrossScoreFront9").Value, gc_nNoScore)
                     ' All six score fields use the same 9999 sentinel, so callers can check
                     ' one value for "no score".
-                    m_nGrossScoreBack = SQLServer.NullToValue(.Parameters("@nGrossScoreBack9").Value, 9999)
-                    m_nNetScore = SQLServer.NullToValue(.Parameters("@nNetScore").Value, 9999)
-                    m_nNetScoreFront = SQLServer.NullToValue(.Parameters("@nNetScoreFront9").Value, 9999)
-                    m_nNetScoreBack = SQLServer.NullToValue(.Parameters("@nNetScoreBack9").Value, 9999)
+                    m_nGrossScoreBack = SQLServer.NullToValue(.Parameters("@nGrossScoreBack9").Value, gc_nNoScore)
+                    m_nNetScore = SQLServer.NullToValue(.Parameters("@nNetScore").Value, gc_nNoScore)
+                    m_nNetScoreFront = SQLServer.NullToValue(.Parameters("@nNetScoreFront9").Value, gc_nNoScore)
+                    m_nNetScoreBack = SQLServer.NullToValue(.Parameters("@nNetScoreBack9").Value, gc_nNoScore)
                     ' This and LoadValues are the only writes to m_bCut. The Cut property has
                     ' no setter.
                     m_bCut = SQLServer.NullToValue(.Parameters("@bCut").Value, False)
@@ -656,17 +656,17 @@ Public Class CTournamentPlayerRound
                                     ByVal nReturnSequence As Integer, _
                                     ByVal bCourseHandicapOverride As Boolean, _
                                     ByVal nCourseHandicapOverrideValue As Integer, _
-                                    Optional ByVal decHandicapIndex As Decimal = 999D, _
-                                    Optional ByVal decTotalDifferential As Decimal = 9999D, _
+                                    Optional ByVal decHandicapIndex As Decimal = gc_decNoIndex, _
+                                    Optional ByVal decTotalDifferential As Decimal = gc_decNoDiff, _
                                     Optional ByVal nCourseHandicap As Integer = 999, _
                                     Optional ByVal nCourseHandicapRaw As Integer = 999, _
-                                    Optional ByVal nESCScore As Integer = 9999, _
-                                    Optional ByVal nGrossScore As Integer = 9999, _
-                                    Optional ByVal nGrossScoreFront9 As Integer = 9999, _
-                                    Optional ByVal nGrossScoreBack9 As Integer = 9999, _
-                                    Optional ByVal nNetScore As Integer = 9999, _
-                                    Optional ByVal nNetScoreFront9 As Integer = 9999, _
-                                    Optional ByVal nNetScoreBack9 As Integer = 9999, _
+                                    Optional ByVal nESCScore As Integer = gc_nNoScore, _
+                                    Optional ByVal nGrossScore As Integer = gc_nNoScore, _
+                                    Optional ByVal nGrossScoreFront9 As Integer = gc_nNoScore, _
+                                    Optional ByVal nGrossScoreBack9 As Integer = gc_nNoScore, _
+                                    Optional ByVal nNetScore As Integer = gc_nNoScore, _
+                                    Optional ByVal nNetScoreFront9 As Integer = gc_nNoScore, _
+                                    Optional ByVal nNetScoreBack9 As Integer = gc_nNoScore, _
                                     Optional ByVal dtDatePlayed As Date = #12/31/1899#, _
                                     Optional ByVal szCaddieBib As String = Nothing, _
                                     Optional ByVal bGrossSkins As Boolean = False, _

@@ -157,17 +157,17 @@ Public Class CTournamentPlayerRounds : Inherits GARMEREX.Infrastructure.Utilitie
             End If
             objRow.Item("Side") = .Side
             If .ReturnSequence <> 0 Then objRow.Item("ReturnSequence") = .ReturnSequence
-            If .HandicapIndex <> 999D Then objRow.Item("HandicapIndex") = .HandicapIndex
-            If .TotalDifferential <> 9999D Then objRow.Item("TotalDifferential") = .TotalDifferential
+            If .HandicapIndex <> gc_decNoIndex Then objRow.Item("HandicapIndex") = .HandicapIndex
+            If .TotalDifferential <> gc_decNoDiff Then objRow.Item("TotalDifferential") = .TotalDifferential
             objRow.Item("CourseHandicapOverride") = .CourseHandicapOverride
             If .CourseHandicapOverrideValue <> 999 Then objRow.Item("CourseHandicapOverrideValue") = .CourseHandicapOverrideValue
-            If .ESCScore <> 9999 Then objRow.Item("ESCScore") = .ESCScore
-            If .GrossScore <> 9999 Then objRow.Item("GrossScore") = .GrossScore
-            If .GrossScoreFront <> 9999 Then objRow.Item("GrossScoreFront9") = .GrossScoreFront
-            If .GrossScoreBack <> 9999 Then objRow.Item("GrossScoreBack9") = .GrossScoreBack
-            If .NetScore <> 9999 Then objRow.Item("NetScore") = .NetScore
-            If .NetScoreFront <> 9999 Then objRow.Item("NetScoreFront9") = .NetScoreFront
-            If .NetScoreBack <> 9999 Then objRow.Item("NetScoreBack9") = .NetScoreBack
+            If .ESCScore <> gc_nNoScore Then objRow.Item("ESCScore") = .ESCScore
+            If .GrossScore <> gc_nNoScore Then objRow.Item("GrossScore") = .GrossScore
+            If .GrossScoreFront <> gc_nNoScore Then objRow.Item("GrossScoreFront9") = .GrossScoreFront
+            If .GrossScoreBack <> gc_nNoScore Then objRow.Item("GrossScoreBack9") = .GrossScoreBack
+            If .NetScore <> gc_nNoScore Then objRow.Item("NetScore") = .NetScore
+            If .NetScoreFront <> gc_nNoScore Then objRow.Item("NetScoreFront9") = .NetScoreFront
+            If .NetScoreBack <> gc_nNoScore Then objRow.Item("NetScoreBack9") = .NetScoreBack
             If Not .CaddieBib Is Nothing Then objRow.Item("CaddieBib") = .CaddieBib
             objRow.Item("CaddieRequest") = .CaddieRequest
             If .Scheid <> 999D Then objRow.Item("Scheid") = .Scheid

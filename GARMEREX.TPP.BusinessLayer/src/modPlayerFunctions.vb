@@ -167,17 +167,17 @@ Friend Module modPlayerFunctions
                         CType(SQLServer.NullToValue(dr("ReturnSequence"), 0), Integer), _
                         bCourseHandicapOverride, _
                         nCourseHandicapOverrideValue, _
-                        CType(SQLServer.NullToValue(dr("HandicapIndex"), 999), Decimal), _
+                        CType(SQLServer.NullToValue(dr("HandicapIndex"), gc_nNoIndex), Decimal), _
                         CType(SQLServer.NullToValue(dr("TotalDifferential"), 9999), Decimal), _
                         CType(SQLServer.NullToValue(dr("CourseHandicap"), 999), Integer), _
                         CType(SQLServer.NullToValue(dr("CourseHandicapRaw"), 999), Integer), _
-                        CType(SQLServer.NullToValue(dr("ESCScore"), 9999), Integer), _
-                        CType(SQLServer.NullToValue(dr("GrossScore"), 9999), Integer), _
-                        CType(SQLServer.NullToValue(dr("GrossScoreFront9"), 9999), Integer), _
-                        CType(SQLServer.NullToValue(dr("GrossScoreBack9"), 9999), Integer), _
-                        CType(SQLServer.NullToValue(dr("NetScore"), 9999), Integer), _
-                        CType(SQLServer.NullToValue(dr("NetScoreFront9"), 9999), Integer), _
-                        CType(SQLServer.NullToValue(dr("NetScoreBack9"), 9999), Integer), _
+                        CType(SQLServer.NullToValue(dr("ESCScore"), gc_nNoScore), Integer), _
+                        CType(SQLServer.NullToValue(dr("GrossScore"), gc_nNoScore), Integer), _
+                        CType(SQLServer.NullToValue(dr("GrossScoreFront9"), gc_nNoScore), Integer), _
+                        CType(SQLServer.NullToValue(dr("GrossScoreBack9"), gc_nNoScore), Integer), _
+                        CType(SQLServer.NullToValue(dr("NetScore"), gc_nNoScore), Integer), _
+                        CType(SQLServer.NullToValue(dr("NetScoreFront9"), gc_nNoScore), Integer), _
+                        CType(SQLServer.NullToValue(dr("NetScoreBack9"), gc_nNoScore), Integer), _
                         CType(dr("DatePlayed"), Date), _
                         dr("CaddieBib").ToString, _
                         CType(dr("GrossSkins"), Boolean), _

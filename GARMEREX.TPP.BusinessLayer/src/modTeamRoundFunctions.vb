@@ -38,15 +38,15 @@ Friend Module modTeamRoundFunctions
                         CType(dr("TeamID"), Integer), _
                         CType(dr("TournamentRoundID"), Integer), _
                         CType(SQLServer.NullToValue(dr("ReturnSequence"), 0), Integer), _
-                        CType(SQLServer.NullToValue(dr("HandicapIndex"), 999), Decimal), _
+                        CType(SQLServer.NullToValue(dr("HandicapIndex"), gc_nNoIndex), Decimal), _
                         CType(SQLServer.NullToValue(dr("TotalDifferential"), 9999), Decimal), _
                         CType(SQLServer.NullToValue(dr("CourseHandicap"), 999), Decimal), _
-                        CType(SQLServer.NullToValue(dr("GrossScore"), 9999), Integer), _
-                        CType(SQLServer.NullToValue(dr("GrossScoreFront9"), 9999), Integer), _
-                        CType(SQLServer.NullToValue(dr("GrossScoreBack9"), 9999), Integer), _
-                        CType(SQLServer.NullToValue(dr("NetScore"), 9999), Integer), _
-                        CType(SQLServer.NullToValue(dr("NetScoreFront9"), 9999), Integer), _
-                        CType(SQLServer.NullToValue(dr("NetScoreBack9"), 9999), Integer), _
+                        CType(SQLServer.NullToValue(dr("GrossScore"), gc_nNoScore), Integer), _
+                        CType(SQLServer.NullToValue(dr("GrossScoreFront9"), gc_nNoScore), Integer), _
+                        CType(SQLServer.NullToValue(dr("GrossScoreBack9"), gc_nNoScore), Integer), _
+                        CType(SQLServer.NullToValue(dr("NetScore"), gc_nNoScore), Integer), _
+                        CType(SQLServer.NullToValue(dr("NetScoreFront9"), gc_nNoScore), Integer), _
+                        CType(SQLServer.NullToValue(dr("NetScoreBack9"), gc_nNoScore), Integer), _
                         CType(dr("GrossSkins"), Boolean), _
                         CType(dr("NetSkins"), Boolean), _
                         CType(SQLServer.NullToValue(dr("Scheid"), 999D), Integer), _
