@@ -93,8 +93,9 @@ Module modTPPMerchandise
         Return objRtn
     End Function
     ''' <summary>
-    ''' Lists every tie-break method that post-processing (042) takes except next playoff round and
-    ''' enter manually, which are named by 010's enum, then selects the first.
+    ''' Lists every tie-break method that GARMEREX.TPP.Scoring.PostProcess takes except next playoff
+    ''' round and enter manually, which are named by GARMEREX.TPP.Infrastructure's enum, then selects
+    ''' the first.
     ''' </summary>
     Public Sub PopulateTieBreakMethod(ByVal cbo As GARMEREX.Infrastructure.Controls.GARMEREXComboBox)
         With cbo
