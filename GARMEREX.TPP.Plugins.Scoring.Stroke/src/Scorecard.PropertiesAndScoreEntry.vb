@@ -99,7 +99,7 @@ Partial Public Class Scorecard
         nHoleIndex = Convert.ToInt32(objTextBox.Name.Substring(8))
 
         If Not (objTextBox.Text Is Nothing) AndAlso objTextBox.Text.Length > 0 Then
-          If String.Compare(objTextBox.Text, "X", True) = 0 Then
+          If String.Compare(objTextBox.Text, mc_szX, True) = 0 Then
             ' An "X" is given mc_nXScore so CalculateESC can still cap it to a number.
             nGross = mc_nXScore
           Else
@@ -336,7 +336,7 @@ Partial Public Class Scorecard
           nScore = value(nIndex)
           ' 9999 is written back as "X".
           If nScore = 9999 Then
-            m_txtGross(nIndex).Text = "X"
+            m_txtGross(nIndex).Text = mc_szX
           ElseIf nScore > 0 Then
             m_txtGross(nIndex).Text = value(nIndex).ToString
           Else
@@ -453,7 +453,7 @@ Partial Public Class Scorecard
     If e.Handled Then
 
       Select Case e.KeyChar
-        Case Convert.ToChar(Keys.Back), "x"c, "X"c
+        Case Convert.ToChar(Keys.Back), mc_chrXLower, mc_chrXUpper
           e.Handled = False
         Case Convert.ToChar(Keys.Enter)
           If m_bEnterAutoAdvance = False Then
@@ -535,7 +535,7 @@ Partial Public Class Scorecard
     bIsX = False
     If objHole.Text Is Nothing OrElse objHole.Text.Length = 0 Then
       nScore = 0
-    ElseIf String.Compare(objHole.Text, "X", True) = 0 Then
+    ElseIf String.Compare(objHole.Text, mc_szX, True) = 0 Then
       bIsX = True
       nScore = -1
     Else
