@@ -584,8 +584,8 @@ Friend MustInherit Class ScoreCardRow
     End Function
 
     Public Overridable Sub SetupLayout(ByVal nSide As TPPSide)
-        Const cnLineWidth387 As Single = 0.345F
-        Const cnLineWidth587 As Single = 0.627F
+        Const cnCellWidth18 As Single = 0.345F
+        Const cnCellWidth9 As Single = 0.627F
 
         Dim nNumberOfHoles As Int32
         Dim nHolesToShow As Int32
@@ -598,16 +598,16 @@ Friend MustInherit Class ScoreCardRow
             ' does not keep growing across calls.
             .Width = 1.375F
             If nSide <> TPPSide.Side18 Then
-                .Width += cnLineWidth387
+                .Width += cnCellWidth18
             End If
             .Left = 0
         End With
 
         ' 18-hole cells are 0.345 inch wide and nine-hole cells 0.627 inch.
         If nSide = TPPSide.Side18 Then
-            sExtra = cnLineWidth387
+            sExtra = cnCellWidth18
         Else
-            sExtra = cnLineWidth587
+            sExtra = cnCellWidth9
         End If
 
         For i As Int32 = 1 To 18
@@ -646,13 +646,13 @@ Friend MustInherit Class ScoreCardRow
                 ' With all three hidden and FoldBeforeOut, the caption takes one cell width and
                 ' Out, In and Total take 0.23 inch each.
                 If nNumberOfHoles = 3 Then
-                    m_objRICaption.Width += cnLineWidth387
+                    m_objRICaption.Width += cnCellWidth18
                     sExtraWidth = 0.23F
                     m_objRIOut.Width += sExtraWidth
                     m_objRIIn.Width += sExtraWidth
                     m_objRITotal.Width += sExtraWidth
                 Else
-                    sExtraWidth = nNumberOfHoles * cnLineWidth387
+                    sExtraWidth = nNumberOfHoles * cnCellWidth18
                     sExtraWidth /= (4 - nNumberOfHoles)
                     m_objRITotal.Width += sExtraWidth
                     m_objRIHCP.Width += sExtraWidth
@@ -662,9 +662,9 @@ Friend MustInherit Class ScoreCardRow
             Else
                 ' With all three hidden, Total alone takes one cell width.
                 If nNumberOfHoles = 3 Then
-                    m_objRITotal.Width += cnLineWidth387
+                    m_objRITotal.Width += cnCellWidth18
                 Else
-                    sExtraWidth = nNumberOfHoles * cnLineWidth387
+                    sExtraWidth = nNumberOfHoles * cnCellWidth18
                     sExtraWidth /= (4 - nNumberOfHoles)
                     m_objRITotal.Width += sExtraWidth
                     m_objRIHCP.Width += sExtraWidth
@@ -675,20 +675,20 @@ Friend MustInherit Class ScoreCardRow
 
             ' Set the width of the Score Rows
             For i As Int32 = 1 To nHolesToShow
-                Dim objRthe As ScorecardRowItem = m_objRIHoles(i)
+                Dim objRIHole As ScorecardRowItem = m_objRIHoles(i)
 
                 If i <= 9 Then
                     ' This position rule assumes every hole cell has the same width, as set above.
                     ' Holes 1 to 9 follow the caption directly. For example, hole 3 is at 1.375 +
                     ' 2 * 0.345 = 2.065 inches when the caption is not widened.
-                    objRthe.Left = m_objRICaption.Left + m_objRICaption.Width + ((i - 1) * objRthe.Width)
+                    objRIHole.Left = m_objRICaption.Left + m_objRICaption.Width + ((i - 1) * objRIHole.Width)
                 Else
                     ' Holes 10 to 18 skip past the Out cell and the Fold gap. For example, hole 10
                     ' is at caption end + Out width + Fold width + 9 hole widths.
-                    objRthe.Left = m_objRICaption.Left + m_objRICaption.Width + m_objRIOut.Width + m_objRIFold.Width + ((i - 1) * objRthe.Width)
+                    objRIHole.Left = m_objRICaption.Left + m_objRICaption.Width + m_objRIOut.Width + m_objRIFold.Width + ((i - 1) * objRIHole.Width)
                 End If
 
-                objRthe = Nothing
+                objRIHole = Nothing
             Next
 
             ' With FoldBeforeOut the Fold gap sits between hole 9 and Out. Without it, the gap
@@ -714,21 +714,21 @@ Friend MustInherit Class ScoreCardRow
         Else
             ' On a nine-hole card, the total cells are reset to the nine-hole cell width before any extra is
             ' added, so 18-hole widths do not carry over.
-            m_objRITotal.Width = cnLineWidth587
-            m_objRIHCP.Width = cnLineWidth587
-            m_objRINet.Width = cnLineWidth587
-            m_objRIESC.Width = cnLineWidth587
+            m_objRITotal.Width = cnCellWidth9
+            m_objRIHCP.Width = cnCellWidth9
+            m_objRINet.Width = cnCellWidth9
+            m_objRIESC.Width = cnCellWidth9
 
             'Determine if back combines Total/HCP/Net/ESC or just Total/HCP
             Select Case nNumberOfHoles
                 Case 3
                     ' With all three hidden, the caption grows by two back cells (1.254 inch) and
                     ' Total by 0.418 inch.
-                    m_objRICaption.Width += (cnLineWidth587 * 2)
+                    m_objRICaption.Width += (cnCellWidth9 * 2)
                     m_objRITotal.Width += 0.418F
                     nStartPointAdditionalItems = 4
                 Case 2
-                    m_objRICaption.Width += cnLineWidth387
+                    m_objRICaption.Width += cnCellWidth18
                     sExtraWidth /= 0.15675F
                     m_objRITotal.Width += sExtraWidth
                     m_objRIHCP.Width += sExtraWidth
@@ -736,7 +736,7 @@ Friend MustInherit Class ScoreCardRow
                     m_objRIESC.Width += sExtraWidth
                     nStartPointAdditionalItems = 5
                 Case 1
-                    m_objRICaption.Width += cnLineWidth387
+                    m_objRICaption.Width += cnCellWidth18
                     nStartPointAdditionalItems = 5
                 Case 0
                     nStartPointAdditionalItems = 6
@@ -744,15 +744,15 @@ Friend MustInherit Class ScoreCardRow
 
             ' Set the width of the Score Rows
             For i As Int32 = 1 To nHolesToShow
-                Dim objRthe As ScorecardRowItem = Holes(i)
-                objRthe.Width = cnLineWidth587
+                Dim objRIHole As ScorecardRowItem = Holes(i)
+                objRIHole.Width = cnCellWidth9
                 If i < nStartPointAdditionalItems Then
-                    objRthe.Left = m_objRICaption.Left + m_objRICaption.Width + ((i - 1) * objRthe.Width)
+                    objRIHole.Left = m_objRICaption.Left + m_objRICaption.Width + ((i - 1) * objRIHole.Width)
                 Else
-                    objRthe.Left = m_objRICaption.Left + m_objRICaption.Width + m_objRIFold.Width + ((i - 1) * objRthe.Width)
+                    objRIHole.Left = m_objRICaption.Left + m_objRICaption.Width + m_objRIFold.Width + ((i - 1) * objRIHole.Width)
                 End If
 
-                objRthe = Nothing
+                objRIHole = Nothing
             Next
 
             ' Hide extra holes
