@@ -642,19 +642,19 @@ Public Class CImportExport
                                     ' overloaded.
                                     infoProperty = type_TournamentPlayerRound.GetProperty(szObjectProperty)
                                 Else
-                                    infoMethod = CType(type_TournamentPlayerRound.GetMethod(szObjectProperty), System.Reflection.MethodInfo)
+                                    infoMethod = type_TournamentPlayerRound.GetMethod(szObjectProperty)
                                 End If
                             Else
                                 nCallingObjectType = PlayerImportExportField.CallingObjectTypes.Root
                                 If bFunction = False Then
                                     infoProperty = type_TournamentPlayer.GetProperty(szObjectProperty)
                                 Else
-                                    infoMethod = CType(type_TournamentPlayer.GetMethod(szObjectProperty), System.Reflection.MethodInfo)
+                                    infoMethod = type_TournamentPlayer.GetMethod(szObjectProperty)
                                 End If
                                 If bFunction = False Then
                                     infoPropertyIn = type_Player.GetProperty(szObjectProperty)
                                 Else
-                                    infoMethodIn = CType(type_Player.GetMethod(szObjectProperty), System.Reflection.MethodInfo)
+                                    infoMethodIn = type_Player.GetMethod(szObjectProperty)
                                 End If
                             End If
                         ElseIf szChildObject Is Nothing OrElse szChildObject.Length = 0 Then
@@ -662,14 +662,14 @@ Public Class CImportExport
                             If bFunction = False Then
                                 infoProperty = type_Player.GetProperty(szObjectProperty)
                             Else
-                                infoMethod = CType(type_Player.GetMethod(szObjectProperty), System.Reflection.MethodInfo)
+                                infoMethod = type_Player.GetMethod(szObjectProperty)
                             End If
                         Else
                             nCallingObjectType = PlayerImportExportField.CallingObjectTypes.Address
                             If bFunction = False Then
                                 infoProperty = type_Address.GetProperty(szObjectProperty)
                             Else
-                                infoMethod = CType(type_Address.GetMethod(szObjectProperty), System.Reflection.MethodInfo)
+                                infoMethod = type_Address.GetMethod(szObjectProperty)
                             End If
                         End If
 
