@@ -800,7 +800,7 @@ Friend MustInherit Class ScoreCardRow
             ' A hole missing from the tee is skipped, so its cell keeps whatever text it had
             ' before.
             If objCourseHole Is Nothing Then Continue For
-            Dim objRCH As CCourseHole = DirectCast(objCourseHole, CCourseHole)
+            Dim objRCH As CCourseHole = objCourseHole
             Dim nValue As Int32
             Select Case nStat
                 Case ScorecardRowData.HCP

@@ -220,7 +220,7 @@ Module modTPPClientControls
             NumberFormatInfo.CurrentInfo, fBall)
         If fBallValueOK Then
             ' Text beyond the Int32 range fails to parse, so it returns False before this point.
-            Dim nBall As Integer = Convert.ToInt32(fBall)
+            Dim nBall As Integer = fBall
             ' Zero and negative counts are rejected, and nMaxSize itself is accepted. With
             ' nMaxSize 4, "4" passes and "0" fails.
             fBallValueOK = (nBall > 0 And nBall <= nMaxSize)
