@@ -784,7 +784,7 @@ Public Class CImportExport
                     ' A Nothing value converts to the minimum date rather than failing.
                     ' 12/31/1899 is written as an empty value instead of a date.
                     dtTempDate = Convert.ToDateTime(szTempData)
-                    If Not dtTempDate = #12/31/1899# Then
+                    If Not dtTempDate = gc_dtDateNull Then
                         ' The date format depends on the field size: 10 or more uses the
                         ' current culture's short date, 8 or 9 uses two-digit month and day,
                         ' and anything smaller allows a one-digit month. In the custom

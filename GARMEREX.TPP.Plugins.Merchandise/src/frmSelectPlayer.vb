@@ -172,7 +172,7 @@ Partial Public Class frmSelectPlayer
                     If objPlayer.LocalNumber = 0 Then strLocalNumber = Nothing Else strLocalNumber = objPlayer.LocalNumber.ToString
                     Dim dtBirthdate As Date = objPlayer.Birthdate
                     ' A birthdate on or before 12/31/1899 counts as unknown and shows an age of 0.
-                    If dtBirthdate <= #12/31/1899# Then strAge = "0" Else strAge = GARMEREX.Infrastructure.Utilities.General.CalculateAge(dtBirthdate).ToString
+                    If dtBirthdate <= gc_dtDateNull Then strAge = "0" Else strAge = GARMEREX.Infrastructure.Utilities.General.CalculateAge(dtBirthdate).ToString
                     Dim arrData As Object() = {objPlayer.PlayerID, objPlayer.NameFull, strGARMEREXNumber, strLocalNumber, objPlayer.EntryNumber, strAge, objPlayer.Member, objPlayer.Gender.ToString}
                     ' nIDs must not be Nothing, since Array.IndexOf throws on a null array.
                     ' Players whose ID is in nIDs start as selected, and all others start as
