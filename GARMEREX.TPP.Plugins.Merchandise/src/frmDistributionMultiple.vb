@@ -93,7 +93,7 @@ Public Class frmDistributionMultiple
         PopulateTieBreakMethod(Me.cboTieBreak)
         PopulateComboScoreType()
 
-        Me.cboOverall.AddItem("<None>", CStr(-1))
+        Me.cboOverall.AddItem(gc_szNone, CStr(gc_nNone))
 
         For Each objDist As CPrizeDistribution In m_objDistList
             ' Prize fund distributions are offered only for the overall report. cboOverall
@@ -110,11 +110,11 @@ Public Class frmDistributionMultiple
         SetupGrid()
 
         With Me.cboSetup
-            .AddItem("<New>", CStr(-1))
+            .AddItem(gc_szNew, CStr(gc_nNew))
             For Each objSetup In m_objSetups
                 .AddItem(objSetup.Name, objSetup.SeasonPointsID.ToString)
             Next objSetup
-            .Value = CStr(-1)
+            .Value = CStr(gc_nNew)
         End With
         ' The combo assignments above raise handlers that set the changes flag. It is cleared
         ' here so a fresh form has nothing to save or undo.
@@ -970,7 +970,7 @@ Public Class frmDistributionMultiple
             ' m_objSetup it does not repopulate.
             m_bLoading = True
             If m_objSetup Is Nothing Then
-                Me.cboSetup.Value = CStr(-1)
+                Me.cboSetup.Value = CStr(gc_nNew)
             Else
                 Me.cboSetup.Value = m_objSetup.SeasonPointsID.ToString
             End If
@@ -1184,7 +1184,7 @@ Public Class frmDistributionMultiple
                 m_objSetups.Remove(m_objSetup.SeasonPointsID)
                 Me.cboSetup.RemoveItem(CStr(m_objSetup.SeasonPointsID))
                 m_objSetup = Nothing
-                Me.cboSetup.Value = CStr(-1)
+                Me.cboSetup.Value = CStr(gc_nNew)
                 PopulateSettings(m_objSetup)
             End If
         End If

@@ -116,8 +116,8 @@ Partial Public Class frmDistributionRun
 
             ' A single <Players> entry keyed -1 pins the form to player mode. The panel is hidden
             ' and the form shrinks by the panel's height.
-            cboTeamGroup.AddItem("<Players>", (-1).ToString)
-            cboTeamGroup.Value = (-1).ToString
+            cboTeamGroup.AddItem(gc_szPlayers, gc_nPlayers.ToString)
+            cboTeamGroup.Value = gc_nPlayers.ToString
             pnlTeam.Visible = False
             Me.Height -= pnlTeam.Height
 
@@ -129,8 +129,8 @@ Partial Public Class frmDistributionRun
 
         Else
 
-            cboFlightGroup.AddItem("<None>", (-1).ToString)
-            cboFlightGroup.Value = (-1).ToString
+            cboFlightGroup.AddItem(gc_szNone, gc_nNone.ToString)
+            cboFlightGroup.Value = gc_nNone.ToString
             pnlFlightGroup.Visible = False
             cmdFlights.Visible = False
 
@@ -320,8 +320,8 @@ Partial Public Class frmDistributionRun
         m_objDistList = m_objTPP.TPPPrizeEngine.Distributions
         ' <None> (-1) goes first and is selected, so both distributions start empty and OK stays
         ' disabled until one is picked.
-        cboGrossDist.AddItem("<None>", (-1).ToString)
-        cboNetDist.AddItem("<None>", (-1).ToString)
+        cboGrossDist.AddItem(gc_szNone, gc_nNone.ToString)
+        cboNetDist.AddItem(gc_szNone, gc_nNone.ToString)
 
         For Each objDist In m_objDistList
             cboGrossDist.AddItem(objDist.Name, objDist.PrizeDistributionID.ToString)
@@ -506,7 +506,7 @@ Partial Public Class frmDistributionRun
             ' <Players> is offered in gift-certificate mode or for a player report; a team report
             ' must pick a team group.
             If m_objReport Is Nothing OrElse Not m_bTeam Then
-                .AddItem("<Players>", (-1).ToString)
+                .AddItem(gc_szPlayers, gc_nPlayers.ToString)
             End If
             For Each objTF In m_objTeamGroups
                 bFound = m_objReport Is Nothing OrElse m_bFlighted = False
@@ -527,10 +527,10 @@ Partial Public Class frmDistributionRun
             ' Same fallback order as for flight groups: the previous value, then <Players>, then
             ' the first item.
             If .FindItem(szTFID) Is Nothing Then
-                If .FindItem((-1).ToString) Is Nothing Then
+                If .FindItem(gc_nPlayers.ToString) Is Nothing Then
                     If .Items.Count > 0 Then .SelectedIndex = 0
                 Else
-                    .Value = (-1).ToString
+                    .Value = gc_nPlayers.ToString
                 End If
             Else
                 .Value = szTFID
@@ -552,7 +552,7 @@ Partial Public Class frmDistributionRun
             objTFI = GetTeamGroup()
             .Items.Clear()
             If m_objReport Is Nothing OrElse Not m_bFlighted Then
-                .AddItem("<None>", (-1).ToString)
+                .AddItem(gc_szNone, gc_nNone.ToString)
             End If
             For Each objFG In m_objFlightGroups
                 ' With no team group, only player flight groups are listed; otherwise only team
@@ -564,10 +564,10 @@ Partial Public Class frmDistributionRun
             ' The previous selection is kept if it is still listed; failing that, <None> is
             ' selected, and failing that, the first item.
             If .FindItem(szFGID) Is Nothing Then
-                If .FindItem((-1).ToString) Is Nothing Then
+                If .FindItem(gc_nNone.ToString) Is Nothing Then
                     If .Items.Count > 0 Then .SelectedIndex = 0
                 Else
-                    .Value = (-1).ToString
+                    .Value = gc_nNone.ToString
                 End If
             Else
                 .Value = szFGID
@@ -645,7 +645,7 @@ Partial Public Class frmDistributionRun
         ' in the engine's distribution list.
         If Not szDistID Is Nothing AndAlso szDistID.Length > 0 Then
             iDist = Convert.ToInt32(szDistID)
-            If iDist = -1 Then Return Nothing
+            If iDist = gc_nNone Then Return Nothing
             Return m_objDistList.Find(iDist)
         End If
 

@@ -38,12 +38,12 @@ Public Class frmDistributionSelectFlight
         With cboFlightGroup
             ' Key -1 marks the "<None>" entry and is the starting value when no flight is
             ' passed in.
-            .AddItem("<None>", (-1).ToString)
+            .AddItem(gc_szNone, gc_nNone.ToString)
             For Each objFlightGroup In m_objFlightGroups
                 .AddItem(objFlightGroup.Name, objFlightGroup.FlightGroupID.ToString)
             Next
             If objFlight Is Nothing Then
-                .Value = (-1).ToString
+                .Value = gc_nNone.ToString
             Else
                 ' The group is set before the flight so the group's flights are already loaded
                 ' into cboFlight when its value is set.
