@@ -1147,9 +1147,7 @@ Class CScoreCardGroup
     ''' </summary>
     Private Function GetFirstTee() As CCourseTee
         If m_objTees.Count > 0 Then
-            Dim objTee As CCourseTee = m_objTees.Item(0)
-
-            Return objTee
+            Return m_objTees.Item(0)
         End If
     End Function
 

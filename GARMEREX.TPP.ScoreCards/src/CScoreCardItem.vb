@@ -16,7 +16,6 @@ Friend Class CScorecardRowItemEditor
     ''' </summary>
     Public Overloads Overrides Function EditValue(ByVal context As System.ComponentModel.ITypeDescriptorContext, ByVal provider As System.IServiceProvider, ByVal value As Object) As Object
         Dim blnMultiple As Boolean
-        Dim objReturn As Object
         Dim objScorecardRowsArray As Array
         Dim objPropertyInfo As System.Reflection.PropertyInfo
         Dim objScorecardRowItem As ScorecardRowItem
@@ -89,8 +88,7 @@ Friend Class CScorecardRowItemEditor
             Return MyBase.EditValue(context, provider, value)
         End If
 
-        objReturn = value
-        Return objReturn
+        Return value
     End Function
 
     ''' <summary>

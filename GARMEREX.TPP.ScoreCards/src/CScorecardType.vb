@@ -169,7 +169,6 @@ Friend Class CScorecardType
         Dim objColumn As DataColumn
         Dim objColumns As DataColumnCollection
         Dim szFontName As String
-        Dim objFont As Font
         Dim objStyle As FontStyle
         Try
             objColumns = dr.Table.Columns
@@ -206,9 +205,7 @@ Friend Class CScorecardType
                 If bStrikeout Then objStyle = objStyle Or FontStyle.Strikeout
 
                 ' Now that we have our data objects, initialize the objects
-                objFont = New Font(szFontName, fltSize, objStyle)
-
-                Return objFont
+                Return New Font(szFontName, fltSize, objStyle)
             End If
         Catch ex As Exception
             ' Every failure here, including a bad conversion or font construction, surfaces as
