@@ -190,9 +190,7 @@ Public Class ctlComboboxRound
             Case -1
                 Return Nothing
             Case Else
-                Dim objSR As CScoredRound = CType(m_objScoredRounds.Find(lngTRID), CScoredRound)
-
-                Return objSR
+                Return CType(m_objScoredRounds.Find(lngTRID), CScoredRound)
         End Select
     End Function
     Public Sub SetRound(ByVal objTR As CTournamentRound)
@@ -273,9 +271,7 @@ Public Class ctlComboboxMatchRound
             ' Returns Nothing when nothing is selected or no collection is set.
             If Me.SelectedIndex > -1 AndAlso Not m_objMatchGroupRounds Is Nothing Then
                 Dim lngMGRID As Integer = Integer.Parse(Me.Value)
-                Dim objMGR As CMatchGroupRound = m_objMatchGroupRounds.Find(lngMGRID, TPPMatchGroupRoundFind.ID)
-
-                Return objMGR
+                Return m_objMatchGroupRounds.Find(lngMGRID, TPPMatchGroupRoundFind.ID)
             End If
         End Get
         Set(ByVal Value As CMatchGroupRound)
