@@ -508,13 +508,10 @@ Public Class CImportExport
     Public Function GetFormatFileFormat(ByVal FormatName As String) As FormatTypes
 
         Dim dsFormat As DataSet
-        Dim nFormat As FormatTypes
 
         dsFormat = LoadFormat(FormatName)
 
-        nFormat = GetFormatFileFormat(dsFormat)
-
-        Return nFormat
+        Return GetFormatFileFormat(dsFormat)
 
     End Function
 

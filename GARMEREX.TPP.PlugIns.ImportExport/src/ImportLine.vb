@@ -168,14 +168,12 @@ Friend Structure ImportLine
             Select Case m_nFormatType
                 Case CImportExport.FormatTypes.CommaDelimited, CImportExport.FormatTypes.TabDelimited
                     Dim szLine As String = m_szLine(nLineNumber), ch As Char
-                    Dim szAry As String()
                     If m_nFormatType = CImportExport.FormatTypes.CommaDelimited Then
                         ch = ","
                     Else
                         ch = Convert.ToChar(vbTab)
                     End If
-                    szAry = DelimitText(szLine, ch)
-                    Return szAry
+                    Return DelimitText(szLine, ch)
                 Case CImportExport.FormatTypes.FixedLength
                     Dim szRecord As String = m_szLine(nLineNumber), szAry() As String, nStart As Integer = 0, nField As Integer = 0, objInfo As PlayerImportExportField, szValue As String
                     ReDim szAry(m_objFields.Count - 1)

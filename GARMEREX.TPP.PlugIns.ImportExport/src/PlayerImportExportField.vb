@@ -99,8 +99,7 @@ Public Structure PlayerImportExportField
         Dim colParams() As Object
         ' With no params, colParams stays Nothing and the member is invoked with no arguments.
         If Not szParams Is Nothing AndAlso szParams.Length > 0 Then colParams = GetParameters(objMethod.GetParameters, szParams)
-        Dim szValue As String = Convert.ToString(objMethod.Invoke(objItem, colParams))
-        Return szValue
+        Return Convert.ToString(objMethod.Invoke(objItem, colParams))
     End Function
 
     Private Function GetValue(ByVal objItem As Object, ByVal objProperty As System.Reflection.PropertyInfo, ByVal szParams() As String) As String
@@ -108,8 +107,7 @@ Public Structure PlayerImportExportField
         Dim colParams() As Object
         ' Params here fill the index parameters of an indexed property.
         If Not szParams Is Nothing AndAlso szParams.Length > 0 Then colParams = GetParameters(objProperty.GetIndexParameters, szParams)
-        Dim szValue As String = Convert.ToString(objProperty.GetValue(objItem, colParams))
-        Return szValue
+        Return Convert.ToString(objProperty.GetValue(objItem, colParams))
     End Function
 
     ''' <summary>
