@@ -282,12 +282,10 @@ Public Class frmDistributionMultiple
         End With
     End Function
     Private Function GetGridTournamentID(ByVal nRow As Integer) As Integer
-        Dim nID As Integer
         With Me.grdTournament
 
             If nRow >= .Rows.Fixed AndAlso nRow < .Rows.Count Then
-                nID = CInt(.Item(nRow, GARMEREXGridColumns.ID))
-                Return nID
+                Return CInt(.Item(nRow, GARMEREXGridColumns.ID))
             End If
 
         End With
