@@ -190,7 +190,7 @@ Partial Public Class ctlPairingSelection
         cboCourse.Items.Clear()
 
         If m_bAll Then
-            cboCourse.AddItem("<All>", (-1).ToString)
+            cboCourse.AddItem(gc_szAll, gc_nAll.ToString)
         End If
 
         ' now build list of all pairings for the current round
@@ -198,7 +198,7 @@ Partial Public Class ctlPairingSelection
             If CheckRoundType(objPairing) Then
                 ' A round of -1 ("<All>") takes courses from every round that passes the type
                 ' filter.
-                If nRoundID = -1 Or _
+                If nRoundID = gc_nAll Or _
                         objPairing.TournamentRound.TournamentRoundID = nRoundID Then
                     objCourse = objPairing.TournamentCourse
                     If cboCourse.FindItem(objCourse.TournamentCourseID.ToString) Is Nothing Then
@@ -242,7 +242,7 @@ Partial Public Class ctlPairingSelection
 
         cboFlight.Items.Clear()
         ' A -1 round or course means "<All>", and then no flights are listed.
-        If nRoundID <> -1 AndAlso nCourseID <> -1 Then
+        If nRoundID <> gc_nAll AndAlso nCourseID <> gc_nAll Then
             For Each objPairing In m_objPairings
                 If CheckRoundType(objPairing) Then
                     If objPairing.TournamentRound.TournamentRoundID = nRoundID AndAlso _
@@ -258,7 +258,7 @@ Partial Public Class ctlPairingSelection
 
         ' "<All>" is only offered when there are at least two real pairings to choose between.
         If m_bAll AndAlso cboFlight.Items.Count > 1 Then
-            cboFlight.AddItem("<All>", (-1).ToString)
+            cboFlight.AddItem(gc_szAll, gc_nAll.ToString)
         End If
 
         ' If the old pairing ID is gone, the same flight text is tried next, so switching course
@@ -332,7 +332,7 @@ Partial Public Class ctlPairingSelection
 
         cboWave.Items.Clear()
         If m_bAll Then
-            cboWave.AddItem("<All>", (-1).ToString)
+            cboWave.AddItem(gc_szAll, gc_nAll.ToString)
         Else
             ' This needs m_objPairing to be set, which holds only when a flight is selected. The
             ' sort reorders the pairing's own wave collection, not a copy.

@@ -68,7 +68,7 @@ Public Class ctlComboboxRound
         Me.BeginUpdate()
         Me.Items.Clear()
         If bIncludeAll Then
-            Me.AddItem("<All>", (-1).ToString)
+            Me.AddItem(gc_szAll, gc_nAll.ToString)
         End If
 
         ' -- loop through the rounds.  
@@ -134,7 +134,7 @@ Public Class ctlComboboxRound
         Me.BeginUpdate()
         Me.Items.Clear()
         If bIncludeAll Then
-            Me.AddItem("<All>", (-1).ToString)
+            Me.AddItem(gc_szAll, gc_nAll.ToString)
         End If
 
         ' -- loop through the rounds.  
@@ -187,7 +187,7 @@ Public Class ctlComboboxRound
 
         Select Case lngTRID
             ' -1 is the value of the "<All>" entry, which has no single round.
-            Case -1
+            Case gc_nAll
                 Return Nothing
             Case Else
                 Return CType(m_objScoredRounds.Find(lngTRID), CScoredRound)
@@ -203,7 +203,7 @@ Public Class ctlComboboxRound
     ''' bIncludeAll.
     ''' </summary>
     Public Sub SetRound()
-        Me.Value = (-1).ToString
+        Me.Value = gc_nAll.ToString
     End Sub
     ''' <summary>
     ''' Returns Nothing when there is no selection or "&lt;All&gt;" is selected.
@@ -216,7 +216,7 @@ Public Class ctlComboboxRound
             Dim lngTRID As Integer = Integer.Parse(Me.Value)
 
             Select Case lngTRID
-                Case -1
+                Case gc_nAll
                     Return Nothing
                 Case Else
                     Return objRounds.Find(lngTRID, TPPTournamentRoundFind.ID)
@@ -308,7 +308,7 @@ Public Class ctlComboboxMatchRound
         Me.BeginUpdate()
         Me.Items.Clear()
         If m_bAll Then
-            Me.AddItem("<All>", (-1).ToString)
+            Me.AddItem(gc_szAll, gc_nAll.ToString)
         End If
         If Not m_objMatchGroupRounds Is Nothing Then
             Dim objMGR As CMatchGroupRound
