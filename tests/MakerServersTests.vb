@@ -139,7 +139,7 @@ Public Class MakerServersTests
 
   <Test>
   Public Sub ClubDataListsTheMembersOfTheClub()
-    Dim objData As CClubDataViaWeb = CClubDataViaWeb.LoadFromWeb(New PlugInsBTests.CTestHost() With {.Engine = TPP()}, AddressOf Progress)
+    Dim objData As CClubDataViaWeb = CClubDataViaWeb.LoadFromWeb(New PlugInsMenuTests.CTestHost() With {.Engine = TPP()}, AddressOf Progress)
 
     Assert.IsNotNull(objData)
     Assert.AreEqual("Riverside Golf Club", objData.ClubName())
@@ -292,7 +292,7 @@ Public Class MakerServersTests
       .Update()
     End With
     objAnswers("frmErrors") = Sub(frm As Form) frm.DialogResult = DialogResult.OK
-    GetType(GARMEREX.TPP.PlugIns.PostScores.TPPPostScoresCALSAVIA).GetField("m_objHost", mc_nFlags).SetValue(objPlugIn, New PlugInsBTests.CTestHost() With {.Engine = TPP(), .Tournament = objTournament})
+    GetType(GARMEREX.TPP.PlugIns.PostScores.TPPPostScoresCALSAVIA).GetField("m_objHost", mc_nFlags).SetValue(objPlugIn, New PlugInsMenuTests.CTestHost() With {.Engine = TPP(), .Tournament = objTournament})
 
     Using frm As New GARMEREX.TPP.PlugIns.PostScores.frmScoringPost(objPlugIn, GARMEREX.TPP.PlugIns.PostScores.frmScoringPost.PostingMode.ES), tmr As Timer = AnswerDialogs(objAnswers, alOther)
       CType(frm.Controls.Find("rssRound", True)(0), GARMEREX.TPP.UI.ReportSelectionRound).SetSelectedRounds(New Integer() {objRound.TournamentRoundID})
@@ -375,7 +375,7 @@ Public Class MakerServersTests
                                      frm.DialogResult = DialogResult.OK
                                    End Sub
     objAnswers("frmPrompt") = Sub(frm As Form) frm.DialogResult = DialogResult.OK
-    GetType(GARMEREX.TPP.Plugins.eClubhouse.TPPeClubhouse).GetField("m_objHost", mc_nFlags).SetValue(objPlugIn, New PlugInsBTests.CTestHost() With {.Engine = TPP(), .Tournament = objTournament})
+    GetType(GARMEREX.TPP.Plugins.eClubhouse.TPPeClubhouse).GetField("m_objHost", mc_nFlags).SetValue(objPlugIn, New PlugInsMenuTests.CTestHost() With {.Engine = TPP(), .Tournament = objTournament})
 
     Using frm As New GARMEREX.TPP.Plugins.eClubhouse.frmImport(objPlugIn), tmr As Timer = AnswerDialogs(objAnswers, alOther)
       CType(frm.Controls.Find("chkUseTeams", True)(0), CheckBox).Checked = False

@@ -11,7 +11,7 @@ Imports GARMEREX.TPP.PlugIns.ImportExport
 ''' import fields that the master field list resolves).
 ''' </summary>
 <TestFixture>
-Public Class PlugInsCTests
+Public Class PlugInsImportTests
 
   <Test>
   Public Sub FindPluginsListsThePlugInsBesideTheProgram()
@@ -48,7 +48,7 @@ Public Class PlugInsCTests
 
   <Test>
   Public Sub EClubhouseCloseLeavesTheHostsTournamentMenuInPlace()
-    Dim objHost As New PlugInsBTests.CTestHost()
+    Dim objHost As New PlugInsMenuTests.CTestHost()
     Dim objPlugIn As New GARMEREX.TPP.Plugins.eClubhouse.TPPeClubhouse()
 
     objHost.PlugInMenu.MenuItems.Add("Start Tournament")

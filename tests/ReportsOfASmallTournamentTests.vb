@@ -12,7 +12,7 @@ Imports GARMEREX.TPP.UI
 ''' scored hole by hole, and a round robin of the four whose rounds are not paired yet.
 ''' </summary>
 <TestFixture>
-Public Class ReportLeftoversTests
+Public Class ReportsOfASmallTournamentTests
 
   Private Const mc_nFlags As BindingFlags = BindingFlags.Static Or BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
   Private Shared ReadOnly ms_aszNames() As String = {"Adams", "Baker", "Clark", "Davis"}
@@ -35,7 +35,7 @@ Public Class ReportLeftoversTests
     Dim szBin As String = TestContext.CurrentContext.TestDirectory
     Dim objTee As CCourseTee
 
-    m_objDatabase = New TPPTestDatabase("GarmerexReportLeftovers")
+    m_objDatabase = New TPPTestDatabase("GarmerexReportsSmallTournament")
     TPPDatabase.CloseConnection()
     m_objTPP = New CTPPEngine()
     objTee = m_objTPP.CourseClubs().Add("Links Club").Courses().Add("Links").Tees().Add("Blue", TPPGender.Male, 72.0D, 113)
@@ -74,7 +74,7 @@ Public Class ReportLeftoversTests
     While Not File.Exists(Path.Combine(szBin, "bin/RPT_TPP2004_TEMPLATE.MDB"))
       szBin = Path.GetDirectoryName(szBin)
     End While
-    m_szDir = Path.Combine(Path.GetTempPath(), "ReportLeftovers" & Guid.NewGuid().ToString("N"))
+    m_szDir = Path.Combine(Path.GetTempPath(), "ReportsSmallTournament" & Guid.NewGuid().ToString("N"))
     Directory.CreateDirectory(m_szDir)
     m_objEngine = New CReportEngine(TPPGenericFunctions.ConnectionString(), Path.Combine(m_szDir, "RPT_TPP2004.MDB"), "", "Report leftovers tests", True, _
                                     Path.Combine(szBin, "bin/RPT_TPP2004_TEMPLATE.MDB"))

@@ -10,7 +10,7 @@ Imports GARMEREX.TPP.Infrastructure.PlugIn
 ''' ESInterface).
 ''' </summary>
 <TestFixture>
-Public Class PlugInsATests
+Public Class PlugInsFindAndRulesTests
 
   <Test>
   Public Sub FindPluginsListsThePlugInsBesideTheProgram()
@@ -45,7 +45,7 @@ Public Class PlugInsATests
   Public Sub JuniorFlightsClosesOnAHostWithoutAFlightsMenu()
     Dim objPlugIn As New GARMEREX.TPP.Plugins.Flights.Junior.TPPFlightJunior()
 
-    objPlugIn.Initialize(New PlugInsBTests.CTestHost() With {.NoMenu = True})
+    objPlugIn.Initialize(New PlugInsMenuTests.CTestHost() With {.NoMenu = True})
     Assert.IsTrue(objPlugIn.Close())
   End Sub
 

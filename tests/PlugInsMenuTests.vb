@@ -9,7 +9,7 @@ Imports GARMEREX.TPP.Infrastructure.PlugIn
 ''' the host, what Close takes away again, when the items are enabled, and the posting error report.
 ''' </summary>
 <TestFixture>
-Public Class PlugInsBTests
+Public Class PlugInsMenuTests
 
   ''' <summary>
   ''' A host as the plug-ins see it: a main menu holding one menu, which FindMenu gives for every
