@@ -1117,9 +1117,9 @@ Public Class frmMain
     '--------------------------------------------------
     Private Sub mnuTournamentPreferencesOptional_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTournamentPreferencesOptional.Click
 
-        Dim frmtmptmp As frmOptionalFieldDefinition
-        frmtmptmp = New frmOptionalFieldDefinition()
-        SetupMDIChildForm(frmtmptmp)
+        Dim frmTmp As frmOptionalFieldDefinition
+        frmTmp = New frmOptionalFieldDefinition()
+        SetupMDIChildForm(frmTmp)
 
     End Sub
 

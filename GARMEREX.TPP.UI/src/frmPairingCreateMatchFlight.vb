@@ -252,7 +252,7 @@ Public Class frmPairingCreateMatchFlight
                     Else
                         nKey = objFM.Team.TeamID
                     End If
-                    Dim objSDIWC As CGroupStatistics.StatisticsDisplayItem = objHT(nKey)
+                    Dim objSDICutLine As CGroupStatistics.StatisticsDisplayItem = objHT(nKey)
                     objHT.Remove(nKey)
                     Dim nCount As Integer = 1
                     Dim objSDI As CGroupStatistics.StatisticsDisplayItem
@@ -268,7 +268,7 @@ Public Class frmPairingCreateMatchFlight
                             nKey = objFM.Team.TeamID
                         End If
                         objSDI = objHT(nKey)
-                        If objSDIWC.CompareTo(objSDI, nMatchPlayGroupingType) = 0 Then
+                        If objSDICutLine.CompareTo(objSDI, nMatchPlayGroupingType) = 0 Then
                             nCount += 1
                         End If
                         objHT.Remove(nKey)
@@ -281,7 +281,7 @@ Public Class frmPairingCreateMatchFlight
                     ' most once.
                     For Each objSDI In objHT.Values
 
-                        If objSDIWC.CompareTo(objSDI, nMatchPlayGroupingType) = 0 Then
+                        If objSDICutLine.CompareTo(objSDI, nMatchPlayGroupingType) = 0 Then
                             'Hold the count of the number needed to be removed and add the players that are not eligible to the list of removed players.
                             Dim nRemove As Integer
                             For nRemove = 1 To nCount

@@ -411,21 +411,21 @@ Public Class frmPlayerMaster
             objcolmember.DataType = GetType(Boolean)
             objcolmember.Visible = False
 
-            Dim objcolc1 As C1.Win.C1FlexGrid.Column
+            Dim objColShow As C1.Win.C1FlexGrid.Column
             For Each nShow In System.Enum.GetValues(GetType(PlayerShowOptions))
                 nColumn = GetGARMEREXGridColumnFromShow(nShow)
-                objcolc1 = .Cols(nColumn)
-                objcolc1.Caption = GARMEREX.Infrastructure.Utilities.General.EnumeratedTypeGetDescription(nShow)
-                objcolc1.Width = 100
-                objcolc1.Visible = False
+                objColShow = .Cols(nColumn)
+                objColShow.Caption = GARMEREX.Infrastructure.Utilities.General.EnumeratedTypeGetDescription(nShow)
+                objColShow.Width = 100
+                objColShow.Visible = False
                 Select Case nShow
                     ' The number columns are typed Integer so that sorting on them is numeric, not
                     ' textual.
                     Case PlayerShowOptions.GARMEREXNumber, PlayerShowOptions.LocalNumber
-                        objcolc1.DataType = GetType(Integer)
+                        objColShow.DataType = GetType(Integer)
                     Case PlayerShowOptions.Gender, PlayerShowOptions.Club, PlayerShowOptions.State
-                        objcolc1.DataType = GetType(String)
-                        objcolc1.Style.WordWrap = True
+                        objColShow.DataType = GetType(String)
+                        objColShow.Style.WordWrap = True
                 End Select
             Next
 

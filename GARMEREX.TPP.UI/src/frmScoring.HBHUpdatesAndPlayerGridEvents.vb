@@ -520,18 +520,18 @@ Partial Public Class frmScoring
             sztemp = szTotalGross
         End If
 
-        Dim newtemp As String = szNet
-        If Not GARMEREX.Infrastructure.Utilities.General.StringEmpty(newtemp) And Not GARMEREX.Infrastructure.Utilities.General.StringEmpty(szTotalNet) Then
-            newtemp = newtemp & " - " & szTotalNet
-        ElseIf GARMEREX.Infrastructure.Utilities.General.StringEmpty(newtemp) And Not GARMEREX.Infrastructure.Utilities.General.StringEmpty(szTotalNet) Then
-            newtemp = szTotalNet
+        Dim szNetLine As String = szNet
+        If Not GARMEREX.Infrastructure.Utilities.General.StringEmpty(szNetLine) And Not GARMEREX.Infrastructure.Utilities.General.StringEmpty(szTotalNet) Then
+            szNetLine = szNetLine & " - " & szTotalNet
+        ElseIf GARMEREX.Infrastructure.Utilities.General.StringEmpty(szNetLine) And Not GARMEREX.Infrastructure.Utilities.General.StringEmpty(szTotalNet) Then
+            szNetLine = szTotalNet
         End If
 
-        If Not GARMEREX.Infrastructure.Utilities.General.StringEmpty(sztemp) And Not GARMEREX.Infrastructure.Utilities.General.StringEmpty(newtemp) Then
-            sztemp = sztemp & vbNewLine & newtemp
-        ElseIf GARMEREX.Infrastructure.Utilities.General.StringEmpty(sztemp) And Not GARMEREX.Infrastructure.Utilities.General.StringEmpty(newtemp) Then
-            sztemp = newtemp
-        ElseIf GARMEREX.Infrastructure.Utilities.General.StringEmpty(sztemp) And GARMEREX.Infrastructure.Utilities.General.StringEmpty(newtemp) Then
+        If Not GARMEREX.Infrastructure.Utilities.General.StringEmpty(sztemp) And Not GARMEREX.Infrastructure.Utilities.General.StringEmpty(szNetLine) Then
+            sztemp = sztemp & vbNewLine & szNetLine
+        ElseIf GARMEREX.Infrastructure.Utilities.General.StringEmpty(sztemp) And Not GARMEREX.Infrastructure.Utilities.General.StringEmpty(szNetLine) Then
+            sztemp = szNetLine
+        ElseIf GARMEREX.Infrastructure.Utilities.General.StringEmpty(sztemp) And GARMEREX.Infrastructure.Utilities.General.StringEmpty(szNetLine) Then
             sztemp = " "
         End If
 

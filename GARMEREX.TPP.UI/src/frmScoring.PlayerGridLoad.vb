@@ -378,7 +378,7 @@ Partial Public Class frmScoring
         Dim objPairingCourse As CCourse
         Dim objCourse As CCourse
         Dim objHoleNames As CCourseHoleNames
-        Dim objFIGPPairingGroup As CPairingGroup
+        Dim objPairingGroup As CPairingGroup
 
         ' Only pairings of the round in the scoring settings are searched. Pairings from other
         ' rounds could give wrong tee times.
@@ -528,8 +528,8 @@ Partial Public Class frmScoring
                             ' zero time, tee and position and no course.
                             PopulatePlayerGridPairingInformation(intRow, 0, 0, 0, Nothing, 0, objPairingCourse, Nothing)
                         Else
-                            objFIGPPairingGroup = objPairingMember.Group
-                            objCourse = objFIGPPairingGroup.Wave.Pairing.TournamentCourse.CourseObject
+                            objPairingGroup = objPairingMember.Group
+                            objCourse = objPairingGroup.Wave.Pairing.TournamentCourse.CourseObject
                             objHoleNames = Nothing
                             ' Hole names are cached per CourseID for this fill, so each course's
                             ' HoleNames is read once. Hashtable.Item returns Nothing for a course
@@ -539,7 +539,7 @@ Partial Public Class frmScoring
                                 objHoleNames = objCourse.HoleNames
                                 hshViewedCourses.Add(objCourse.CourseID, objHoleNames)
                             End If
-                            Me.PopulatePlayerGridPairingInformation(intRow, objFIGPPairingGroup.Time.Hour, objFIGPPairingGroup.Time.Minute, objFIGPPairingGroup.Tee, objFIGPPairingGroup.SubTee, objPairingMember.Position, objCourse, objHoleNames)
+                            Me.PopulatePlayerGridPairingInformation(intRow, objPairingGroup.Time.Hour, objPairingGroup.Time.Minute, objPairingGroup.Tee, objPairingGroup.SubTee, objPairingMember.Position, objCourse, objHoleNames)
                         End If
 
                     End If

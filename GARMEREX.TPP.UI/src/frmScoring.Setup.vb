@@ -94,18 +94,18 @@ Partial Public Class frmScoring
             .Cols(PlayerGridColumns.PositionSort).StyleDisplay.ParseString(.Styles.Fixed.BuildString)
             ' the complete column is the combobox column
             With .Cols(PlayerGridColumns.Status)
-                Dim fisrtSb As New Text.StringBuilder
+                Dim sbStatusNames As New Text.StringBuilder
                 Dim szName As String
                 ' The combo list is the TPPStatus names joined with "|" in declaration order, for
                 ' example "A|B|C".
                 For Each szName In System.Enum.GetNames(GetType(TPPStatus))
-                    If fisrtSb.Length > 0 Then
-                        fisrtSb.Append("|")
+                    If sbStatusNames.Length > 0 Then
+                        sbStatusNames.Append("|")
                     End If
-                    fisrtSb.Append(szName)
+                    sbStatusNames.Append(szName)
                 Next
 
-                .ComboList = fisrtSb.ToString
+                .ComboList = sbStatusNames.ToString
             End With
             .Rows(0).AllowMerging = True
         End With
