@@ -265,15 +265,15 @@ Partial Public Class frmScoring
 		' First, set the general options
 		' Handle showing and hiding the player grid based on the show options
 
-		Me.grdPlayers.Cols(15).Visible = bGross    ' Gross
-		Me.grdPlayers.Cols(16).Visible = bNet ' Net
+		Me.grdPlayers.Cols(PlayerGridColumns.Gross).Visible = bGross
+		Me.grdPlayers.Cols(PlayerGridColumns.Net).Visible = bNet
 		' ESC is only shown for non-team scoring, even when it is selected.
-		Me.grdPlayers.Cols(17).Visible = (bESC AndAlso (m_objScoringSettings.ScoringMethod <> TPPScoringMethod.TEAM))
-		Me.grdPlayers.Cols(15).Visible = bGross    ' Gross
-		Me.grdPlayers.Cols(21).Visible = bPlayDate ' playing date
-		Me.grdPlayers.Cols(20).Visible = bStatus ' Status
-		Me.grdPlayers.Cols(18).Visible = (bGross And bGroupScore)
-		Me.grdPlayers.Cols(19).Visible = (bNet And bGroupScore)
+		Me.grdPlayers.Cols(PlayerGridColumns.ESC).Visible = (bESC AndAlso (m_objScoringSettings.ScoringMethod <> TPPScoringMethod.TEAM))
+		Me.grdPlayers.Cols(PlayerGridColumns.Gross).Visible = bGross
+		Me.grdPlayers.Cols(PlayerGridColumns.PlayDate).Visible = bPlayDate
+		Me.grdPlayers.Cols(PlayerGridColumns.Status).Visible = bStatus
+		Me.grdPlayers.Cols(PlayerGridColumns.TotalGross).Visible = (bGross And bGroupScore)
+		Me.grdPlayers.Cols(PlayerGridColumns.TotalNet).Visible = (bNet And bGroupScore)
 
 		blnHBH = (m_objScoringSettings.ScoreEntryMethod = ScoreEntryMethod.PlayerHBH) Or (m_objScoringSettings.ScoreEntryMethod = ScoreEntryMethod.TeamHBH)
 
@@ -284,24 +284,24 @@ Partial Public Class frmScoring
 
 			' Under team scoring the player rows (4 to 7 and 10 to 11) stay hidden. Team Gross
 			' and Team Net still show when selected.
-			.Rows(6).Visible = (bGross And bScoreType And _
+			.Rows(ScoringGridRows.PlayerGrossPoints).Visible = (bGross And bScoreType And _
 			   blnHBH And (m_objScoringSettings.ScoringMethod <> TPPScoringMethod.TEAM))
-			.Rows(8).Visible = (bGross And bTeamGroup And blnHBH) Or _
+			.Rows(ScoringGridRows.TeamGross).Visible = (bGross And bTeamGroup And blnHBH) Or _
 			  (bGross And (m_objScoringSettings.ScoringMethod = TPPScoringMethod.TEAM))
-			.Rows(10).Visible = (bGross And bScoreType And _
+			.Rows(ScoringGridRows.TeamGrossPoints).Visible = (bGross And bScoreType And _
 			   bTeamGroup And blnHBH And (m_objScoringSettings.ScoringMethod <> TPPScoringMethod.TEAM))
-			.Rows(4).Visible = (bNet And blnHBH And (m_objScoringSettings.ScoringMethod <> TPPScoringMethod.TEAM))
-			.Rows(7).Visible = (bNet And bScoreType And _
+			.Rows(ScoringGridRows.PlayerNet).Visible = (bNet And blnHBH And (m_objScoringSettings.ScoringMethod <> TPPScoringMethod.TEAM))
+			.Rows(ScoringGridRows.PlayerNetPoints).Visible = (bNet And bScoreType And _
 			  blnHBH And (m_objScoringSettings.ScoringMethod <> TPPScoringMethod.TEAM))
-			.Rows(9).Visible = (bNet And bTeamGroup And blnHBH) Or _
+			.Rows(ScoringGridRows.TeamNet).Visible = (bNet And bTeamGroup And blnHBH) Or _
 			  (bNet And (m_objScoringSettings.ScoringMethod = TPPScoringMethod.TEAM))
-			.Rows(11).Visible = (bNet And bScoreType And _
+			.Rows(ScoringGridRows.TeamNetPoints).Visible = (bNet And bScoreType And _
 			  bTeamGroup And blnHBH And _
 			  (m_objScoringSettings.ScoringMethod <> TPPScoringMethod.TEAM))
-			.Rows(5).Visible = (bESC And blnHBH And (m_objScoringSettings.ScoringMethod <> TPPScoringMethod.TEAM))
+			.Rows(ScoringGridRows.PlayerEsc).Visible = (bESC And blnHBH And (m_objScoringSettings.ScoringMethod <> TPPScoringMethod.TEAM))
 			' Column 22 is shown only for non hole-by-hole entry. It is the counterpart of the
 			' Player Net row, which is shown only for hole-by-hole entry.
-			.Cols(22).Visible = (bNet And (Not blnHBH) And (m_objScoringSettings.ScoringMethod <> TPPScoringMethod.TEAM))
+			.Cols(ScoringGridColumns.NetTotal).Visible = (bNet And (Not blnHBH) And (m_objScoringSettings.ScoringMethod <> TPPScoringMethod.TEAM))
 		End With
 
 		SetGridHeight()
@@ -327,11 +327,11 @@ Partial Public Class frmScoring
 				.Redraw = False
 
 				' The entry number column is shown only when it is the sort key.
-				.Cols(8).Visible = (groupSort = ScoreGroupSortOptions.EntryNumber)
+				.Cols(PlayerGridColumns.EntryNumber).Visible = (groupSort = ScoreGroupSortOptions.EntryNumber)
 
 				' determine if the group options are shown....
-				.Cols(3).Visible = (groupSort = ScoreGroupSortOptions.Flight) Or (groupSort = ScoreGroupSortOptions.FlightStartingTime) Or (groupSort = ScoreGroupSortOptions.FlightTeamStartingTime)
-				.Cols(4).Visible = (groupSort = ScoreGroupSortOptions.Team) Or (groupSort = ScoreGroupSortOptions.TeamStartingTime) Or (groupSort = ScoreGroupSortOptions.FlightTeamStartingTime)
+				.Cols(PlayerGridColumns.Flight).Visible = (groupSort = ScoreGroupSortOptions.Flight) Or (groupSort = ScoreGroupSortOptions.FlightStartingTime) Or (groupSort = ScoreGroupSortOptions.FlightTeamStartingTime)
+				.Cols(PlayerGridColumns.Team).Visible = (groupSort = ScoreGroupSortOptions.Team) Or (groupSort = ScoreGroupSortOptions.TeamStartingTime) Or (groupSort = ScoreGroupSortOptions.FlightTeamStartingTime)
 
 				'  If a time is used to sort the list, show the tee time
 				If Me.mnuOptionsTimeTee.Checked = True Then
@@ -341,11 +341,11 @@ Partial Public Class frmScoring
 						  ScoreGroupSortOptions.TeamStartingTime, _
 						  ScoreGroupSortOptions.FlightStartingTime, _
 						  ScoreGroupSortOptions.FlightTeamStartingTime
-							.Cols(5).Visible = True
+							.Cols(PlayerGridColumns.TimeTee).Visible = True
 						Case Else
-							.Cols(5).Visible = False
+							.Cols(PlayerGridColumns.TimeTee).Visible = False
 					End Select
-					.Cols(6).Visible = False
+					.Cols(PlayerGridColumns.TeeTime).Visible = False
 				Else
 					Select Case groupSort
 
@@ -353,11 +353,11 @@ Partial Public Class frmScoring
 						  ScoreGroupSortOptions.TeamStartingTime, _
 						  ScoreGroupSortOptions.FlightStartingTime, _
 						  ScoreGroupSortOptions.FlightTeamStartingTime
-							.Cols(6).Visible = True
+							.Cols(PlayerGridColumns.TeeTime).Visible = True
 						Case Else
-							.Cols(6).Visible = False
+							.Cols(PlayerGridColumns.TeeTime).Visible = False
 					End Select
-					.Cols(5).Visible = False
+					.Cols(PlayerGridColumns.TimeTee).Visible = False
 				End If
 
 				' Now, set the sort type -- Team or player name first
@@ -491,18 +491,18 @@ Partial Public Class frmScoring
 		' in the designer.  In the designer, the width column will not
 		' matter, but we will calculate the width automatically here.
 
-		Dim nColumnWidth As Integer = CInt(Me.grdPlayers.Width - 21)
+		Dim nColumnWidth As Integer = Me.grdPlayers.Width - 21
 		Dim nCol As Integer, nWidth As Integer
 
 		For nCol = 0 To Me.grdPlayers.Cols.Count - 1
-			If Me.grdPlayers.Cols(nCol).Visible And (nCol <> 12) Then
+			If Me.grdPlayers.Cols(nCol).Visible And (nCol <> PlayerGridColumns.Player) Then
 				' m_nPlayerColumnWidths is indexed by column, so it must hold an entry for
 				' every column in grdPlayers.
 				nWidth += m_nPlayerColumnWidths(nCol)
 			End If
 		Next
 
-		Me.grdPlayers.Cols(12).Width = nColumnWidth - nWidth
+		Me.grdPlayers.Cols(PlayerGridColumns.Player).Width = nColumnWidth - nWidth
 
 		' Added to keep Plugin module from protesting...
 		For nCol = Me.grdPlayers.Rows.Fixed To Me.grdPlayers.Rows.Count - 1
