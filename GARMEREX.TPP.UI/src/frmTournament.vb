@@ -320,13 +320,13 @@ Public Class frmTournament
 					.Item(1, GARMEREXGridColumns.MenCourse) = objTeeMen.FullName(False)
 					.Item(1, GARMEREXGridColumns.MenCourseIDTree) = modUtilities.GetCourseTreeString(objTeeMen)
 				End If
-                .Item(1, GARMEREXGridColumns.MenSide) = CType(0, Integer)
+                .Item(1, GARMEREXGridColumns.MenSide) = CType(TPPSide.Side18, Integer)
 
 				If Not objTeeWomen Is Nothing Then
 					.Item(1, GARMEREXGridColumns.WomenCourse) = objTeeWomen.FullName(False)
 					.Item(1, GARMEREXGridColumns.WomenCourseIDTree) = modUtilities.GetCourseTreeString(objTeeWomen)
 				End If
-                .Item(1, GARMEREXGridColumns.WomenSide) = CType(0, Integer)
+                .Item(1, GARMEREXGridColumns.WomenSide) = CType(TPPSide.Side18, Integer)
 
                 objTeeMen = Nothing
                 objTeeWomen = Nothing
@@ -355,7 +355,7 @@ Public Class frmTournament
                 .Item(1, GARMEREXGridColumns.MenCourse) = objTeeMen.FullName(False)
                 .Item(1, GARMEREXGridColumns.MenCourseIDTree) = modUtilities.GetCourseTreeString(objTeeMen)
             End If
-            .Item(1, GARMEREXGridColumns.MenSide) = CType(0, Integer)
+            .Item(1, GARMEREXGridColumns.MenSide) = CType(TPPSide.Side18, Integer)
 
             If Not (objTeeWomen Is Nothing) And (.Item(1, GARMEREXGridColumns.WomenCourse) Is Nothing) Then
                 .Item(1, GARMEREXGridColumns.WomenCourse) = objTeeWomen.FullName(False)
