@@ -51,7 +51,7 @@ Public Class ctlPlayerOptional
 #Region " Properties "
 	Public Property LabelWidth() As Integer
 		Get
-			Return CInt(m_nLabelWidth)
+			Return m_nLabelWidth
 		End Get
 		Set(ByVal Value As Integer)
 			m_nLabelWidth = Value

@@ -58,7 +58,7 @@ Public Class frmPairingCreateStroke
         m_objFlightGroups = g_objTournament.FlightGroups
         m_objTeamGroups = g_objTournament.TeamGroups
         m_objRounds = g_objTournament.Rounds()
-        cboRound.PopulateRounds(CType(g_objTournament, GARMEREX.TPP.BusinessLayer.CTournament), CType(m_objRounds, GARMEREX.TPP.BusinessLayer.CTournamentRounds), True, False, False, False, TPPScoringExists.AllRounds, Nothing, False, True)
+        cboRound.PopulateRounds(g_objTournament, m_objRounds, True, False, False, False, TPPScoringExists.AllRounds, Nothing, False, True)
         If LoadedOK() Then
 
             With cboCourse
@@ -303,7 +303,7 @@ SetSelection:
         If Not objPairing Is Nothing Then
             'Load the existing record information into the form
             m_objRound = objPairing.TournamentRound
-            cboRound.SetRound(CType(m_objRound, GARMEREX.TPP.BusinessLayer.CTournamentRound))
+            cboRound.SetRound(m_objRound)
             m_objCourse = objPairing.TournamentCourse
 
             cboPairBy.Value = objPairing.Type.ToString

@@ -207,7 +207,7 @@ Public Class frmTPlayerOptional
       Dim nField As Integer
 
       objTPlayer = m_objPlayer.Player
-      With CType(objTPlayer, CPlayer)
+      With objTPlayer
 
         .TeamPreference = poPreference.OptionalField(PreferenceFields.Team)
         .FlightPreference = poPreference.OptionalField(PreferenceFields.Flight)

@@ -697,7 +697,7 @@ Public Class frmTournamentNet
 
         With Me.fgLimits
             ' Get value in cell
-            szVal = Convert.ToString(.Item(nRow, CType(nCol, GARMEREXGridColumns)))
+            szVal = Convert.ToString(.Item(nRow, nCol))
 
             If Not StringEmpty(szVal) Then
                 ' Get the handicap index of the HI/CH value
