@@ -415,11 +415,9 @@ Public Class frmGroupManagement
 
 	End Sub
 	Protected Overridable Function ResizeAvailablePanelWidth() As Integer
-		Dim nWidth As Integer
 		' One third of the client width by integer division; for example, a client width of 780
 		' gives 260.
-		nWidth = Me.ClientSize.Width \ 3
-		Return nWidth
+		Return Me.ClientSize.Width \ 3
 
 	End Function
 

@@ -538,7 +538,6 @@ Public Class frmPlayerMaster
     End Function
 
     Private Function FilterExistingRow(ByVal nFilter As modMasterPlayer.TPPPlayerFilter, ByVal nRow As Integer) As Boolean
-        Dim bResult As Boolean
         Dim bMember As Boolean
         Dim nGender As TPPGender
         Dim bDeleted As Boolean
@@ -549,8 +548,7 @@ Public Class frmPlayerMaster
             bMember = Convert.ToBoolean(.Item(nRow, GARMEREXGridColumns.Member))
             nGender = CType([Enum].Parse(GetType(TPPGender), .Item(nRow, GARMEREXGridColumns.Gender).ToString), TPPGender)
             bDeleted = Convert.ToBoolean(.Item(nRow, GARMEREXGridColumns.Deleted))
-            bResult = modMasterPlayer.PlayerFilterIsOK(bMember, nGender, bDeleted, nFilter)
-            Return bResult
+            Return modMasterPlayer.PlayerFilterIsOK(bMember, nGender, bDeleted, nFilter)
         End With
     End Function
 

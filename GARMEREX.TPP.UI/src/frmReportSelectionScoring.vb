@@ -221,7 +221,6 @@ Public Class frmReportSelectionScoring
         Dim nFlightGroupId As Integer
         Dim nRoundId As Integer
         Dim nLeaderboardSize As Integer
-        Dim dsRet As DataSet
         Dim arrRounds() As Integer
         Dim nTeamGroupId As Integer
         Dim objRounds As CRounds
@@ -259,8 +258,7 @@ Public Class frmReportSelectionScoring
             Next nRoundId
         End If
         ' Running Scoring 
-        dsRet = g_objTPPRE.RunScoring(m_bTeam, m_bFlighted, m_bMultiple, Report, CType([Enum].Parse(GetType(TPPHandicapMethod), cboHCP.Value), TPPHandicapMethod), CType([Enum].Parse(GetType(TPPScoreType), cboTypeOfScore.Value), TPPScoreType), CType([Enum].Parse(GetType(Scoring.PostProcess.TPPTieBreakMethod), cboTieBreak.Value), Scoring.PostProcess.TPPTieBreakMethod), CType([Enum].Parse(GetType(TPPScoringLeaderboard), cboLeaderboard.Value), TPPScoringLeaderboard), objRounds, nTeamGroupId, nLeaderboardSize, nFlightGroupId, False, chkIncludeStatus.Checked)
-        Return dsRet
+        Return g_objTPPRE.RunScoring(m_bTeam, m_bFlighted, m_bMultiple, Report, CType([Enum].Parse(GetType(TPPHandicapMethod), cboHCP.Value), TPPHandicapMethod), CType([Enum].Parse(GetType(TPPScoreType), cboTypeOfScore.Value), TPPScoreType), CType([Enum].Parse(GetType(Scoring.PostProcess.TPPTieBreakMethod), cboTieBreak.Value), Scoring.PostProcess.TPPTieBreakMethod), CType([Enum].Parse(GetType(TPPScoringLeaderboard), cboLeaderboard.Value), TPPScoringLeaderboard), objRounds, nTeamGroupId, nLeaderboardSize, nFlightGroupId, False, chkIncludeStatus.Checked)
     End Function
 
     Private Sub cboTeamGroup_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboTeamGroup.SelectedIndexChanged

@@ -158,8 +158,7 @@ Public Class rptHoleLocation
     End Sub
 
     Private Function DrawHoleLocations() As DataDynamics.ActiveReports.ActiveReport
-        Dim objReport As rptHoleLocationSub = New rptHoleLocationSub(m_objRound, m_objCourse, m_bShowCenter, m_bShowLabel, m_nDirection, m_nLineDarkness, m_bPreview, m_bBlank)
-        Return objReport
+        Return New rptHoleLocationSub(m_objRound, m_objCourse, m_bShowCenter, m_bShowLabel, m_nDirection, m_nLineDarkness, m_bPreview, m_bBlank)
     End Function
 
     Private Sub SetupForm( _
