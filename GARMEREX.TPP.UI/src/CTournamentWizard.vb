@@ -68,7 +68,6 @@ Public Class CTournamentWizard
 
     End Function
     Private Function SetupWizardForm(ByVal frm As System.Windows.Forms.Form, Optional ByVal bInitial As Boolean = False) As System.Windows.Forms.DialogResult
-        Dim ZZZfrm As System.Windows.Forms.Form = frm
         ' Lets the previous screen finish closing and repaint before the next modal dialog
         ' opens.
         Application.DoEvents()
@@ -92,7 +91,6 @@ Public Class CTournamentWizard
     End Sub
 
     Private Sub CloseWizardForm(ByVal frm As System.Windows.Forms.Form)
-        Dim ZfrmZ As System.Windows.Forms.Form = frm
         frm.Close()
         frm.Dispose()
         Application.DoEvents()

@@ -1141,7 +1141,6 @@ Public Class frmTournament
     Private Sub AdjustMatchRounds(ByVal nRow As Integer, ByVal szRound As String)
         'Handle the fact that only one match type can exist with regard to block cell editing
 
-        Dim nJunk As Integer
         Dim nLastIndex As Integer
         Dim nIndex As Integer
         Dim nCol As Integer
