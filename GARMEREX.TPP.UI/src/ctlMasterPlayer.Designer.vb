@@ -1,7 +1,7 @@
 Partial Class ctlMasterPlayer
     Inherits ctlGenericPlayer
 
-    'UserControl1 overrides dispose to clean up the component list.
+    'ctlMasterPlayer overrides dispose to clean up the component list.
     Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
         If disposing Then
             If Not (components Is Nothing) Then
