@@ -112,38 +112,38 @@ Partial Public Class frmScoring
                     iScoringCol = Me.GetScoringGridColumnFromHole(i)
                 End If
                 ' Row 3 is skipped here. Only the hole just entered is written to row 3, below.
-                .Item(5, iScoringCol) = ScoreFormat(ESC(i), HoleGrossStringArray(i))
-                .Item(4, iScoringCol) = ScoreFormat(HoleNetStringArray(i).Score)
-                .Item(6, iScoringCol) = ScoreFormat(HoleGrossSBFArray(i))
-                .Item(7, iScoringCol) = ScoreFormat(HoleNetSBFArray(i))
+                .Item(ScoringGridRows.PlayerEsc, iScoringCol) = ScoreFormat(ESC(i), HoleGrossStringArray(i))
+                .Item(ScoringGridRows.PlayerNet, iScoringCol) = ScoreFormat(HoleNetStringArray(i).Score)
+                .Item(ScoringGridRows.PlayerGrossPoints, iScoringCol) = ScoreFormat(HoleGrossSBFArray(i))
+                .Item(ScoringGridRows.PlayerNetPoints, iScoringCol) = ScoreFormat(HoleNetSBFArray(i))
             Next
             'Display next play score
             iScoringCol = Me.GetScoringGridColumnFromHole(nHole)
-            .Item(3, iScoringCol) = ScoreFormat(hsScore)
+            .Item(ScoringGridRows.PlayerGross, iScoringCol) = ScoreFormat(hsScore)
 
             'Update the full field Score
-            .Item(3, 10) = ScoreFormat(GrossFront.Score)
-            .Item(3, 20) = ScoreFormat(GrossBack.Score)
-            .Item(3, 21) = ScoreFormat(GrossTotal.Score)
+            .Item(ScoringGridRows.PlayerGross, ScoringGridColumns.Out) = ScoreFormat(GrossFront.Score)
+            .Item(ScoringGridRows.PlayerGross, ScoringGridColumns.[In]) = ScoreFormat(GrossBack.Score)
+            .Item(ScoringGridRows.PlayerGross, ScoringGridColumns.Total) = ScoreFormat(GrossTotal.Score)
 
 
-            .Item(4, 10) = ScoreFormat(NetFront.Score)
-            .Item(4, 20) = ScoreFormat(NetBack.Score)
-            .Item(4, 21) = ScoreFormat(NetTotal.Score)
+            .Item(ScoringGridRows.PlayerNet, ScoringGridColumns.Out) = ScoreFormat(NetFront.Score)
+            .Item(ScoringGridRows.PlayerNet, ScoringGridColumns.[In]) = ScoreFormat(NetBack.Score)
+            .Item(ScoringGridRows.PlayerNet, ScoringGridColumns.Total) = ScoreFormat(NetTotal.Score)
             '------ESC Handi-cap can be either front or back or total. Using 
-            .Item(5, 10) = ScoreFormat(ESCFront, GrossFront)
-            .Item(5, 20) = ScoreFormat(ESCBack, GrossBack)
-            .Item(5, 21) = ScoreFormat(ESCTotal, GrossTotal)
+            .Item(ScoringGridRows.PlayerEsc, ScoringGridColumns.Out) = ScoreFormat(ESCFront, GrossFront)
+            .Item(ScoringGridRows.PlayerEsc, ScoringGridColumns.[In]) = ScoreFormat(ESCBack, GrossBack)
+            .Item(ScoringGridRows.PlayerEsc, ScoringGridColumns.Total) = ScoreFormat(ESCTotal, GrossTotal)
 
             'Update the stableford values
-            .Item(6, 10) = ScoreFormat((SBFGrossFront))
-            .Item(6, 20) = ScoreFormat((SBFGrossBack))
-            .Item(6, 21) = ScoreFormat((SBFGrossTotal))
+            .Item(ScoringGridRows.PlayerGrossPoints, ScoringGridColumns.Out) = ScoreFormat((SBFGrossFront))
+            .Item(ScoringGridRows.PlayerGrossPoints, ScoringGridColumns.[In]) = ScoreFormat((SBFGrossBack))
+            .Item(ScoringGridRows.PlayerGrossPoints, ScoringGridColumns.Total) = ScoreFormat((SBFGrossTotal))
 
             'Post the Net Totals to the billboard
-            .Item(7, 10) = ScoreFormat((SBFNetFront))
-            .Item(7, 20) = ScoreFormat((SBFNetBack))
-            .Item(7, 21) = ScoreFormat((SBFNetTotal))
+            .Item(ScoringGridRows.PlayerNetPoints, ScoringGridColumns.Out) = ScoreFormat((SBFNetFront))
+            .Item(ScoringGridRows.PlayerNetPoints, ScoringGridColumns.[In]) = ScoreFormat((SBFNetBack))
+            .Item(ScoringGridRows.PlayerNetPoints, ScoringGridColumns.Total) = ScoreFormat((SBFNetTotal))
         End With
 
         'Change the foreground of the font
@@ -242,31 +242,31 @@ Partial Public Class frmScoring
                 Else
                     iScoringCol = Me.GetScoringGridColumnFromHole(i)
                 End If
-                .Item(8, iScoringCol) = ScoreFormat(HoleGrossStringArray(i))
-                .Item(9, iScoringCol) = ScoreFormat(HoleNetStringArray(i))
-                .Item(10, iScoringCol) = ScoreFormat(HoleSBFGrossStringArray(i))
-                .Item(11, iScoringCol) = ScoreFormat(HoleSBFNetStringArray(i))
+                .Item(ScoringGridRows.TeamGross, iScoringCol) = ScoreFormat(HoleGrossStringArray(i))
+                .Item(ScoringGridRows.TeamNet, iScoringCol) = ScoreFormat(HoleNetStringArray(i))
+                .Item(ScoringGridRows.TeamGrossPoints, iScoringCol) = ScoreFormat(HoleSBFGrossStringArray(i))
+                .Item(ScoringGridRows.TeamNetPoints, iScoringCol) = ScoreFormat(HoleSBFNetStringArray(i))
 
             Next
 
             'Update the full field Score
-            .Item(8, 10) = ScoreFormat(GrossFront.Score)
-            .Item(8, 20) = ScoreFormat(GrossBack.Score)
-            .Item(8, 21) = ScoreFormat(GrossTotal.Score)
+            .Item(ScoringGridRows.TeamGross, ScoringGridColumns.Out) = ScoreFormat(GrossFront.Score)
+            .Item(ScoringGridRows.TeamGross, ScoringGridColumns.[In]) = ScoreFormat(GrossBack.Score)
+            .Item(ScoringGridRows.TeamGross, ScoringGridColumns.Total) = ScoreFormat(GrossTotal.Score)
 
 
-            .Item(9, 10) = ScoreFormat(NetFront.Score)
-            .Item(9, 20) = ScoreFormat(NetBack.Score)
-            .Item(9, 21) = ScoreFormat(NetTotal.Score)
+            .Item(ScoringGridRows.TeamNet, ScoringGridColumns.Out) = ScoreFormat(NetFront.Score)
+            .Item(ScoringGridRows.TeamNet, ScoringGridColumns.[In]) = ScoreFormat(NetBack.Score)
+            .Item(ScoringGridRows.TeamNet, ScoringGridColumns.Total) = ScoreFormat(NetTotal.Score)
 
             'Update the stableford values
-            .Item(10, 10) = ScoreFormat(SBFGrossFront.Score)
-            .Item(10, 20) = ScoreFormat(SBFGrossBack.Score)
-            .Item(10, 21) = ScoreFormat(SBFGrossTotal.Score)
+            .Item(ScoringGridRows.TeamGrossPoints, ScoringGridColumns.Out) = ScoreFormat(SBFGrossFront.Score)
+            .Item(ScoringGridRows.TeamGrossPoints, ScoringGridColumns.[In]) = ScoreFormat(SBFGrossBack.Score)
+            .Item(ScoringGridRows.TeamGrossPoints, ScoringGridColumns.Total) = ScoreFormat(SBFGrossTotal.Score)
 
-            .Item(11, 10) = ScoreFormat(SBFNetFront.Score)
-            .Item(11, 20) = ScoreFormat(SBFNetBack.Score)
-            .Item(11, 21) = ScoreFormat(SBFNetTotal.Score)
+            .Item(ScoringGridRows.TeamNetPoints, ScoringGridColumns.Out) = ScoreFormat(SBFNetFront.Score)
+            .Item(ScoringGridRows.TeamNetPoints, ScoringGridColumns.[In]) = ScoreFormat(SBFNetBack.Score)
+            .Item(ScoringGridRows.TeamNetPoints, ScoringGridColumns.Total) = ScoreFormat(SBFNetTotal.Score)
         End With
     End Sub
 
@@ -695,7 +695,7 @@ Partial Public Class frmScoring
             If m_objScoringSettings.ScoringMethod = TPPScoringMethod.Chip_Pool Then
                 ' For chip pool, entry starts on row 8, the team gross row filled by
                 ' UpdateTeamScoresHBH.
-                grdScoring.Row = 8
+                grdScoring.Row = ScoringGridRows.TeamGross
             End If
             grdScoring.Col = GetFirstScoreColumn(False)
             grdScoring.Focus()

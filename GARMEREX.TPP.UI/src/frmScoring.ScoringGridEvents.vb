@@ -23,7 +23,7 @@ Partial Public Class frmScoring
             ' Outside the summary scoring method only the gross row takes input, so entering any
             ' other row snaps back to row 3.
             If m_objScoringSettings.ScoringMethod <> TPPScoringMethod.ScoringMethodGSummary Then
-                If nRow <> ScoringGridRows.PlayerGross Then .Row = 3
+                If nRow <> ScoringGridRows.PlayerGross Then .Row = ScoringGridRows.PlayerGross
             End If
 
             'and position columns appropriatly
@@ -38,10 +38,10 @@ Partial Public Class frmScoring
                     Select Case nCol
 
                         Case ScoringGridColumns.Description, ScoringGridColumns.In, ScoringGridColumns.Total
-                            .Col = 1
+                            .Col = ScoringGridColumns.Hole1
 
                         Case ScoringGridColumns.Out
-                            .Col = 11
+                            .Col = ScoringGridColumns.Hole10
 
                     End Select
 
@@ -50,10 +50,10 @@ Partial Public Class frmScoring
                     Select Case nCol
 
                         Case ScoringGridColumns.Description
-                            .Col = 21
+                            .Col = ScoringGridColumns.Total
 
                         Case ScoringGridColumns.NetTotal
-                            .Col = 21
+                            .Col = ScoringGridColumns.Total
 
                     End Select
 
@@ -62,13 +62,13 @@ Partial Public Class frmScoring
                     Select Case nCol
 
                         Case ScoringGridColumns.Description
-                            .Col = 10
+                            .Col = ScoringGridColumns.Out
 
                         Case ScoringGridColumns.Total
-                            .Col = 20
+                            .Col = ScoringGridColumns.[In]
 
                         Case ScoringGridColumns.NetTotal
-                            .Col = 23
+                            .Col = ScoringGridColumns.ESCTotal
 
                     End Select
 
@@ -147,11 +147,11 @@ Partial Public Class frmScoring
                                         ' either drops to row 9 for team net entry or commits the
                                         ' scores.
                                         If m_nHoles = 18 Then
-                                            .Col = 11
+                                            .Col = ScoringGridColumns.Hole10
                                         Else
-                                            If nRow = ScoringGridRows.TeamGross AndAlso .Rows(9).Visible AndAlso m_objScoringSettings.EnterTeamNet Then
-                                                .Col = 1
-                                                .Row = 9
+                                            If nRow = ScoringGridRows.TeamGross AndAlso .Rows(ScoringGridRows.TeamNet).Visible AndAlso m_objScoringSettings.EnterTeamNet Then
+                                                .Col = ScoringGridColumns.Hole1
+                                                .Row = ScoringGridRows.TeamNet
                                             Else
                                                 'update scores
                                                 UpdateScoresFromInput(CType(.Row, ScoringGridRows), CType(.Col, ScoringGridColumns), szInput)
@@ -159,18 +159,18 @@ Partial Public Class frmScoring
                                         End If
 
                                     Case ScoringGridColumns.Hole18
-                                        If nRow = ScoringGridRows.TeamGross AndAlso .Rows(9).Visible AndAlso m_objScoringSettings.EnterTeamNet Then
+                                        If nRow = ScoringGridRows.TeamGross AndAlso .Rows(ScoringGridRows.TeamNet).Visible AndAlso m_objScoringSettings.EnterTeamNet Then
                                             ' After the last hole, team net entry restarts on row
                                             ' 9 at the first visible hole column. That is column
                                             ' 11 when only the back nine shows and column 1
                                             ' otherwise, and SetScoreGrid keeps m_nSide current
                                             ' for this choice.
                                             If m_nSide = TPPSide.Back Then
-                                                .Col = 11
+                                                .Col = ScoringGridColumns.Hole10
                                             Else
-                                                .Col = 1
+                                                .Col = ScoringGridColumns.Hole1
                                             End If
-                                            .Row = 9
+                                            .Row = ScoringGridRows.TeamNet
                                         Else
                                             'update scores
                                             UpdateScoresFromInput(CType(.Row, ScoringGridRows), CType(.Col, ScoringGridColumns), szInput)
@@ -212,10 +212,10 @@ Partial Public Class frmScoring
                                 Select Case nCol
 
                                     Case ScoringGridColumns.Out
-                                        .Col = 20
+                                        .Col = ScoringGridColumns.[In]
 
                                     Case ScoringGridColumns.In, ScoringGridColumns.Total
-                                        .Col = 23
+                                        .Col = ScoringGridColumns.ESCTotal
 
                                     Case ScoringGridColumns.ESCTotal
                                         .FinishEditing()
@@ -250,19 +250,19 @@ Partial Public Class frmScoring
                                 Select Case nCol
 
                                     Case ScoringGridColumns.Out
-                                        .Col = 20
+                                        .Col = ScoringGridColumns.[In]
 
                                     Case ScoringGridColumns.In, ScoringGridColumns.Total
                                         ' On the team gross row, finishing In or Total moves to
                                         ' row 9 when that row is shown. The cursor lands at the
                                         ' first entry column for the method: 10 for front/back
                                         ' entry and 21 for totals. Otherwise the edit ends here.
-                                        If nRow = ScoringGridRows.TeamGross And .Rows(9).Visible Then
-                                            .Row = 9
+                                        If nRow = ScoringGridRows.TeamGross And .Rows(ScoringGridRows.TeamNet).Visible Then
+                                            .Row = ScoringGridRows.TeamNet
                                             If m_objScoringSettings.ScoreEntryMethod = ScoreEntryMethod.TeamFB Then
-                                                .Col = 10
+                                                .Col = ScoringGridColumns.Out
                                             Else
-                                                .Col = 21
+                                                .Col = ScoringGridColumns.Total
                                             End If
                                         Else
                                             .FinishEditing()
