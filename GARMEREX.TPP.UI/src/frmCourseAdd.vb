@@ -529,7 +529,7 @@ Public Class frmCourseAdd
             ' ID 0 marks the row as new: Save adds it and Delete may remove it. The defaults
             ' (70.0/113 and 35.0/113) lie inside the CheckRatingSlope ranges, so an untouched row
             ' saves without a prompt. The name is left empty, so Save asks for one.
-            PopulateTeeGridRow(.Rows.Count - 1, 0, TPPGender.Male, Nothing, 70, 113, 35, 113, 35, 113)
+            PopulateTeeGridRow(.Rows.Count - 1, 0, TPPGender.Male, Nothing, 70, gc_nSlopeDefault, 35, gc_nSlopeDefault, 35, gc_nSlopeDefault)
         End With
     End Sub
 
@@ -888,7 +888,7 @@ Public Class frmCourseAdd
             bRating = (Decimal.Compare(decRating, decMin) >= 0 AndAlso Decimal.Compare(decRating, decMax) <= 0)
 
             'Check range on the slope
-            bSlope = (nSlope >= 55 AndAlso nSlope <= 155)
+            bSlope = (nSlope >= gc_nSlopeMin AndAlso nSlope <= gc_nSlopeMax)
 
             'Use the tee if both the slope and rating are valid
             If bSlope AndAlso bRating Then

@@ -1503,7 +1503,7 @@ GetOut:
             Exit Sub
         End If
         nSlope = CInt(txtSlope.Text.Replace("_", ""))
-        If nSlope < 55 Or nSlope > 155 Then
+        If nSlope < gc_nSlopeMin Or nSlope > gc_nSlopeMax Then
             If MessageBox.Show(Me, "ELDETIA Standards call for a Slope to be between 55 and 155.  Are you sure you want to use " & nSlope.ToString & "?", Me.Text, MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> System.Windows.Forms.DialogResult.Yes Then
                 e.Cancel = True
             End If
