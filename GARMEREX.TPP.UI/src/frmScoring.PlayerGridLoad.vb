@@ -122,9 +122,8 @@ Partial Public Class frmScoring
             With grdPlayers
                 blnRedraw = .Redraw
                 .Redraw = False
-                ' Column 14 holds the team course handicap and is shown only when a team group is
-                ' selected.
-                .Cols(14).Visible = m_objScoringSettings.TeamGroupID > 0
+                ' The team course handicap column is shown only when a team group is selected.
+                .Cols(PlayerGridColumns.TeamHandicap).Visible = m_objScoringSettings.TeamGroupID > 0
                 ' The row count starts at the full player count and drops by one for each skipped
                 ' player. Shown players are packed from the top by intShowPlayerCounter, so no
                 ' gaps are left. With one fixed row, the third player shown lands in row 3.
@@ -413,7 +412,7 @@ Partial Public Class frmScoring
             .Redraw = False
 
             ' team game does not support this now.
-            .Cols(14).Visible = False
+            .Cols(PlayerGridColumns.TeamHandicap).Visible = False
             .Rows.Count = .Rows.Fixed + intTeamCounter
             hshViewedCourses = New Hashtable
 

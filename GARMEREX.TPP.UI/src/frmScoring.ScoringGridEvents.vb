@@ -511,8 +511,8 @@ Partial Public Class frmScoring
                     nStartHole += 1
                 End While
 
-                grdScoring.Cols(20).Visible = True
-                grdScoring.Cols(21).Width = 34
+                grdScoring.Cols(CInt(ScoringGridColumns.[In])).Visible = True
+                grdScoring.Cols(CInt(ScoringGridColumns.Total)).Width = 34
 
             Case TPPSide.Front
 
@@ -535,8 +535,8 @@ Partial Public Class frmScoring
                     nStartHole += 1
                 End While
 
-                grdScoring.Cols(20).Visible = False
-                grdScoring.Cols(21).Width = 64
+                grdScoring.Cols(CInt(ScoringGridColumns.[In])).Visible = False
+                grdScoring.Cols(CInt(ScoringGridColumns.Total)).Width = 64
 
 
             Case TPPSide.Back
@@ -560,8 +560,8 @@ Partial Public Class frmScoring
                     nStartHole += 1
                 End While
 
-                grdScoring.Cols(20).Visible = False
-                grdScoring.Cols(21).Width = 64
+                grdScoring.Cols(CInt(ScoringGridColumns.[In])).Visible = False
+                grdScoring.Cols(CInt(ScoringGridColumns.Total)).Width = 64
 
         End Select
 
