@@ -8,7 +8,7 @@ Public Class ctlTeamRapidEntry
 
     'members to hold preference object of this control
     Private m_objPref As CPreferencesTeamRapidEntry
-    Private m_objPrefGeneral As CPreferecesTeamRapidEntryGeneral 'this is the general preferences of the rapid entry program
+    Private m_objPrefGeneral As CPreferencesTeamRapidEntryGeneral 'this is the general preferences of the rapid entry program
     Private m_objPlayer As CPlayer
     'Members to hold Player object
     Private m_objPlayers As CPlayers
@@ -135,11 +135,11 @@ Public Class ctlTeamRapidEntry
     ''' <value></value>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    <System.ComponentModel.Browsable(False)> Public Property PreferenceGeneral() As CPreferecesTeamRapidEntryGeneral
+    <System.ComponentModel.Browsable(False)> Public Property PreferenceGeneral() As CPreferencesTeamRapidEntryGeneral
         Get
             Return m_objPrefGeneral
         End Get
-        Set(ByVal Value As CPreferecesTeamRapidEntryGeneral)
+        Set(ByVal Value As CPreferencesTeamRapidEntryGeneral)
 
             m_objPrefGeneral = Value
             'After setting the preference, the controls must be adjusted according to the 

@@ -16,7 +16,7 @@ Public Class frmTeamRapidEntry
 
     Private m_lblPlayer As System.Windows.Forms.Label()
     Private m_tpe As ctlTeamRapidEntry()
-    Private m_objGeneral As CPreferecesTeamRapidEntryGeneral
+    Private m_objGeneral As CPreferencesTeamRapidEntryGeneral
     Private m_bLoading As Boolean = False
     Private m_objTeam As BusinessLayer.CTeam
     Private m_objTPlayers As BusinessLayer.CTournamentPlayers
@@ -96,7 +96,7 @@ Public Class frmTeamRapidEntry
             LoadEO()
             g_frmMain.SetupPlayerTeamFlightMenu(False, False, False, False)
             m_objTPlayers = g_objTournament.Players
-            m_objGeneral = New CPreferecesTeamRapidEntryGeneral()
+            m_objGeneral = New CPreferencesTeamRapidEntryGeneral()
 
             SetupTeamGroup()
         End If

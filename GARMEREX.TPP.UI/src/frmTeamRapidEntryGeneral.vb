@@ -1,7 +1,7 @@
 Public Class frmTeamRapidEntryGeneral
     Inherits GARMEREX.Infrastructure.Utilities.frmTemplateButtonsOnBottom
 
-    Private _objGeneral As CPreferecesTeamRapidEntryGeneral
+    Private _objGeneral As CPreferencesTeamRapidEntryGeneral
 
     Public Sub New()
 
@@ -13,7 +13,7 @@ Public Class frmTeamRapidEntryGeneral
     End Sub
 
     Private Sub SetupForm()
-        _objGeneral = New CPreferecesTeamRapidEntryGeneral
+        _objGeneral = New CPreferencesTeamRapidEntryGeneral
         chkPrefix.Checked = _objGeneral.ShowPrefix
         chkFirst.Checked = _objGeneral.ShowFirstName
         chkMiddle.Checked = _objGeneral.ShowMiddleName

@@ -1,6 +1,6 @@
 Option Strict On
 Option Explicit On 
-Public Class CPreferecesTeamRapidEntryGeneral
+Public Class CPreferencesTeamRapidEntryGeneral
     Inherits CPreferencesBase
 
     Private Const mc_szFormName As String = "TeamRapidEntryGeneral"
