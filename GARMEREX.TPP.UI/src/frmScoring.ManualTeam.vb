@@ -26,7 +26,7 @@ Partial Public Class frmScoring
 		Dim szColumnNetX As String
 		Dim szFilterRowGross, szColumnGross As String
 		Dim szColumnGrossX As String
-		Dim objGridRow As C1.Win.C1FlexGrid.C1FlexGrid
+		Dim objPlayerGrid As C1.Win.C1FlexGrid.C1FlexGrid
 		Dim nChicagoGross, nChicagoNet As Integer
 
 		Dim objTeamRound As CTeamRound = m_objTeamRounds.Find(nID, TPPTeamRoundFind.TeamID)
@@ -116,9 +116,9 @@ Partial Public Class frmScoring
 		Next
 
 		SetReturnSequence(objTeamRound, True)
-		' objGridRow is only another reference to grdPlayers. nRow is the player grid row and
+		' objPlayerGrid is only another reference to grdPlayers. nRow is the player grid row and
 		' columns 15, 16, 18 and 19 hold gross, net, gross subtotal and net subtotal.
-		objGridRow = grdPlayers
+		objPlayerGrid = grdPlayers
 		scoreGross = m_SC.PlayerGrossTotal(1)
 		scoreNet = m_SC.PlayerNetTotal(1)
 		drTeamRowGross("Total") = scoreGross.Score
@@ -150,25 +150,25 @@ Partial Public Class frmScoring
 			Case TPPScoreType.GrossNet, TPPScoreType.Match
 				' In Match play scoreGross was already replaced above by the Stableford gross
 				' total, so column 15 shows that value, not the stroke total.
-				objGridRow(nRow, 15) = ScoreFormat(scoreGross)
-				objGridRow(nRow, 16) = ScoreFormat(scoreNet)
+				objPlayerGrid(nRow, 15) = ScoreFormat(scoreGross)
+				objPlayerGrid(nRow, 16) = ScoreFormat(scoreNet)
 				If m_objScoringSettings.ScoreType = TPPScoreType.GrossNet Then
 					'UPGRADE_WARNING: Couldn't resolve default property of object drTeamRowGross(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-					objGridRow(nRow, 18) = ScoreFormat(CInt(drTeamRowGross("Subtotal")))
+					objPlayerGrid(nRow, 18) = ScoreFormat(CInt(drTeamRowGross("Subtotal")))
 					'UPGRADE_WARNING: Couldn't resolve default property of object drTeamRowNet(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-					objGridRow(nRow, 19) = ScoreFormat(CInt(drTeamRowNet("Subtotal")))
+					objPlayerGrid(nRow, 19) = ScoreFormat(CInt(drTeamRowNet("Subtotal")))
 				Else
-					objGridRow(nRow, 18) = ScoreFormat(CInt(drTeamRowGrossApplied("Subtotal")))
-					objGridRow(nRow, 19) = ScoreFormat(CInt(drTeamRowNetApplied("Subtotal")))
+					objPlayerGrid(nRow, 18) = ScoreFormat(CInt(drTeamRowGrossApplied("Subtotal")))
+					objPlayerGrid(nRow, 19) = ScoreFormat(CInt(drTeamRowNetApplied("Subtotal")))
 				End If
 			Case Else
-				objGridRow(nRow, 15) = ScoreFormat(nChicagoGross)
-				objGridRow(nRow, 16) = ScoreFormat(nChicagoNet)
-				objGridRow(nRow, 18) = ScoreFormat(CInt(drTeamRowGrossApplied("ChicagoSubtotal")))
-				objGridRow(nRow, 19) = ScoreFormat(CInt(drTeamRowNetApplied("ChicagoSubtotal")))
+				objPlayerGrid(nRow, 15) = ScoreFormat(nChicagoGross)
+				objPlayerGrid(nRow, 16) = ScoreFormat(nChicagoNet)
+				objPlayerGrid(nRow, 18) = ScoreFormat(CInt(drTeamRowGrossApplied("ChicagoSubtotal")))
+				objPlayerGrid(nRow, 19) = ScoreFormat(CInt(drTeamRowNetApplied("ChicagoSubtotal")))
 		End Select
 
-		objGridRow = Nothing
+		objPlayerGrid = Nothing
 		' we are no longer dirty
 		m_bDirty = False
 
@@ -188,7 +188,7 @@ Partial Public Class frmScoring
 		Dim szFilterRowGross, szColumnGross As String
 		Dim szFilterTeamGross, szFilterTeamNet As String
 		Dim aryScore(1) As HoleScore
-		Dim objGridRow As C1.Win.C1FlexGrid.C1FlexGrid
+		Dim objPlayerGrid As C1.Win.C1FlexGrid.C1FlexGrid
 
 		Dim objTeamRound As CTeamRound = m_objTeamRounds.Find(nId, TPPTeamRoundFind.TeamID)
 
@@ -232,14 +232,14 @@ Partial Public Class frmScoring
 		drTeamRowNet("TotalX") = m_SC.PlayerNetTotal(1).X
 		SetSubTotal(szFilterTeamNet, "TeamNet")
 
-		objGridRow = grdPlayers
-		objGridRow(nRow, 15) = ScoreFormat(m_SC.PlayerGrossTotal(1))
+		objPlayerGrid = grdPlayers
+		objPlayerGrid(nRow, 15) = ScoreFormat(m_SC.PlayerGrossTotal(1))
 		'UPGRADE_WARNING: Couldn't resolve default property of object drTeamRowGross(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-		objGridRow(nRow, 18) = ScoreFormat(CInt(drTeamRowGross("Subtotal")))
-		objGridRow(nRow, 16) = ScoreFormat(m_SC.PlayerNetTotal(1))
+		objPlayerGrid(nRow, 18) = ScoreFormat(CInt(drTeamRowGross("Subtotal")))
+		objPlayerGrid(nRow, 16) = ScoreFormat(m_SC.PlayerNetTotal(1))
 		'UPGRADE_WARNING: Couldn't resolve default property of object drTeamRowNet(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-		objGridRow(nRow, 19) = ScoreFormat(CInt(drTeamRowNet("Subtotal")))
-		objGridRow = Nothing
+		objPlayerGrid(nRow, 19) = ScoreFormat(CInt(drTeamRowNet("Subtotal")))
+		objPlayerGrid = Nothing
 		m_bDirty = False
 
 		' need to set focus to grdScoring in order to get rid of the boxes around
@@ -256,7 +256,7 @@ Partial Public Class frmScoring
 		Dim szFilterRowNet As String
 		Dim szFilterRowGross As String
 		Dim szFilterTeamGross, szFilterTeamNet As String
-		Dim objGridRow As C1.Win.C1FlexGrid.C1FlexGrid
+		Dim objPlayerGrid As C1.Win.C1FlexGrid.C1FlexGrid
 
 		Dim objTeamRound As CTeamRound = m_objTeamRounds.Find(nId, TPPTeamRoundFind.TeamID)
 
@@ -283,14 +283,14 @@ Partial Public Class frmScoring
 		drTeamRowNet("TotalX") = m_SC.PlayerNetTotal(1).X
 		SetSubTotal(szFilterTeamNet, "TeamNet")
 
-		objGridRow = grdPlayers
-		objGridRow(nRow, 15) = ScoreFormat(m_SC.PlayerGrossTotal(1))
+		objPlayerGrid = grdPlayers
+		objPlayerGrid(nRow, 15) = ScoreFormat(m_SC.PlayerGrossTotal(1))
 		'UPGRADE_WARNING: Couldn't resolve default property of object drTeamRowGross(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-		objGridRow(nRow, 18) = ScoreFormat(CInt(drTeamRowGross("Subtotal")))
-		objGridRow(nRow, 16) = ScoreFormat(m_SC.PlayerNetTotal(1))
+		objPlayerGrid(nRow, 18) = ScoreFormat(CInt(drTeamRowGross("Subtotal")))
+		objPlayerGrid(nRow, 16) = ScoreFormat(m_SC.PlayerNetTotal(1))
 		'UPGRADE_WARNING: Couldn't resolve default property of object drTeamRowNet(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-		objGridRow(nRow, 19) = ScoreFormat(CInt(drTeamRowNet("Subtotal")))
-		objGridRow = Nothing
+		objPlayerGrid(nRow, 19) = ScoreFormat(CInt(drTeamRowNet("Subtotal")))
+		objPlayerGrid = Nothing
 		m_bDirty = False
 
 		' need to set focus to grdScoring in order to get rid of the boxes around
@@ -359,7 +359,7 @@ Partial Public Class frmScoring
 		Dim drTeamRowNet, drTeamRowGross As DataRow
 		Dim szFilterRowNet As String
 		Dim szFilterRowGross As String
-		Dim objGridRow As C1.Win.C1FlexGrid.C1FlexGrid
+		Dim objPlayerGrid As C1.Win.C1FlexGrid.C1FlexGrid
 
 		objTeam = m_objTeamGroup.Teams.Find(nID)
 
@@ -422,7 +422,7 @@ Partial Public Class frmScoring
 		Dim drTeamRowNet, drTeamRowGross As DataRow
 		Dim szFilterRowNet As String
 		Dim szFilterRowGross As String
-		Dim objGridRow As C1.Win.C1FlexGrid.C1FlexGrid
+		Dim objPlayerGrid As C1.Win.C1FlexGrid.C1FlexGrid
 
 		objTeam = m_objTeamGroup.Teams.Find(nID)
 
