@@ -150,22 +150,22 @@ Partial Public Class frmScoring
 			Case TPPScoreType.GrossNet, TPPScoreType.Match
 				' In Match play scoreGross was already replaced above by the Stableford gross
 				' total, so column 15 shows that value, not the stroke total.
-				objPlayerGrid(nRow, 15) = ScoreFormat(scoreGross)
-				objPlayerGrid(nRow, 16) = ScoreFormat(scoreNet)
+				objPlayerGrid(nRow, PlayerGridColumns.Gross) = ScoreFormat(scoreGross)
+				objPlayerGrid(nRow, PlayerGridColumns.Net) = ScoreFormat(scoreNet)
 				If m_objScoringSettings.ScoreType = TPPScoreType.GrossNet Then
 					'UPGRADE_WARNING: Couldn't resolve default property of object drTeamRowGross(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-					objPlayerGrid(nRow, 18) = ScoreFormat(CInt(drTeamRowGross("Subtotal")))
+					objPlayerGrid(nRow, PlayerGridColumns.TotalGross) = ScoreFormat(CInt(drTeamRowGross("Subtotal")))
 					'UPGRADE_WARNING: Couldn't resolve default property of object drTeamRowNet(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-					objPlayerGrid(nRow, 19) = ScoreFormat(CInt(drTeamRowNet("Subtotal")))
+					objPlayerGrid(nRow, PlayerGridColumns.TotalNet) = ScoreFormat(CInt(drTeamRowNet("Subtotal")))
 				Else
-					objPlayerGrid(nRow, 18) = ScoreFormat(CInt(drTeamRowGrossApplied("Subtotal")))
-					objPlayerGrid(nRow, 19) = ScoreFormat(CInt(drTeamRowNetApplied("Subtotal")))
+					objPlayerGrid(nRow, PlayerGridColumns.TotalGross) = ScoreFormat(CInt(drTeamRowGrossApplied("Subtotal")))
+					objPlayerGrid(nRow, PlayerGridColumns.TotalNet) = ScoreFormat(CInt(drTeamRowNetApplied("Subtotal")))
 				End If
 			Case Else
-				objPlayerGrid(nRow, 15) = ScoreFormat(nChicagoGross)
-				objPlayerGrid(nRow, 16) = ScoreFormat(nChicagoNet)
-				objPlayerGrid(nRow, 18) = ScoreFormat(CInt(drTeamRowGrossApplied("ChicagoSubtotal")))
-				objPlayerGrid(nRow, 19) = ScoreFormat(CInt(drTeamRowNetApplied("ChicagoSubtotal")))
+				objPlayerGrid(nRow, PlayerGridColumns.Gross) = ScoreFormat(nChicagoGross)
+				objPlayerGrid(nRow, PlayerGridColumns.Net) = ScoreFormat(nChicagoNet)
+				objPlayerGrid(nRow, PlayerGridColumns.TotalGross) = ScoreFormat(CInt(drTeamRowGrossApplied("ChicagoSubtotal")))
+				objPlayerGrid(nRow, PlayerGridColumns.TotalNet) = ScoreFormat(CInt(drTeamRowNetApplied("ChicagoSubtotal")))
 		End Select
 
 		objPlayerGrid = Nothing
@@ -233,12 +233,12 @@ Partial Public Class frmScoring
 		SetSubTotal(szFilterTeamNet, "TeamNet")
 
 		objPlayerGrid = grdPlayers
-		objPlayerGrid(nRow, 15) = ScoreFormat(m_SC.PlayerGrossTotal(1))
+		objPlayerGrid(nRow, PlayerGridColumns.Gross) = ScoreFormat(m_SC.PlayerGrossTotal(1))
 		'UPGRADE_WARNING: Couldn't resolve default property of object drTeamRowGross(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-		objPlayerGrid(nRow, 18) = ScoreFormat(CInt(drTeamRowGross("Subtotal")))
-		objPlayerGrid(nRow, 16) = ScoreFormat(m_SC.PlayerNetTotal(1))
+		objPlayerGrid(nRow, PlayerGridColumns.TotalGross) = ScoreFormat(CInt(drTeamRowGross("Subtotal")))
+		objPlayerGrid(nRow, PlayerGridColumns.Net) = ScoreFormat(m_SC.PlayerNetTotal(1))
 		'UPGRADE_WARNING: Couldn't resolve default property of object drTeamRowNet(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-		objPlayerGrid(nRow, 19) = ScoreFormat(CInt(drTeamRowNet("Subtotal")))
+		objPlayerGrid(nRow, PlayerGridColumns.TotalNet) = ScoreFormat(CInt(drTeamRowNet("Subtotal")))
 		objPlayerGrid = Nothing
 		m_bDirty = False
 
@@ -284,12 +284,12 @@ Partial Public Class frmScoring
 		SetSubTotal(szFilterTeamNet, "TeamNet")
 
 		objPlayerGrid = grdPlayers
-		objPlayerGrid(nRow, 15) = ScoreFormat(m_SC.PlayerGrossTotal(1))
+		objPlayerGrid(nRow, PlayerGridColumns.Gross) = ScoreFormat(m_SC.PlayerGrossTotal(1))
 		'UPGRADE_WARNING: Couldn't resolve default property of object drTeamRowGross(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-		objPlayerGrid(nRow, 18) = ScoreFormat(CInt(drTeamRowGross("Subtotal")))
-		objPlayerGrid(nRow, 16) = ScoreFormat(m_SC.PlayerNetTotal(1))
+		objPlayerGrid(nRow, PlayerGridColumns.TotalGross) = ScoreFormat(CInt(drTeamRowGross("Subtotal")))
+		objPlayerGrid(nRow, PlayerGridColumns.Net) = ScoreFormat(m_SC.PlayerNetTotal(1))
 		'UPGRADE_WARNING: Couldn't resolve default property of object drTeamRowNet(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-		objPlayerGrid(nRow, 19) = ScoreFormat(CInt(drTeamRowNet("Subtotal")))
+		objPlayerGrid(nRow, PlayerGridColumns.TotalNet) = ScoreFormat(CInt(drTeamRowNet("Subtotal")))
 		objPlayerGrid = Nothing
 		m_bDirty = False
 
