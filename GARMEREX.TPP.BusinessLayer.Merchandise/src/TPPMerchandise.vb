@@ -320,7 +320,6 @@ Public Class CTPPPrizeEngine
     Public Function GetSeasonLongPoints(ByVal dsTournamentResults As DataSet, _
         ByVal nTournamentIDs() As Integer, _
         ByVal dtManual As DataTable, Optional ByVal nDecimal As Integer = 0, Optional ByVal nDisplayType As TPPPrizeTypes = TPPPrizeTypes.Points, Optional ByVal nDecimalBonus As Integer = 0, Optional ByVal nDisplayTypeBonus As TPPPrizeTypes = TPPPrizeTypes.Points, Optional ByVal objOverallDistribution As CPrizeDistribution = Nothing, Optional ByVal nLeaderboardValue As Integer = 0) As DataSet
-        ' objOverallDistribution and nLeaderboardValue added for CR 13884
         Dim objTn As CTournament
         Dim objTournaments As CTournaments = m_objTPP.Tournaments()
         Dim nTn As Integer

@@ -29,7 +29,7 @@ Public Class TppCourseImport
         m_objMenuRoot.MenuItems.Add(m_objMenuItem)
         m_objMenuItems.Add(m_objMenuItem)
 
-        ' Changes #8 localized from TPPPlugIn_2002
+        ' Localized from TPPPlugIn_2002
         m_objMenuItem = New System.Windows.Forms.MenuItem("Import Courses from Association Course Rating and Slope Database", New System.EventHandler(AddressOf Me.mnuImportAreaCourseRatings_Click))
         m_objMenuRoot.MenuItems.Add(m_objMenuItem)
         m_objMenuItems.Add(m_objMenuItem)
@@ -38,7 +38,6 @@ Public Class TppCourseImport
         m_objMenuRoot.MenuItems.Add(m_objMenuItem)
         m_objMenuItems.Add(m_objMenuItem)
 
-        ' TPP Changes #2
         FindTpp2002()
 
     End Sub
@@ -66,7 +65,6 @@ Public Class TppCourseImport
 
     End Sub
 
-    ' TPP Changes #2
     Private Sub FindTpp2002()
         Dim objTppGenericFunctions As New GARMEREX.TPP.Infrastructure.TPPGenericFunctions
 
@@ -137,7 +135,7 @@ Public Class TppCourseImport
 
     End Sub
 
-    ' Changes #8 localized from TPPPlugIn_2002
+    ' Localized from TPPPlugIn_2002
     Private Sub mnuImportAreaCourseRatings_Click(ByVal sender As Object, _
     ByVal e As System.EventArgs)
         ' The same form serves both sources; the SourceData value passed in picks which one it

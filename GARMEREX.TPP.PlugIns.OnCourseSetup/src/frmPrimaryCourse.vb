@@ -17,7 +17,6 @@ Partial Public Class frmPrimaryCourse
 
 
     ' SetupForm
-    ' 10/12/09   CR1310 - Create form
 
     Private Sub SetupForm(ByVal objTPP As TPPOnCourseSetup)
 
@@ -52,7 +51,6 @@ Partial Public Class frmPrimaryCourse
     End Sub
 
     ' cmdOK_Click
-    ' 10/08/09   CR1310 - Add logic
 
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
 
