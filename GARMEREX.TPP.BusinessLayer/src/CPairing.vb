@@ -39,7 +39,6 @@ Public Class CPairing
   ''' </summary>
   Private m_nMatchTBD As TPPPairingMatchTBD = TPPPairingMatchTBD.AssignedOrder
 
-  '3.5.7.1
   Private m_objFlightGroup As CFlightGroup
   Private m_objTeamGroup As CTeamGroup
 
@@ -712,7 +711,6 @@ Public Class CPairing
     m_nScoreType = nScoreType
     m_nTieBreakMethod = nTieBreakMethod
 
-    '3.5.7.1
     m_objTeamGroup = objTeamGroup
     m_objFlightGroup = objFlightGroup
 
@@ -806,7 +804,6 @@ Public Class CPairing
         objMatchGroupRoundIDs = m_objPairingFlights.GetMatchGroupRoundIDList()
       End If
 
-      '3.5.7.1
       modGroupMembers.CreatePairings(Me, blnTeams, m_nSize, _
                                      m_objTournamentRound, m_objTournamentCourse, _
                                      m_nPairingMethod, m_nPairingSubMethod, _

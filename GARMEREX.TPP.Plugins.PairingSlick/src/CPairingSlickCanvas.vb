@@ -54,7 +54,7 @@ Public Class CPairingSlickCanvas
     Private Const mc_nFontSizeAlpha As Integer = 6
     Private Const mc_szFont As String = "Arial"
 
-    '4.1.9.170.  Print pairing information on the Available As: Slick Report only.
+    'Print pairing information on the Available As: Slick Report only.
     '            Print only the "1st" and "10th" tee time for each pairing group.
     Private Const mc_nPairingWidthCol1 As Integer = 810
     Private Const mc_nPairingWidthCol2 As Integer = 810
@@ -70,7 +70,7 @@ Public Class CPairingSlickCanvas
 
     Private Const mc_nPairingHeight As Integer = 15 * mc_nTwipsPerPixel         '225
 
-    '4.1.8.165.  Order the "Available As: Slick" alphabetical listing report by normalized last name first.
+    'Order the "Available As: Slick" alphabetical listing report by normalized last name first.
     Private Const mc_nAlphaWidthCol1 As Integer = 450
     Private Const mc_nAlphaWidthCol2 As Integer = 2280
     Private Const mc_nAlphaOffsetCol1 As Integer = 0
@@ -100,7 +100,7 @@ Public Class CPairingSlickCanvas
 
     Private Const mc_nPairing312Height As Integer = 14 * mc_nTwipsPerPixel         '210
 
-    '4.1.8.165.  Order the "Available As: Slick" alphabetical listing report by normalized last name first.
+    'Order the "Available As: Slick" alphabetical listing report by normalized last name first.
     Private Const mc_nAlpha312WidthCol1 As Integer = (0.25 * mc_nTwipsPerInch)     '360
     Private Const mc_nAlpha312WidthCol2 As Integer = 1560
     Private Const mc_nAlpha312OffsetCol1 As Integer = 0
