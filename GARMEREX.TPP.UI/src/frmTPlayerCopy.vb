@@ -276,7 +276,7 @@ Public Class frmTPlayerCopy
         Dim m_objPlayerMaster As CPlayer
         Dim m_objPlayerDuplicate As CTournamentPlayer
         Dim m_objTPR As CTournamentPlayerRound
-        Dim m_objTPRTourn As CTournamentPlayerRound
+        Dim objPlayerRoundLast As CTournamentPlayerRound
         Dim arValues(,) As Object
         Dim arValuesAvailable(,) As Object
         Dim n As Integer
@@ -347,7 +347,7 @@ Public Class frmTPlayerCopy
 
                 m_objPlayerTournament = m_objPlayersTournament.Item(n)
                 m_objPlayerMaster = m_objPlayerTournament.Player
-                m_objTPRTourn = m_objHashTPR(m_objPlayerTournament.TournamentPlayerID)
+                objPlayerRoundLast = m_objHashTPR(m_objPlayerTournament.TournamentPlayerID)
 
                 ' Players are matched across tournaments by PlayerID. A match goes to Selected
                 ' showing the copy's data; otherwise the player is offered in Available.
@@ -404,12 +404,12 @@ Public Class frmTPlayerCopy
                         arValues(GARMEREXGridColumns.Gender, nAvailable) = m_objPlayerMaster.Gender.ToString
 
                         dIndex = New Decimal(999.0)
-                        If IsNothing(m_objTPRTourn) = False Then
-                            dIndex = m_objTPRTourn.HandicapIndex
+                        If IsNothing(objPlayerRoundLast) = False Then
+                            dIndex = objPlayerRoundLast.HandicapIndex
                         End If
                         Dim strIndex As String = HandicapIndexFormat(dIndex, Nothing)
 
-                        arValues(GARMEREXGridColumns.Active, nAvailable) = (IsNothing(m_objTPRTourn) = False AndAlso m_objTPRTourn.Status = TPPStatus.Active)
+                        arValues(GARMEREXGridColumns.Active, nAvailable) = (IsNothing(objPlayerRoundLast) = False AndAlso objPlayerRoundLast.Status = TPPStatus.Active)
 
                         ' The numeric index goes into the hidden column so the handicap sort
                         ' compares numbers, not the formatted text.
@@ -474,7 +474,7 @@ Public Class frmTPlayerCopy
 
                     ' The Active flag of a selected row still comes from the source tournament's
                     ' last round.
-                    arValuesAvailable(GARMEREXGridColumns.Active, nSelected) = (IsNothing(m_objTPRTourn) = False AndAlso m_objTPRTourn.Status = TPPStatus.Active)
+                    arValuesAvailable(GARMEREXGridColumns.Active, nSelected) = (IsNothing(objPlayerRoundLast) = False AndAlso objPlayerRoundLast.Status = TPPStatus.Active)
 
                     arValuesAvailable(CType(GARMEREXGridColumns.HandicapIndexSort, Integer), nSelected) = dAgeNew
                     arValuesAvailable(CType(GARMEREXGridColumns.HandicapHoles, Integer), nSelected) = 18
