@@ -155,6 +155,29 @@ Public Class PlayerOptionsTests
   End Sub
 
   <Test>
+  Public Sub ImportWithoutATournamentAddsAPlayerWhoseGenderIsBlank()
+    Dim objPlugIn As New TPPPlayerImportExport()
+    Dim objIE As New CImportExport(CImportExport.FormatMethods.Players)
+    Dim ds As DataSet = objIE.CreateNew("Genders")
+    Dim tpImport As Type = GetType(CImportExport).Assembly.GetType("GARMEREX.TPP.PlugIns.ImportExport.CImport", True)
+
+    For Each szField As String In New String() {"First Name", "Last Name", "Gender"}
+      ds.Tables(CImportExport.TableNameFieldInfo).Rows.Add(szField, 20, Nothing)
+    Next
+    Assert.IsTrue(objIE.SaveFormat("Genders", ds))
+    SetGlobal("g_objTournament", Nothing)
+    objPlugIn.Initialize(m_objHost)
+    Try
+      Dim objImport As Object = Activator.CreateInstance(tpImport, mc_nFlags, Nothing, New Object() {objPlugIn, objIE, TPPTournamentImportResolution.GARMEREXAndName}, Nothing)
+      tpImport.GetMethod("ImportDataLine", mc_nFlags).Invoke(objImport, New Object() {New String() {"Dana", "Ford", ""}, objIE.PlayerImportExportFields("Genders"), Nothing, m_objTPP.Players(), True, False, Nothing})
+      Assert.IsNotNull(m_objTPP.Players().Find("Ford, Dana"))
+    Finally
+      objPlugIn.Close()
+      SetGlobal("g_objTournament", m_objTournament)
+    End Try
+  End Sub
+
+  <Test>
   Public Sub RapidEntryAddsEachPlayerEntered()
     Dim nCount As Integer = m_objTPP.Players().Count
 

@@ -376,7 +376,7 @@ Friend Class CImport
                     ' stands. A first letter other than M or F stores the default value of
                     ' TPPGender.
                     If (m_objTPP.Tournament Is Nothing) OrElse (m_objTPP.Tournament.Gender = Infrastructure.TPPGender.Mixed) Then
-                        Select Case szValue.Substring(0, 1).ToUpper()
+                        Select Case szValue.PadRight(1).Substring(0, 1).ToUpper()
                             Case "M"
                                 eTPPGender = Infrastructure.TPPGender.Male
                             Case "F"
