@@ -44,6 +44,8 @@ Public Class PlugInsImportTests
   Public Sub FixedLengthLineSplitsAtEndOffsetsAndTheLastColumnTakesTheRest()
     Dim aszColumns() As String = DirectCast(CallModule(GetType(TPPPlayerImportExport), "modPlayerImportExport", "FixedLengthText", "AAAAABBBBBCCCC", New Integer() {5, 10}, 3), String())
     Assert.AreEqual(New String() {"AAAAA", "BBBBB", "CCCC"}, aszColumns)
+    aszColumns = DirectCast(CallModule(GetType(TPPPlayerImportExport), "modPlayerImportExport", "FixedLengthText", "AAAAABB", New Integer() {5, 10}, 3), String())
+    Assert.AreEqual(New String() {"AAAAA", "BB", Nothing}, aszColumns)
   End Sub
 
   <Test>

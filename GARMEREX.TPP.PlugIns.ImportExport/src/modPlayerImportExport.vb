@@ -95,7 +95,7 @@ Module modPlayerImportExport
                     ' than that, the remaining columns are left Nothing.
                     If szLine.Length < nPosition Then Exit For
                     nPosition = nColumnBreaks(i)
-                    aszColumns(i) = szLine.Substring(j, nPosition - j)
+                    aszColumns(i) = szLine.Substring(j, Math.Min(nPosition, szLine.Length) - j)
                     j = nPosition
                 End If
             Next
