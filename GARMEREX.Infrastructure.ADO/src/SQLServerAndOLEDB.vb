@@ -853,8 +853,9 @@ Module modDataReader
           objDRow = objDT.NewRow()
           For n = 0 To objDT.Columns.Count - 1
             objDC = objDT.Columns(n)
-            ' Values are copied by column name, not by ordinal.
-            objDRow.Item(objDC.ColumnName) = objDR.Item(objDC.ColumnName)
+            ' Values are copied by ordinal: a column the reader leaves unnamed gets an automatic
+            ' name here (Column1) that the reader does not know.
+            objDRow.Item(n) = objDR.Item(n)
           Next
           objDT.Rows.Add(objDRow)
         Loop
