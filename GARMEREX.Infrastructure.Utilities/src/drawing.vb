@@ -259,6 +259,7 @@ Public Class Drawing
 		IO.StreamCopy(objMStrm, objStrm)
 		objStrm.Close()
 		objStrm = Nothing
+		objMStrm.Position = 0
 
 		' The image decodes from this MemoryStream, which is kept rather than closed here.
 		Return Image.FromStream(objMStrm)
