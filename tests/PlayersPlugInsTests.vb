@@ -147,4 +147,45 @@ Public Class PlayersPlugInsTests
     End Try
   End Sub
 
+  ''' <summary>
+  ''' Reassign Tees (loaded from the program's folder, as FindPlugins loads it) on a flight of teams whose
+  ''' first team has no woman: the women's tee is the one of the later team's woman.
+  ''' </summary>
+  <Test>
+  Public Sub ReassignTeesShowsTheWomensTeeOfATeamFlightWhoseFirstTeamHasNone()
+    Dim szBin As String = TestContext.CurrentContext.TestDirectory
+    While Not File.Exists(Path.Combine(szBin, "bin/GARMEREXTPPPlugInsReassignTees.dll"))
+      szBin = Path.GetDirectoryName(szBin)
+    End While
+    Dim objAssembly As Assembly = Assembly.LoadFrom(Path.Combine(szBin, "bin/GARMEREXTPPPlugInsReassignTees.dll"))
+    Dim objCourse As CCourse = m_objTPP.CourseClubs().Add("Hillside Club").Courses().Add("Hillside")
+    Dim objBlue As CCourseTee = objCourse.Tees().Add("Blue", TPPGender.Male, 72.0D, 113)
+    Dim objRed As CCourseTee = objCourse.Tees().Add("Red", TPPGender.Female, 73.0D, 120)
+    Dim objTournament As CTournament = m_objTPP.Tournaments().Add("Mixed Four Ball", TPPGender.Mixed)
+    objTournament.Rounds().Add(1, GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Stroke, TPPRoundLengths.Holes18, objBlue, objRed, #7/1/2024#)
+    Dim nEntry As Integer
+    For Each nGender As TPPGender In New TPPGender() {TPPGender.Male, TPPGender.Male, TPPGender.Male, TPPGender.Female}
+      nEntry += 1
+      objTournament.Players().Add(m_objTPP.Players().Add(Nothing, "Pat", Nothing, "Four" & nEntry, Nothing, nGender, True), EntryNumber:=nEntry)
+    Next
+    Dim objTeams As CTeamGroup = objTournament.TeamGroups().Add("Four Ball", 2, TPPTeamMethod.EntryNumber)
+    objTeams.BuildTeams()
+    Dim objFlight As CFlight = objTournament.FlightGroups().Add("Team Flights", 1, TPPFlightMethod.EntryNumber, TPPFlightSizeMethod.Manual, _
+      False, TPPScoreType.GrossNet, TPPTieBreakMethod.None, False, False, objTeams).Flights().Add("Championship", 1)
+    For Each objTeam As CTeam In objTeams.Teams()
+      objFlight.Members().Add(objFlight.Members().Count + 1, objTeam)
+    Next
+    Dim objPlugIn As Object = Activator.CreateInstance(objAssembly.GetType("GARMEREX.TPP.PlugIns.ReassignTees.TPPReassignTees", True))
+    objPlugIn.GetType().GetField("m_objHost", mc_nFlags).SetValue(objPlugIn, New PlugInsMenuTests.CTestHost() With {.Engine = m_objTPP, .Tournament = objTournament})
+
+    Using frm As Form = CType(Activator.CreateInstance(objAssembly.GetType("GARMEREX.TPP.PlugIns.ReassignTees.frmReassignTees", True), mc_nFlags, Nothing, New Object() {objPlugIn}, Nothing), Form)
+      Dim cbo As Object = frm.Controls.Find("cboField", True)(0)
+      cbo.Value = "Flights"
+      Dim grd As C1.Win.C1FlexGrid.C1FlexGrid = DirectCast(frm.Controls.Find("grdReassign", True)(0), C1.Win.C1FlexGrid.C1FlexGrid)
+      Assert.AreEqual(grd.Rows.Fixed + 1, grd.Rows.Count)
+      Assert.AreEqual(objRed.CourseTeeID, grd(grd.Rows.Fixed, 9))
+      Assert.AreEqual(objBlue.CourseTeeID, grd(grd.Rows.Fixed, 6))
+    End Using
+  End Sub
+
 End Class

@@ -1807,7 +1807,7 @@ Friend Class frmReassignTees
                         End If
                     End If
                 End If
-                If objTee Is Nothing Then
+                If Not bUnassignedNested AndAlso objTee Is Nothing Then
                     '   Ignore the rest of the flight
                     Exit For
                 End If
