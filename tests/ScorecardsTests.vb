@@ -90,6 +90,50 @@ Public Class ScorecardsTests
     Return objType
   End Function
 
+  ''' <summary>The grid item of a changed property, as the property grid hands it to PropertyValueChanged.</summary>
+  Private Class CChangedItem
+    Inherits GridItem
+    Private ReadOnly m_objDescriptor As System.ComponentModel.PropertyDescriptor
+    Private ReadOnly m_objValue As Object
+    Public Sub New(ByVal objDescriptor As System.ComponentModel.PropertyDescriptor, ByVal objValue As Object)
+      m_objDescriptor = objDescriptor
+      m_objValue = objValue
+    End Sub
+    Public Overrides ReadOnly Property GridItems() As GridItemCollection
+      Get
+        Return Nothing
+      End Get
+    End Property
+    Public Overrides ReadOnly Property GridItemType() As GridItemType
+      Get
+        Return GridItemType.Property
+      End Get
+    End Property
+    Public Overrides ReadOnly Property Label() As String
+      Get
+        Return m_objDescriptor.Name
+      End Get
+    End Property
+    Public Overrides ReadOnly Property Parent() As GridItem
+      Get
+        Return Nothing
+      End Get
+    End Property
+    Public Overrides ReadOnly Property PropertyDescriptor() As System.ComponentModel.PropertyDescriptor
+      Get
+        Return m_objDescriptor
+      End Get
+    End Property
+    Public Overrides ReadOnly Property Value() As Object
+      Get
+        Return m_objValue
+      End Get
+    End Property
+    Public Overrides Function [Select]() As Boolean
+      Return True
+    End Function
+  End Class
+
 #End Region
 
   <Test>
@@ -272,6 +316,34 @@ Public Class ScorecardsTests
 
     Assert.AreEqual(2, rpt.Document.Pages.Count)
     Assert.AreEqual(DataDynamics.ActiveReports.Document.PageOrientation.Landscape, rpt.Document.Pages(1).Orientation)
+  End Sub
+
+  ''' <summary>
+  ''' The designer on the Standard card with a row and the course name selected together: a height typed into
+  ''' the property grid reaches each one's own control.
+  ''' </summary>
+  <Test>
+  Public Sub HeightOfARowAndATextSelectedTogetherReachesBothControls()
+    CopyShippedTemplate()
+    Dim objEngine As New CTppScoreCardEngine(Nothing)
+    Using frm As Form = CType(NewItem("frmDesigner", objEngine, Catalogue(objEngine).Item("Standard")), Form)
+      Dim dsgn As Object = frm.GetType().GetProperty("dsgnAR", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm, Nothing)
+      Dim objRow, objText As DataDynamics.ActiveReports.ARControl
+      For Each ctl As DataDynamics.ActiveReports.ARControl In dsgn.Report.Sections(0).Controls
+        If ctl.Tag IsNot Nothing AndAlso ctl.Tag.GetType().Name = "ScorecardHole" Then objRow = ctl
+        If ctl.Tag IsNot Nothing AndAlso ctl.Tag.GetType().Name = "ScorecardTextItem" Then objText = ctl
+      Next
+      Dim pg As PropertyGrid = CType(frm.Controls.Find("pgProperty", True)(0), PropertyGrid)
+      pg.SelectedObjects = New Object() {objRow.Tag, objText.Tag}
+      objRow.Tag.Height = 0.5F
+      objText.Tag.Height = 0.5F
+
+      frm.GetType().GetMethod("pgProperty_PropertyValueChanged", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, _
+        New Object() {pg, New PropertyValueChangedEventArgs(New CChangedItem(System.ComponentModel.TypeDescriptor.GetProperties(objText.Tag)("Height"), 0.5F), 0.3F)})
+
+      Assert.AreEqual(0.5F, objRow.Height)
+      Assert.AreEqual(0.5F, objText.Height)
+    End Using
   End Sub
 
 End Class

@@ -753,6 +753,11 @@ Friend Class frmDesigner
 						objActiveReportsControl = GetARField(objScorecardBase.ARName)
 						szTypeProperty = CType(objActiveReportsControl, Object).GetType.ToString
 
+						objARLine = Nothing
+						objARPic = Nothing
+						objARPicBuffer = Nothing
+						objReportText = Nothing
+						objARShape = Nothing
 						If szTypeProperty = "DataDynamics.ActiveReports.Line" Then
 							objARLine = CType(objActiveReportsControl, DataDynamics.ActiveReports.Line)
 						ElseIf szTypeProperty = "DataDynamics.ActiveReports.Picture" Then
