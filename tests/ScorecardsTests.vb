@@ -210,6 +210,15 @@ Public Class ScorecardsTests
   End Sub
 
   <Test>
+  Public Sub LayoutOfACardWithNoItemsGivesNoItemBack()
+    Dim objType As Object = CardType("Empty")
+    objType.SaveScorecard(NewItem("CScoreCard"))
+    Dim szXML As String = File.ReadAllText(Path.Combine(m_szPath, "scorecard_Empty.xml"))
+
+    Assert.IsNull(objType.GetType().GetMethod("GetScorecardBaseFromString", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(objType, New Object() {szXML}))
+  End Sub
+
+  <Test>
   Public Sub FontSizeAloneKeepsTheRowsFontFamilyAndStyle()
     Dim objType As Object = CardType("Font")
     File.WriteAllText(Path.Combine(m_szPath, "scorecard_Font.xml"), _

@@ -293,7 +293,7 @@ Friend Class CScorecardType
             nTable = 0
             While dt IsNot Nothing AndAlso String.Compare(dt.TableName, "Version", True) = 0
                 nTable = nTable + 1
-                dt = ds.Tables(nTable)
+                If nTable < ds.Tables.Count Then dt = ds.Tables(nTable) Else dt = Nothing
             End While
             If dt IsNot Nothing Then
                 Dim objType As System.Type = System.Type.GetType(String.Format("{0}.{1}", szAppName, dt.TableName), False, True)
