@@ -387,6 +387,39 @@ Public Class MakerServersTests
     Assert.IsNotNull(TPP().Players().Find(1000005, TPPPlayerFindMethod.GARMEREXNumber))
   End Sub
 
+  ''' <summary>
+  ''' Roster > Add/Remove Players from Club List (ESInterface): every member of the stand-in's club moved from
+  ''' Available to Selected and saved into a new tournament, whose ID it gives.
+  ''' </summary>
+  Private Function JoinFromClubList(ByVal szTournament As String) As Integer
+    Dim objTournament As CTournament = TPP().Tournaments().Add(szTournament, TPPGender.Male)
+    Dim objPlugIn As New TPPInterfaceES()
+    Dim objHost As New PlugInsMenuTests.CTestHost() With {.Engine = TPP(), .Tournament = objTournament}
+    GetType(TPPInterfaceES).GetField("m_objHost", mc_nFlags).SetValue(objPlugIn, objHost)
+    GetType(TPPInterfaceES).GetField("ClubData", mc_nFlags).SetValue(objPlugIn, CClubDataViaWeb.LoadFromWeb(objHost, AddressOf Progress))
+
+    Using frm As New frmTPlayerFromEOWeb(objPlugIn)
+      GetType(frmTPlayerFromEOWeb).GetField("m_bNoSave", mc_nFlags).SetValue(frm, True)
+      CType(frm.Controls.Find("gsPlayer", True)(0), GARMEREXSelection).MoveToSelected(True)
+      Assert.IsTrue(CBool(GetType(frmTPlayerFromEOWeb).GetMethod("Save", mc_nFlags).Invoke(frm, Nothing)))
+    End Using
+    Return objTournament.TournamentID
+  End Function
+
+  <Test>
+  Public Sub ClubListMemberJoinsWithTheProSettingOfHisMasterRecord()
+    Dim nTournamentID As Integer = JoinFromClubList("Club List Cup")
+
+    Using objRead As New CTPPEngine(False)
+      Dim objPlayers As CTournamentPlayers = objRead.Tournaments().Find(nTournamentID).Players()
+      Assert.AreEqual(1, objPlayers.Count)
+      For Each objPlayer As CTournamentPlayer In objPlayers
+        Assert.AreEqual(TPPPro.Amateur, objPlayer.Player.Pro)
+        Assert.AreEqual(TPPPro.Amateur, objPlayer.Pro)
+      Next
+    End Using
+  End Sub
+
   Private Sub Progress(ByVal szText As String, ByVal nPct As Integer)
   End Sub
 

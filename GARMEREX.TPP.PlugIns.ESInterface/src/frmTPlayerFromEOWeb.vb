@@ -603,7 +603,7 @@ Public Class frmTPlayerFromEOWeb
                             dDiffRaw2004 = TotalDifferential18To9(dDiffRaw)
                         End If
                         objTournamentPlayer = m_objPlayers.Add(objPlayer, Nothing, Nothing, Nothing, Nothing, Nothing, 0, dIndexRaw, dIndexRaw2004, dDiffRaw, _
-                            dDiffRaw2004, 999D, False, False, nAge, TPPPro.Pro, objCaddieDefault, Nothing, Nothing, Nothing, 0, 0, 0, 0, Nothing, Nothing)
+                            dDiffRaw2004, 999D, False, False, nAge, TPPPro._Parent, objCaddieDefault, Nothing, Nothing, Nothing, 0, 0, 0, 0, Nothing, Nothing)
 
                         ' Records the new ID in the grid row so a later save neither adds this
                         ' player twice nor misses removing them.
