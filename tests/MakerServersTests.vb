@@ -420,6 +420,21 @@ Public Class MakerServersTests
     End Using
   End Sub
 
+  <Test>
+  Public Sub ClubListMemberWhoseMasterRecordHasNoAddressJoinsAndGetsOne()
+    Dim objMaster As CPlayer = TPP().Players().Find(1000001, TPPPlayerFindMethod.GARMEREXNumber)
+    If objMaster Is Nothing Then objMaster = TPP().Players().Add(Nothing, "Alan", Nothing, "Baker", Nothing, TPPGender.Male, True, GARMEREXNumber:=1000001)
+    objMaster.Address = Nothing
+    objMaster.Update()
+
+    Dim nTournamentID As Integer = JoinFromClubList("Club List Open")
+
+    Using objRead As New CTPPEngine(False)
+      Assert.AreEqual(1, objRead.Tournaments().Find(nTournamentID).Players().Count)
+      Assert.IsNotNull(objRead.Players().Find(objMaster.PlayerID, TPPPlayerFindMethod.ID).Address)
+    End Using
+  End Sub
+
   Private Sub Progress(ByVal szText As String, ByVal nPct As Integer)
   End Sub
 

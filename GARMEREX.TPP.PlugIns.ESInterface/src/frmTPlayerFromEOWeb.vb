@@ -550,6 +550,7 @@ Public Class frmTPlayerFromEOWeb
                                 szOptional3, szOptional4)
                         Else
                             With objPlayer
+                                If .Address Is Nothing Then .Address = New CAddress(sAddress, sCity, sState, sZip, Nothing, Nothing, sEmail)
                                 With .Address
                                     .City = sCity
                                     .State = sState
