@@ -188,4 +188,43 @@ Public Class ReportsOfASmallTournamentTests
     Assert.AreEqual("1,2,3,4", String.Join(",", aszSeeds))
   End Sub
 
+  ''' <summary>Skins of teams ranked flight by flight in a nine-hole round: a team on the front nine wins only holes 1 to 9 and a team on the back nine only holes 10 to 18.</summary>
+  <Test>
+  Public Sub NineHoleTeamSkinsByFlightKeepEachTeamToItsNine()
+    Dim objTournament As CTournament = m_objTPP.Tournaments().Add("Nine Hole Teams", TPPGender.Male)
+    Dim objRound As CTournamentRound = objTournament.Rounds().Add(1, TPPRoundTypes.Stroke, TPPRoundLengths.Holes9, m_objTee, CType(Nothing, CCourseTee), #6/1/2024#, MenSide:=TPPSide.Front)
+    Dim nPlayer As Integer = 0
+    For Each objEntrant As CTournamentPlayer In m_objTournament.Players()
+      Dim objPlayerRound As CTournamentPlayerRound = objTournament.Players().Add(objEntrant.Player, EntryNumber:=nPlayer + 1, HandicapIndex:=2.4D).PlayerRounds(objRound)
+      Dim nFirstHole As Integer = If(nPlayer < 2, 1, 10)
+      If nPlayer >= 2 Then
+        objPlayerRound.Side = TPPSide.Back
+        objPlayerRound.Update()
+      End If
+      Dim objHoles = objPlayerRound.Holes
+      For nHole As Integer = nFirstHole To nFirstHole + 8
+        objHoles.Add(nHole, 4, False)
+      Next
+      objPlayerRound.Holes = objHoles
+      nPlayer += 1
+    Next
+    ' Players 1 and 2 (front nine) make one team and players 3 and 4 (back nine) the other, each in a flight of its own.
+    Dim objGroup As CTeamGroup = objTournament.TeamGroups().Add("Two Ball", 2, TPPTeamMethod.EntryNumber)
+    objGroup.BuildTeams()
+    Dim objFlights As CFlightGroup = objTournament.FlightGroups().Add("Team Flights", 2, TPPFlightMethod.HandicapIndex, TPPFlightSizeMethod.Groups, False, _
+                                                                      TPPScoreType.GrossNet, TPPTieBreakMethod.None, False, False, objGroup)
+    objFlights.BuildFlights()
+    For Each objTeamRound As CTeamRound In objGroup.MemberRounds(objRound)
+      objTeamRound.GrossSkins = True
+      objTeamRound.Update()
+    Next
+    Dim objRounds As New CRounds()
+    objRounds.Add(objRound.TournamentRoundID)
+
+    Dim dt As DataTable = New GARMEREX.TPP.Scoring.PostProcess.CScoringPostProcess().RunScoringSkins(True, objRounds, objGroup.TeamGroupID, objFlights.FlightGroupID).Tables(0)
+    Dim aszWon() As String = dt.Rows.Cast(Of DataRow)().Where(Function(r) Convert.ToInt32(r("GrossTeamID")) > 0).GroupBy(Function(r) r("FlightID")) _
+      .Select(Function(g) String.Join(",", g.Select(Function(r) Convert.ToString(r("Hole"))).ToArray())).OrderBy(Function(sz) sz.Length).ToArray()
+    Assert.AreEqual(New String() {"1,2,3,4,5,6,7,8,9", "10,11,12,13,14,15,16,17,18"}, aszWon)
+  End Sub
+
 End Class

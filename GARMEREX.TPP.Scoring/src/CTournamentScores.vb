@@ -651,9 +651,7 @@ Partial Public Class CTournamentScores
 							sb.Append(nCourseIDs(nCourseCounter).ToString)
 							sb.Append(" And TournamentRoundID = ")
 							sb.Append(nTournamentRoundID.ToString)
-							' In this branch only player tables are narrowed by Side. Team
-							' rows from both sides take part.
-							If m_nRoundLength = TPPRoundLengths.Holes9 And dtScores.TableName.StartsWith("Player") Then
+							If m_nRoundLength = TPPRoundLengths.Holes9 Then
 								sb.Append(" And Side = ")
 								If nHoleCounter > 9 Then
 									sb.Append(CInt(TPPSide.Back))
