@@ -122,6 +122,33 @@ Public Class TournamentCourseTests
     End Using
   End Sub
 
+  ''' <summary>Tournament > Basic Properties of a tournament with a Chicago Quota round, OK: the round stays Chicago.</summary>
+  <Test, Timeout(30000)>
+  Public Sub OKKeepsAChicagoQuotaRound()
+    Dim objTee As CCourseTee = m_objTPP.CourseClubs().Add("Quota Club").Courses().Add("Quota").Tees().Add("Blue", TPPGender.Male, 71.0D, 125)
+    Dim objTournament As CTournament = m_objTPP.Tournaments().Add("Quota Day", TPPGender.Male)
+    objTournament.Rounds().Add(1, GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Chicago, TPPRoundLengths.Holes18, objTee, CType(Nothing, CCourseTee), #8/3/2024#)
+    SetGlobal("g_objTPP", m_objTPP)
+    SetGlobal("g_objHelp", New GARMEREX.TPP.UI.CContextSensitiveHelp())
+    SetGlobal("g_objPlugInHost", New GARMEREX.TPP.UI.CTPPPlugInHost())
+    SetGlobal("g_objPlugInList", New GARMEREX.TPP.Infrastructure.PlugIn.TPPPlugInServices.AvailablePlugin() {})
+
+    Try
+      Using frmMainWindow As New GARMEREX.TPP.UI.frmMain(), frm As New GARMEREX.TPP.UI.frmTournament(objTournament, False)
+        SetGlobal("g_frmMain", frmMainWindow)
+        AddHandler frm.Shown, Sub() frm.cmdOK.PerformClick()
+        Assert.AreEqual(DialogResult.OK, frm.ShowDialog())
+      End Using
+    Finally
+      For Each szGlobal As String In New String() {"g_frmMain", "g_objTournament", "g_objPlugInHost", "g_objPlugInList"}
+        SetGlobal(szGlobal, Nothing)
+      Next
+    End Try
+    Using objRead As New CTPPEngine(False)
+      Assert.AreEqual(GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Chicago, objRead.Tournaments().Find(objTournament.TournamentID).Rounds()(0).RoundType)
+    End Using
+  End Sub
+
   ''' <summary>
   ''' Answers every message box the code shows while a test runs (a form of Mono's MessageBoxForm,
   ''' found by a timer that ticks in its modal loop), so a test fails instead of waiting for a user.

@@ -953,8 +953,11 @@ Public Class frmTournament
             Case GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Match
                 Return objRound.DescriptionComputed
 
-            Case GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Stableford, GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Chicago
+            Case GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Stableford
                 Return Me.mc_szRoundTypeStableford
+
+            Case GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Chicago
+                Return Me.mc_szRoundTypeChicago
 
             Case GARMEREX.TPP.BusinessLayer.TPPRoundTypes.RoundRobin
                 ' This mirrors AdjustRoundRobinRounds, where a flight size of n produced n - 1
