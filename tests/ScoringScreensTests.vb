@@ -185,6 +185,28 @@ Public Class ScoringScreensTests
   End Sub
 
   <Test>
+  Public Sub ReassignMatchTimesOpensWhenTheLastPairingUsedIsGone()
+    ' The last pairing made, the bracket's second round, has since been removed.
+    Dim piLast As PropertyInfo = GetType(frmScoring).Assembly.GetType("GARMEREX.TPP.UI.modPairingFunctions", True).GetProperty("PairingIDLastUsed")
+    Dim nLast As Integer = CInt(piLast.GetValue(Nothing, Nothing))
+    Dim objGroup As CMatchGroup = m_objTournament.MatchGroups()(0)
+    Dim objFlightList As New CFlightList(objGroup.Flight.FlightGroup)
+    objFlightList.Add(objGroup.Rounds().Find(2, TPPMatchGroupRoundFind.Round))
+    Dim objPairing As CPairing = m_objTournament.Pairings().Add(2, #6/3/2024#, True, m_objTournament.Rounds().Find(3, TPPTournamentRoundFind.Round), _
+                                                                 m_objTournament.Courses()(0), objFlightList, 0)
+    piLast.SetValue(Nothing, objPairing.PairingID, Nothing)
+    m_objTournament.Pairings().Remove(objPairing.PairingID)
+    Try
+      Using frm As New frmPairingReassignMatch()
+        Assert.IsTrue(frm.LoadedOK())
+        Assert.AreEqual(TPPPairingTypes.Match, CType(Member(frm, "psSelect"), ctlPairingSelection).Pairing.Type)
+      End Using
+    Finally
+      piLast.SetValue(Nothing, nLast, Nothing)
+    End Try
+  End Sub
+
+  <Test>
   Public Sub StartingTimesSaveAllWithAnEmptyIntervalSavesNothing()
     Using frm As New frmPreferencesPairings()
       frm.Show()

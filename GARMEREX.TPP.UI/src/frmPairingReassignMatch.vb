@@ -77,8 +77,8 @@ Public Class frmPairingReassignMatch
             Dim objPairing As CPairing
             objPairing = m_objPairings.Find(nPairingID)
 
-            ' The last used pairing is preselected only if it is match play.
-            If objPairing.Type = TPPPairingTypes.Match Then
+            ' The last used pairing is preselected only if it still exists and is match play.
+            If Not objPairing Is Nothing AndAlso objPairing.Type = TPPPairingTypes.Match Then
                 Me.psSelect.Pairing = objPairing
             End If
 
