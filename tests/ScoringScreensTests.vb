@@ -206,6 +206,33 @@ Public Class ScoringScreensTests
     End Try
   End Sub
 
+  <Test, Timeout(60000)>
+  Public Sub ReassignMatchTimesKeepsEveryWaveOfThePairing()
+    ' A second wave from the 10th tee at 9:30 that takes the one group; Apply as the form opens.
+    Dim objMatch As CPairing = Nothing
+    For Each objPairing As CPairing In m_objTournament.Pairings()
+      If objPairing.Type = TPPPairingTypes.Match Then objMatch = objPairing
+    Next
+    objMatch.Waves().Add(2, 10, 10, 0, 1, TPPPairingWaveTee.Tee10, #9:30:00 AM#)
+    Try
+      Using frm As New frmPairingReassignMatch()
+        frm.Show()
+        CallPrivate(frm, "cmdApply_Click", frm, EventArgs.Empty)
+        frm.Close()
+      End Using
+
+      Using objRead As New CTPPEngine(False)
+        Dim objWaves As CPairingWaves = objRead.Tournaments().Find(m_objTournament.TournamentID).Pairings().Find(objMatch.PairingID).Waves()
+        Assert.AreEqual(2, objWaves.Count)
+        Assert.AreEqual(TPPPairingWaveTee.Tee10, objWaves.Find(2, TPPPairingWaveFind.Wave).StartTee)
+        Assert.AreEqual(#9:30:00 AM#.TimeOfDay, objWaves.Find(2, TPPPairingWaveFind.Wave).StartTime.TimeOfDay)
+      End Using
+    Finally
+      objMatch.Waves().Remove(2, TPPPairingWaveFind.Wave)
+      objMatch.BuildPairings(False)
+    End Try
+  End Sub
+
   <Test>
   Public Sub StartingTimesSaveAllWithAnEmptyIntervalSavesNothing()
     Using frm As New frmPreferencesPairings()

@@ -57,9 +57,6 @@ Public Class frmPairingReassignMatch
         m_objPairings = g_objTournament.Pairings
 
         If Me.LoadedOK Then
-            'Only set this up if a match play round has been added
-            Me.psSelect.SetupControl(Me.m_objPairings, ctlPairingSelection.RoundTypes.MatchOnly, False)
-
             'Remove existing items from the dropdown and setup TBD
             With Me.cboTBD
                 .Items.Clear()
@@ -70,6 +67,10 @@ Public Class frmPairingReassignMatch
             End With
             Me.SetupWaveCount()
 
+            'Only set this up if a match play round has been added
+            ' It selects the first match pairing, which loads the screen, so it follows the
+            ' combos it fills.
+            Me.psSelect.SetupControl(Me.m_objPairings, ctlPairingSelection.RoundTypes.MatchOnly, False)
 
             'Setup based on the last pairing we worked with
             Dim nPairingID As Integer
@@ -132,9 +133,9 @@ Public Class frmPairingReassignMatch
             .Items.Clear()
 
             'Build number of waves
-            objPairingRound = Me.m_objPairing.TournamentRound
-            ' Nine-hole rounds offer only one wave. Other rounds offer 1 to 8.
-            If objPairingRound.RoundLength = TPPRoundLengths.Holes9 Then
+            If Not Me.m_objPairing Is Nothing Then objPairingRound = Me.m_objPairing.TournamentRound
+            ' Nine-hole rounds offer only one wave. Other rounds, and no pairing yet, offer 1 to 8.
+            If Not objPairingRound Is Nothing AndAlso objPairingRound.RoundLength = TPPRoundLengths.Holes9 Then
                 .AddItem("1", "1")
             Else
                 For nOut = 1 To 8
@@ -180,10 +181,6 @@ Public Class frmPairingReassignMatch
 
             SetupWaves(objPairingWaves.Count)
 
-            For Each objPairingWave In objPairingWaves
-                Me.wvInfo.LoadWave(objPairingWave)
-            Next
-
             bFinal36 = modPairingFunctions.PairingMatchPlayFinal36(Me.m_objPairing)
             Me.wvInfo.Final36 = bFinal36
 
@@ -201,6 +198,12 @@ Public Class frmPairingReassignMatch
             SetupWaves(objPairingWaves.Count)
 
             Me.cboWave.Value = objPairingWaves.Count.ToString
+
+            ' The waves are loaded last: setting up the wave count again copies the first wave
+            ' over the others and splits the groups evenly.
+            For Each objPairingWave In objPairingWaves
+                Me.wvInfo.LoadWave(objPairingWave)
+            Next
 
             Me.cboTBD.Value = .MatchTBD.ToString()
 
