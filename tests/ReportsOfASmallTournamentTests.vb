@@ -227,4 +227,39 @@ Public Class ReportsOfASmallTournamentTests
     Assert.AreEqual(New String() {"1,2,3,4,5,6,7,8,9", "10,11,12,13,14,15,16,17,18"}, aszWon)
   End Sub
 
+  ''' <summary>Skins ranked flight by flight while the round is in progress: a hole that no one in a flight has played yet is a tie in each flight.</summary>
+  <Test>
+  Public Sub SkinsByFlightInProgressTieOnAHoleNotPlayedYet()
+    Dim objTournament As CTournament = m_objTPP.Tournaments().Add("Skins In Progress", TPPGender.Male)
+    Dim objRound As CTournamentRound = objTournament.Rounds().Add(1, TPPRoundTypes.Stroke, TPPRoundLengths.Holes18, m_objTee, CType(Nothing, CCourseTee), #6/1/2024#)
+    Dim nPlayer As Integer = 0
+    For Each objEntrant As CTournamentPlayer In m_objTournament.Players()
+      Dim objPlayerRound As CTournamentPlayerRound = objTournament.Players().Add(objEntrant.Player, EntryNumber:=nPlayer + 1, HandicapIndex:=2.4D + nPlayer * 3).PlayerRounds(objRound)
+      objPlayerRound.GrossSkins = True
+      objPlayerRound.NetSkins = True
+      objPlayerRound.Update()
+      ' All four have played holes 1 to 17 and none has played the 18th.
+      Dim objHoles = objPlayerRound.Holes
+      For nHole As Integer = 1 To 17
+        objHoles.Add(nHole, 4, False)
+      Next
+      objPlayerRound.Holes = objHoles
+      nPlayer += 1
+    Next
+    Dim objFlights As CFlightGroup = objTournament.FlightGroups().Add("Skins Flights", 2, TPPFlightMethod.HandicapIndex, TPPFlightSizeMethod.Groups, True, _
+                                                                      TPPScoreType.GrossNet, TPPTieBreakMethod.None, False, False)
+    objFlights.BuildFlights()
+    Dim objRounds As New CRounds()
+    objRounds.Add(objRound.TournamentRoundID)
+    Dim objScores As New GARMEREX.TPP.Scoring.CTournamentScores(objRounds, TPPScoreType.GrossNet)
+    objScores.FlightGroupID = objFlights.FlightGroupID
+    objScores.RankFlightsIndividually = True
+    objScores.RoundInProgress = True
+
+    Dim dt As DataTable = objScores.GetSkins().Tables(0)
+    Dim adr() As DataRow = dt.Select("Hole = 18")
+    Assert.AreEqual(2, adr.Length)
+    Assert.IsTrue(adr.All(Function(r) Convert.ToInt32(r("TournamentPlayerID")) = -1))
+  End Sub
+
 End Class

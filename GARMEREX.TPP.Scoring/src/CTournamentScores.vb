@@ -690,11 +690,11 @@ Partial Public Class CTournamentScores
 								' Two or more players had the same score
 								'  Need to see if these scores are the same as the next score.  
 								'  If they are the same, then this is a tie.
-								nScore = CType(dvSkin(0)("Hole" & nHole.ToString), Integer)
+								nScore = Convert.ToInt32(SQLServer.NullToValue(dvSkin(0)("Hole" & nHole.ToString), TPPConstants.NoScore))
 								' A tie means the two lowest rows have equal Hole values. Rows
 								' after the second are never examined, because the sort
 								' already orders them.
-								nTieScore = CType(dvSkin(1)("Hole" & nHole.ToString), Integer)
+								nTieScore = Convert.ToInt32(SQLServer.NullToValue(dvSkin(1)("Hole" & nHole.ToString), TPPConstants.NoScore))
 								AddSkin(dt, nHoleCounter, dvSkin(0), (nScore = nTieScore))
 							End If
 						Next nHoleCounter
