@@ -262,4 +262,48 @@ Public Class ReportsOfASmallTournamentTests
     Assert.IsTrue(adr.All(Function(r) Convert.ToInt32(r("TournamentPlayerID")) = -1))
   End Sub
 
+  ''' <summary>A team's Stableford card typed hole by hole: once posted, the team's net Stableford total is its net points, not its net strokes.</summary>
+  <Test>
+  Public Sub ManualTeamStablefordCardPostsTheNetPoints()
+    Dim objTournament As CTournament = m_objTPP.Tournaments().Add("Team Stableford", TPPGender.Male)
+    Dim objRound As CTournamentRound = objTournament.Rounds().Add(1, TPPRoundTypes.Stroke, TPPRoundLengths.Holes18, m_objTee, CType(Nothing, CCourseTee), #6/1/2024#)
+    Dim nPlayer As Integer = 0
+    For Each objEntrant As CTournamentPlayer In m_objTournament.Players()
+      objTournament.Players().Add(objEntrant.Player, EntryNumber:=nPlayer + 1, HandicapIndex:=0D)
+      nPlayer += 1
+    Next
+    Dim objGroup As CTeamGroup = objTournament.TeamGroups().Add("Two Ball", 2, TPPTeamMethod.EntryNumber)
+    objGroup.BuildTeams()
+    Dim objTeam As CTeam = objGroup.Teams()(0)
+
+    GlobalField("g_objTournament").SetValue(Nothing, objTournament)
+    Try
+      Dim objSettings As New CTPPScoringSettings()
+      objSettings.TeamGroupID = objGroup.TeamGroupID
+      objSettings.ScoreEntryMethod = ScoreEntryMethod.TeamHBH
+      objSettings.ScoringMethod = TPPScoringMethod.ScoringMethodGSummary
+      objSettings.ScoreType = TPPScoreType.Stableford
+      Using frm As New frmScoring(objSettings)
+        frm.Show()
+        Dim grdPlayers As C1.Win.C1FlexGrid.C1FlexGrid = CType(Member(frm, "grdPlayers"), C1.Win.C1FlexGrid.C1FlexGrid)
+        Dim grdScoring As C1.Win.C1FlexGrid.C1FlexGrid = CType(Member(frm, "grdScoring"), C1.Win.C1FlexGrid.C1FlexGrid)
+        Dim miKeyPress As MethodInfo = GetType(System.Windows.Forms.Control).GetMethod("OnKeyPress", mc_nFlags)
+        grdPlayers.Row = grdPlayers.FindRow(objTeam.Name, grdPlayers.Rows.Fixed, 12, False, False, False)
+        ' Team gross par on every hole; with no handicap the net is par too: 72 net strokes, 36 net points.
+        grdScoring.Select(8, 1)
+        For nHole As Integer = 1 To 18
+          miKeyPress.Invoke(grdScoring, New Object() {New System.Windows.Forms.KeyPressEventArgs("4"c)})
+        Next
+        ' Another team's row posts the card.
+        grdPlayers.Row = grdPlayers.FindRow(objGroup.Teams()(1).Name, grdPlayers.Rows.Fixed, 12, False, False, False)
+
+        Dim drNet As DataRow = CType(Member(frm, "m_dsScores"), DataSet).Tables("TeamNetStableford").Select("TeamID = " & objTeam.TeamID.ToString & " AND Round = 1")(0)
+        Assert.AreEqual(36, Convert.ToInt32(drNet("Total")))
+        frm.Close()
+      End Using
+    Finally
+      GlobalField("g_objTournament").SetValue(Nothing, m_objTournament)
+    End Try
+  End Sub
+
 End Class

@@ -132,7 +132,7 @@ Partial Public Class frmScoring
 
 		If m_objScoringSettings.ScoreType <> TPPScoreType.GrossNet Then
 			scoreGross = m_SC.PlayerGrossStablefordTotal(1)
-			scoreNet = m_SC.PlayerNetTotal(1)
+			scoreNet = m_SC.PlayerNetStablefordTotal(1)
 			nChicagoGross = m_SC.PlayerGrossChicago(1)
 			nChicagoNet = m_SC.PlayerNetChicago(1)
 			drTeamRowGrossApplied("Total") = scoreGross.Score
