@@ -138,6 +138,58 @@ Public Class TeamsTests
     End Using
   End Sub
 
+  ''' <summary>Scores for every player in round 1, so that Assign Teams for Skins has a round to show.</summary>
+  Private Sub ScoreTheRound()
+    For Each objPlayer As CTournamentPlayer In m_objTournament.Players()
+      Dim objRound As CTournamentPlayerRound = objPlayer.PlayerRounds(Round(m_objTournament))
+      objRound.GrossScore = 80
+      objRound.Update()
+    Next
+  End Sub
+
+  ''' <summary>A team flight group of Two Ball's teams, all in one flight, made on first use.</summary>
+  Private Function TwoBallFlights() As CFlightGroup
+    Dim objFlightGroup As CFlightGroup = m_objTournament.FlightGroups().Find("Two Ball Flights")
+    If objFlightGroup Is Nothing Then
+      objFlightGroup = m_objTournament.FlightGroups().Add("Two Ball Flights", 1, TPPFlightMethod.EntryNumber, TPPFlightSizeMethod.Manual, _
+        False, TPPScoreType.GrossNet, TPPTieBreakMethod.None, False, False, m_objGroup)
+      Dim objFlight As CFlight = objFlightGroup.Flights().Add("Championship", 1)
+      For Each objTeam As CTeam In m_objGroup.Teams()
+        objFlight.Members().Add(objFlight.Members().Count + 1, objTeam)
+      Next
+    End If
+    Return objFlightGroup
+  End Function
+
+  ''' <summary>
+  ''' Assign Teams for Skins of another team group filtered by a flight group of Two Ball's teams: no team of the
+  ''' group is in it, so no row is shown and OK saves.
+  ''' </summary>
+  <Test>
+  Public Sub SkinsFilteredByAnotherGroupsFlightsShowNoEmptyRowsAndSave()
+    ScoreTheRound()
+    Dim objFlightGroup As CFlightGroup = TwoBallFlights()
+    Dim objOther As CTeamGroup = m_objTournament.TeamGroups().Find("Zed Ball")
+    If objOther Is Nothing Then
+      objOther = m_objTournament.TeamGroups().Add("Zed Ball", 2, TPPTeamMethod.HandicapIndex)
+      objOther.BuildTeams()
+    End If
+    SetGlobal("g_objHelp", New CContextSensitiveHelp())
+    SetGlobal("g_objTournament", m_objTournament)
+    Using frmMainWindow As New frmMain()
+      SetGlobal("g_frmMain", frmMainWindow)
+      Using frm As New frmTeamSkins()
+        Dim grd As C1FlexGrid = CType(frm.GetType().GetProperty("grdInfo", mc_nFlags).GetValue(frm, Nothing), C1FlexGrid)
+        frm.GetType().GetProperty("cboTG", mc_nFlags).GetValue(frm, Nothing).Value = objOther.TeamGroupID.ToString
+        frm.GetType().GetProperty("cboFG", mc_nFlags).GetValue(frm, Nothing).Value = objFlightGroup.FlightGroupID.ToString
+        Assert.AreEqual(grd.Rows.Fixed, grd.Rows.Count)
+        frm.Changes = True
+        Assert.IsTrue(CBool(frm.GetType().GetMethod("Save", mc_nFlags).Invoke(frm, Nothing)), "OK would leave the screen open")
+      End Using
+      SetGlobal("g_frmMain", Nothing)
+    End Using
+  End Sub
+
 End Class
 
 ''' <summary>

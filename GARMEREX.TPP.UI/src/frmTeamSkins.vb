@@ -288,6 +288,8 @@ Private Sub PopulateGrid(ByVal nFlightGroupID As Integer, ByVal nFlightID As Int
                 nTeamIndex += 1
             End If
         Next
+        ' Flight members from another team group have no team round here and get no row.
+        .Rows.Count = nTeamIndex
         .AutoSizeRows()
         .Redraw = True
         ' A freshly loaded grid has no edits to save.
