@@ -161,6 +161,36 @@ Public Class TeamsTests
     Return objFlightGroup
   End Function
 
+  ''' <summary>Assign Teams for Skins: unsaved ticks and Copy answered No to saving first go no further; the ticks stay unsaved.</summary>
+  <Test, Timeout(60000)>
+  Public Sub CopyAnsweredNoToSavingFirstGoesNoFurther()
+    Dim alShown As New ArrayList
+    ScoreTheRound()
+    SetGlobal("g_objHelp", New CContextSensitiveHelp())
+    SetGlobal("g_objTournament", m_objTournament)
+    Using frmMainWindow As New frmMain()
+      SetGlobal("g_frmMain", frmMainWindow)
+      Using frm As New frmTeamSkins(), tmr As Timer = TournamentCourseTests.AnswerMessageBoxes(DialogResult.No, alShown), tmrRounds As New Timer()
+        tmrRounds.Interval = 100
+        AddHandler tmrRounds.Tick, Sub()
+                                     For Each frmOpen As Form In Application.OpenForms
+                                       If TypeOf frmOpen Is frmRoundSelect AndAlso frmOpen.Visible Then
+                                         alShown.Add(frmOpen.Text)
+                                         frmOpen.DialogResult = DialogResult.Cancel
+                                         Exit For
+                                       End If
+                                     Next
+                                   End Sub
+        tmrRounds.Start()
+        frm.Changes = True
+        frm.GetType().GetMethod("CopyToAnotherRound", mc_nFlags).Invoke(frm, Nothing)
+        Assert.AreEqual(1, alShown.Count, "the rounds to copy to were still offered")
+        Assert.IsTrue(frm.Changes)
+      End Using
+      SetGlobal("g_frmMain", Nothing)
+    End Using
+  End Sub
+
   ''' <summary>
   ''' Assign Teams for Skins of another team group filtered by a flight group of Two Ball's teams: no team of the
   ''' group is in it, so no row is shown and OK saves.

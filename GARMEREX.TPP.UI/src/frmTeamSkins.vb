@@ -155,9 +155,11 @@ Private Sub CopyToAnotherRound()
     frmR = New frmRoundSelect(m_objRounds, objRound, True, False, True, True, TPPScoringExists.Player, Nothing)
     If Me.Changes Then
         If System.Windows.Forms.MessageBox.Show("You must first save your changes to the selected round before you can continue.  Do you wish to continue?", "Tournament Pairing Program", System.Windows.Forms.MessageBoxButtons.YesNo, System.Windows.Forms.MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.Yes Then
-            ' If the answer is No, nothing is saved to the current round, but the grid values
-            ' are still copied below.
             SaveChanges(m_objTeamRounds)
+        Else
+            ' No cancels the copy; the edits stay on the screen, unsaved.
+            Call frmR.Dispose()
+            Exit Sub
         End If
     End If
     If GARMEREX.Infrastructure.Utilities.Forms.SetupModalDialog(frmR, False, Me) = System.Windows.Forms.DialogResult.OK Then
