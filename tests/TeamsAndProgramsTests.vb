@@ -138,6 +138,35 @@ Public Class TeamsTests
     End Using
   End Sub
 
+  ''' <summary>
+  ''' Team Settings: Delete on a round's total team percentage counts as a change, so closing would ask,
+  ''' and the emptied percentage is saved as 100, as an emptied entry is.
+  ''' </summary>
+  <Test>
+  Public Sub DeletedTotalTeamPercentageIsAChangeSavedAs100()
+    SetGlobal("g_objHelp", New CContextSensitiveHelp())
+    SetGlobal("g_objTournament", m_objTournament)
+    Using frmMainWindow As New frmMain()
+      SetGlobal("g_frmMain", frmMainWindow)
+      Using frm As New frmTeamGroupManagement(m_objGroup)
+        Dim grd As C1FlexGrid = CType(frm.GetType().GetProperty("grdPct", mc_nFlags).GetValue(frm, Nothing), C1FlexGrid)
+        grd.Select(grd.Rows.Fixed, grd.Cols.Count - 1)
+        grd(grd.Rows.Fixed, grd.Cols.Count - 2) = True
+        frm.GetType().GetMethod("grdPct_KeyDown", mc_nFlags).Invoke(frm, New Object() {grd, New KeyEventArgs(Keys.Delete)})
+        Assert.IsTrue(CBool(frm.GetType().GetProperty("Changes", mc_nFlags).GetValue(frm, Nothing)), "closing would not ask")
+        Assert.IsTrue(CBool(frm.GetType().GetMethod("Save", mc_nFlags).Invoke(frm, Nothing)))
+      End Using
+      SetGlobal("g_frmMain", Nothing)
+    End Using
+
+    Using objRead As New CTPPEngine(False)
+      Dim objTournament As CTournament = objRead.Tournaments().Find(m_objTournament.TournamentID)
+      Dim objFoursome As CTeamGroupDistributionFoursome = objTournament.TeamGroups().Find(m_objGroup.TeamGroupID).DistributionFoursome().Find(Round(objTournament))
+      Assert.IsTrue(objFoursome.UseFoursome)
+      Assert.AreEqual(100D, objFoursome.Distribution)
+    End Using
+  End Sub
+
   ''' <summary>Scores for every player in round 1, so that Assign Teams for Skins has a round to show.</summary>
   Private Sub ScoreTheRound()
     For Each objPlayer As CTournamentPlayer In m_objTournament.Players()

@@ -82,7 +82,11 @@ Public Class frmTeamGroupManagement
         Return Convert.ToBoolean(grdPct(nRow, FoursomeColumn()))
     End Function
 
+    ''' <summary>
+    ''' An empty cell, such as one cleared with Delete, is read as 100, as in Save and ValidateEdit.
+    ''' </summary>
     Private Function FoursomePctValue(ByVal nRow As Integer) As Decimal
+        If grdPct(nRow, FoursomePctColumn()) Is Nothing Then Return 100
         Return Convert.ToDecimal(grdPct(nRow, FoursomePctColumn()))
     End Function
 
@@ -881,6 +885,7 @@ Public Class frmTeamGroupManagement
             Case Keys.Delete, Keys.Back
                 ' Nothing here is read as 100 by Save and by ValidateEdit.
                 Me.grdPct(Me.grdPct.Row, Me.grdPct.Col) = Nothing
+                m_bChanges = True
         End Select
     End Sub
 
