@@ -138,6 +138,20 @@ Public Class TeamsTests
     End Using
   End Sub
 
+  ''' <summary>Remove with a position takes that position's handicap percentage out of the group's list and the database.</summary>
+  <Test>
+  Public Sub RemovedPositionTakesItsHandicapPercentageAway()
+    Dim objDistribution As CTeamGroupDistributions = m_objGroup.Distribution()
+    objDistribution.Add(Round(m_objTournament), 4, TPPGender.Male, 60D)
+    objDistribution.Remove(4)
+    Assert.IsNull(objDistribution.Find(Round(m_objTournament), 4, TPPGender.Male))
+
+    Using objRead As New CTPPEngine(False)
+      Dim objTournament As CTournament = objRead.Tournaments().Find(m_objTournament.TournamentID)
+      Assert.IsNull(objTournament.TeamGroups().Find(m_objGroup.TeamGroupID).Distribution().Find(Round(objTournament), 4, TPPGender.Male))
+    End Using
+  End Sub
+
   ''' <summary>
   ''' Team Settings: Delete on a round's total team percentage counts as a change, so closing would ask,
   ''' and the emptied percentage is saved as 100, as an emptied entry is.

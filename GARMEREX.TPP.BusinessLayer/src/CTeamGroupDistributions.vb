@@ -224,8 +224,16 @@ Public Class CTeamGroupDistributions
         End If
     End Sub
 
+    ''' <summary>
+    ''' Removes the entries of that position in every round and gender; keys also hold round and
+    ''' gender, so the position alone is no key.
+    ''' </summary>
     Public Overloads Sub Remove(ByVal Position As Integer)
-        MyBase.Remove(Position.ToString)
+        Dim nIndex As Integer
+
+        For nIndex = Count - 1 To 0 Step -1
+            If Item(nIndex).Position = Position Then RemoveAt(nIndex)
+        Next
     End Sub
 
     'Memory Management Routines
