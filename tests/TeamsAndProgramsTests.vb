@@ -181,6 +181,23 @@ Public Class TeamsTests
     End Using
   End Sub
 
+  ''' <summary>Team Settings: ticking a round's Use (total team percentage) counts as a change, so closing would ask.</summary>
+  <Test>
+  Public Sub TickedTotalTeamUseIsAChange()
+    SetGlobal("g_objHelp", New CContextSensitiveHelp())
+    SetGlobal("g_objTournament", m_objTournament)
+    Using frmMainWindow As New frmMain()
+      SetGlobal("g_frmMain", frmMainWindow)
+      Using frm As New frmTeamGroupManagement(m_objGroup)
+        Dim grd As C1FlexGrid = CType(frm.GetType().GetProperty("grdPct", mc_nFlags).GetValue(frm, Nothing), C1FlexGrid)
+        grd(grd.Rows.Fixed, grd.Cols.Count - 2) = Not CBool(grd(grd.Rows.Fixed, grd.Cols.Count - 2))
+        frm.GetType().GetMethod("grdPct_AfterEdit", mc_nFlags).Invoke(frm, New Object() {grd, New RowColEventArgs(grd.Rows.Fixed, grd.Cols.Count - 2)})
+        Assert.IsTrue(CBool(frm.GetType().GetProperty("Changes", mc_nFlags).GetValue(frm, Nothing)), "closing would not ask")
+      End Using
+      SetGlobal("g_frmMain", Nothing)
+    End Using
+  End Sub
+
   ''' <summary>Scores for every player in round 1, so that Assign Teams for Skins has a round to show.</summary>
   Private Sub ScoreTheRound()
     For Each objPlayer As CTournamentPlayer In m_objTournament.Players()

@@ -831,6 +831,7 @@ Public Class frmTeamGroupManagement
     Private Sub grdPct_AfterEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles grdPct.AfterEdit
         If e.Col = Me.FoursomeColumn Then
             Me.SetupEditableRow(e.Row)
+            m_bChanges = True
         End If
     End Sub
 
