@@ -402,6 +402,30 @@ Public Class MainProgramTests
     End Using
   End Sub
 
+  ''' <summary>
+  ''' Tournament > Exit answered Yes where the machine-wide settings key cannot be written (as for a user without
+  ''' administrator rights; here the program's key is taken by a file): the main window still closes.
+  ''' </summary>
+  <Test, Timeout(30000)>
+  Public Sub ExitAnsweredYesClosesWhereTheWindowSettingsCannotBeSaved()
+    Dim alShown As New ArrayList
+    Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\ELDETIA\Tournament Pairing Program").Close()
+    Dim szBlock As String = System.IO.Path.Combine(Environment.GetEnvironmentVariable("MONO_REGISTRY_PATH"), "LocalMachine/software/eldetia/tournament pairing program/" & _
+                                                   System.IO.Path.GetFileName(GetType(frmMain).Assembly.Location).ToLowerInvariant())
+    Assume.That(Not System.IO.Directory.Exists(szBlock))
+    System.IO.File.WriteAllText(szBlock, "")
+    Try
+      Using frm As frmMain = NewMainForm(), tmr As Timer = TournamentCourseTests.AnswerMessageBoxes(DialogResult.Yes, alShown)
+        Assert.AreNotEqual(IntPtr.Zero, frm.Handle)
+        CallPrivate(frm, "mnuFileExit_Click", frm, EventArgs.Empty)
+        Assert.AreEqual(1, alShown.Count)
+        Assert.IsTrue(frm.IsDisposed)
+      End Using
+    Finally
+      System.IO.File.Delete(szBlock)
+    End Try
+  End Sub
+
 #End Region
 
 End Class

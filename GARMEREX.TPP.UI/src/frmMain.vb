@@ -1476,6 +1476,9 @@ Public Class frmMain
 
                 objReg.Close()
                 objRegGARMEREX.Close()
+            Catch
+                ' A user without rights to write the machine-wide key still exits; the window
+                ' settings are then not saved.
             Finally
 
             End Try
