@@ -133,4 +133,27 @@ Public Class ReportRunTests
     rpt.Dispose()
   End Sub
 
+  ''' <summary>
+  ''' A report of a plug-in's group (Course Statistics) run while that plug-in is not loaded: the user is told, and the
+  ''' report engine goes on.
+  ''' </summary>
+  <Test, Timeout(60000)>
+  Public Sub AReportOfAPlugInNotLoadedIsNotRunAndSaysSo()
+    Dim objEngine As CTPPReportEngine = CType(GlobalField("g_objTPPRE").GetValue(Nothing), CTPPReportEngine)
+    Dim alShown As New ArrayList
+    SetGlobal("g_objHelp", New CContextSensitiveHelp())
+    SetGlobal("g_objPlugInHost", New CTPPPlugInHost())
+    SetGlobal("g_objPlugInList", New GARMEREX.TPP.Infrastructure.PlugIn.TPPPlugInServices.AvailablePlugin() {})
+    objEngine.ReportEngine.OptionalConditions.Add("GARMEREX.TPP.Plugins.CourseStatistics")
+    objEngine.ReportEngine.ReportGroups().Refresh()
+    Dim objReport As New CReport(objEngine.ReportEngine.ReportGroups().Find(61))
+    Dim objArgs As Object = Activator.CreateInstance(GetType(CReportEngine.RunReportEventArgs), mc_nFlags Or BindingFlags.Instance, Nothing, New Object() {objReport}, Nothing)
+
+    Using frm As New frmMain(), tmr As System.Windows.Forms.Timer = TournamentCourseTests.AnswerMessageBoxes(System.Windows.Forms.DialogResult.OK, alShown)
+      SetGlobal("g_frmMain", frm)
+      objEngine.RunReport(Nothing, CType(objArgs, CReportEngine.RunReportEventArgs))
+    End Using
+    Assert.AreEqual(1, alShown.Count)
+  End Sub
+
 End Class

@@ -334,6 +334,11 @@ Public Class CTPPReportEngine
                         objFReportCriteria = objPluginHost.PluginReport.ReportForm(szTypeName)
                     End If
                 End If
+                ' A namespace of no loaded report plugin gives no criteria form: the report is not run.
+                If objFReportCriteria Is Nothing Then
+                    MessageBox.Show("The plug-in for this report is not loaded.", "Tournament Pairing Program", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    Exit Select
+                End If
 
                 objFReportCriteria.SetupForm(e.Report)
                 ' Prompt runs the report only if the modal dialog returns OK, NoPrompt runs it
