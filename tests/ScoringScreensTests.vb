@@ -233,6 +233,22 @@ Public Class ScoringScreensTests
     End Try
   End Sub
 
+  <Test, Timeout(60000)>
+  Public Sub ReassignMatchTimesChecksTheWavesAgainstTheSizeTyped()
+    ' Two waves for the bracket's one group of two matches, then a size of one: two groups, which waves of one and none do not fit.
+    Dim alShown As New ArrayList
+    Using frm As New frmPairingReassignMatch(), tmr As System.Windows.Forms.Timer = TournamentCourseTests.AnswerMessageBoxes(DialogResult.OK, alShown)
+      frm.Show()
+      Assert.AreEqual("1", CType(Member(frm, "lblGroup"), Label).Text)
+      CType(Member(frm, "cboWave"), GARMEREX.Infrastructure.Controls.GARMEREXComboBox).Value = "2"
+      CType(Member(frm, "txtSize"), Control).Text = "1"
+      Assert.AreEqual("2", CType(Member(frm, "lblGroup"), Label).Text)
+      Assert.IsFalse(CBool(CallPrivate(frm, "RebuildPairings")))
+      Assert.AreEqual(1, alShown.Count)
+      frm.Close()
+    End Using
+  End Sub
+
   <Test>
   Public Sub StartingTimesSaveAllWithAnEmptyIntervalSavesNothing()
     Using frm As New frmPreferencesPairings()

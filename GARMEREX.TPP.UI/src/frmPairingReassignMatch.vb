@@ -435,6 +435,11 @@ Public Class frmPairingReassignMatch
 
     Private Sub txtSize_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtSize.TextChanged
         Me.cmdOK.Enabled = Me.EnableOK()
+        ' The group count follows the size, so the waves are set up and checked against it.
+        If Me.cmdOK.Enabled Then
+            Me.m_nGroupCount = GroupCount()
+            Me.lblGroup.Text = Me.m_nGroupCount.ToString()
+        End If
     End Sub
 
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
