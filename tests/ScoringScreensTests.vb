@@ -249,6 +249,36 @@ Public Class ScoringScreensTests
     End Using
   End Sub
 
+  <Test, Timeout(60000)>
+  Public Sub RoundRobinDistributionsFromTheServerAreImportedOnOK()
+    ' The server's file lies in the data folder under the export's name; every distribution in it is chosen, names made unique.
+    Dim szINIPath As String = TPPGenericFunctions.INIPath
+    Dim szDir As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "RRDist" & Guid.NewGuid().ToString("N"))
+    Dim objSetups As CRoundRobinSetups = m_objTPP.RoundRobinSetups
+    System.IO.Directory.CreateDirectory(szDir)
+    System.IO.File.WriteAllText(System.IO.Path.Combine(szDir, "tppsettings.ini"), "[Settings]" & vbCrLf & TPPGenericFunctions.DataPath & "=" & szDir & vbCrLf)
+    TPPGenericFunctions.INIPath = szDir
+    Try
+      objSetups.Add("Four of Us", 4).Values().Add(1, 1, 1)
+      Dim nCount As Integer = objSetups.Count
+      Using frm As New frmPairingRRDistributionImportExport(objSetups, ImportExportModes.Export)
+        CType(Member(frm, "gsReport"), GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelection).MoveToSelected(True)
+        CallPrivate(frm, "Export")
+      End Using
+      Using frm As New frmPairingRRDistributionImportExport(objSetups, ImportExportModes.ImportFromWeb)
+        CType(Member(frm, "gsReport"), GARMEREX.Infrastructure.Controls.Grid.GARMEREXSelection).MoveToSelected(True)
+        CType(Member(frm, "chkImportName"), CheckBox).Checked = True
+        CallPrivate(frm, "cmdOK_Click", frm, EventArgs.Empty)
+        Assert.AreEqual(DialogResult.OK, frm.DialogResult)
+      End Using
+      Assert.AreEqual(nCount + 1, objSetups.Count)
+      Assert.IsNotNull(objSetups.Find("Four of Us (2)"))
+    Finally
+      TPPGenericFunctions.INIPath = szINIPath
+      System.IO.Directory.Delete(szDir, True)
+    End Try
+  End Sub
+
   <Test>
   Public Sub StartingTimesSaveAllWithAnEmptyIntervalSavesNothing()
     Using frm As New frmPreferencesPairings()

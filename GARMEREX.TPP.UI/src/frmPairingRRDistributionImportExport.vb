@@ -576,7 +576,7 @@ Public Class frmPairingRRDistributionImportExport
                         Me.DialogResult = DialogResult.OK
                     End If
                 End If
-            Case ImportExportModes.Import
+            Case ImportExportModes.Import, ImportExportModes.ImportFromWeb
                 If gsReport.Selected.Count > 0 AndAlso _
                     Not txtFile.Text Is Nothing AndAlso txtFile.Text.Length > 0 Then
                     EnablePanels(False)
