@@ -185,6 +185,20 @@ Public Class ScoringScreensTests
   End Sub
 
   <Test>
+  Public Sub ReassignMatchTimesOffersApplyOnlyWithAGroupSize()
+    Using frm As New frmPairingReassignMatch()
+      Dim txtSize As Control = CType(Member(frm, "txtSize"), Control)
+      Dim cmdApply As Button = CType(Member(frm, "cmdApply"), Button)
+      frm.Show()
+      txtSize.Text = ""
+      Assert.IsFalse(cmdApply.Enabled)
+      txtSize.Text = "2"
+      Assert.IsTrue(cmdApply.Enabled)
+      frm.Close()
+    End Using
+  End Sub
+
+  <Test>
   Public Sub ReassignMatchTimesOpensWhenTheLastPairingUsedIsGone()
     ' The last pairing made, the bracket's second round, has since been removed.
     Dim piLast As PropertyInfo = GetType(frmScoring).Assembly.GetType("GARMEREX.TPP.UI.modPairingFunctions", True).GetProperty("PairingIDLastUsed")

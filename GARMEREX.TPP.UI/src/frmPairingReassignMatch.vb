@@ -435,6 +435,8 @@ Public Class frmPairingReassignMatch
 
     Private Sub txtSize_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtSize.TextChanged
         Me.cmdOK.Enabled = Me.EnableOK()
+        ' Apply saves the size as OK does, so it too needs one.
+        Me.cmdApply.Enabled = Me.cmdOK.Enabled
         ' The group count follows the size, so the waves are set up and checked against it.
         If Me.cmdOK.Enabled Then
             Me.m_nGroupCount = GroupCount()
