@@ -272,6 +272,17 @@ Public Class ScorecardsTests
   End Sub
 
   <Test>
+  Public Sub BackNineRowWithNetAndESCHiddenWidensItsTotal()
+    Dim objRow As Object = NewItem("ScorecardHole")
+    objRow.Net.Visible = False
+    objRow.ESC.Visible = False
+
+    objRow.SetupLayout(TPPSide.Back)
+
+    Assert.AreEqual(0.627F + 0.15675F, objRow.Total.Width, 0.0001F)
+  End Sub
+
+  <Test>
   Public Sub LogosSavedByUpdateAreReadByTheNextEngine()
     Dim szPicture As String = Path.Combine(m_szPath, "logo.png")
     Using bmp As New Bitmap(4, 3)

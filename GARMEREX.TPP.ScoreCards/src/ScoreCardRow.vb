@@ -728,8 +728,10 @@ Friend MustInherit Class ScoreCardRow
                     m_objRITotal.Width += 0.418F
                     nStartPointAdditionalItems = 4
                 Case 2
+                    ' With two hidden, the caption grows by one 18-hole cell and each of Total, HCP,
+                    ' Net and ESC by a quarter of a nine-hole cell (0.15675 inch).
                     m_objRICaption.Width += cnCellWidth18
-                    sExtraWidth /= 0.15675F
+                    sExtraWidth = 0.15675F
                     m_objRITotal.Width += sExtraWidth
                     m_objRIHCP.Width += sExtraWidth
                     m_objRINet.Width += sExtraWidth
