@@ -187,6 +187,16 @@ Public Class ScorecardsTests
   End Sub
 
   <Test>
+  Public Sub CardNameWithSlashesOrWildcardsIsSavedInTheFolder()
+    Dim objType As Object = CardType("Men/Women\Seniors? *")
+
+    objType.SaveScorecard(NewItem("CScoreCard"))
+
+    Assert.AreEqual("scorecard_Men_Women_Seniors_ _.xml", objType.File)
+    Assert.IsTrue(File.Exists(Path.Combine(m_szPath, objType.File)))
+  End Sub
+
+  <Test>
   Public Sub LayoutFileHoldsOnlyChangedPropertiesAndReadsBack()
     Dim objType As Object = CardType("Saved")
     Dim objCard As Object = NewItem("CScoreCard")

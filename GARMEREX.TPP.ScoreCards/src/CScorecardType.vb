@@ -125,6 +125,10 @@ Friend Class CScorecardType
             szTmp = szTmp.Replace(System.IO.Path.VolumeSeparatorChar, "_")
             szTmp = szTmp.Replace(System.IO.Path.PathSeparator, "_")
             szTmp = szTmp.Replace(System.IO.Path.DirectorySeparatorChar, "_")
+            ' Neither slash (it would point into another folder) nor ? or * may stand in a Windows file name
+            For Each c In "/\?*"
+                szTmp = szTmp.Replace(c, "_")
+            Next
             ' For now we're going to go with scorecard_xxx.xml
             Me.m_szFile = String.Format("scorecard_{0}.xml", szTmp)
         End Set
