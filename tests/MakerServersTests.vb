@@ -102,6 +102,22 @@ Public Class MakerServersTests
     Assert.AreEqual(CGHINInquiryItem.GolferStatus.Invalid, objResult.InquiryList(1).Status)
   End Sub
 
+  ''' <summary>A reply that is no well-formed XML (a name in the golfer file holds a control character) fails the inquiry with a message.</summary>
+  <Test>
+  Public Sub InquiryWhoseReplyCannotBeReadFails()
+    Dim szGolfers As String = Path.Combine(m_szData, "golfers.csv")
+    Dim szSaved As String = File.ReadAllText(szGolfers)
+    File.AppendAllText(szGolfers, "1000009,Gus,Ha" & ChrW(1) & "ll,M,80,20260901,12,345,18" & vbLf)
+    Try
+      Dim objResult As CGHINInquiryResult = New CGHINInquiry(12, 345, "demo").MultipleGolfers(New Integer() {1000001, 1000009}, InquiryMultipleSelector.LowestHI)
+
+      Assert.IsFalse(objResult.LoginOK)
+      StringAssert.Contains("could not be read", objResult.LoginFailureMessage)
+    Finally
+      File.WriteAllText(szGolfers, szSaved)
+    End Try
+  End Sub
+
   ''' <summary>The inquiry's answers are listed for acceptance also for a golfer whom no tournament player carries.</summary>
   <Test>
   Public Sub InquiryAnswerForAGolferOutsideTheTournamentIsListed()

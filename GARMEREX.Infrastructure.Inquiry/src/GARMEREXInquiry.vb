@@ -209,8 +209,8 @@ Public Class CGHINInquiry
             dataResult = objGARMEREX.GetPageAPIToStream(True, 60000)
 
             dsData = New DataSet()
-            ' If parsing fails, dsData becomes Nothing and the whole batch is skipped. The
-            ' login state is left unchanged and the loop moves on to the next batch.
+            ' If parsing fails, the result reports the failure with its message and no
+            ' further batch is requested, as after a failed login.
             Try
                 Dim objSettings As New XmlReaderSettings()
                 ' DTDs are refused and no resolver is set, so the response cannot pull in
@@ -220,6 +220,8 @@ Public Class CGHINInquiry
                 dsData.ReadXml(XmlReader.Create(dataResult, objSettings))
             Catch
                 dsData = Nothing
+                objResult.SetLogin(False, "The inquiry failed because the reply of the GARMEREX Enterprise Server could not be read.  Please try again later.")
+                Exit Do
             End Try
             If Not dsData Is Nothing Then
                 tblData = dsData.Tables(mc_szTable)
