@@ -284,4 +284,15 @@ Public Class PlayerOptionsTests
     End Try
   End Sub
 
+  ''' <summary>An import that fills a player's empty fields (UpdatePlayerRecord, not overwriting) gives a player with no address the imported one.</summary>
+  <Test>
+  Public Sub FillingARecordGivesAPlayerWithoutAddressTheImportedOne()
+    Dim objPlayer As CPlayer = m_objTPP.Players().Add(Nothing, "Al", Nothing, "Newcomer", Nothing, TPPGender.Male, True)
+
+    objPlayer.UpdatePlayerRecord(False, 0, 0, Nothing, Nothing, 0, Nothing, TPPGender.Mixed, Nothing, Nothing, Nothing, Nothing, _
+      "1 Main St", "Springfield", Nothing, Nothing, Nothing, Nothing, Nothing, #12/31/1899#)
+
+    Assert.AreEqual("Springfield", New CPlayer(objPlayer.PlayerID).Address.City)
+  End Sub
+
 End Class
