@@ -218,6 +218,25 @@ Public Class ScoringPostProcessTests
   End Sub
 
   <Test>
+  Public Sub EachFlightRanksFromOneWhenItsBestScoreEqualsTheLastOfTheFlightBefore()
+    Dim dt As New DataTable
+    For Each szColumn As String In New String() {"FlightID", "StatusID", "SubTotal", "SubTotalRankNumeric"}
+      dt.Columns.Add(szColumn, GetType(Integer))
+    Next
+    dt.Columns.Add("SubTotalX", GetType(Boolean))
+    dt.Columns.Add("SubTotalRank", GetType(String))
+    For Each anRow As Integer() In New Integer()() {New Integer() {1, 70}, New Integer() {1, 72}, New Integer() {2, 72}, New Integer() {2, 75}}
+      dt.Rows.Add(anRow(0), mc_nActive, anRow(1), DBNull.Value, False, DBNull.Value)
+    Next
+    Dim objMethod As MethodInfo = GetType(CScoringPostProcess).GetMethod("ScoringInformationRankResults", BindingFlags.NonPublic Or BindingFlags.Instance)
+
+    objMethod.Invoke(New CScoringPostProcess(), New Object() {dt, "SubTotalRank", "SubTotalRankNumeric", "FlightID", "StatusID", "SubTotal", "SubTotalX", _
+                                                              GARMEREX.TPP.Scoring.PostProcess.TPPTieBreakMethod.None})
+
+    Assert.AreEqual(New Object() {"1", "2", "1", "2"}, dt.Rows.Cast(Of DataRow)().Select(Function(dr) dr("SubTotalRank")).ToArray())
+  End Sub
+
+  <Test>
   Public Sub LeaderboardKeepsTheTopRanksAndTheSameGolfersInTheOtherTable()
     Dim dtGross As DataTable = Standings(1, 2, 3)
     Dim dtNet As DataTable = Standings(3, 1, 2)

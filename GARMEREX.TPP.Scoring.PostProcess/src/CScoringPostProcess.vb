@@ -1234,9 +1234,10 @@ Public Class CScoringPostProcess
                 szTeam = drvSource(szTieBreak).ToString
             End If
 
-            ' bTied is True when this row starts a new rank, that is when score or status
-            ' differs from the previous row. Equal score and status share the rank.
-            If (nCurrentScore <> nLastScore) OrElse (nCurrentStatus <> nLastStatus) Then
+            ' bTied is True when this row starts a new rank, that is when it is the flight's
+            ' first row or score or status differs from the previous row. Equal score and
+            ' status share the rank.
+            If (nNumericRank = 1) OrElse (nCurrentScore <> nLastScore) OrElse (nCurrentStatus <> nLastStatus) Then
                 bTied = True
             Else
                 bTied = False
