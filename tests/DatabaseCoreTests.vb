@@ -192,6 +192,35 @@ Public Class DatabaseCoreTests
   End Sub
 
   <Test>
+  Public Sub BestScoreRingerGivesTheBestRoundRelativeToPar()
+    Dim objTee As CCourseTee = m_objTPP.CourseClubs().Add("Ringer Club").Courses().Add("Ringer").Tees().Add("Blue", TPPGender.Male, 72.0D, 113)
+    For nHole As Short = 1 To 18
+      objTee.Holes().Add(nHole, 400, nHole, 4, nHole)
+    Next
+    Dim objTournament As CTournament = m_objTPP.Tournaments().Add("Ringer Cup", TPPGender.Male)
+    Dim objRound As CTournamentRound = objTournament.Rounds().Add(1, GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Stroke, TPPRoundLengths.Holes18, _
+                                                                   objTee, CType(Nothing, CCourseTee), #6/1/2024#)
+    Dim objPlayerRound As CTournamentPlayerRound = objTournament.Players().Add(m_objTPP.Players().Add(Nothing, "Rory", Nothing, "Ringer", Nothing, _
+                                                                                TPPGender.Male, True), HandicapIndex:=5.0D).PlayerRounds(objRound)
+    Dim objHoles = objPlayerRound.Holes
+    For nHole As Integer = 1 To 18
+      objHoles.Add(nHole, If(nHole <= 2, 5, 4), False)
+    Next
+    objPlayerRound.Holes = objHoles
+    Dim objRounds As New CRounds()
+    objRounds.Add(objRound.TournamentRoundID)
+
+    Dim dt As DataTable = New GARMEREX.TPP.Scoring.PostProcess.CScoringPostProcess().RunScoringWithRinger(objTournament, False, _
+      GARMEREX.TPP.Scoring.PostProcess.TPPTieBreakMethod.None, GARMEREX.TPP.Scoring.PostProcess.TPPScoringLeaderboard.None, objRounds, _
+      GARMEREX.TPP.Scoring.PostProcess.TPPRingerValues.BestScore, 1, TPPSide.Side18).Tables(0)
+
+    ' 74 on a par 72 course is two over.
+    Assert.AreEqual(74, dt.Rows(0)("SubTotal"))
+    Assert.AreEqual(2, dt.Rows(0)("SubTotalRelToPar"))
+    m_objTPP.Tournaments().Remove(objTournament.TournamentID)
+  End Sub
+
+  <Test>
   Public Sub TournamentWithTwoRoundsTakesAMasterPlayer()
     Dim objTee As CCourseTee = m_objTPP.CourseClubs().Add("Meadow Club").Courses().Add("Meadow").Tees().Add("Red", TPPGender.Female, 70.1D, 121)
     Dim objPlayer As CPlayer = m_objTPP.Players().Add(Nothing, "Ann", Nothing, "Archer", Nothing, TPPGender.Female, True)

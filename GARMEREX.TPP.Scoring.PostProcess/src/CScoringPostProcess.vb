@@ -1495,7 +1495,7 @@ Public Class CScoringPostProcess
                         RingerCalculateBestBallScores(drNewRingerNet, nSide, oNumBalls, dvHBH, nPlayerID, "Net", nBallStart, nBallEnd, nHolePar)
                     Else
                         Dim nRingerTotal As Integer
-                        nRingerTotal = Convert.ToInt32(drGross(mc_szColumnTotal)) + Convert.ToInt32(drGross(mc_szColumnTotalRelToPar))
+                        nRingerTotal = Convert.ToInt32(drGross(mc_szColumnTotal)) - Convert.ToInt32(drGross(mc_szColumnTotalRelToPar))
                         RingerCalculateBestScoreScores(drNewRingerGross, dtGross, nBallCount, nPlayerID, nRingerTotal)
                         RingerCalculateBestScoreScores(drNewRingerNet, dtNet, nBallCount, nPlayerID, nRingerTotal)
                     End If
