@@ -188,4 +188,33 @@ Public Class PlayersPlugInsTests
     End Using
   End Sub
 
+  ''' <summary>
+  ''' Reassign Tees for all rounds with the back nine chosen: the nine-hole round after an eighteen-hole
+  ''' round takes the back nine.
+  ''' </summary>
+  <Test>
+  Public Sub ReassignTeesForAllRoundsGivesANineHoleRoundAfterAnEighteenTheSideChosen()
+    Dim szBin As String = TestContext.CurrentContext.TestDirectory
+    While Not File.Exists(Path.Combine(szBin, "bin/GARMEREXTPPPlugInsReassignTees.dll"))
+      szBin = Path.GetDirectoryName(szBin)
+    End While
+    Dim objAssembly As Assembly = Assembly.LoadFrom(Path.Combine(szBin, "bin/GARMEREXTPPPlugInsReassignTees.dll"))
+    Dim objTee As CCourseTee = m_objTPP.CourseClubs().Add("Creek Club").Courses().Add("Creek").Tees().Add("Blue", TPPGender.Male, 72.0D, 113)
+    Dim objTournament As CTournament = m_objTPP.Tournaments().Add("Creek Cup", TPPGender.Male)
+    objTournament.Rounds().Add(1, GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Stroke, TPPRoundLengths.Holes18, objTee, CType(Nothing, CCourseTee), #7/1/2024#)
+    Dim objNine As CTournamentRound = objTournament.Rounds().Add(2, GARMEREX.TPP.BusinessLayer.TPPRoundTypes.Stroke, TPPRoundLengths.Holes9, objTee, _
+                                                                  CType(Nothing, CCourseTee), #7/2/2024#, MenSide:=TPPSide.Front)
+    Dim objPlayer As CTournamentPlayer = objTournament.Players().Add(m_objTPP.Players().Add(Nothing, "Pat", Nothing, "Creek", Nothing, TPPGender.Male, True), EntryNumber:=1)
+    Dim objPlugIn As Object = Activator.CreateInstance(objAssembly.GetType("GARMEREX.TPP.PlugIns.ReassignTees.TPPReassignTees", True))
+    objPlugIn.GetType().GetField("m_objHost", mc_nFlags).SetValue(objPlugIn, New PlugInsMenuTests.CTestHost() With {.Engine = m_objTPP, .Tournament = objTournament})
+
+    Using frm As Form = CType(Activator.CreateInstance(objAssembly.GetType("GARMEREX.TPP.PlugIns.ReassignTees.frmReassignTees", True), mc_nFlags, Nothing, New Object() {objPlugIn}, Nothing), Form)
+      Dim objPlayerRounds As CTournamentPlayerRounds = objTournament.PlayerRounds()
+      frm.GetType().GetMethod("BuildKeyedTournamentPlayerRounds", mc_nFlags).Invoke(frm, New Object() {objPlayerRounds})
+      frm.GetType().GetMethod("SetPlayerTee", mc_nFlags).Invoke(frm, New Object() {objPlayer, Nothing, objTee, TPPSide.Back, False, Nothing, False})
+
+      Assert.AreEqual(TPPSide.Back, objPlayerRounds.Find(objNine.TournamentRoundID, TPPTournamentPlayerRoundFind.TournamentRoundID).Side)
+    End Using
+  End Sub
+
 End Class

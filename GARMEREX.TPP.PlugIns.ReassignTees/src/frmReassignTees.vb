@@ -2112,17 +2112,18 @@ Friend Class frmReassignTees
             ' BothSides into FrontSide, and every other round length is forced to BothSides.
             If objRound Is Nothing Then
                 For Each objRound In m_objRounds
+                    Dim nRoundSide As TPP.Infrastructure.TPPSide = nSide
                     ' Set the side to suit a 9 hole or an 18 hole round
                     If objRound.RoundLength = TPPRoundLengths.Holes9 Then
-                        If nSide = TPP.Infrastructure.TPPSide.Side18 Then
-                            nSide = TPP.Infrastructure.TPPSide.Front
+                        If nRoundSide = TPP.Infrastructure.TPPSide.Side18 Then
+                            nRoundSide = TPP.Infrastructure.TPPSide.Front
                         End If
                     Else
-                        If nSide <> TPP.Infrastructure.TPPSide.Side18 Then
-                            nSide = TPP.Infrastructure.TPPSide.Side18
+                        If nRoundSide <> TPP.Infrastructure.TPPSide.Side18 Then
+                            nRoundSide = TPP.Infrastructure.TPPSide.Side18
                         End If
                     End If
-                    SetPlayerTee = SetPlayerTee Or SetPlayerTeeRound(objPlayer, objRound, objNewTee, nSide, bCheckOnly, objRepairPairings)
+                    SetPlayerTee = SetPlayerTee Or SetPlayerTeeRound(objPlayer, objRound, objNewTee, nRoundSide, bCheckOnly, objRepairPairings)
                 Next
             Else
                 SetPlayerTee = SetPlayerTeeRound(objPlayer, objRound, objNewTee, nSide, bCheckOnly, objRepairPairings)
