@@ -96,11 +96,7 @@ Public Class TeamsTests
         Assert.IsFalse(frm.LoadedOK())
       End Using
 
-      For Each objPlayer As CTournamentPlayer In m_objTournament.Players()
-        Dim objRound As CTournamentPlayerRound = objPlayer.PlayerRounds(Round(m_objTournament))
-        objRound.GrossScore = 80
-        objRound.Update()
-      Next
+      ScoreTheRound()
       Dim nTeamID As Integer
       Using frm As New frmTeamSkins()
         Assert.IsTrue(frm.LoadedOK())
